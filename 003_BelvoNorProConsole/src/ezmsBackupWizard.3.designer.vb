@@ -1,0 +1,4 @@
+Partial Class ezmsBackupWizard
+    Inherits ezmsWizardDialog
+
+End Class

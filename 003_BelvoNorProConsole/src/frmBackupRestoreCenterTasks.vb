@@ -1,0 +1,319 @@
+Option Explicit On 
+Option Strict On
+Imports System.IO
+Imports System.Text
+
+Imports BelvoNor.Engine.Pro
+Imports BelvoNor.Engine.Pro.SMOExtended
+
+Public Class frmBackupRestoreCenterTasks
+
+#Region "Private Vars"
+
+    Private m_bolDrawn As Boolean = False
+
+#End Region
+
+#Region "CTor"
+
+    Public Sub New()
+
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+        AddHandler HtmlWindow1.LinkClicked, AddressOf HtmlWindow1_LinkClicked
+
+    End Sub
+
+#End Region
+
+#Region "Member functions"
+
+    Public Overrides Sub GlobalTreeServer_TreeAfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+        MyBase.GlobalTreeServer_TreeAfterSelect(sender, e)
+        If Not Me.Visible Then
+            Exit Sub
+        End If
+        Try
+            Me.DrawBackupRestoreTasks()
+        Catch ex As Exception
+            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
+    Private Sub DrawBackupRestoreTasks()
+
+        Try
+            Dim sbTxt As New StringBuilder
+
+            sbTxt.Append("<html><head><meta content=""text/html; charset=utf-8"" http-equiv=""content-type"" /><title></title></head><body>")
+
+            Dim bolDisableBackups As String
+            Dim bolDisableBackups_bw As String
+            Dim strSelectedBackups_text As String
+            Dim strSelectedRestores_text As String
+            Dim bolDisableRestores As String
+            Dim bolDisableRestores_bw As String
+
+            Dim strRestorelnkName As String
+            Dim strRestoreTitle1 As String
+            Dim strRestoreTitle2 As String
+            Dim strRestoreTitleid1 As String
+            Dim strRestoreTitleid2 As String
+            Dim strRestoreTitleid3 As String
+            Dim strRestoreTitle_NEW As String
+
+
+            bolDisableBackups = " style='color: Gray;' disabled"
+            bolDisableBackups_bw = "_bw"
+            strSelectedBackups_text = " <font style='color: Red;'> * Immediate backup options are only available for database(s) selection</font>"
+            bolDisableRestores = " style='color: Gray;' disabled"
+            bolDisableRestores_bw = "_bw"
+            strSelectedRestores_text = " <font style='color: Red;'> * Restore features are only available for single database or server selection</font>"
+            strRestorelnkName = "Restore database"
+            strRestoreTitle1 = "Restore database"
+            strRestoreTitle2 = "Restore database to"
+            strRestoreTitleid1 = "lnkRestoreRegistered"
+            strRestoreTitleid2 = "lnkRestoreExternal"
+            strRestoreTitleid3 = "lnkRestorePot"
+            strRestoreTitle_NEW = ""
+
+            Select Case Me.SelectedItems.Count
+                Case 0
+                Case 1
+                    Select Case Me.SelectedItems.Item(0).SelectionType
+                        Case TreeSelection.TreeSelectionTypeEnum.Database
+                            bolDisableBackups = ""
+                            bolDisableBackups_bw = ""
+                            strSelectedBackups_text = " <font style='color: Green;'> [Current selection: Database '" & Me.SelectedItems.Item(0).DatabaseName & "' on server '" & Me.SelectedItems.Item(0).ServerName & "']"
+
+                            bolDisableRestores = ""
+                            bolDisableRestores_bw = ""
+                            strSelectedRestores_text = " <font style='color: Green;'> [Current selection: Database '" & Me.SelectedItems.Item(0).DatabaseName & "' on server '" & Me.SelectedItems.Item(0).ServerName & "']"
+
+                        Case TreeSelection.TreeSelectionTypeEnum.Server
+                            bolDisableRestores = ""
+                            bolDisableRestores_bw = ""
+                            strSelectedRestores_text = " <font style='color: Green;'> [Current selection: Server '" & Me.SelectedItems.Item(0).ServerName & "']"
+
+                            strRestoreTitleid1 = "lnkCreateFromRegistered"
+                            strRestoreTitleid2 = "lnkCreateFromExternal"
+                            strRestoreTitleid3 = "lnkCreateFromPot"
+
+                            strRestorelnkName = "Create <B>NEW</B> database"
+                            strRestoreTitle1 = "Create <B>NEW</B> database"
+                            strRestoreTitle2 = "Create <B>NEW</B> database from"
+
+                            strRestoreTitle_NEW = "NEW "
+
+                    End Select
+
+                Case Else
+                    Select Case Me.SelectedItems.Item(0).SelectionType
+                        Case TreeSelection.TreeSelectionTypeEnum.Database
+                            bolDisableBackups = ""
+                            bolDisableBackups_bw = ""
+                            strSelectedBackups_text = " <font style='color: Green;'> [Current selection: Multiple databases]"
+                    End Select
+            End Select
+
+            sbTxt.Append(My.Resources.Resource_Reports.box_head)
+
+            sbTxt.Append("<table>" & vbNewLine)
+            sbTxt.Append("<tr>" & vbNewLine)
+            sbTxt.Append("<td><img src='res:data_next'/>" & vbNewLine)
+            sbTxt.Append("</td><td><span style='font-size:10pt'><b>" & strRestoreTitle_NEW & "DATABASE RESTORE TASKS.</b></span><br>" & vbNewLine)
+            sbTxt.Append("<span style='color: gray; font-size:8pt;'>Restore an existing database or create a new database as a copy of an existing one.</span>" & vbNewLine)
+            sbTxt.Append("</td></tr>" & vbNewLine)
+            sbTxt.Append("</table>" & vbNewLine)
+            sbTxt.Append("<HR>")
+            'Database tasks
+            sbTxt.Append("<table style='font-size:8pt' width='100%' border='0'>" & vbNewLine)
+            sbTxt.Append("<tr>" & vbNewLine)
+            sbTxt.Append("<td colspan='3'>" & vbNewLine)
+            sbTxt.Append("<B>Database Restore Tasks.</B> Select the restore task you wish to perform. Notice that the tasks vary according to your selection, on the main tree server to the left - select database object for restore, or server object for creating new databases from backup files." & strSelectedRestores_text & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("</tr>" & vbNewLine)
+
+            sbTxt.Append("<tr valign='middle'>" & vbNewLine)
+            sbTxt.Append("<td width='5'>&nbsp;</td>" & vbNewLine)
+            sbTxt.Append("<td width='26' align='center'>" & vbNewLine)
+            sbTxt.Append("<img src='res:data_table_mid" & bolDisableRestores_bw & "'/>" & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("<td>" & vbNewLine)
+            sbTxt.Append("<a id='" & strRestoreTitleid1 & "' href='#'" & bolDisableRestores & ">" & strRestorelnkName & " from a <B>REGISTERED</B> backup file</a>" & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("</tr>" & vbNewLine)
+
+            sbTxt.Append("<tr valign='middle'>" & vbNewLine)
+            sbTxt.Append("<td width='5'>&nbsp;</td>" & vbNewLine)
+            sbTxt.Append("<td width='26' align='center'>" & vbNewLine)
+            sbTxt.Append("<img src='res:data_scroll_mid" & bolDisableRestores_bw & "'/>" & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("<td>" & vbNewLine)
+            sbTxt.Append("<a id='" & strRestoreTitleid2 & "' href='#'" & bolDisableRestores & ">" & strRestoreTitle1 & " from an <B>EXTERNAL</B> backup file</a>" & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("</tr>" & vbNewLine)
+
+            sbTxt.Append("<tr valign='middle'>" & vbNewLine)
+            sbTxt.Append("<td width='5'>&nbsp;</td>" & vbNewLine)
+            sbTxt.Append("<td width='26' align='center'>" & vbNewLine)
+            sbTxt.Append("<img src='res:data_time_mid" & bolDisableRestores_bw & "'/>" & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("<td>" & vbNewLine)
+            sbTxt.Append("<a id='" & strRestoreTitleid3 & "' href='#'" & bolDisableRestores & ">" & strRestoreTitle2 & " a <B>POINT IN TIME</B></a>" & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("</tr>" & vbNewLine)
+
+            sbTxt.Append("</table>" & vbNewLine)
+
+            sbTxt.Append(My.Resources.Resource_Reports.box_foot)
+            sbTxt.Append("<br></br>" & vbNewLine)
+
+            'Database tasks
+            sbTxt.Append(My.Resources.Resource_Reports.box_head)
+
+            sbTxt.Append("<table>" & vbNewLine)
+            sbTxt.Append("<tr>" & vbNewLine)
+            sbTxt.Append("<td><img src='res:date_time'/>" & vbNewLine)
+            sbTxt.Append("</td><td><span style='font-size:10pt'><b>SCHEDULED BACKUP TASKS.</b></span><br>" & vbNewLine)
+            sbTxt.Append("<span style='color: gray; font-size:8pt;'>Create and manage your scheduled database backup maintenance rules, here you can make sure your databases are backed-up 24/7.</span>" & vbNewLine)
+            sbTxt.Append("</td></tr>" & vbNewLine)
+            sbTxt.Append("</table>" & vbNewLine)
+            sbTxt.Append("<HR>")
+
+            'Database tasks
+            sbTxt.Append("<table style='font-size:8pt' width='100%' border='0'>" & vbNewLine)
+            sbTxt.Append("<tr>" & vbNewLine)
+            sbTxt.Append("<td colspan='3'>" & vbNewLine)
+            sbTxt.Append("<B>Scheduled Backup Tasks.</B> Create and attach a scheduled (ongoing) backup maintenance rules." & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("</tr>" & vbNewLine)
+            sbTxt.Append("<tr valign='middle'>" & vbNewLine)
+            sbTxt.Append("<td width='5'>&nbsp;</td>" & vbNewLine)
+            sbTxt.Append("<td width='26' align='center'>" & vbNewLine)
+            sbTxt.Append("<img src='res:wrench_mid'/>" & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("<td>" & vbNewLine)
+            sbTxt.Append("<a id='lnkNewBackupRule' href='#'>Create a <B>NEW</B> backup maintenance rule</a>" & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("</tr>" & vbNewLine)
+
+            sbTxt.Append("<tr valign='middle'>" & vbNewLine)
+            sbTxt.Append("<td width='5'>&nbsp;</td>" & vbNewLine)
+            sbTxt.Append("<td width='26' align='center'>" & vbNewLine)
+            sbTxt.Append("<img src='res:data_connection_mid'/>" & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("<td>" & vbNewLine)
+            sbTxt.Append("<a id='lnkAttachRules' href='#'>Attach databases to an <B>EXISTING</B> backup maintenance rules (""Maintenance Rules"" screen will be opened)</a>" & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("</tr>" & vbNewLine)
+
+            sbTxt.Append("</table>" & vbNewLine)
+
+            sbTxt.Append(My.Resources.Resource_Reports.box_foot)
+            sbTxt.Append("<br></br>" & vbNewLine)
+
+            sbTxt.Append(My.Resources.Resource_Reports.box_head)
+
+            sbTxt.Append("<table>" & vbNewLine)
+            sbTxt.Append("<tr>" & vbNewLine)
+            sbTxt.Append("<td><img src='res:data_disk'/>" & vbNewLine)
+            sbTxt.Append("</td><td><span style='font-size:10pt'><b>IMMEDIATE BACKUP TASKS.</b></span><br>" & vbNewLine)
+            sbTxt.Append("<span style='color: gray; font-size:8pt;'>Execute an immediate database or log backup on a single or multiple selected databases.</span>" & vbNewLine)
+            sbTxt.Append("</td></tr>" & vbNewLine)
+            sbTxt.Append("</table>" & vbNewLine)
+            sbTxt.Append("<HR>")
+            'Database tasks
+
+            sbTxt.Append("<table style='font-size:8pt' width='100%' border='0'>" & vbNewLine)
+            sbTxt.Append("<tr>" & vbNewLine)
+            sbTxt.Append("<td colspan='3'>" & vbNewLine)
+            sbTxt.Append("<B>Immediate Backup Tasks.</B> Select the immediate backup task you wish to perform. (select the desired database(s) from the main servers tree to the left for immediate backup tasks)" & strSelectedBackups_text & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("</tr>" & vbNewLine)
+
+            sbTxt.Append("<tr valign='middle'>" & vbNewLine)
+            sbTxt.Append("<td width='5'>&nbsp;</td>" & vbNewLine)
+            sbTxt.Append("<td width='26' align='center'>" & vbNewLine)
+            sbTxt.Append("<img src='res:cube_blue_mid" & bolDisableBackups_bw & "'/>" & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("<td>" & vbNewLine)
+            sbTxt.Append("<a id='lnkImmediateBackupFull' href='#'" & bolDisableBackups & ">Immediate backup: <B>FULL</B> database backup</a>" & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("</tr>" & vbNewLine)
+
+            sbTxt.Append("<tr valign='middle'>" & vbNewLine)
+            sbTxt.Append("<td width='5'>&nbsp;</td>" & vbNewLine)
+            sbTxt.Append("<td width='26' align='center'>" & vbNewLine)
+            sbTxt.Append("<img src='res:cube_green_mid" & bolDisableBackups_bw & "'/>" & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("<td>" & vbNewLine)
+            sbTxt.Append("<a id='lnkImmediateBackupLog' href='#'" & bolDisableBackups & ">Immediate backup: <B>TRANSACTION LOG</B> backup</a>" & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("</tr>" & vbNewLine)
+
+            sbTxt.Append("<tr valign='middle'>" & vbNewLine)
+            sbTxt.Append("<td width='5'>&nbsp;</td>" & vbNewLine)
+            sbTxt.Append("<td width='26' align='center'>" & vbNewLine)
+            sbTxt.Append("<img src='res:cube_yellow_mid" & bolDisableBackups_bw & "'/>" & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("<td>" & vbNewLine)
+            sbTxt.Append("<a id='lnkImmediateBackupDiff' href='#'" & bolDisableBackups & ">Immediate backup: <B>DIFFERENTIAL</B> data backup</a>" & vbNewLine)
+            sbTxt.Append("</td>" & vbNewLine)
+            sbTxt.Append("</tr>" & vbNewLine)
+
+            sbTxt.Append("</table>" & vbNewLine)
+
+
+            sbTxt.Append(My.Resources.Resource_Reports.box_foot)
+            'end of backups
+
+            sbTxt.Append("</body></html>")
+
+            Me.HtmlWindow1.Text = sbTxt.ToString
+
+        Catch ex As Exception
+            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name)
+        Finally
+            m_bolDrawn = True
+        End Try
+
+    End Sub
+
+    '2/18/09
+    Private Sub HtmlWindow1_ResourceRequested(ByVal sender As Object, ByVal args As HTMLayout.ResourceRequestedEventArgs) Handles HtmlWindow1.ResourceRequested
+        Try
+            Try
+                Dim bmp As Bitmap = CType(My.Resources.Resource_Reports.ResourceManager.GetObject(args.Url.Replace("res:", "")), Bitmap)
+                Dim s As New System.IO.MemoryStream
+                bmp.Save(s, bmp.RawFormat)
+                s.Position = 0
+                Me.HtmlWindow1.ProvideResource(args.Url, s)
+                args.Handled = True
+
+            Catch ex As Exception
+                args.Handled = False
+            End Try
+        Catch ex As Exception
+            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name)
+        End Try
+    End Sub
+
+    '2/18/09
+    'BUGID#424
+    Private Sub frmBackupRestoreCenterTasks_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Try
+            If GlobalTreeServer.SelectedItems.Count = 0 Then
+                GlobalTreeServer.SetSelection()
+            End If
+            Me.DrawBackupRestoreTasks()
+        Catch ex As Exception
+            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,279 @@
+Imports BelvoNor.Engine.Pro
+Imports BelvoNor.Engine.Base
+
+Public Class frmMgmCenterDatabaseFiles
+
+#Region "Delegates"
+
+    Public Delegate Sub ClearValuesDelegate()
+    Private Delegate Sub FixColumnsWidthDelegate()
+    Private Delegate Sub LoadUserControlValuesDelegate(ByRef lngDataSize As Long, ByRef lngLogSize As Long)
+
+#End Region
+
+#Region "Declarations"
+
+    Private m_enuSortOrder As EnterpriseModule.ListViewSorter.SortOrderEnum = EnterpriseModule.ListViewSorter.SortOrderEnum.ASC
+    Private m_objSelectedItem As TreeSelection
+    Private m_strOriginalFileName As String
+    Private m_strFinalFileName As String
+    Private Shared m_trdValues As Threading.Thread
+    ''' <summary>
+    ''' Shared by every instance of this window, so a refresh in any instance makes loads running in
+    ''' the others stale, while the lock is per instance.
+    ''' </summary>
+    Private Shared m_uidSync As Guid
+    Private m_objRefreshValuesLock As New Object
+
+#End Region
+
+#Region "Constructor"
+
+    Public Sub New()
+        InitializeComponent()
+        AddHandler ctxMoveDatabaseFile.Click, AddressOf ctxMoveDatabaseFile_Click
+    End Sub
+
+#End Region
+
+#Region "Properties"
+
+    Private ReadOnly Property SelectedItem() As TreeSelection
+        Get
+            Return m_objSelectedItem
+        End Get
+    End Property
+
+#End Region
+
+#Region "Public functions"
+
+    ''' <summary>
+    ''' Starts a fresh background load for the selection. Any error while starting it is ignored.
+    ''' </summary>
+    Public Sub RefreshValues(ByVal objSelectedItem As TreeSelection)
+        Try
+            SyncLock m_objRefreshValuesLock
+                'We need to create a new GUID to monitor process
+                'When a item is selected time after time. We dont 
+                'want to complete the first read sequence
+                'When is not needed. We only want the first and
+                'last call of the sequence.
+                m_objSelectedItem = objSelectedItem
+                ' A new token on every call marks every load already running as stale.
+                m_uidSync = Guid.NewGuid()
+                m_trdValues = New Threading.Thread(AddressOf LoadValuesAsync)
+                EnterpriseModule.StopLoadingPic(picLoading)
+                m_trdValues.Start()
+            End SyncLock
+        Catch : End Try
+    End Sub
+
+    Private Sub LoadValuesAsync()
+        ' Take the sync token first. Each later check compares it with the shared token, so once
+        ' RefreshValues starts a newer load, this one stops before it touches the list, graph or
+        ' loading picture.
+        Dim uidSync As Guid = m_uidSync
+        Dim objSelectedItem As TreeSelection = SelectedItem ' Always read the selected item in a secuencial di
+        Dim objDatabase As Database
+        Dim lstItems As List(Of ListViewItem)
+        Dim lstItem As ListViewItem
+        Try
+            ' Only database selections are loaded. Anything else leaves the panel as it is.
+            If uidSync <> m_uidSync OrElse objSelectedItem Is Nothing OrElse objSelectedItem.SelectionType <> TreeSelection.TreeSelectionTypeEnum.Database Then Exit Sub
+            'Start loading
+            Me.Invoke(New EnterpriseModule.StartLoadingPicDelegate(AddressOf EnterpriseModule.StartLoadingPic), New Object() {lstFiles.Location, picLoading, True})
+            If uidSync <> m_uidSync Then Exit Sub
+            'Clear values
+            Me.Invoke(New ClearValuesDelegate(AddressOf ClearValues))
+            If CType(EnterpriseModule.Servers(objSelectedItem.ServerName), Global.BelvoNor.Engine.Base.SQLServerBASE).IsConnected = False Then
+                Throw New Exception("Unable to establish connection to the server")
+            End If
+            'Load database size property
+            objDatabase = ((EnterpriseModule.Servers(objSelectedItem.ServerName).Databases)(objSelectedItem.DatabaseName))
+            lblTotalSize.Text = objDatabase.Size(True)
+            lstItems = New List(Of ListViewItem)
+            Select Case SelectedItem.DatabaseName
+                ' Shrinking is not offered for master and msdb.
+                Case "master", "msdb"
+                    lnkShrink.Enabled = False
+                Case Else
+                    lnkShrink.Enabled = True
+            End Select
+            lblDescription.Text = usrDbSize.DataLabel & vbCrLf & usrDbSize.LogLabel
+            lstItem = Nothing
+            ' Column 0 of each item is its own empty Text, so the added subitems land at 1 type, 2
+            ' logical name, 3 physical path, 4 size and 5 file group. ReAttachDatabase reads index
+            ' 3.
+            For Each objDatabaseFile As Global.BelvoNor.Engine.Base.DatabaseFile In objDatabase.DatabaseFiles
+                'Create listview item
+                lstItem = New ListViewItem
+                'Status to recognize which is the original file name
+                'Add file status
+                Select Case objDatabaseFile.FileGroupId
+                    ' Id -1 gets a blank type, 0 is shown as LOG and any other id as DATA.
+                    Case -1 'Reserved
+                        lstItem.SubItems.Add("")
+                    Case 0
+                        lstItem.SubItems.Add("LOG")
+                    Case Else
+                        lstItem.SubItems.Add("DATA")
+                End Select
+                'Add logical name
+                lstItem.SubItems.Add(objDatabaseFile.LogicalName)
+                'Add physical file name
+                lstItem.SubItems.Add(objDatabaseFile.FileName)
+                'Add file size
+                lstItem.SubItems.Add(EnterpriseModule.FormatBytes(objDatabaseFile.Size, True))
+                'Add file group name
+                lstItem.SubItems.Add(objDatabaseFile.FileGroupName)
+                'Add listitem
+                lstItems.Add(lstItem)
+            Next
+            If uidSync <> m_uidSync Then Exit Sub
+            Me.Invoke(New LoadUserControlValuesDelegate(AddressOf LoadUserControlValues), New Object() {objDatabase.DataSize, objDatabase.LogSize})
+            If uidSync <> m_uidSync Then Exit Sub
+            Me.Invoke(New EnterpriseModule.AddListItemsDelegate(AddressOf EnterpriseModule.AddListItems), New Object() {lstFiles, lstItems})
+            If uidSync <> m_uidSync Then Exit Sub
+            Me.Invoke(New FixColumnsWidthDelegate(AddressOf FixColumnsWidth))
+        Catch : Finally
+            ' Only the load that is still current hides the loading picture, so a stale load
+            ' cannot hide the indicator of the newer load that replaced it.
+            If uidSync = m_uidSync Then Me.Invoke(New EnterpriseModule.StopLoadingPicDelegate(AddressOf EnterpriseModule.StopLoadingPic), New Object() {picLoading})
+        End Try
+    End Sub
+
+    Private Sub LoadUserControlValues(ByRef lngDataSize As Long, ByRef lngLogSize As Long)
+        Try
+            usrDbSize.LoadValues(lngDataSize, lngLogSize)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub FixColumnsWidth()
+        Try
+            If lstFiles.Items.Count = 0 Then
+                ' Width -2 fits the header and -1 fits the longest item. With no rows, -1 would
+                ' collapse these columns, so the header width is used.
+                lstFiles.Columns(1).Width = -2
+                lstFiles.Columns(2).Width = -2
+            Else
+                lstFiles.Columns(1).Width = -1
+                lstFiles.Columns(2).Width = -1
+            End If
+            lstFiles.Columns(3).Width = -2
+            lstFiles.Columns(4).Width = -2
+            lstFiles.Columns(5).Width = -2
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Resets the panel to its empty state. The shrink link stays disabled until a load enables it.
+    ''' </summary>
+    Public Sub ClearValues()
+        Try
+            If lstFiles.Items.Count > 0 Then lstFiles.Items.Clear()
+            usrDbSize.ClearValues()
+            lblTotalSize.Text = "???"
+            lnkShrink.Enabled = False
+            lblDescription.Text = ""
+        Catch ex As Exception
+        End Try
+    End Sub
+
+#End Region
+
+#Region "Form and controls events"
+
+    Private Sub lnkShrink_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lnkShrink.Click
+        Dim objWizard As ezsmWizard
+        Try
+            objWizard = New ezsmWizard(ParentForm)
+            objWizard.ShrinkDialog(New TreeSelectionCollection(SelectedItem))
+        Catch ex As Exception
+            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
+    Private Sub lstFiles_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstFiles.ColumnClick
+        Try
+            'Changing the sort direction
+            If m_enuSortOrder = EnterpriseModule.ListViewSorter.SortOrderEnum.ASC Then
+                m_enuSortOrder = EnterpriseModule.ListViewSorter.SortOrderEnum.DESC
+            Else
+                m_enuSortOrder = EnterpriseModule.ListViewSorter.SortOrderEnum.ASC
+            End If
+            ' The direction flips on every click whatever the column, so the first click on a
+            ' different column may sort descending.
+            lstFiles.ListViewItemSorter = New EnterpriseModule.ListViewSorter(e.Column, m_enuSortOrder)
+        Catch ex As Exception
+            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
+    Private Function GetFileName(ByVal strFullFileName As String) As String
+        ' Returns the text after the last backslash of the trimmed path, e.g. "C:\Data\db.mdf"
+        ' gives "db.mdf". Without a backslash the whole trimmed string is returned.
+        Return Trim(strFullFileName).Substring(Trim(strFullFileName).LastIndexOf("\") + 1, Trim(strFullFileName).Length - Trim(strFullFileName).LastIndexOf("\") - 1)
+    End Function
+
+    Private Sub MoveDatabaseFile(Optional ByVal objParam As Object = Nothing)
+        ' Both names must be set before the move is requested.
+        If Trim(m_strOriginalFileName) = "" Then Throw New Exception("Original file name is empty")
+        If Trim(m_strFinalFileName) = "" Then Throw New Exception("Final file name is empty")
+        CType(EnterpriseModule.Servers(SelectedItem.ServerName), Global.BelvoNor.Engine.Base.SQLServerBASE).Extended.FileMove(m_strOriginalFileName, m_strFinalFileName)
+    End Sub
+
+    Private Sub ReAttachDatabase(Optional ByVal objParam As Object = Nothing)
+        Dim colDatabaseFiles As New Collection
+        ' Blank paths are skipped. The path equal to the trimmed original name is swapped for the
+        ' final name and the others are kept in list order. The comparison is exact and
+        ' case-sensitive.
+        For Each lstItem As ListViewItem In lstFiles.Items
+            If Trim(lstItem.SubItems(3).Text.ToString) <> "" Then     'Database file name
+                If Trim(lstItem.SubItems(3).Text.ToString) = Trim(m_strOriginalFileName) Then
+                    colDatabaseFiles.Add(Trim(m_strFinalFileName)) ' replace original file name with the new
+                Else
+                    colDatabaseFiles.Add(Trim(lstItem.SubItems(3).Text.ToString))
+                End If
+            End If
+        Next
+        EnterpriseModule.Servers(SelectedItem.ServerName).AttachDatabase(SelectedItem.DatabaseName, colDatabaseFiles)
+    End Sub
+
+    Public Sub PrepareCloseForm()
+        Try
+            EnterpriseModule.GlobalTreeServer.Focus()
+            If Me.DockAreas = WeifenLuo.WinFormsUI.Docking.DockAreas.Float Then
+                Me.DockHandler.DockAreas = WeifenLuo.WinFormsUI.Docking.DockAreas.DockBottom
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub lblPanelFloat_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblPanelFloat.Click
+        Try
+            If Me.DockState <> WeifenLuo.WinFormsUI.Docking.DockState.Float Then
+                Me.DockState = WeifenLuo.WinFormsUI.Docking.DockState.Float
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        End Try
+    End Sub
+
+    Private Sub frm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        Try
+            If m_trdValues IsNot Nothing Then
+                ' Only the latest load thread is held here. Older ones end at their next token
+                ' check.
+                m_trdValues.Abort()
+                m_trdValues = Nothing
+            End If
+        Catch
+        End Try
+    End Sub
+
+#End Region
+
+End Class

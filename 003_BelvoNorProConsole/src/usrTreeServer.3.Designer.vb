@@ -1,0 +1,54 @@
+Partial Class usrTreeServer
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents mnuLogBackup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDifferentialBackup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator23 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuImmediateReindex As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuImmediateShrink As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuUpdateStatistics As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuIntegrityCheck As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ctxDbMaint As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ApplyMaintenanceSuiteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmbDatabaseApplyMaintenanceSuiteDatabase As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ctxDbMaintDetach As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxDbNotification As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ApplyNotificationSuiteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmbDatabaseApplyNotificationSuiteDatabase As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ctxDbNotificationsRemove As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxDbDismissAlerts As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuRestore As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRestoreRegistered As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRestorePointOfTime As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuRestoreExternal As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRemoveDb As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRemoveDbDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRemoveDbDetach As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cntDatabase As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmbServerApplyNotificationSuiteServer As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents cmbServerApplyNotificationSuiteDatabases As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents RemoveAllNotificationSettingsFromServerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RemoveAllActiveAlertsFromServerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RemoveAllNotificationSettingsFromAllDatabasesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RemoveAllActiveAlertsFromAllDatabasesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator18 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ctxServerStart As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxServerStartRemoteDesktop As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxServerStartWindowsExplorer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxServerStartCommandShell As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxServerFastImplementation As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblSummaryPanelRefresh As System.Windows.Forms.Label
+    Friend WithEvents ctxServerStartRemoteDesktopConsole As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents usrTree As usrTreeView
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ctxServerStartQuery As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxServerStartFilesBrowser As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents QuickStartToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class
