@@ -9,7 +9,7 @@ Imports BackupHistory = BelvoNor.Engine.Base.BackupHistory
 Imports Connection = BelvoNor.Engine.Base.Connection
 Imports ConnectionCollection = BelvoNor.Engine.Base.ConnectionCollection
 Imports QueryHandler = BelvoNor.Engine.Base.QueryHandler
-Imports TreeSelectionCollection = BelvoNor.Engine.Base.TreeSelectionCollection
+Imports TreeSelectionCollection = BelvoNor.Pro.Console.TreeSelectionCollection
 Imports Database = BelvoNor.Engine.Pro.Database
 
 ''' <summary>

@@ -303,11 +303,11 @@ Partial Public Class frmEntMainPage
             'Display selection
             '''''
             Select Case UsrTreeServer1.SelectionType
-                Case usrTreeServer.TreeSelectionTypeEnum.Server
+                Case TreeSelection.TreeSelectionTypeEnum.Server
                     SetSelectedMdi(GetOpenFormType(frmMgmCenterServer.GetType), "Management Center: Server")
-                Case usrTreeServer.TreeSelectionTypeEnum.Database
+                Case TreeSelection.TreeSelectionTypeEnum.Database
                     SetSelectedMdi(GetOpenFormType(frmMgmCenterDatabase.GetType), "Management Center: Database")
-                Case usrTreeServer.TreeSelectionTypeEnum.Group
+                Case TreeSelection.TreeSelectionTypeEnum.Group
                     ' A group cannot be shown on its own, so the first item in the group is
                     ' selected and the page is then chosen for that item.
                     UsrTreeServer1.SetSelection(UsrTreeServer1(UsrTreeServer1.SelectedItems(0).GroupName)(0).Text)

@@ -205,7 +205,7 @@ Public Class frmRuleAttach
             ' Save and Remove are enabled by the overall tree selection type, and attachments
             ' reload either way.
             Select Case GlobalTreeServer.SelectionType
-                Case usrTreeServer.TreeSelectionTypeEnum.Database
+                Case TreeSelection.TreeSelectionTypeEnum.Database
                     mnuSave.Enabled = True
                     mnuRemove.Enabled = True
                 Case Else

@@ -147,18 +147,6 @@ Partial Public Class usrTreeServer
     Private Delegate Sub TreeRemoveDatabaseNodeDelegate(ByVal strGroupName As String, ByVal strServerName As String, ByVal strDatabaseName As String)
     Public Delegate Sub TreeRemoveServerNodeDelegate(ByVal strGroupName As String, ByVal strServerName As String)
 
-    ''' <summary>
-    ''' Members take implicit values from Group = 0 through SystemTable = 4. Inserting or
-    ''' reordering members changes the number behind any value stored or compared as an integer.
-    ''' </summary>
-    Public Enum TreeSelectionTypeEnum
-        Group
-        Server
-        Database
-        Table
-        SystemTable
-    End Enum
-
     Private Delegate Sub TreeVerifyDatabaseNodeDelegate(ByVal strGroupName As String, ByVal strServerName As String, ByVal strDatabaseName As String, ByVal strImageKey As String, ByVal strRemarks As String, ByVal strMaintTooltip As String, ByVal objDatabase As BelvoNor.Engine.Pro.Database)
     Private Delegate Sub TreeVerifyGroupNodeDelegate(ByVal strGroupName As String)
     Private Delegate Sub TreeVerifyServerNodeDelegate(ByVal strGroupName As String, ByVal strServerName As String, ByVal strImageKey As String, ByVal strRemarks As String, ByVal objServer As BelvoNor.Engine.Pro.SQLServer)

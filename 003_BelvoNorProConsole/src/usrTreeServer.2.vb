@@ -5,7 +5,7 @@ Partial Public Class usrTreeServer
     ''' This property does no copying or filtering: callers get whatever usrTree.SelectedItems holds
     ''' at the moment of the call, not a snapshot taken here.
     ''' </summary>
-    Public ReadOnly Property SelectedItems() As Aga.Controls.Tree.TreeSelectionCollection
+    Public ReadOnly Property SelectedItems() As TreeSelectionCollection
         Get
             Return usrTree.SelectedItems
         End Get

@@ -1,5 +1,6 @@
 Imports System.Threading
 Imports BelvoNor.Engine.Pro
+Imports BelvoNor.Pro.Console.TreeSelection
 
 Partial Public Class usrTreeServer
     Inherits System.Windows.Forms.UserControl

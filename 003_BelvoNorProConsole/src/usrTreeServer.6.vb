@@ -1,4 +1,5 @@
 Imports BelvoNor.Engine.Pro
+Imports BelvoNor.Pro.Console.TreeSelection
 Imports BelvoNor.Engine.Base
 
 Partial Public Class usrTreeServer

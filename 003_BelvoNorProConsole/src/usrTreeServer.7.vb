@@ -1,5 +1,6 @@
 Imports BelvoNor.Engine.Base
 Imports BelvoNor.Engine.Pro
+Imports BelvoNor.Pro.Console.TreeSelection
 
 Partial Public Class usrTreeServer
     Inherits UserControl
