@@ -7,6 +7,7 @@ Imports System.Data.OleDb
 ''' <summary>
 ''' Base query layer. The Execute* methods and GetDataSet return 0 or Nothing here, and provider
 ''' subclasses override them to reach a real server.
+''' objParameters carries SqlParameters for a statement that names its values as @parameters.
 ''' </summary>
 Public Class Query
 
@@ -91,15 +92,15 @@ Public Class Query
         End Try
     End Function
 
-    Public Overridable Function ExecuteNonQuery(ByVal strSQL As String, Optional ByVal intQueryTimeOut As Integer = 60, Optional ByVal strDatabaseContext As String = "", Optional ByVal objQueryHandler As QueryHandler = Nothing) As Integer
+    Public Overridable Function ExecuteNonQuery(ByVal strSQL As String, Optional ByVal intQueryTimeOut As Integer = 60, Optional ByVal strDatabaseContext As String = "", Optional ByVal objQueryHandler As QueryHandler = Nothing, Optional ByVal objParameters As SqlParameter() = Nothing) As Integer
         Return 0
     End Function
 
-    Public Overridable Function ExecuteScalar(ByVal strSQL As String, Optional ByVal intQueryTimeOut As Integer = 60, Optional ByVal bolAllowNulls As Boolean = True, Optional ByVal strDatabaseContext As String = "", Optional ByVal bolWrapTransaction As Boolean = True, Optional ByVal objQueryHandler As QueryHandler = Nothing) As Object
+    Public Overridable Function ExecuteScalar(ByVal strSQL As String, Optional ByVal intQueryTimeOut As Integer = 60, Optional ByVal bolAllowNulls As Boolean = True, Optional ByVal strDatabaseContext As String = "", Optional ByVal bolWrapTransaction As Boolean = True, Optional ByVal objQueryHandler As QueryHandler = Nothing, Optional ByVal objParameters As SqlParameter() = Nothing) As Object
         Return Nothing
     End Function
 
-    Public Overridable Function ExecuteDataSelect(ByVal strSQL As String, Optional ByVal intQueryTimeOut As Integer = 60, Optional ByVal strDatabaseContext As String = "", Optional ByVal bolWrapTransaction As Boolean = True, Optional ByVal objQueryHandler As QueryHandler = Nothing) As DataTable
+    Public Overridable Function ExecuteDataSelect(ByVal strSQL As String, Optional ByVal intQueryTimeOut As Integer = 60, Optional ByVal strDatabaseContext As String = "", Optional ByVal bolWrapTransaction As Boolean = True, Optional ByVal objQueryHandler As QueryHandler = Nothing, Optional ByVal objParameters As SqlParameter() = Nothing) As DataTable
         Return Nothing
     End Function
 
@@ -107,7 +108,7 @@ Public Class Query
     ''' Unlike ExecuteScalar and ExecuteDataSelect, the default here is not to wrap in a
     ''' transaction.
     ''' </summary>
-    Public Overridable Function GetDataSet(ByVal strSQL As String, Optional ByVal intQueryTimeOut As Integer = 60, Optional ByVal strDatabaseContext As String = "", Optional ByVal bolWrapTransaction As Boolean = False, Optional ByVal objQueryHandler As QueryHandler = Nothing) As DataSet
+    Public Overridable Function GetDataSet(ByVal strSQL As String, Optional ByVal intQueryTimeOut As Integer = 60, Optional ByVal strDatabaseContext As String = "", Optional ByVal bolWrapTransaction As Boolean = False, Optional ByVal objQueryHandler As QueryHandler = Nothing, Optional ByVal objParameters As SqlParameter() = Nothing) As DataSet
         Return Nothing
     End Function
 

@@ -13,6 +13,8 @@ Public Class QueryOleConnection
 
 	Sub New(ByRef objServer As SQLServerBASE)
 		m_objServer = objServer
+		' Mono has no OLE DB: the connection's constructor throws and its finalizer then ends the process.
+		If Type.GetType("Mono.Runtime") IsNot Nothing Then Throw New NotSupportedException("OLE DB is not available on this runtime: use the SQL Server data provider for server [" & Server.Name & "]")
 		m_objOleConnection = New OleDbConnection(Me.Server.ConnectionString)
 		m_trdOleConnection = New Thread(AddressOf OpenConnectionAsync)
 		m_trdOleConnection.Start()
@@ -33,9 +35,9 @@ Public Class QueryOleConnection
 	Private Sub OpenConnectionAsync()
 		Try
 			Connection.Open()
-			Server.SetConnectionState(False)
-		Catch ex As Exception
 			Server.SetConnectionState(True)
+		Catch ex As Exception
+			Server.SetConnectionState(False)
 			m_strException = ex.Message
 		End Try
 	End Sub
