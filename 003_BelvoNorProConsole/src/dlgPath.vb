@@ -36,7 +36,7 @@ Public Class dlgPath
             If radManual.Checked Then
                 Return RulePath.PathTypeEnum.Manual
             Else
-                Return RulePath.PathTypeEnum.QuerySelected
+                Return RulePath.PathTypeEnum.SELECTED
             End If
         End Get
         Set(ByVal Value As RulePath.PathTypeEnum)
@@ -149,7 +149,7 @@ Public Class dlgPath
                     MsgBox("Please supply a manual path", MsgBoxStyle.Exclamation)
                     Exit Sub
                 End If
-            Case RulePath.PathTypeEnum.QuerySelected
+            Case RulePath.PathTypeEnum.SELECTED
                 If PathSelected = "" Then
                     MsgBox("Please supply a query for path selection", MsgBoxStyle.Exclamation)
                     Exit Sub

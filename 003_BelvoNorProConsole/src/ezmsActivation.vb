@@ -165,10 +165,10 @@ Public Class ezmsActivation
                         ' non-valid activation shows DEMO on MistyRose.
                         If Servers.Item(itmSelectedItem.ServerName).SQLManage.Activation.Valid = True Then
                             Select Case Servers.Item(itmSelectedItem.ServerName).SQLManage.Activation.Type
-                                Case SQLManageActivation.ActivationTypeEnum.Demo
+                                Case SQLManageActivation.ActivationTypeEnum.EVALUATION
                                     strActivationDetails = "EVALUATION VERSION"
                                     clrServerBgColor = Color.LightYellow
-                                Case SQLManageActivation.ActivationTypeEnum.Normal
+                                Case SQLManageActivation.ActivationTypeEnum.REGISTRATION
                                     strActivationDetails = "REGISTERED VERSION"
                                     clrServerBgColor = Color.MintCream
                                 Case SQLManageActivation.ActivationTypeEnum.NFR
@@ -207,10 +207,10 @@ Public Class ezmsActivation
 
                         If svrServer.SQLManage.Activation.Valid = True Then
                             Select Case svrServer.SQLManage.Activation.Type
-                                Case SQLManageActivation.ActivationTypeEnum.Demo
+                                Case SQLManageActivation.ActivationTypeEnum.EVALUATION
                                     strActivationDetails = "EVALUATION VERSION"
                                     clrServerBgColor = Color.LightYellow
-                                Case SQLManageActivation.ActivationTypeEnum.Normal
+                                Case SQLManageActivation.ActivationTypeEnum.REGISTRATION
                                     strActivationDetails = "REGISTERED VERSION"
                                     clrServerBgColor = Color.MintCream
                                 Case SQLManageActivation.ActivationTypeEnum.NFR
@@ -270,10 +270,10 @@ Public Class ezmsActivation
                 Dim clrServerBgColor As System.Drawing.Color
                 If Servers(dgActivation.Item(0, e.RowIndex).Value.ToString).SQLManage.Activation.Valid = True Then
                     Select Case Servers(dgActivation.Item(0, e.RowIndex).Value.ToString).SQLManage.Activation.Type
-                        Case SQLManageActivation.ActivationTypeEnum.Demo
+                        Case SQLManageActivation.ActivationTypeEnum.EVALUATION
                             strActivationDetails = "EVALUATION VERSION"
                             clrServerBgColor = Color.LightYellow
-                        Case SQLManageActivation.ActivationTypeEnum.Normal
+                        Case SQLManageActivation.ActivationTypeEnum.REGISTRATION
                             strActivationDetails = "REGISTERED VERSION"
                             clrServerBgColor = Color.MintCream
                         Case SQLManageActivation.ActivationTypeEnum.NFR

@@ -201,7 +201,7 @@ Public Class ezmsAttachmentPreview
                         ' System databases are skipped before any property is read unless the
                         ' caller asked for them. The System case below can therefore only be
                         ' reached when IncludeSystemDatabases is True.
-                        If Not IncludeSystemDatabases AndAlso objDatabase.Type = BelvoNor.Engine.Base.DatabaseBase.DatabaseTypeEnum.System Then Continue For
+                        If Not IncludeSystemDatabases AndAlso objDatabase.Type = BelvoNor.Engine.Base.DatabaseBase.DatabaseTypeEnum.SystemDatabase Then Continue For
 
                         Dim objRecoveryModel As DatabasePropertiesBase.RecoveryModelEnum = objDatabase.Properties.Recovery
                         Dim objUpdatability As DatabasePropertiesBase.UpdateabilityEnum = objDatabase.Properties.Updateability
@@ -211,7 +211,7 @@ Public Class ezmsAttachmentPreview
                         Dim bolIsSB1Db As Boolean = objDatabase.IsSB1Db
 
                         Select Case objDatabase.Type
-                            Case BelvoNor.Engine.Base.DatabaseBase.DatabaseTypeEnum.User
+                            Case BelvoNor.Engine.Base.DatabaseBase.DatabaseTypeEnum.UserDatabase
                                 ' User databases are split into three bands by data size:
                                 ' below SizeGB(15), from SizeGB(15) up to but not including
                                 ' SizeGB(30), and SizeGB(30) or more. For example, a database
@@ -221,9 +221,9 @@ Public Class ezmsAttachmentPreview
                                         ' A Properties rule is offered only for ReadWrite,
                                         ' MultiUser databases in Simple or Full recovery. Any
                                         ' other combination adds no Properties row.
-                                        If objRecoveryModel = DatabasePropertiesBase.RecoveryModelEnum.Simple And objUpdatability = DatabasePropertiesBase.UpdateabilityEnum.ReadWrite And objUserAccess = DatabasePropertiesBase.UserAccessEnum.MultiUser Then
+                                        If objRecoveryModel = DatabasePropertiesBase.RecoveryModelEnum.Simple And objUpdatability = DatabasePropertiesBase.UpdateabilityEnum.READ_WRITE And objUserAccess = DatabasePropertiesBase.UserAccessEnum.MULTI_USER Then
                                             AddItem(objTreeSelection.ServerName, objTreeSelection.DatabaseName, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesSimple, "Properties")
-                                        ElseIf objRecoveryModel = DatabasePropertiesBase.RecoveryModelEnum.Full And objUpdatability = DatabasePropertiesBase.UpdateabilityEnum.ReadWrite And objUserAccess = DatabasePropertiesBase.UserAccessEnum.MultiUser Then
+                                        ElseIf objRecoveryModel = DatabasePropertiesBase.RecoveryModelEnum.Full And objUpdatability = DatabasePropertiesBase.UpdateabilityEnum.READ_WRITE And objUserAccess = DatabasePropertiesBase.UserAccessEnum.MULTI_USER Then
                                             AddItem(objTreeSelection.ServerName, objTreeSelection.DatabaseName, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesFull, "Properties")
                                         End If
                                     End If
@@ -250,9 +250,9 @@ Public Class ezmsAttachmentPreview
                                     End If
                                 ElseIf lngDataSize >= EnterpriseModule.SizeGB(15) And lngDataSize < EnterpriseModule.SizeGB(30) Then
                                     If AutoProperties Then
-                                        If objRecoveryModel = DatabasePropertiesBase.RecoveryModelEnum.Simple And objUpdatability = DatabasePropertiesBase.UpdateabilityEnum.ReadWrite And objUserAccess = DatabasePropertiesBase.UserAccessEnum.MultiUser Then
+                                        If objRecoveryModel = DatabasePropertiesBase.RecoveryModelEnum.Simple And objUpdatability = DatabasePropertiesBase.UpdateabilityEnum.READ_WRITE And objUserAccess = DatabasePropertiesBase.UserAccessEnum.MULTI_USER Then
                                             AddItem(objTreeSelection.ServerName, objTreeSelection.DatabaseName, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesSimple, "Properties")
-                                        ElseIf objRecoveryModel = DatabasePropertiesBase.RecoveryModelEnum.Full And objUpdatability = DatabasePropertiesBase.UpdateabilityEnum.ReadWrite And objUserAccess = DatabasePropertiesBase.UserAccessEnum.MultiUser Then
+                                        ElseIf objRecoveryModel = DatabasePropertiesBase.RecoveryModelEnum.Full And objUpdatability = DatabasePropertiesBase.UpdateabilityEnum.READ_WRITE And objUserAccess = DatabasePropertiesBase.UserAccessEnum.MULTI_USER Then
                                             AddItem(objTreeSelection.ServerName, objTreeSelection.DatabaseName, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesFull, "Properties")
                                         End If
                                     End If
@@ -288,19 +288,19 @@ Public Class ezmsAttachmentPreview
                                         If AutoUser Then AddItem(objTreeSelection.ServerName, objTreeSelection.DatabaseName, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RuleSB1Files, "User-Defined")
                                     End If
                                 End If
-                            Case DatabaseBase.DatabaseTypeEnum.Maintenance
+                            Case DatabaseBase.DatabaseTypeEnum.DemoDatabase
                                 If AutoProperties Then AddItem(objTreeSelection.ServerName, objTreeSelection.DatabaseName, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesSimple, "Properties")
                                 If AutoBackup Then AddItem(objTreeSelection.ServerName, objTreeSelection.DatabaseName, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RuleBackupDataWeekly, "Backup")
-                            Case DatabaseBase.DatabaseTypeEnum.RecoveryModel
+                            Case DatabaseBase.DatabaseTypeEnum.SqlManageDatabase
                                 If AutoProperties Then
-                                    If objRecoveryModel = DatabasePropertiesBase.RecoveryModelEnum.Simple And objUpdatability = DatabasePropertiesBase.UpdateabilityEnum.ReadWrite And objUserAccess = DatabasePropertiesBase.UserAccessEnum.MultiUser Then
+                                    If objRecoveryModel = DatabasePropertiesBase.RecoveryModelEnum.Simple And objUpdatability = DatabasePropertiesBase.UpdateabilityEnum.READ_WRITE And objUserAccess = DatabasePropertiesBase.UserAccessEnum.MULTI_USER Then
                                         AddItem(objTreeSelection.ServerName, objTreeSelection.DatabaseName, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesSimple, "Properties")
-                                    ElseIf objRecoveryModel = DatabasePropertiesBase.RecoveryModelEnum.Full And objUpdatability = DatabasePropertiesBase.UpdateabilityEnum.ReadWrite And objUserAccess = DatabasePropertiesBase.UserAccessEnum.MultiUser Then
+                                    ElseIf objRecoveryModel = DatabasePropertiesBase.RecoveryModelEnum.Full And objUpdatability = DatabasePropertiesBase.UpdateabilityEnum.READ_WRITE And objUserAccess = DatabasePropertiesBase.UserAccessEnum.MULTI_USER Then
                                         AddItem(objTreeSelection.ServerName, objTreeSelection.DatabaseName, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesFull, "Properties")
                                     End If
                                 End If
                                 If AutoOptimization Then AddItem(objTreeSelection.ServerName, objTreeSelection.DatabaseName, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RuleShrinkWeekly, "Optimization")
-                            Case DatabaseBase.DatabaseTypeEnum.System
+                            Case DatabaseBase.DatabaseTypeEnum.SystemDatabase
                                 ' Names are upper-cased, so the match ignores case. A system
                                 ' database not named here gets no rows.
                                 Select Case objDatabase.Name.ToUpper

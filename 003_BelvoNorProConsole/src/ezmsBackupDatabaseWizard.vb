@@ -38,14 +38,14 @@ Public Class ezmsBackupDatabaseWizard
                     ' destination is chosen.
                     grpTsmOptions.Visible = False
                     If radBackupNative.Checked Then
-                        m_objBackupSettings.BackupTo = DatabaseBASE.BackupToEnum.ManageDotNet_NativeSql
+                        m_objBackupSettings.BackupTo = DatabaseBASE.BackupToEnum.NativeSQL
                     ElseIf radBackupVirtualDevice.Checked Then
-                        m_objBackupSettings.BackupTo = DatabaseBASE.BackupToEnum.ManageDotNet_VDI
+                        m_objBackupSettings.BackupTo = DatabaseBASE.BackupToEnum.VirtualDeviceDisk
                     End If
                 ElseIf radTsmBackup.Checked Then
                     ' Any destination other than default or manual is treated as TSM. The TSM
                     ' sub-option decides between Backup and Archive.
-                    m_objBackupSettings.BackupTo = DatabaseBASE.BackupToEnum.Tsm
+                    m_objBackupSettings.BackupTo = DatabaseBASE.BackupToEnum.TsmBackup
                 Else
                     m_objBackupSettings.BackupTo = DatabaseBASE.BackupToEnum.TsmArchive
                 End If
@@ -54,11 +54,11 @@ Public Class ezmsBackupDatabaseWizard
                 Select Case m_objBackupSettings.BackupTo
                     ' Native backup clears compression and encryption and leaves NumberOfThreads
                     ' as it was.
-                    Case DatabaseBASE.BackupToEnum.ManageDotNet_NativeSql
+                    Case DatabaseBASE.BackupToEnum.NativeSQL
                         m_objBackupSettings.CompressionLevel = Nothing
                         m_objBackupSettings.EncryptionKey = ""
 
-                    Case DatabaseBASE.BackupToEnum.ManageDotNet_VDI
+                    Case DatabaseBASE.BackupToEnum.VirtualDeviceDisk
                         'Choose compression
                         If chkUseCompression.Checked Then
                             m_objBackupSettings.CompressionLevel = trcCompressionLevel.Value
@@ -82,7 +82,7 @@ Public Class ezmsBackupDatabaseWizard
                             m_objBackupSettings.EncryptionKey = ""
                         End If
 
-                    Case DatabaseBASE.BackupToEnum.Tsm, DatabaseBASE.BackupToEnum.TsmArchive
+                    Case DatabaseBASE.BackupToEnum.TsmBackup, DatabaseBASE.BackupToEnum.TsmArchive
                         'Choose compression
                         If chkUseCompression.Checked Then
                             m_objBackupSettings.CompressionLevel = trcCompressionLevel.Value
@@ -300,15 +300,15 @@ Public Class ezmsBackupDatabaseWizard
 
             'Set settings
             If radBackupNative.Checked Then
-                m_objBackupSettings.BackupTo = DatabaseBASE.BackupToEnum.ManageDotNet_NativeSql
+                m_objBackupSettings.BackupTo = DatabaseBASE.BackupToEnum.NativeSQL
             ElseIf radBackupLocationManual.Checked Then
-                m_objBackupSettings.BackupTo = DatabaseBASE.BackupToEnum.ManageDotNet_VDI
+                m_objBackupSettings.BackupTo = DatabaseBASE.BackupToEnum.VirtualDeviceDisk
             End If
 
             ' Whatever was set above, this last step leaves BackupTo as Tsm or TsmArchive. The
             ' Settings getter assigns BackupTo again from the radio buttons when read.
             If radTsmBackup.Checked Then
-                m_objBackupSettings.BackupTo = DatabaseBASE.BackupToEnum.Tsm
+                m_objBackupSettings.BackupTo = DatabaseBASE.BackupToEnum.TsmBackup
             Else
                 m_objBackupSettings.BackupTo = DatabaseBASE.BackupToEnum.TsmArchive
             End If

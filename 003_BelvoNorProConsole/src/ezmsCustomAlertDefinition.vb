@@ -371,7 +371,7 @@ Public Class ezmsCustomAlertDefinition
 
             ' The new id is Count + 1; with three parameters the new one gets 4. If that id is
             ' already a key, Add throws and the message is shown.
-            Dim objAlertParam As New CustomAlertParam(AlertParams.Count + 1, 80, Engine.Pro.CustomAlertParameter.AlertParamControlTypeEnum.Text, "", "", Engine.Pro.CustomAlertParameter.AlertParamListSourceEnum.Manual, "", "", 0, 0, 0, "", "")
+            Dim objAlertParam As New CustomAlertParam(AlertParams.Count + 1, 80, Engine.Pro.CustomAlertParameter.AlertParamControlTypeEnum.TEXTUAL, "", "", Engine.Pro.CustomAlertParameter.AlertParamListSourceEnum.Manual, "", "", 0, 0, 0, "", "")
             Dim frmParam As New ezmsCustomAlertParamDefinition(objAlertParam)
 
             If frmParam.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then

@@ -24,12 +24,12 @@ Public Class ezmsCustomAlertManager
     Private ReadOnly Property AlertAppliesTo() As CustomAlertDefinition.AlertAppliesToEnum
         Get
             Select Case cmbAppliesTo.SelectedItem.ToString()
-                Case CustomAlertDefinition.AlertAppliesToEnum.SqlServerNotifications.ToString()
-                    Return CustomAlertDefinition.AlertAppliesToEnum.SqlServerNotifications
-                Case CustomAlertDefinition.AlertAppliesToEnum.ScriptExecutionNotifications.ToString()
-                    Return CustomAlertDefinition.AlertAppliesToEnum.ScriptExecutionNotifications
+                Case CustomAlertDefinition.AlertAppliesToEnum.SERVER.ToString()
+                    Return CustomAlertDefinition.AlertAppliesToEnum.SERVER
+                Case CustomAlertDefinition.AlertAppliesToEnum.DATABASE.ToString()
+                    Return CustomAlertDefinition.AlertAppliesToEnum.DATABASE
                 Case Else
-                    Return CustomAlertDefinition.AlertAppliesToEnum.SqlServerNotifications
+                    Return CustomAlertDefinition.AlertAppliesToEnum.SERVER
             End Select
         End Get
     End Property
@@ -37,8 +37,8 @@ Public Class ezmsCustomAlertManager
     Private Sub PopulateAppliesToList()
         Try
             cmbAppliesTo.Items.Clear()
-            cmbAppliesTo.Items.Add(CustomAlertDefinition.AlertAppliesToEnum.SqlServerNotifications.ToString())
-            cmbAppliesTo.Items.Add(CustomAlertDefinition.AlertAppliesToEnum.ScriptExecutionNotifications.ToString())
+            cmbAppliesTo.Items.Add(CustomAlertDefinition.AlertAppliesToEnum.SERVER.ToString())
+            cmbAppliesTo.Items.Add(CustomAlertDefinition.AlertAppliesToEnum.DATABASE.ToString())
             If cmbAppliesTo.Items.Count > 0 Then
                 cmbAppliesTo.SelectedIndex = 0
             End If

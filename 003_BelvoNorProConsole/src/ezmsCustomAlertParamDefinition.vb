@@ -29,9 +29,9 @@ Public Class ezmsCustomAlertParamDefinition
                 ' Matched by enum name. The three empty cases accept the value, and any other name
                 ' falls to Case Else.
                 Select Case e.ChangedItem.Value.ToString
-                    Case CustomAlertParameter.AlertParamControlTypeEnum.DropDownCombo.ToString()
-                    Case CustomAlertParameter.AlertParamControlTypeEnum.DropDownList.ToString()
-                    Case CustomAlertParameter.AlertParamControlTypeEnum.TextBox.ToString()
+                    Case CustomAlertParameter.AlertParamControlTypeEnum.LISTBOX.ToString()
+                    Case CustomAlertParameter.AlertParamControlTypeEnum.LISTBOX.ToString()
+                    Case CustomAlertParameter.AlertParamControlTypeEnum.TEXTUAL.ToString()
                     Case Else
                         Throw New Exception("Invalid control type")
                 End Select

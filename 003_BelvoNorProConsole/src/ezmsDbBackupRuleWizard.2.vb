@@ -58,11 +58,11 @@ Partial Public Class ezmsDbBackupRuleWizard
     ''' </summary>
     Public ReadOnly Property VarName() As String
         Get
-            If Me.BackupType = DatabaseBASE.BackupTypeEnum.Data Then
+            If Me.BackupType = DatabaseBASE.BackupTypeEnum.D Then
                 Return "DATA"
-            ElseIf Me.BackupType = DatabaseBASE.BackupTypeEnum.Differential Then
+            ElseIf Me.BackupType = DatabaseBASE.BackupTypeEnum.I Then
                 Return "DIFF"
-            ElseIf Me.BackupType = DatabaseBASE.BackupTypeEnum.Log Then
+            ElseIf Me.BackupType = DatabaseBASE.BackupTypeEnum.L Then
                 Return "LOG"
             Else
                 Return ""
@@ -72,11 +72,11 @@ Partial Public Class ezmsDbBackupRuleWizard
 
     Public ReadOnly Property VarSuffix() As String
         Get
-            If Me.BackupType = DatabaseBASE.BackupTypeEnum.Data Then
+            If Me.BackupType = DatabaseBASE.BackupTypeEnum.D Then
                 Return "D"
-            ElseIf Me.BackupType = DatabaseBASE.BackupTypeEnum.Differential Then
+            ElseIf Me.BackupType = DatabaseBASE.BackupTypeEnum.I Then
                 Return "I"
-            ElseIf Me.BackupType = DatabaseBASE.BackupTypeEnum.Log Then
+            ElseIf Me.BackupType = DatabaseBASE.BackupTypeEnum.L Then
                 Return "L"
             Else
                 Return ""
@@ -86,11 +86,11 @@ Partial Public Class ezmsDbBackupRuleWizard
 
     Public ReadOnly Property VarDescription() As String
         Get
-            If Me.BackupType = DatabaseBASE.BackupTypeEnum.Data Then
+            If Me.BackupType = DatabaseBASE.BackupTypeEnum.D Then
                 Return "Full DATA"
-            ElseIf Me.BackupType = DatabaseBASE.BackupTypeEnum.Differential Then
+            ElseIf Me.BackupType = DatabaseBASE.BackupTypeEnum.I Then
                 Return "Differential"
-            ElseIf Me.BackupType = DatabaseBASE.BackupTypeEnum.Log Then
+            ElseIf Me.BackupType = DatabaseBASE.BackupTypeEnum.L Then
                 Return "Transaction LOG"
             Else
                 Return ""
@@ -102,17 +102,17 @@ Partial Public Class ezmsDbBackupRuleWizard
     ''' Each type radio stores the type and refreshes the summary so it matches the choice.
     ''' </summary>
     Private Sub radBackupData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radBackupData.Click
-        Me.m_enuBackupType = DatabaseBASE.BackupTypeEnum.Data
+        Me.m_enuBackupType = DatabaseBASE.BackupTypeEnum.D
         SetSummary()
     End Sub
 
     Private Sub radBackupDifferential_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radBackupDifferential.Click
-        Me.m_enuBackupType = DatabaseBASE.BackupTypeEnum.Differential
+        Me.m_enuBackupType = DatabaseBASE.BackupTypeEnum.I
         SetSummary()
     End Sub
 
     Private Sub radBackupLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radBackupLog.Click
-        Me.m_enuBackupType = DatabaseBASE.BackupTypeEnum.Log
+        Me.m_enuBackupType = DatabaseBASE.BackupTypeEnum.L
         SetSummary()
     End Sub
 #End Region
@@ -153,12 +153,12 @@ Partial Public Class ezmsDbBackupRuleWizard
             ' Default and manual locations both write files, so the native or virtual-device radio
             ' decides the method. TSM instead maps to archive or backup.
             If ((Me.radBackupLocationDefault.Checked = True) Or (Me.radBackupLocationManual.Checked = True)) Then
-                If Me.radBackupNative.Checked = True Then Return DatabaseBASE.BackupToEnum.Native Else Return DatabaseBASE.BackupToEnum.VirtualDevice
+                If Me.radBackupNative.Checked = True Then Return DatabaseBASE.BackupToEnum.NativeSQL Else Return DatabaseBASE.BackupToEnum.VirtualDeviceDisk
             ElseIf Me.radBackupToTsm.Checked = True Then
                 If Me.radTsmArchive.Checked = True Then Return DatabaseBASE.BackupToEnum.TsmArchive Else Return DatabaseBASE.BackupToEnum.TsmBackup
             End If
             ' Used when none of the three location radios is checked.
-            Return DatabaseBASE.BackupToEnum.VirtualDevice
+            Return DatabaseBASE.BackupToEnum.VirtualDeviceDisk
         End Get
     End Property
 

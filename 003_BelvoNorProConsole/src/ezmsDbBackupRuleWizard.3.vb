@@ -3,9 +3,9 @@ Partial Public Class ezmsDbBackupRuleWizard
 
     Public ReadOnly Property ActionTypeFailed() As BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum
         Get
-            ' The command-line option maps to the Dts subsystem. Any other state, including no
+            ' The command-line option maps to the CmdExec subsystem. Any other state, including no
             ' radio checked, means T-SQL.
-            If radCommandLineFailed.Checked Then Return BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.Dts
+            If radCommandLineFailed.Checked Then Return BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.CmdExec
             Return BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.Tsql
         End Get
     End Property
@@ -56,8 +56,8 @@ Partial Public Class ezmsDbBackupRuleWizard
     End Sub
     Public ReadOnly Property ActionTypeSuccess() As BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum
         Get
-            ' The command-line option maps to Dts. Anything else means T-SQL.
-            If radCommandLineSuccess.Checked Then Return BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.Dts
+            ' The command-line option maps to CmdExec. Anything else means T-SQL.
+            If radCommandLineSuccess.Checked Then Return BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.CmdExec
             Return BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.Tsql
         End Get
     End Property
@@ -266,22 +266,22 @@ Partial Public Class ezmsDbBackupRuleWizard
 
                 ' Rule backup type settings
                 Select Case Rule.ActionBackup.BackupType
-                    Case BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.Database
+                    Case BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.D
                         radBackupData.Checked = True
                         ' Setting Checked in code does not raise Click, so the Click handler is
                         ' called by hand to apply its side effects.
                         radBackupData_Click(Me, Nothing)
-                    Case BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.Differential
+                    Case BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.I
                         radBackupDifferential.Checked = True
                         radBackupDifferential_Click(Me, Nothing)
-                    Case BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.TransactionLog
+                    Case BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.L
                         radBackupLog.Checked = True
                         radBackupLog_Click(Me, Nothing)
                 End Select
 
                 'Rule location settings
                 Select Case Rule.Category
-                    Case BelvoNor.Engine.Pro.MaintenanceRule.RuleCategoryEnum.DatabaseBackup
+                    Case BelvoNor.Engine.Pro.MaintenanceRule.RuleCategoryEnum.Backup
                         ' An empty location means the server's default backup location. Warm
                         ' standby rules keep their location in Paths rather than in ActionBackup.
                         If Rule.ActionBackup.Location = "" Then
@@ -290,7 +290,7 @@ Partial Public Class ezmsDbBackupRuleWizard
                             radBackupLocationManual.Checked = True
                             txtBackupLocation.Text = Rule.ActionBackup.Location
                         End If
-                    Case BelvoNor.Engine.Pro.MaintenanceRule.RuleCategoryEnum.WarmStandby
+                    Case BelvoNor.Engine.Pro.MaintenanceRule.RuleCategoryEnum.UserDefined
                         If Rule.Paths.BackupLocation = "" Then
                             radBackupLocationDefault.Checked = True
                         Else
@@ -308,9 +308,9 @@ Partial Public Class ezmsDbBackupRuleWizard
 
                 'Backup to tab settings
                 Select Case Rule.ActionBackup.BackupTo
-                    Case BelvoNor.Engine.Base.DatabaseBASE.BackupToEnum.Disk
+                    Case BelvoNor.Engine.Base.DatabaseBASE.BackupToEnum.NativeSQL
                         radBackupNative.Checked = True
-                    Case BelvoNor.Engine.Base.DatabaseBASE.BackupToEnum.DiskViaDevice
+                    Case BelvoNor.Engine.Base.DatabaseBASE.BackupToEnum.VirtualDeviceDisk
                         radBackupVirtualDevice.Checked = True
                     ' Both TSM modes also select the virtual device option, then pick backup or
                     ' archive.
@@ -373,10 +373,10 @@ Partial Public Class ezmsDbBackupRuleWizard
                 If Rule.FailCommand <> "" Then
                     ' The checkbox is cleared before it is set so that the True assignment always
                     ' raises CheckedChanged, even if the box was already ticked. That runs
-                    ' OnFailCommand_CheckedChanged and ValidAll. Fail types other than Dts and
+                    ' OnFailCommand_CheckedChanged and ValidAll. Fail types other than CmdExec and
                     ' Tsql leave the section unchanged.
                     Select Case Rule.FailType
-                        Case BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.Dts
+                        Case BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.CmdExec
                             chkCommandFailed.Checked = False
                             radTsqlFailed.Checked = False
                             txtTsqlFailed.Enabled = False
@@ -399,7 +399,7 @@ Partial Public Class ezmsDbBackupRuleWizard
                     ' The same clear-then-set order as the fail section, so CheckedChanged always
                     ' fires for the success checkbox.
                     Select Case Rule.SuccessType
-                        Case BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.Dts
+                        Case BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.CmdExec
                             chkCommandSuccess.Checked = False
                             radTsqlSuccess.Checked = False
                             txtTsqlSuccess.Enabled = False
@@ -580,11 +580,11 @@ Partial Public Class ezmsDbBackupRuleWizard
 
             sblCons.AppendLine("Backup Type: <span style='color: blue;'>")
             Select Case BackupType
-                Case BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.Database
+                Case BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.D
                     sblCons.AppendLine("Full Database Backup")
-                Case BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.Differential
+                Case BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.I
                     sblCons.AppendLine("Differential Data Backup")
-                Case BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.TransactionLog
+                Case BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.L
                     sblCons.AppendLine("Transaction Log Backup")
             End Select
             sblCons.AppendLine("</span><BR>")

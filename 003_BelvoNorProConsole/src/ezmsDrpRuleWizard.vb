@@ -92,7 +92,7 @@ Public Class ezmsDrpRuleWizard
                         radDrpSettingsPush.Checked = True
                         'Load the PUSH settings...
                         Select Case DrpRule.PushBackupType
-                            Case BelvoNor.Engine.Pro.DrpRule.DrpPushBackupTypeEnum.UseExistingBackups
+                            Case BelvoNor.Engine.Pro.DrpRule.DrpPushBackupTypeEnum.ExistingOnly
                                 radBackupSettingsPushExisting.Checked = True
                             Case BelvoNor.Engine.Pro.DrpRule.DrpPushBackupTypeEnum.ForceIfNeeded
                                 radBackupSettingsPushForceIfNeeded.Checked = True
@@ -111,11 +111,11 @@ Public Class ezmsDrpRuleWizard
                 txtDrpRuleName.Text = DrpRule.Name
                 chkEnabled.Checked = DrpRule.Enabled
                 Select Case DrpRule.BackupType
-                    Case BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.Full
+                    Case BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.DATA
                         radDrpRuleSettingsFull.Checked = True
-                    Case BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.TransactionLog
+                    Case BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.LOG
                         radDrpRuleSettingsLog.Checked = True
-                    Case BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.Differential
+                    Case BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.DIFF
                         radDrpRuleSettingsDiff.Checked = True
                 End Select
 
@@ -174,11 +174,11 @@ Public Class ezmsDrpRuleWizard
         Get
             ' Full is the fallback when neither log nor differential is selected.
             If radDrpRuleSettingsDiff.Checked Then
-                Return BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.Differential
+                Return BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.DIFF
             ElseIf radDrpRuleSettingsLog.Checked Then
-                Return BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.TransactionLog
+                Return BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.LOG
             Else
-                Return BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.Full
+                Return BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.DATA
             End If
         End Get
     End Property
@@ -192,7 +192,7 @@ Public Class ezmsDrpRuleWizard
             ElseIf radBackupSettingsPushForceIfNeeded.Checked Then
                 Return BelvoNor.Engine.Pro.DrpRule.DrpPushBackupTypeEnum.ForceIfNeeded
             Else
-                Return BelvoNor.Engine.Pro.DrpRule.DrpPushBackupTypeEnum.UseExistingBackups
+                Return BelvoNor.Engine.Pro.DrpRule.DrpPushBackupTypeEnum.ExistingOnly
             End If
         End Get
     End Property
@@ -201,7 +201,7 @@ Public Class ezmsDrpRuleWizard
         Get
             ' A force location applies only when a backup may be forced. With existing backups
             ' only, an empty string is returned whatever the text box holds.
-            If DrpPushBackupType = BelvoNor.Engine.Pro.DrpRule.DrpPushBackupTypeEnum.UseExistingBackups Then
+            If DrpPushBackupType = BelvoNor.Engine.Pro.DrpRule.DrpPushBackupTypeEnum.ExistingOnly Then
                 Return ""
             Else
                 Return Trim(txtForceBackupLocation.Text)
@@ -565,7 +565,7 @@ Public Class ezmsDrpRuleWizard
                 Select Case objDatabase.Type
                     ' No DRP is offered for master or system databases, nor for databases that are
                     ' offline or read-only.
-                    Case BelvoNor.Engine.Pro.Database.DatabaseTypeEnum.MasterDatabase, BelvoNor.Engine.Pro.Database.DatabaseTypeEnum.SystemDatabase
+                    Case BelvoNor.Engine.Pro.Database.DatabaseTypeEnum.SqlManageDatabase, BelvoNor.Engine.Pro.Database.DatabaseTypeEnum.SystemDatabase
                         'No drp is possible on master or system databases
                     Case Else
                         If objDatabase.Status = BelvoNor.Engine.Base.DatabasePropertiesBASE.StatusEnum.Online AndAlso _
@@ -928,11 +928,11 @@ Public Class ezmsDrpRuleWizard
             'Drp Based on
             objStringBuilder.AppendLine("<b>Based on: <span style='color: blue;'>")
             Select Case DrpBackupType
-                Case BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.Full
+                Case BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.DATA
                     objStringBuilder.AppendLine("Full Database Backups")
-                Case BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.TransactionLog
+                Case BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.LOG
                     objStringBuilder.AppendLine("Transaction Log Backups")
-                Case BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.Differential
+                Case BelvoNor.Engine.Pro.DrpRule.DrpBackupTypeEnum.DIFF
                     objStringBuilder.AppendLine("Differential Database Backups")
             End Select
             objStringBuilder.AppendLine("</span></b><br>")

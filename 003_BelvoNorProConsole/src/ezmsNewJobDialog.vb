@@ -182,7 +182,7 @@ Public Class ezmsNewJobDialog
             ' Fetched again after AddJob so the step and schedule attach to the new job.
             objSqlJob = Servers.Item(cmbServer.SelectedItem.ToString()).Agent.SqlJobs.Job(Trim(txtJobName.Text))
 
-            objSqlJob.Steps.AddStep(Trim(txtStepName.Text), BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.SqlTSql, Trim(txtCommand.Text), BelvoNor.Engine.Base.SqlJobStep.OnStepActionEnum.QuitWithSuccess, 0, BelvoNor.Engine.Base.SqlJobStep.OnStepActionEnum.QuitWithFailure, 0, Trim(cmbDatabase.SelectedItem.ToString()), "", intRetryAttempts, intRetryInterval, 0)
+            objSqlJob.Steps.AddStep(Trim(txtStepName.Text), BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.TSQL, Trim(txtCommand.Text), BelvoNor.Engine.Base.SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, 0, BelvoNor.Engine.Base.SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, 0, Trim(cmbDatabase.SelectedItem.ToString()), "", intRetryAttempts, intRetryInterval, 0)
             ' Schedule name is the job name plus "_Sched", e.g. "Nightly" gives "Nightly_Sched".
             objSqlJob.Schedules.AddSchedule(Trim(txtJobName.Text) & "_Sched", True, m_objSchedule.Schedule.FreqType, m_objSchedule.Schedule.FreqInterval, m_objSchedule.Schedule.FreqSubdayType, m_objSchedule.Schedule.FreqSubdayInterval, m_objSchedule.Schedule.FreqRelativeInterval, m_objSchedule.Schedule.FreqRecurrenceFactor, m_objSchedule.Schedule.ActiveStartDate, m_objSchedule.Schedule.ActiveEndDate, m_objSchedule.Schedule.ActiveStartTime, m_objSchedule.Schedule.ActiveEndTime)
 

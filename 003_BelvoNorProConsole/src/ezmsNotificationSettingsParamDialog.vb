@@ -147,7 +147,7 @@ Public Class ezmsNotificationSettingsParamDialog
 
                 Select Case objParam.ControlType
 
-                    Case CustomAlertParameter.AlertParamControlTypeEnum.ComboBox
+                    Case CustomAlertParameter.AlertParamControlTypeEnum.LISTBOX
                         cmbInput = New ComboBox
                         cmbInput.Name = "cmbInput" & objParam.ParamId.ToString
                         cmbInput.Dock = System.Windows.Forms.DockStyle.Left
@@ -159,7 +159,7 @@ Public Class ezmsNotificationSettingsParamDialog
                         Select Case objParam.ListSource
                             Case CustomAlertParameter.AlertParamListSourceEnum.Manual
                                 strListData = objParam.ListData
-                            Case CustomAlertParameter.AlertParamListSourceEnum.Query
+                            Case CustomAlertParameter.AlertParamListSourceEnum.SELECT
                                 strListData = objParam.GetListDataSelected
                         End Select
 
@@ -200,7 +200,7 @@ Public Class ezmsNotificationSettingsParamDialog
 
                         AddHandler cmbInput.SelectedValueChanged, AddressOf ParamValueChangedHandler
 
-                    Case CustomAlertParameter.AlertParamControlTypeEnum.NumericUpDown
+                    Case CustomAlertParameter.AlertParamControlTypeEnum.NUMERIC
                         numInput = New NumericUpDown
                         numInput.Name = "numInput" & objParam.ParamId.ToString
                         numInput.Dock = System.Windows.Forms.DockStyle.Left
@@ -216,7 +216,7 @@ Public Class ezmsNotificationSettingsParamDialog
 
                         AddHandler numInput.ValueChanged, AddressOf ParamValueChangedHandler
 
-                    Case CustomAlertParameter.AlertParamControlTypeEnum.TextBox
+                    Case CustomAlertParameter.AlertParamControlTypeEnum.TEXTUAL
                         txtInput = New TextBox
                         txtInput.Name = "txtInput" & objParam.ParamId.ToString
                         txtInput.Dock = System.Windows.Forms.DockStyle.Left

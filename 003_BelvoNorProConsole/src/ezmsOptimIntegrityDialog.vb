@@ -21,13 +21,13 @@ Public Class ezmsOptimIntegrityDialog
     Public ReadOnly Property RepairType() As DatabaseBASE.IntegrityRepairType
         Get
             If radRepairFast.Checked Then
-                Return DatabaseBASE.IntegrityRepairType.RepairFast
+                Return DatabaseBASE.IntegrityRepairType.REPAIR_FAST
             ElseIf radRepairRebuild.Checked Then
-                Return DatabaseBASE.IntegrityRepairType.RepairRebuild
+                Return DatabaseBASE.IntegrityRepairType.REPAIR_REBUILD
             Else
                 ' This is also returned whenever neither Repair_Fast nor Repair_Rebuild is
                 ' checked, not only when its own button is checked.
-                Return DatabaseBASE.IntegrityRepairType.RepairAllowDataLoss
+                Return DatabaseBASE.IntegrityRepairType.REPAIR_ALLOW_DATA_LOSS
             End If
         End Get
     End Property
@@ -54,11 +54,11 @@ Public Class ezmsOptimIntegrityDialog
                 ' default, Repair_Fast, checked. The three radio buttons share one group box, so
                 ' checking one clears the others.
                 Select Case Rule.ActionIntegrity.RepairType
-                    Case DatabaseBASE.IntegrityRepairType.RepairFast
+                    Case DatabaseBASE.IntegrityRepairType.REPAIR_FAST
                         radRepairFast.Checked = True
-                    Case DatabaseBASE.IntegrityRepairType.RepairRebuild
+                    Case DatabaseBASE.IntegrityRepairType.REPAIR_REBUILD
                         radRepairRebuild.Checked = True
-                    Case DatabaseBASE.IntegrityRepairType.RepairAllowDataLoss
+                    Case DatabaseBASE.IntegrityRepairType.REPAIR_ALLOW_DATA_LOSS
                         radRepairDataLoss.Checked = True
                 End Select
             Else

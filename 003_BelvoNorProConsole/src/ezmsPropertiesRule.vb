@@ -251,9 +251,9 @@ Public Class ezmsPropertiesRule
                 ' NORMAL, FULL, MULTI_USER and READ_WRITE. Then AutoClose OFF,
                 ' AutoCreateStatistics ON, AutoShrink OFF, AutoUpdateStatistics ON and
                 ' TornPageDetection ON. Every other option is UNDEFINED.
-                m_objDatabaseProperties = New Engine.Pro.DatabaseProperties(Engine.Base.DatabasePropertiesBASE.StatusEnum.NORMAL, _
+                m_objDatabaseProperties = New Engine.Pro.DatabaseProperties(Engine.Base.DatabasePropertiesBASE.StatusEnum.ONLINE, _
                 Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.FULL, _
-                Engine.Base.DatabasePropertiesBASE.UserAccessEnum.MULTI_USER, Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.READ_WRITE, Engine.Base.DatabasePropertiesBASE.OnOffEnum.OFF, Engine.Base.DatabasePropertiesBASE.OnOffEnum.ON, Engine.Base.DatabasePropertiesBASE.OnOffEnum.OFF, Engine.Base.DatabasePropertiesBASE.OnOffEnum.ON, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNDEFINED, Engine.Base.DatabasePropertiesBASE.OnOffEnum.ON, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNDEFINED, Engine.Base.DatabasePropertiesBASE.CursorEnum.UNDEFINED, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNDEFINED, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNDEFINED, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNDEFINED, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNDEFINED, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNDEFINED, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNDEFINED, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNDEFINED, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNDEFINED)
+                Engine.Base.DatabasePropertiesBASE.UserAccessEnum.MULTI_USER, Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.READ_WRITE, Engine.Base.DatabasePropertiesBASE.OnOffEnum.OFF, Engine.Base.DatabasePropertiesBASE.OnOffEnum.ON, Engine.Base.DatabasePropertiesBASE.OnOffEnum.OFF, Engine.Base.DatabasePropertiesBASE.OnOffEnum.ON, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Engine.Base.DatabasePropertiesBASE.OnOffEnum.ON, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Engine.Base.DatabasePropertiesBASE.CursorEnum.UNKNOWN, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Engine.Base.DatabasePropertiesBASE.OnOffEnum.UNKNOWN)
             End If
             Return m_objDatabaseProperties
         End Get
@@ -272,17 +272,17 @@ Public Class ezmsPropertiesRule
             Dim strResult As String = ""
 
             'Status
-            If Me.DatabaseProperties.Status <> Engine.Base.DatabasePropertiesBASE.StatusEnum.NORMAL And Me.DatabaseProperties.Status <> Engine.Base.DatabasePropertiesBASE.StatusEnum.UNDEFINED Then
+            If Me.DatabaseProperties.Status <> Engine.Base.DatabasePropertiesBASE.StatusEnum.ONLINE And Me.DatabaseProperties.Status <> Engine.Base.DatabasePropertiesBASE.StatusEnum.UNKNOWN Then
                 strResult = strResult + "Inactive "
             End If
 
             'Updateability
-            If Me.DatabaseProperties.Updateability <> Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.UNDEFINED And Me.DatabaseProperties.Updateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.READ_ONLY Then
+            If Me.DatabaseProperties.Updateability <> Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.UNKNOWN And Me.DatabaseProperties.Updateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.READ_ONLY Then
                 strResult = strResult + "Readonly "
             End If
 
             'Recovery Model
-            If Me.DatabaseProperties.Recovery <> Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.UNDEFINED And Me.DatabaseProperties.Recovery = Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.SIMPLE Then
+            If Me.DatabaseProperties.Recovery <> Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.UNKNOWN And Me.DatabaseProperties.Recovery = Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.SIMPLE Then
                 strResult = strResult + "No Log "
             Else
                 strResult = strResult + "With Log "
@@ -301,17 +301,17 @@ Public Class ezmsPropertiesRule
             Dim strResult As String = ""
 
             'Status
-            If Me.DatabaseProperties.Status <> Engine.Base.DatabasePropertiesBASE.StatusEnum.NORMAL And Me.DatabaseProperties.Status <> Engine.Base.DatabasePropertiesBASE.StatusEnum.UNDEFINED Then
+            If Me.DatabaseProperties.Status <> Engine.Base.DatabasePropertiesBASE.StatusEnum.ONLINE And Me.DatabaseProperties.Status <> Engine.Base.DatabasePropertiesBASE.StatusEnum.UNKNOWN Then
                 strResult = strResult + "Inactive status "
             End If
 
             'Updateability
-            If Me.DatabaseProperties.Updateability <> Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.UNDEFINED And Me.DatabaseProperties.Updateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.READ_ONLY Then
+            If Me.DatabaseProperties.Updateability <> Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.UNKNOWN And Me.DatabaseProperties.Updateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.READ_ONLY Then
                 strResult = strResult + "Readonly "
             End If
 
             'Recovery Model
-            If Me.DatabaseProperties.Recovery <> Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.UNDEFINED And Me.DatabaseProperties.Recovery = Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.SIMPLE Then
+            If Me.DatabaseProperties.Recovery <> Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.UNKNOWN And Me.DatabaseProperties.Recovery = Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.SIMPLE Then
                 strResult = strResult + "No Log recovery "
             Else
                 strResult = strResult + "With Log recovery "

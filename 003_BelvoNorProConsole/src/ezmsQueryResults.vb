@@ -169,7 +169,7 @@ Public Class ezmsQueryResults
 
                 Select Case objParam.ControlType
 
-                    Case AlertParamControlTypeEnum.DropDownBox
+                    Case AlertParamControlTypeEnum.LISTBOX
 
                         cmbInput = New ComboBox
                         cmbInput.Name = "cmbInput" & objParam.ParamId.ToString
@@ -179,9 +179,9 @@ Public Class ezmsQueryResults
 
                         Dim strItems As String = ""
                         Select Case objParam.ListSource
-                            Case AlertParamListSourceEnum.Constant
+                            Case AlertParamListSourceEnum.MANUAL
                                 strItems = objParam.ListData
-                            Case AlertParamListSourceEnum.StoredProcedure
+                            Case AlertParamListSourceEnum.SELECT
 
                                 'execute stored proc for current server to get value list
 
@@ -218,7 +218,7 @@ Public Class ezmsQueryResults
                         ' cases follow the same order.
                         AddHandler cmbInput.SelectedValueChanged, AddressOf ParamValueChangedHandler
 
-                    Case AlertParamControlTypeEnum.NumericBox
+                    Case AlertParamControlTypeEnum.NUMERIC
 
                         numInput = New NumericUpDown
                         numInput.Name = "numInput" & objParam.ParamId.ToString
@@ -232,7 +232,7 @@ Public Class ezmsQueryResults
                         numInput.Value = objParam.DefaultNumericValue
                         AddHandler numInput.ValueChanged, AddressOf ParamValueChangedHandler
 
-                    Case AlertParamControlTypeEnum.TextBox
+                    Case AlertParamControlTypeEnum.TEXTUAL
 
                         txtInput = New TextBox
                         txtInput.Name = "txtInput" & objParam.ParamId.ToString
@@ -274,9 +274,9 @@ Public Class ezmsQueryResults
         Try
 
             Select Case AlertExecutionContext
-                Case Engine.Pro.CustomAlertDefinition.AlertAppliesToEnum.MasterOnly
+                Case Engine.Pro.CustomAlertDefinition.AlertAppliesToEnum.DATABASE
                     pnlDatabaseContext.Enabled = False
-                Case Engine.Pro.CustomAlertDefinition.AlertAppliesToEnum.UserDatabases
+                Case Engine.Pro.CustomAlertDefinition.AlertAppliesToEnum.DATABASE
                     pnlDatabaseContext.Enabled = True
             End Select
 
@@ -285,7 +285,7 @@ Public Class ezmsQueryResults
             ' Only stored-procedure lists depend on the server, so the rebuild is done only when
             ' one exists. Edits survive because the controls are rebuilt from the stored values.
             For Each objParam As Engine.Pro.CustomAlertParam In AlertParams.Values
-                If objParam.ControlType = AlertParamControlTypeEnum.DropDownBox AndAlso objParam.ListSource = AlertParamListSourceEnum.StoredProcedure Then
+                If objParam.ControlType = AlertParamControlTypeEnum.LISTBOX AndAlso objParam.ListSource = AlertParamListSourceEnum.SELECT Then
                     InitializeParameters()
                     Exit For
                 End If
@@ -314,11 +314,11 @@ Public Class ezmsQueryResults
             ' copies each edit back into AlertParams, so they match what the user last entered.
             For Each objParameter As Engine.Pro.CustomAlertParam In AlertParams.Values
                 Select Case objParameter.ControlType
-                    Case AlertParamControlTypeEnum.DropDownBox
+                    Case AlertParamControlTypeEnum.LISTBOX
                         strFinalQuery = strFinalQuery.Replace("@PARAM" & objParameter.ParamId.ToString, "N'" & Replace(objParameter.ListDefaultValue, "'", "''") & "'")
-                    Case AlertParamControlTypeEnum.NumericBox
+                    Case AlertParamControlTypeEnum.NUMERIC
                         strFinalQuery = strFinalQuery.Replace("@PARAM" & objParameter.ParamId.ToString, objParameter.DefaultNumericValue.ToString)
-                    Case AlertParamControlTypeEnum.TextBox
+                    Case AlertParamControlTypeEnum.TEXTUAL
                         strFinalQuery = strFinalQuery.Replace("@PARAM" & objParameter.ParamId.ToString, "N'" & Replace(objParameter.DefaultTextValue, "'", "''") & "'")
                 End Select
             Next

@@ -58,11 +58,11 @@ Public Class ezmsRestoreDatabaseWizard
     Public ReadOnly Property ExtenranlBackupType() As BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum
         Get
             If Me.radBackupTypeDifferential.Checked = True Then
-                Return BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.INCREMENTAL
+                Return BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.I
             ElseIf Me.radBackupTypeLog.Checked = True Then
-                Return BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.TRANSACTIONLOG
+                Return BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.L
             Else
-                Return BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.DATABASE
+                Return BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.D
             End If
         End Get
     End Property
@@ -76,7 +76,7 @@ Public Class ezmsRestoreDatabaseWizard
     Public ReadOnly Property Settings() As BelvoNor.Engine.Base.DatabaseBASE.RestoreBackupSettings
         Get
             Select Case Me.m_objSettings.Type
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.DatabaseToNewDatabase
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.NewRegister
                     Me.m_objSettings.NewDatabaseName = Me.cmbRestoreNewDatabaseName.Text
                     Me.m_objSettings.NewDatabaseDataLocation = Me.txtDataLocation.Text
                     Me.m_objSettings.NewDatabaseLogLocation = Me.txtLogLocation.Text
@@ -90,27 +90,27 @@ Public Class ezmsRestoreDatabaseWizard
                         Me.m_objSettings.SelectedBackupHistory = Me.m_objSelectedBackup
                     End If
                     Me.m_objSettings.KeepOpen = Me.chkNewDbKeepOpen.Checked
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.DatabaseToPointInTime
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.NewPointOfTime
                     Me.m_objSettings.NewDatabaseName = Me.cmbRestoreNewDatabaseName.Text
                     Me.m_objSettings.NewDatabaseDataLocation = Me.txtDataLocation.Text
                     Me.m_objSettings.NewDatabaseLogLocation = Me.txtLogLocation.Text
                     Me.m_objSettings.RestorePointInTimeValue = Me.PointOfTime
                     Me.m_objSettings.KeepOpen = Me.chkNewDbKeepOpen.Checked
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.ExternalToNewDatabase
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.NewExternal
                     Me.m_objSettings.NewDatabaseName = Me.cmbRestoreNewDatabaseName.Text
                     Me.m_objSettings.NewDatabaseDataLocation = Me.txtDataLocation.Text
                     Me.m_objSettings.NewDatabaseLogLocation = Me.txtLogLocation.Text
                     Me.m_objSettings.ExternalBackupFile = Me.ExternalBackupFile
                     Me.m_objSettings.BackupFileType = Me.ExtenranlBackupType
                     Me.m_objSettings.KeepOpen = Me.chkNewDbKeepOpen.Checked
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.ExternalToDatabase
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.External
                     Me.m_objSettings.ExternalBackupFile = Me.ExternalBackupFile
                     Me.m_objSettings.BackupFileType = Me.ExtenranlBackupType
                     Me.m_objSettings.KeepOpen = Me.chkKeepOpen.Checked
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.PointInTimeRestore
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.PointOfTime
                     Me.m_objSettings.RestorePointInTimeValue = Me.PointOfTime
                     Me.m_objSettings.KeepOpen = Me.chkKeepOpen.Checked
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.DatabaseFromBackupHistory
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.Registered
                     If Not Me.m_objSelectedBackup Is Nothing Then
                         Me.m_objSettings.BackupSetId = Me.m_objSelectedBackup.BackupSetId
                         Me.m_objSettings.BackupFilePosition = Me.m_objSelectedBackup.Position
@@ -157,13 +157,13 @@ Public Class ezmsRestoreDatabaseWizard
             ' Each type removes the pages it does not use; the pages left are the order the wizard
             ' walks. DatabaseToExistingDatabase removes none and keeps all six pages.
             Select Case Me.Settings.Type
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.ExternalToDatabase
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.External
                     Me.tabControl1.TabPages.Remove(Me.tabBackUpSelection)
                     Me.tabControl1.TabPages.Remove(Me.TabNewDataBase)
                     Me.tabControl1.TabPages.Remove(Me.tabPointOfTime)
                     Me.grpServerName.Visible = False
                     Me.grpExistingDB.Visible = False
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.ExternalToNewDatabase
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.NewExternal
                     Me.tabControl1.TabPages.Remove(Me.tabPointOfTime)
                     Me.tabControl1.TabPages.Remove(Me.tabBackUpSelection)
                     Me.tabControl1.TabPages.Remove(Me.TabRestoreOptions)
@@ -171,25 +171,25 @@ Public Class ezmsRestoreDatabaseWizard
                     ' source selectors are hidden.
                     Me.grpServerName.Visible = False
                     Me.grpExistingDB.Visible = False
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.DatabaseToPointInTime
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.NewPointOfTime
                     Me.tabControl1.TabPages.Remove(Me.TabExternal)
                     Me.tabControl1.TabPages.Remove(Me.tabBackUpSelection)
                     Me.tabControl1.TabPages.Remove(Me.TabRestoreOptions)
                     Me.grpServerName.Visible = True
                     Me.grpExistingDB.Visible = True
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.DatabaseToNewDatabase
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.NewRegister
                     Me.tabControl1.TabPages.Remove(Me.tabPointOfTime)
                     Me.tabControl1.TabPages.Remove(Me.TabExternal)
                     Me.tabControl1.TabPages.Remove(Me.TabRestoreOptions)
                     Me.grpServerName.Visible = True
                     Me.grpExistingDB.Visible = True
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.PointInTimeRestore
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.PointOfTime
                     Me.tabControl1.TabPages.Remove(Me.tabBackUpSelection)
                     Me.tabControl1.TabPages.Remove(Me.TabNewDataBase)
                     Me.tabControl1.TabPages.Remove(Me.TabExternal)
                     Me.grpServerName.Visible = False
                     Me.grpExistingDB.Visible = True
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.DatabaseFromBackupHistory
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.Registered
                     ' Next starts disabled until a backup row is selected.
                     Me.btnNext.Enabled = False
                     Me.tabControl1.TabPages.Remove(Me.TabExternal)
@@ -197,7 +197,7 @@ Public Class ezmsRestoreDatabaseWizard
                     Me.tabControl1.TabPages.Remove(Me.tabPointOfTime)
                     Me.grpServerName.Visible = False
                     Me.grpExistingDB.Visible = True
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.DatabaseToExistingDatabase
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.NewDB
             End Select
         Catch Ex As Exception
             ActivityLogger.Exception(Ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
@@ -213,13 +213,13 @@ Public Class ezmsRestoreDatabaseWizard
         Try
             Me.Title = SettingsObject.EnumDescription(Me.Settings.Type) + " wizard"
             Select Case Me.Settings.Type
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.PointInTimeRestore
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.PointOfTime
                     If Not Me.SelectedItem Is Nothing Then
                         ' Only this type loads the range list at start. DatabaseToPointInTime
                         ' loads it when a source database is picked.
                         Me.PopulateRangeList(Me.SelectedItem.ServerName, Me.SelectedItem.DatabaseName)
                     End If
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.DatabaseToPointInTime
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.NewPointOfTime
                     If Not Me.SelectedItem Is Nothing Then
                         ' Order matters. Filling the server list last selects the tree's server,
                         ' which refills the source database list for that server.
@@ -228,7 +228,7 @@ Public Class ezmsRestoreDatabaseWizard
                         Me.LoadDefaultLocations()
                         Me.PopulareServerlist()
                     End If
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.DatabaseFromBackupHistory
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.Registered
                     Me.m_bolLoad = False
                     ' Next is off while the user control loads the history. The database comes
                     ' from the first item selected in the global tree, so at least one tree item
@@ -237,18 +237,18 @@ Public Class ezmsRestoreDatabaseWizard
                     Me.UsrMcDbBackup1.RefreshValues(New TreeSelection(TreeSelection.TreeSelectionTypeEnum.Database, "", Me.SelectedItem.ServerName, GlobalTreeServer.SelectedItems(0).DatabaseName, "", Servers.Item(Me.SelectedItem.ServerName).Databases.Item(GlobalTreeServer.SelectedItems(0).DatabaseName)), GlobalTreeServer.SelectedItems(0).ServerName)
                     ' If RefreshValues throws, this line is skipped and Next stays disabled.
                     Me.btnNext.Enabled = True
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.DatabaseToExistingDatabase
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.NewDB
                     Me.PopulateDatabaseList()
                     Me.PopulateDatabaseListExisting()
                     Me.LoadDefaultLocations()
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.DatabaseToNewDatabase
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.NewRegister
                     Me.btnNext.Enabled = False 'Disable next for now as database name is required
                     Me.PopulateDatabaseList()
                     Me.PopulateDatabaseListExisting()
                     Me.LoadDefaultLocations()
                     Me.PopulareServerlist()
                     Me.m_bolLoad = False
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.ExternalToNewDatabase
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.NewExternal
                     Me.PopulateDatabaseList()
                     Me.PopulateDatabaseListExisting()
                     Me.LoadDefaultLocations()
@@ -292,7 +292,7 @@ Public Class ezmsRestoreDatabaseWizard
                     Dim summaryBuilder As System.Text.StringBuilder
                     ' Get files for point of time restore, and populate the list
                     Select Case Me.Settings.Type
-                        Case DatabaseBASE.RestoreWizardTypeEnum.PointInTimeRestore, DatabaseBASE.RestoreWizardTypeEnum.DatabaseToPointInTime
+                        Case DatabaseBASE.RestoreWizardTypeEnum.PointOfTime, DatabaseBASE.RestoreWizardTypeEnum.NewPointOfTime
                             ' The file list is rebuilt on every visit to the summary tab, so files
                             ' from an earlier time choice do not remain.
                             If Me.Settings.RestorePotFileCol.Count > 0 Then
@@ -323,7 +323,7 @@ Public Class ezmsRestoreDatabaseWizard
                         ' The batch-file link is offered only for the four types that
                         ' HtmlWindow1_LinkClicked can write. Point-in-time types get no link.
                         Select Case Me.Settings.Type
-                            Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.ExternalToDatabase, BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.ExternalToNewDatabase
+                            Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.External, BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.NewExternal
                                 summaryBuilder.AppendLine("<tr><td>")
                                 summaryBuilder.AppendLine("<hr />")
                                 ' This href must equal the Case string in HtmlWindow1_LinkClicked,
@@ -332,7 +332,7 @@ Public Class ezmsRestoreDatabaseWizard
                                 summaryBuilder.AppendLine("<br /><font color='#736F6E'>(This batch file will includes all parameters specified, and can be used for executing the restore command from a remote machine)</font>")
                                 summaryBuilder.AppendLine("<hr />")
                                 summaryBuilder.AppendLine("</td></tr>")
-                            Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.DatabaseFromBackupHistory, BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.DatabaseToNewDatabase
+                            Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.Registered, BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.NewRegister
                                 summaryBuilder.AppendLine("<tr><td>")
                                 summaryBuilder.AppendLine("<hr />")
                                 summaryBuilder.AppendLine("<a id='GenerateBatchFile' href='GenerateBatchFile'>Click here to generate remote restore batch file...</a>")
@@ -423,7 +423,7 @@ Public Class ezmsRestoreDatabaseWizard
     Public ReadOnly Property RestoreNewDatabaseType() As BelvoNor.Engine.Base.DatabaseBASE.RestoreBackupSettings.RestoreNewDatabaseTypeEnum
         Get
             ' Always returns CreateNew; no other value is ever returned.
-            Return BelvoNor.Engine.Base.DatabaseBASE.RestoreBackupSettings.RestoreNewDatabaseTypeEnum.CreateNew
+            Return BelvoNor.Engine.Base.DatabaseBASE.RestoreBackupSettings.RestoreNewDatabaseTypeEnum.EXISTING
         End Get
     End Property
 
@@ -933,14 +933,14 @@ Public Class ezmsRestoreDatabaseWizard
     Private Sub cmbDatabaseName_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbRestoreFromDatabaseName.SelectedIndexChanged
         Try
             Select Case Me.Settings.Type
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.DatabaseToPointInTime
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.NewPointOfTime
                     ' Index 0 is the placeholder, and choosing it leaves Next as it was for this
                     ' type.
                     If Me.cmbRestoreFromDatabaseName.SelectedIndex > 0 Then
                         Me.PopulateRangeList(Me.RestoreFromServerName, Me.RestoreFromDatabaseName)
                         Me.btnNext.Enabled = True
                     End If
-                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.DatabaseToNewDatabase
+                Case BelvoNor.Engine.Base.DatabaseBASE.RestoreWizardTypeEnum.NewRegister
                     If Me.cmbRestoreFromDatabaseName.SelectedIndex > 0 Then
                         ' This reloads the chosen source database's backup history into the user
                         ' control. The second argument is the server of the first tree item, so a
@@ -1007,11 +1007,11 @@ Public Class ezmsRestoreDatabaseWizard
     Private Function ValidNewDatabaseName() As Boolean
         Try
             Select Case Me.Settings.Type
-                Case DatabaseBASE.RestoreWizardTypeEnum.DatabaseFromBackupHistory
+                Case DatabaseBASE.RestoreWizardTypeEnum.Registered
                     Return True
-                Case DatabaseBASE.RestoreWizardTypeEnum.PointInTimeRestore
+                Case DatabaseBASE.RestoreWizardTypeEnum.PointOfTime
                     Return True
-                Case DatabaseBASE.RestoreWizardTypeEnum.ExternalToDatabase
+                Case DatabaseBASE.RestoreWizardTypeEnum.External
                     Return True
                 Case Else
                     If Me.cmbRestoreNewDatabaseName.Items.Contains(Me.cmbRestoreNewDatabaseName.Text) = True Or Trim(Me.cmbRestoreNewDatabaseName.Text) = "" Then
@@ -1035,11 +1035,11 @@ Public Class ezmsRestoreDatabaseWizard
     Private Function ValidDBandLogLocation() As Boolean
         Try
             Select Case Me.Settings.Type
-                Case DatabaseBASE.RestoreWizardTypeEnum.DatabaseFromBackupHistory
+                Case DatabaseBASE.RestoreWizardTypeEnum.Registered
                     Return True
-                Case DatabaseBASE.RestoreWizardTypeEnum.PointInTimeRestore
+                Case DatabaseBASE.RestoreWizardTypeEnum.PointOfTime
                     Return True
-                Case DatabaseBASE.RestoreWizardTypeEnum.ExternalToDatabase
+                Case DatabaseBASE.RestoreWizardTypeEnum.External
                     Return True
                 Case Else
                     If Me.txtDataLocation.Text = "" Or Me.txtLogLocation.Text = "" Then
@@ -1061,7 +1061,7 @@ Public Class ezmsRestoreDatabaseWizard
     Private Function ValidcmbDatabaseName() As Boolean
         Try
             Select Case Me.Settings.Type
-                Case DatabaseBASE.RestoreWizardTypeEnum.ExternalToNewDatabase
+                Case DatabaseBASE.RestoreWizardTypeEnum.NewExternal
                     Return True
                 Case Else
                     ' Index 0 of the source list is the placeholder row. Index 0 of the new-name
@@ -1085,13 +1085,13 @@ Public Class ezmsRestoreDatabaseWizard
     Private Function VerifylstBackupList() As Boolean
         Try
             Select Case Me.Settings.Type
-                Case DatabaseBASE.RestoreWizardTypeEnum.ExternalToDatabase
+                Case DatabaseBASE.RestoreWizardTypeEnum.External
                     Return True
-                Case DatabaseBASE.RestoreWizardTypeEnum.ExternalToNewDatabase
+                Case DatabaseBASE.RestoreWizardTypeEnum.NewExternal
                     Return True
-                Case DatabaseBASE.RestoreWizardTypeEnum.PointInTimeRestore
+                Case DatabaseBASE.RestoreWizardTypeEnum.PointOfTime
                     Return True
-                Case DatabaseBASE.RestoreWizardTypeEnum.DatabaseToPointInTime
+                Case DatabaseBASE.RestoreWizardTypeEnum.NewPointOfTime
                     Return True
                 Case Else
                     ' Without the user control, the function reaches its end and returns False.
@@ -1116,13 +1116,13 @@ Public Class ezmsRestoreDatabaseWizard
     Private Function ValidPOT() As Boolean
         Try
             Select Case Me.Settings.Type
-                Case DatabaseBASE.RestoreWizardTypeEnum.ExternalToDatabase
+                Case DatabaseBASE.RestoreWizardTypeEnum.External
                     Return True
-                Case DatabaseBASE.RestoreWizardTypeEnum.ExternalToNewDatabase
+                Case DatabaseBASE.RestoreWizardTypeEnum.NewExternal
                     Return True
-                Case DatabaseBASE.RestoreWizardTypeEnum.DatabaseFromBackupHistory
+                Case DatabaseBASE.RestoreWizardTypeEnum.Registered
                     Return True
-                Case DatabaseBASE.RestoreWizardTypeEnum.DatabaseToNewDatabase
+                Case DatabaseBASE.RestoreWizardTypeEnum.NewRegister
                     Return True
                 Case Else
                     ' Types not listed above, including DatabaseToExistingDatabase, need at least
@@ -1146,13 +1146,13 @@ Public Class ezmsRestoreDatabaseWizard
     Private Function ValidPOTValues() As Boolean
         Try
             Select Case Me.Settings.Type
-                Case DatabaseBASE.RestoreWizardTypeEnum.ExternalToDatabase
+                Case DatabaseBASE.RestoreWizardTypeEnum.External
                     Return True
-                Case DatabaseBASE.RestoreWizardTypeEnum.ExternalToNewDatabase
+                Case DatabaseBASE.RestoreWizardTypeEnum.NewExternal
                     Return True
-                Case DatabaseBASE.RestoreWizardTypeEnum.DatabaseFromBackupHistory
+                Case DatabaseBASE.RestoreWizardTypeEnum.Registered
                     Return True
-                Case DatabaseBASE.RestoreWizardTypeEnum.DatabaseToNewDatabase
+                Case DatabaseBASE.RestoreWizardTypeEnum.NewRegister
                     Return True
                 Case Else
                     Dim bolvalid As Boolean = False
@@ -1179,13 +1179,13 @@ Public Class ezmsRestoreDatabaseWizard
     Private Function ValidExternal() As Boolean
         Try
             Select Case Me.Settings.Type
-                Case DatabaseBASE.RestoreWizardTypeEnum.DatabaseFromBackupHistory
+                Case DatabaseBASE.RestoreWizardTypeEnum.Registered
                     Return True
-                Case DatabaseBASE.RestoreWizardTypeEnum.PointInTimeRestore
+                Case DatabaseBASE.RestoreWizardTypeEnum.PointOfTime
                     Return True
-                Case DatabaseBASE.RestoreWizardTypeEnum.DatabaseToNewDatabase
+                Case DatabaseBASE.RestoreWizardTypeEnum.NewRegister
                     Return True
-                Case DatabaseBASE.RestoreWizardTypeEnum.DatabaseToPointInTime
+                Case DatabaseBASE.RestoreWizardTypeEnum.NewPointOfTime
                     Return True
                 Case Else
                     If Me.txtExternal.Text = "" Then
@@ -1443,7 +1443,7 @@ Public Class ezmsRestoreDatabaseWizard
                                 strCmd.Append("osql.exe -S""" + SelectedItem.ServerName + """ -E -b ")
                             End If
                             Select Case Me.Settings.Type
-                                Case DatabaseBASE.RestoreWizardTypeEnum.ExternalToDatabase
+                                Case DatabaseBASE.RestoreWizardTypeEnum.External
                                     ' Values go inside N'...' literals, so each text value passes
                                     ' through SqlText. External files always use position 1, and
                                     ' the target is the database from the tree selection.
@@ -1459,7 +1459,7 @@ Public Class ezmsRestoreDatabaseWizard
                                            "  @NEW_DATABASE_DATA_LOC = NULL,  @NEW_DATABASE_LOG_LOC = NULL,  " & _
                                            "@STOPAT = NULL," & _
                                            "  @SHOW_PROGRESS = 0""" & vbCrLf)
-                                Case DatabaseBASE.RestoreWizardTypeEnum.ExternalToNewDatabase
+                                Case DatabaseBASE.RestoreWizardTypeEnum.NewExternal
                                     ' For a new database the database name is passed empty, and
                                     ' the new name and both locations are filled in.
                                     strCmd.Append("-Q""EXEC [sqlmanage]..[EP_VDI_RESTORE]" & _
@@ -1474,7 +1474,7 @@ Public Class ezmsRestoreDatabaseWizard
                                           "  @NEW_DATABASE_DATA_LOC = N'" & SqlText(Me.Settings.NewDatabaseDataLocation) & "'," & _
                                           "  @NEW_DATABASE_LOG_LOC = N'" & SqlText(Me.Settings.NewDatabaseLogLocation) & "',  " & _
                                           "@STOPAT = NULL,  @SHOW_PROGRESS = 0""" & vbCrLf)
-                                Case DatabaseBASE.RestoreWizardTypeEnum.DatabaseFromBackupHistory
+                                Case DatabaseBASE.RestoreWizardTypeEnum.Registered
                                     ' History restores pass the position of the chosen backup set
                                     ' within its file instead of 1.
                                     strCmd.Append("-Q""EXEC [sqlmanage]..[EP_VDI_RESTORE]" & _
@@ -1489,7 +1489,7 @@ Public Class ezmsRestoreDatabaseWizard
                                           "  @NEW_DATABASE_DATA_LOC = NULL," & _
                                           "  @NEW_DATABASE_LOG_LOC = NULL,  " & _
                                           "@STOPAT = NULL,  @SHOW_PROGRESS = 0""" & vbCrLf)
-                                Case DatabaseBASE.RestoreWizardTypeEnum.DatabaseToNewDatabase
+                                Case DatabaseBASE.RestoreWizardTypeEnum.NewRegister
                                     strCmd.Append("-Q""EXEC [sqlmanage]..[EP_VDI_RESTORE]" & _
                                             "  @DATABASE_NAME = N''," & _
                                             "  @BACKUP_TYPE = N'" & Me.Settings.BackupFileType.ToString & "'," & _

@@ -16,7 +16,7 @@ Public Class ezsmMaintenaceRule
                     Me.chkCommand.Checked = False
                 Else
                     chkCommand.Checked = True
-                    If Rule.ActionUser.ActionType = BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.TSQLScript Then
+                    If Rule.ActionUser.ActionType = BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.TSQL Then
                         radTsql.Checked = True
                         If Rule.ActionUser.ActionCommand <> "" Then
                             txtTsql.Text = Rule.ActionUser.ActionCommand
@@ -85,7 +85,7 @@ Public Class ezsmMaintenaceRule
                             ' path.
                             Me.txtManualLocation.Text = Rule.ActionBackup.Location
                         End If
-                    Case Engine.Pro.MaintenanceRule.RuleCategoryEnum.Index
+                    Case Engine.Pro.MaintenanceRule.RuleCategoryEnum.UserDefined
                         If Rule.Paths.BackupLocation = "" Then
                             Me.radDefaultLocation.Checked = True
                             Me.radDefaultLocation_Click(Me, Nothing)
@@ -172,7 +172,7 @@ Public Class ezsmMaintenaceRule
                             Me.txtCommandLineFailed.Text = Rule.FailCommand
 
 
-                        Case BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.TSQLScript
+                        Case BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.TSQL
 
                             Me.chkCommandFailed.Checked = False
                             Me.radCommandLineFailed.Checked = False
@@ -200,7 +200,7 @@ Public Class ezsmMaintenaceRule
                             Me.txtCommandLineSuccess.Enabled = True
                             Me.txtCommandLineSuccess.Text = Rule.SuccessCommand
 
-                        Case BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.TSQLScript
+                        Case BelvoNor.Engine.Base.SqlJobStep.StepSubSystemEnum.TSQL
                             Me.chkCommandSuccess.Checked = False
                             Me.radCommandLineSuccess.Checked = False
                             Me.txtCommandLineSuccess.Enabled = False
@@ -593,7 +593,7 @@ Public Class ezsmMaintenaceRule
             If Me.radCommandLineFailed.Checked Then
                 Return Engine.Base.SqlJobStep.StepSubSystemEnum.CmdExec
             Else
-                Return Engine.Base.SqlJobStep.StepSubSystemEnum.TSQLScript
+                Return Engine.Base.SqlJobStep.StepSubSystemEnum.TSQL
 
             End If
         End Get
@@ -604,7 +604,7 @@ Public Class ezsmMaintenaceRule
             If Me.radCommandLineSuccess.Checked Then
                 Return Engine.Base.SqlJobStep.StepSubSystemEnum.CmdExec
             Else
-                Return Engine.Base.SqlJobStep.StepSubSystemEnum.TSQLScript
+                Return Engine.Base.SqlJobStep.StepSubSystemEnum.TSQL
 
             End If
         End Get
@@ -616,7 +616,7 @@ Public Class ezsmMaintenaceRule
     Public ReadOnly Property ActionCommandFailed() As String
         Get
             If chkCommandFailed.Checked Then
-                If ActionTypeFailed = Engine.Base.SqlJobStep.StepSubSystemEnum.TSQLScript Then
+                If ActionTypeFailed = Engine.Base.SqlJobStep.StepSubSystemEnum.TSQL Then
                     Return Trim(txtTsqlFailed.Text)
                 Else
                     Return Trim(txtCommandLineFailed.Text)
@@ -633,7 +633,7 @@ Public Class ezsmMaintenaceRule
     Public ReadOnly Property ActionCommandSuccess() As String
         Get
             If chkCommandSuccess.Checked Then
-                If ActionTypeSuccess = Engine.Base.SqlJobStep.StepSubSystemEnum.TSQLScript Then
+                If ActionTypeSuccess = Engine.Base.SqlJobStep.StepSubSystemEnum.TSQL Then
                     Return Trim(txtTsqlSuccess.Text)
                 Else
                     Return Trim(txtCommandLineSuccess.Text)
@@ -1058,7 +1058,7 @@ Public Class ezsmMaintenaceRule
             If Me.radCommandLine.Checked Then
                 Return Engine.Base.SqlJobStep.StepSubSystemEnum.CmdExec
             Else
-                Return Engine.Base.SqlJobStep.StepSubSystemEnum.TSQLScript
+                Return Engine.Base.SqlJobStep.StepSubSystemEnum.TSQL
 
             End If
         End Get
@@ -1070,7 +1070,7 @@ Public Class ezsmMaintenaceRule
     Public ReadOnly Property ActionCommand() As String
         Get
             If Me.chkCommand.Checked Then
-                If Me.ActionType = Engine.Base.SqlJobStep.StepSubSystemEnum.TSQLScript Then
+                If Me.ActionType = Engine.Base.SqlJobStep.StepSubSystemEnum.TSQL Then
                     Return Trim(Me.txtTsql.Text)
 
                 Else
@@ -1092,7 +1092,7 @@ Public Class ezsmMaintenaceRule
     Public ReadOnly Property VarSuffix() As String
         Get
             If Me.chkCommand.Checked Then
-                If Me.ActionType = Engine.Base.SqlJobStep.StepSubSystemEnum.TSQLScript Then
+                If Me.ActionType = Engine.Base.SqlJobStep.StepSubSystemEnum.TSQL Then
                     If ActionCommand = "" Then
                         Return ""
                     Else
@@ -1115,7 +1115,7 @@ Public Class ezsmMaintenaceRule
     Public ReadOnly Property VarName() As String
         Get
             If Me.chkCommand.Checked Then
-                If Me.ActionType = Engine.Base.SqlJobStep.StepSubSystemEnum.TSQLScript Then
+                If Me.ActionType = Engine.Base.SqlJobStep.StepSubSystemEnum.TSQL Then
                     If ActionCommand = "" Then
                         Return ""
                     Else
@@ -1143,7 +1143,7 @@ Public Class ezsmMaintenaceRule
     Public ReadOnly Property VarDescription() As String
         Get
             If Me.chkCommand.Checked Then
-                If Me.ActionType = Engine.Base.SqlJobStep.StepSubSystemEnum.TSQLScript Then
+                If Me.ActionType = Engine.Base.SqlJobStep.StepSubSystemEnum.TSQL Then
                     If ActionCommand = "" Then
                         Return ""
                     Else

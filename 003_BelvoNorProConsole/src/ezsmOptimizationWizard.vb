@@ -103,11 +103,11 @@ Public Class ezsmOptimizationWizard
 
                 Me.chkIndexes.Checked = Rule.ActionIntegrity.WithIndex
                 Select Case Rule.ActionIntegrity.RepairType
-                    Case BelvoNor.Engine.BASE.DatabaseBASE.IntegrityRepairType.RepairFast
+                    Case BelvoNor.Engine.BASE.DatabaseBASE.IntegrityRepairType.REPAIR_FAST
                         Me.radRepairFast.Checked = True
-                    Case BelvoNor.Engine.BASE.DatabaseBASE.IntegrityRepairType.RepairRebuild
+                    Case BelvoNor.Engine.BASE.DatabaseBASE.IntegrityRepairType.REPAIR_REBUILD
                         Me.radRepairRebuild.Checked = True
-                    Case BelvoNor.Engine.BASE.DatabaseBASE.IntegrityRepairType.RepairAllowDataLoss
+                    Case BelvoNor.Engine.BASE.DatabaseBASE.IntegrityRepairType.REPAIR_ALLOW_DATA_LOSS
                         Me.radRepairDataLoss.Checked = True
                 End Select
 
@@ -527,11 +527,11 @@ Public Class ezsmOptimizationWizard
             ' The three repair buttons share GroupBox3, so one is always checked. AllowDataLoss is
             ' returned only when the first two are clear.
             If radRepairFast.Checked Then
-                Return BelvoNor.Engine.BASE.DatabaseBASE.IntegrityRepairType.RepairFast
+                Return BelvoNor.Engine.BASE.DatabaseBASE.IntegrityRepairType.REPAIR_FAST
             ElseIf radRepairRebuild.Checked Then
-                Return BelvoNor.Engine.BASE.DatabaseBASE.IntegrityRepairType.RepairRebuild
+                Return BelvoNor.Engine.BASE.DatabaseBASE.IntegrityRepairType.REPAIR_REBUILD
             Else
-                Return BelvoNor.Engine.BASE.DatabaseBASE.IntegrityRepairType.RepairAllowDataLoss
+                Return BelvoNor.Engine.BASE.DatabaseBASE.IntegrityRepairType.REPAIR_ALLOW_DATA_LOSS
             End If
         End Get
 
@@ -1184,7 +1184,7 @@ Public Class ezsmOptimizationWizard
                 ' Only rules whose first seven characters equal "MyRule" plus p count. The list is
                 ' walked once, so a match for p is seen only if it comes after the match for p -
                 ' 1. Example: MyRule1 then MyRule2 gives p = 3.
-                For Each objTempRule As BelvoNor.Engine.Pro.MaintenanceRule In EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(BelvoNor.Engine.Pro.MaintenanceRule.RuleCategoryEnum.DatabaseOptimization)
+                For Each objTempRule As BelvoNor.Engine.Pro.MaintenanceRule In EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(BelvoNor.Engine.Pro.MaintenanceRule.RuleCategoryEnum.Optimization)
                     If Strings.Left(objTempRule.Name, 7) = strName & p.ToString Then
                         p = p + 1
                     End If
@@ -1192,7 +1192,7 @@ Public Class ezsmOptimizationWizard
                 strDescription = "New Database Optimization Rule Wizard"
             Else
                 'THIS IS AN EXISTING RULE EDIT
-                m_objOtherRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(BelvoNor.Engine.Pro.MaintenanceRule.RuleCategoryEnum.DatabaseOptimization)(m_strBaseName)
+                m_objOtherRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(BelvoNor.Engine.Pro.MaintenanceRule.RuleCategoryEnum.Optimization)(m_strBaseName)
 
                 strName = m_strBaseName
                 strDescription = "Edit Database Optimization Rule Wizard"

@@ -368,7 +368,7 @@ Public Class ezsmWizard
             strNewRuleName = ""
             strNewRuleName = "MyRule"
             Dim num1 As Integer = 1
-            For Each mnt As MaintenanceRule In EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.USER_DEFINED)
+            For Each mnt As MaintenanceRule In EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined)
                 ' This is the same single-pass, 7-character match, here over the USER_DEFINED
                 ' rules. Only MyRule1 to MyRule9 can be matched.
                 If Strings.Left(mnt.Name, 7) = (strNewRuleName & num1.ToString) Then num1 += 1
@@ -381,7 +381,7 @@ Public Class ezsmWizard
             strNewRuleSuffix = "CR_" & strTemp
             strMnghtRuleDescription = "User defined"
         Else
-            objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.USER_DEFINED).Item(strRuleName)
+            objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined).Item(strRuleName)
             strTitle = strRuleName
             strDlgTitle = "Edit User Maintenance Rule Wizard"
             strNewRuleSuffix = objEditRule.RuleSuffix
@@ -408,7 +408,7 @@ Public Class ezsmWizard
             If strRuleName = "" Then
                 'New user defined rule to attach
                 Try
-                    EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.USER_DEFINED).NewRule(objWizard.RuleName, _
+                    EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined).NewRule(objWizard.RuleName, _
                                                                       objWizard.RuleSuffix, _
                                                                       objWizard.Schedule, _
                                                                       New MaintenanceRuleActionUser(EnterpriseModule.Servers.SqlManageServer, Nothing, _
@@ -421,11 +421,11 @@ Public Class ezsmWizard
                     ' all its paths, and the user still sees the create-failure message.
                     If objWizard.UserPaths.Count > 0 Then
                         For Each path As UserPath In objWizard.UserPaths
-                            EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.USER_DEFINED).Item(objWizard.RuleName).Paths.AddPath(path.Type, path.Value, path.Description)
+                            EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined).Item(objWizard.RuleName).Paths.AddPath(path.Type, path.Value, path.Description)
                         Next
                         ' BackupLocation is set only when there is at least one path. With no
                         ' paths, the rule's Paths object is left untouched.
-                        EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.USER_DEFINED).Item(objWizard.RuleName).Paths.BackupLocation = objWizard.BackupLocation
+                        EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined).Item(objWizard.RuleName).Paths.BackupLocation = objWizard.BackupLocation
                     End If
                     MsgBox("User-Defined Maintenance Rule (" & objWizard.RuleName & ") was SUCCESSFULLY created", MsgBoxStyle.Information)
                 Catch ex As Exception
@@ -439,7 +439,7 @@ Public Class ezsmWizard
 
                     ' The lookup is inside the inner Try, so an exception from it reaches the
                     ' failure message box.
-                    objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.USER_DEFINED).Item(strRuleName)
+                    objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined).Item(strRuleName)
                     ' The rule keeps its name on edit; only suffix, order, schedule, action, paths
                     ' and commands change.
                     objEditRule.RuleSuffix = objWizard.RuleSuffix
@@ -708,7 +708,7 @@ Public Class ezsmWizard
                     NewBackUpRule(strRuleName)
                 Case MaintenanceRule.RuleCategoryEnum.OPTIMIZATION
                     NewOptimizationRuleWizard(strRuleName)
-                Case MaintenanceRule.RuleCategoryEnum.USER_DEFINED
+                Case MaintenanceRule.RuleCategoryEnum.UserDefined
                     NewUserDefindMaintenanceRule(strRuleName)
                 Case Else
                     Throw New Exception("Invalid category")

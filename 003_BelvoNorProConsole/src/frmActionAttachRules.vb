@@ -74,10 +74,10 @@ Public Class frmActionAttachRules
             Try
                 StartAll()
 
-                AttachPanelRules(PanelProperties, RuleCategoryEnum.PropertiesMaintenance)
-                AttachPanelRules(PanelBackup, RuleCategoryEnum.BackupMaintenance)
-                AttachPanelRules(PanelOptimization, RuleCategoryEnum.DatabaseOptimization)
-                AttachPanelRules(PanelUser, RuleCategoryEnum.UserMaintenance)
+                AttachPanelRules(PanelProperties, RuleCategoryEnum.Properties)
+                AttachPanelRules(PanelBackup, RuleCategoryEnum.Backup)
+                AttachPanelRules(PanelOptimization, RuleCategoryEnum.Optimization)
+                AttachPanelRules(PanelUser, RuleCategoryEnum.UserDefined)
             Catch ex As Exception
                 Finish(False, ex.Message)
             End Try
@@ -109,7 +109,7 @@ Public Class frmActionAttachRules
                                         ' refusal is reported as a failed step.
                                         If objDatabase.Name.ToLower = "master" Or objDatabase.Name.ToLower = "msdb" Or objDatabase.Name.ToLower = "tempdb" Then
                                             Select Case enuCategory
-                                                Case RuleCategoryEnum.PropertiesMaintenance
+                                                Case RuleCategoryEnum.Properties
                                                     Throw New Exception("Property rules cannot be applied to system databases")
                                             End Select
                                         End If
@@ -144,7 +144,7 @@ Public Class frmActionAttachRules
                                             Select Case enuCategory
                                                 ' On detach, both properties and optimization rules
                                                 ' are refused for system databases.
-                                                Case RuleCategoryEnum.PropertiesMaintenance, RuleCategoryEnum.DatabaseOptimization
+                                                Case RuleCategoryEnum.Properties, RuleCategoryEnum.Optimization
                                                     Throw New Exception(enuCategory.ToString & " rules from cannot be applied to system databases")
                                             End Select
                                         End If

@@ -146,7 +146,7 @@ Public Class frmActionAttachRulesDefault
                         ' The collecting step is already open, so it is closed as successful
                         ' before moving to the next selection. With the flag set, system databases
                         ' go on to the System case below.
-                        If IncludeSystemDatabases = False AndAlso objDatabase.Type = DatabaseBASE.DatabaseTypeEnum.System Then
+                        If IncludeSystemDatabases = False AndAlso objDatabase.Type = DatabaseBASE.DatabaseTypeEnum.SystemDatabase Then
                             Me.Finish(True, "System database is skipped")
                             Continue For
                         End If
@@ -214,7 +214,7 @@ Public Class frmActionAttachRulesDefault
                             ' small, 15 GB up to but not including 30 GB is medium, and 30 GB or
                             ' more is large. A 20 GB database is medium, and exactly 15 GB is
                             ' already medium. Log size plays no part.
-                            Case DatabaseBASE.DatabaseTypeEnum.User
+                            Case DatabaseBASE.DatabaseTypeEnum.UserDatabase
                                 'Properties
                                 'Size = Small
                                 If lngDatabaseFileDataSize < EnterpriseModule.SizeGB(15) Then
@@ -223,11 +223,11 @@ Public Class frmActionAttachRulesDefault
                                         ' multi-user databases in simple or full recovery. Any
                                         ' other recovery model, a read-only database or restricted
                                         ' user access gets no properties rule.
-                                        If enuDatabaseProperties_DatabaseRecoveryModel = DatabasePropertiesBASE.RecoveryModelEnum.Simple And enuDatabaseProperties_UpdateabilityEnum = DatabasePropertiesBASE.UpdateabilityEnum.ReadAndWrite And enuDatabaseProperties_UserAccesEnum = DatabasePropertiesBASE.UserAccessEnum.MultipleUsers Then
+                                        If enuDatabaseProperties_DatabaseRecoveryModel = DatabasePropertiesBASE.RecoveryModelEnum.Simple And enuDatabaseProperties_UpdateabilityEnum = DatabasePropertiesBASE.UpdateabilityEnum.READ_WRITE And enuDatabaseProperties_UserAccesEnum = DatabasePropertiesBASE.UserAccessEnum.MULTI_USER Then
                                             'Attach <Simple> Rule
                                             'Status: RulePropertiesSimple = True
                                             AttachRule(objSelKey.ServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.Properties, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesSimple)
-                                        ElseIf enuDatabaseProperties_DatabaseRecoveryModel = DatabasePropertiesBASE.RecoveryModelEnum.Full And enuDatabaseProperties_UpdateabilityEnum = DatabasePropertiesBASE.UpdateabilityEnum.ReadAndWrite And enuDatabaseProperties_UserAccesEnum = DatabasePropertiesBASE.UserAccessEnum.MultipleUsers Then
+                                        ElseIf enuDatabaseProperties_DatabaseRecoveryModel = DatabasePropertiesBASE.RecoveryModelEnum.Full And enuDatabaseProperties_UpdateabilityEnum = DatabasePropertiesBASE.UpdateabilityEnum.READ_WRITE And enuDatabaseProperties_UserAccesEnum = DatabasePropertiesBASE.UserAccessEnum.MULTI_USER Then
                                             'Attach <Full> Rule
                                             'Status: RulePropertiesFull = True
                                             AttachRule(objSelKey.ServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.Properties, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesFull)
@@ -285,11 +285,11 @@ Public Class frmActionAttachRulesDefault
                                     ' The medium tier uses the same properties choice as the small
                                     ' tier.
                                     If AutoProperties = True Then
-                                        If enuDatabaseProperties_DatabaseRecoveryModel = DatabasePropertiesBASE.RecoveryModelEnum.Simple And enuDatabaseProperties_UpdateabilityEnum = DatabasePropertiesBASE.UpdateabilityEnum.ReadAndWrite And enuDatabaseProperties_UserAccesEnum = DatabasePropertiesBASE.UserAccessEnum.MultipleUsers Then
+                                        If enuDatabaseProperties_DatabaseRecoveryModel = DatabasePropertiesBASE.RecoveryModelEnum.Simple And enuDatabaseProperties_UpdateabilityEnum = DatabasePropertiesBASE.UpdateabilityEnum.READ_WRITE And enuDatabaseProperties_UserAccesEnum = DatabasePropertiesBASE.UserAccessEnum.MULTI_USER Then
                                             'Attach <Simple> Rule
                                             'Status: RulePropertiesSimple = True
                                             AttachRule(objSelKey.ServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.Properties, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesSimple)
-                                        ElseIf enuDatabaseProperties_DatabaseRecoveryModel = DatabasePropertiesBASE.RecoveryModelEnum.Full And enuDatabaseProperties_UpdateabilityEnum = DatabasePropertiesBASE.UpdateabilityEnum.ReadAndWrite And enuDatabaseProperties_UserAccesEnum = DatabasePropertiesBASE.UserAccessEnum.MultipleUsers Then
+                                        ElseIf enuDatabaseProperties_DatabaseRecoveryModel = DatabasePropertiesBASE.RecoveryModelEnum.Full And enuDatabaseProperties_UpdateabilityEnum = DatabasePropertiesBASE.UpdateabilityEnum.READ_WRITE And enuDatabaseProperties_UserAccesEnum = DatabasePropertiesBASE.UserAccessEnum.MULTI_USER Then
                                             'Attach <Full> Rule
                                             'Status: RulePropertiesFull = True
                                             AttachRule(objSelKey.ServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.Properties, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesFull)
@@ -378,7 +378,7 @@ Public Class frmActionAttachRulesDefault
 
                             ' Distribution databases get the simple properties rule whatever their
                             ' current recovery model, plus only a weekly full backup.
-                            Case DatabaseBASE.DatabaseTypeEnum.Distrib
+                            Case DatabaseBASE.DatabaseTypeEnum.DemoDatabase
                                 'Properties
                                 If AutoProperties = True Then
                                     'Attach <Simple> Rule
@@ -395,14 +395,14 @@ Public Class frmActionAttachRulesDefault
 
                             ' Archive databases use the same properties choice as user databases,
                             ' get no backup rules, and shrink is their only optimization rule.
-                            Case DatabaseBASE.DatabaseTypeEnum.Archive
+                            Case DatabaseBASE.DatabaseTypeEnum.SqlManageDatabase
                                 'Properties
                                 If AutoProperties = True Then
-                                    If enuDatabaseProperties_DatabaseRecoveryModel = DatabasePropertiesBASE.RecoveryModelEnum.Simple And enuDatabaseProperties_UpdateabilityEnum = DatabasePropertiesBASE.UpdateabilityEnum.ReadAndWrite And enuDatabaseProperties_UserAccesEnum = DatabasePropertiesBASE.UserAccessEnum.MultipleUsers Then
+                                    If enuDatabaseProperties_DatabaseRecoveryModel = DatabasePropertiesBASE.RecoveryModelEnum.Simple And enuDatabaseProperties_UpdateabilityEnum = DatabasePropertiesBASE.UpdateabilityEnum.READ_WRITE And enuDatabaseProperties_UserAccesEnum = DatabasePropertiesBASE.UserAccessEnum.MULTI_USER Then
                                         'Attach <Simple> Rule
                                         'Status: RulePropertiesSimple = True
                                         AttachRule(objSelKey.ServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.Properties, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesSimple)
-                                    ElseIf enuDatabaseProperties_DatabaseRecoveryModel = DatabasePropertiesBASE.RecoveryModelEnum.Full And enuDatabaseProperties_UpdateabilityEnum = DatabasePropertiesBASE.UpdateabilityEnum.ReadAndWrite And enuDatabaseProperties_UserAccesEnum = DatabasePropertiesBASE.UserAccessEnum.MultipleUsers Then
+                                    ElseIf enuDatabaseProperties_DatabaseRecoveryModel = DatabasePropertiesBASE.RecoveryModelEnum.Full And enuDatabaseProperties_UpdateabilityEnum = DatabasePropertiesBASE.UpdateabilityEnum.READ_WRITE And enuDatabaseProperties_UserAccesEnum = DatabasePropertiesBASE.UserAccessEnum.MULTI_USER Then
                                         'Attach <Full> Rule
                                         'Status: RulePropertiesFull = True
                                         AttachRule(objSelKey.ServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.Properties, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesFull)
@@ -420,7 +420,7 @@ Public Class frmActionAttachRulesDefault
                             ' in upper case, so the match ignores case. System databases with any
                             ' other name get no rules, although the detach steps above have
                             ' already run for them.
-                            Case DatabaseBASE.DatabaseTypeEnum.System
+                            Case DatabaseBASE.DatabaseTypeEnum.SystemDatabase
                                 Select Case objDatabase.Name.ToUpper
                                     Case "MASTER", "MSDB"
                                         'Backup

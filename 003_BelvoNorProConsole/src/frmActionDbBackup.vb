@@ -171,11 +171,11 @@ Public Class frmActionDbBackup
             ' A type not listed here leaves the description empty, and the step text then reads
             ' "... () backup".
             Select Case BackupType
-                Case DatabaseBASE.BackupTypeEnum.Data
+                Case DatabaseBASE.BackupTypeEnum.D
                     strBackupTypeDescription = "DATA"
-                Case DatabaseBASE.BackupTypeEnum.Differential
+                Case DatabaseBASE.BackupTypeEnum.I
                     strBackupTypeDescription = "DIFFERENTIAL"
-                Case DatabaseBASE.BackupTypeEnum.DBLog
+                Case DatabaseBASE.BackupTypeEnum.L
                     strBackupTypeDescription = "LOG"
             End Select
 

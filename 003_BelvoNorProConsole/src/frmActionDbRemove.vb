@@ -74,7 +74,7 @@ Public Class frmActionDbRemove
                             Me.Start("Performing " & objSelection.DatabaseName & " DATA backup before " & Me.RemoveType.ToString)
                             Try
                                 'Execute database backup
-                                EnterpriseModule.Servers(objSelection.ServerName).Databases(objSelection.DatabaseName).DoBackup(DatabaseBASE.BackupTypeEnum.DATA)
+                                EnterpriseModule.Servers(objSelection.ServerName).Databases(objSelection.DatabaseName).DoBackup(DatabaseBASE.BackupTypeEnum.D)
                                 'Finish
                                 Me.Finish(True)
                             Catch ex As Exception
@@ -138,7 +138,7 @@ Public Class frmActionDbRemove
                         Case DbRemoveTypeEnum.DELETE
                             Me.Start("Changing " & objSelection.DatabaseName & " status to ONLINE")
                             Try
-                                objDb.Properties.Status = DatabasePropertiesBASE.StatusEnum.AUTO
+                                objDb.Properties.Status = DatabasePropertiesBASE.StatusEnum.ONLINE
                                 Me.Finish(True)
                             Catch ex As Exception
                                 Me.Finish(False, ex.Message)

@@ -74,7 +74,7 @@ Public Class frmActionDetachRules
             DetachPanelRules(Me.PanelProperties, Engine.Pro.MaintenanceRule.RuleCategoryEnum.Properties)
             DetachPanelRules(Me.PanelBackup, Engine.Pro.MaintenanceRule.RuleCategoryEnum.Backup)
             DetachPanelRules(Me.PanelOptimization, Engine.Pro.MaintenanceRule.RuleCategoryEnum.Optimization)
-            DetachPanelRules(Me.PanelUser, Engine.Pro.MaintenanceRule.RuleCategoryEnum.User)
+            DetachPanelRules(Me.PanelUser, Engine.Pro.MaintenanceRule.RuleCategoryEnum.UserDefined)
         catch ex as Exception
             Finish(False, ex.Message)
         finally

@@ -356,7 +356,7 @@ Public Class frmActionMaintAndNotifAttach
                 ' A system database is passed over before anything is looked up or detached,
                 ' unless the dialog allowed system databases. This step is always closed with
                 ' success, so a skipped system database does not count as a failure.
-                If Not Me.MaintenanceApplyToSystemDatabases AndAlso objDatabase.Type = Engine.Base.DatabaseBASE.DatabaseTypeEnum.System Then
+                If Not Me.MaintenanceApplyToSystemDatabases AndAlso objDatabase.Type = Engine.Base.DatabaseBASE.DatabaseTypeEnum.SystemDatabase Then
                     Me.Finish(True, "Apply database maintenance is not required for system databases")
                     Exit Sub
                 Else
@@ -409,10 +409,10 @@ Public Class frmActionMaintAndNotifAttach
                         Me.Finish(False, ex.Message)
                     End Try
                 End If
-                If Me.MaintenanceApplyDefaultUserDefined AndAlso CType(objDatabase.RuleAttachment(MaintenanceRule.RuleCategoryEnum.General), System.Collections.CollectionBase).Count > 0 Then
+                If Me.MaintenanceApplyDefaultUserDefined AndAlso CType(objDatabase.RuleAttachment(MaintenanceRule.RuleCategoryEnum.UserDefined), System.Collections.CollectionBase).Count > 0 Then
                     Me.Start("Detaching current user-defined rules from database " & strDatabaseName & " (" & strServerName & ")")
                     Try
-                        objDatabase.RuleAttachment(MaintenanceRule.RuleCategoryEnum.General).DetachCategoryRules()
+                        objDatabase.RuleAttachment(MaintenanceRule.RuleCategoryEnum.UserDefined).DetachCategoryRules()
                         Me.Finish(True, "")
                     Catch ex As Exception
                         Me.Finish(False, ex.Message)
@@ -420,7 +420,7 @@ Public Class frmActionMaintAndNotifAttach
                 End If
 
                 Select Case objDatabase.Type
-                    Case Engine.Base.DatabaseBASE.DatabaseTypeEnum.User
+                    Case Engine.Base.DatabaseBASE.DatabaseTypeEnum.UserDatabase
                         ' The size bands are half-open. A database exactly at SizeGB(15) falls in
                         ' the middle band and one exactly at SizeGB(30) in the top band. Report,
                         ' archive and system databases ignore size altogether.
@@ -431,10 +431,10 @@ Public Class frmActionMaintAndNotifAttach
                                 ' combined with read-write and multi-user access. Any other
                                 ' recovery model, a read-only database or restricted user access
                                 ' gets no properties rule.
-                                If enuRecoveryModel = Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.Simple And enuUpdateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.ReadWrite And enuUserAccess = Engine.Base.DatabasePropertiesBASE.UserAccessEnum.MultiUser Then
+                                If enuRecoveryModel = Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.Simple And enuUpdateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.READ_WRITE And enuUserAccess = Engine.Base.DatabasePropertiesBASE.UserAccessEnum.MULTI_USER Then
                                     ' Set default properties based on current configuration
                                     AttachRule(strServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.Properties, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesSimple)
-                                ElseIf enuRecoveryModel = Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.Full And enuUpdateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.ReadWrite And enuUserAccess = Engine.Base.DatabasePropertiesBASE.UserAccessEnum.MultiUser Then
+                                ElseIf enuRecoveryModel = Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.Full And enuUpdateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.READ_WRITE And enuUserAccess = Engine.Base.DatabasePropertiesBASE.UserAccessEnum.MULTI_USER Then
                                     ' Set default properties based on current configuration
                                     AttachRule(strServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.Properties, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesFull)
                                 End If
@@ -463,16 +463,16 @@ Public Class frmActionMaintAndNotifAttach
                                     AttachRule(strServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.Backup, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RuleStatisticsDaily)
                                 End If
                                 If Me.MaintenanceApplyDefaultUserDefined Then
-                                    AttachRule(strServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.General, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RuleSB1Files)
+                                    AttachRule(strServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.UserDefined, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RuleSB1Files)
                                 End If
                             End If
                         ElseIf lngDatabaseDataSizeMB >= SizeGB(15) And lngDatabaseDataSizeMB < SizeGB(30) Then
                             'Properties
                             If Me.MaintenanceApplyDefaultProperties Then
-                                If enuRecoveryModel = Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.Simple And enuUpdateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.ReadWrite And enuUserAccess = Engine.Base.DatabasePropertiesBASE.UserAccessEnum.MultiUser Then
+                                If enuRecoveryModel = Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.Simple And enuUpdateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.READ_WRITE And enuUserAccess = Engine.Base.DatabasePropertiesBASE.UserAccessEnum.MULTI_USER Then
                                     ' Set default properties based on current configuration
                                     AttachRule(strServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.Properties, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesSimple)
-                                ElseIf enuRecoveryModel = Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.Full And enuUpdateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.ReadWrite And enuUserAccess = Engine.Base.DatabasePropertiesBASE.UserAccessEnum.MultiUser Then
+                                ElseIf enuRecoveryModel = Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.Full And enuUpdateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.READ_WRITE And enuUserAccess = Engine.Base.DatabasePropertiesBASE.UserAccessEnum.MULTI_USER Then
                                     ' Set default properties based on current configuration
                                     AttachRule(strServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.Properties, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesFull)
                                 End If
@@ -502,7 +502,7 @@ Public Class frmActionMaintAndNotifAttach
                                     AttachRule(strServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.Backup, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RuleStatisticsDaily)
                                 End If
                                 If Me.MaintenanceApplyDefaultUserDefined Then
-                                    AttachRule(strServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.General, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RuleSB1Files)
+                                    AttachRule(strServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.UserDefined, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RuleSB1Files)
                                 End If
                             End If
                         ElseIf lngDatabaseDataSizeMB >= SizeGB(30) Then
@@ -517,14 +517,14 @@ Public Class frmActionMaintAndNotifAttach
                                     AttachRule(strServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.Backup, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RuleStatisticsDaily)
                                 End If
                                 If Me.MaintenanceApplyDefaultUserDefined Then
-                                    AttachRule(strServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.General, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RuleSB1Files)
+                                    AttachRule(strServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.UserDefined, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RuleSB1Files)
                                 End If
                             End If
                         End If
                     ' Report databases always get the simple properties rule, whatever their
                     ' current recovery model, plus a weekly data backup. They get no optimization
                     ' rule.
-                    Case Engine.Base.DatabaseBASE.DatabaseTypeEnum.Report
+                    Case Engine.Base.DatabaseBASE.DatabaseTypeEnum.DemoDatabase
                         ' Properties
                         If Me.MaintenanceApplyDefaultProperties Then
                             AttachRule(strServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.Properties, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesSimple)
@@ -535,13 +535,13 @@ Public Class frmActionMaintAndNotifAttach
                         End If
                     ' Archive databases get a properties rule under the same conditions as user
                     ' databases, plus weekly shrink. They get no backup rule.
-                    Case Engine.Base.DatabaseBASE.DatabaseTypeEnum.Archive
+                    Case Engine.Base.DatabaseBASE.DatabaseTypeEnum.SqlManageDatabase
                         'properties
                         If Me.MaintenanceApplyDefaultProperties Then
-                            If enuRecoveryModel = Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.Simple And enuUpdateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.ReadWrite And enuUserAccess = Engine.Base.DatabasePropertiesBASE.UserAccessEnum.MultiUser Then
+                            If enuRecoveryModel = Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.Simple And enuUpdateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.READ_WRITE And enuUserAccess = Engine.Base.DatabasePropertiesBASE.UserAccessEnum.MULTI_USER Then
                                 ' Set default properties based on current configuration
                                 AttachRule(strServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.Properties, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesSimple)
-                            ElseIf enuRecoveryModel = Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.Full And enuUpdateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.ReadWrite And enuUserAccess = Engine.Base.DatabasePropertiesBASE.UserAccessEnum.MultiUser Then
+                            ElseIf enuRecoveryModel = Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum.Full And enuUpdateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.READ_WRITE And enuUserAccess = Engine.Base.DatabasePropertiesBASE.UserAccessEnum.MULTI_USER Then
                                 ' Set default properties based on current configuration
                                 AttachRule(strServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.Properties, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RulePropertiesFull)
                             End If
@@ -550,7 +550,7 @@ Public Class frmActionMaintAndNotifAttach
                         If Me.MaintenanceApplyDefaultOptimization Then
                             AttachRule(strServerName, objDatabase, MaintenanceRule.RuleCategoryEnum.Optimization, EnterpriseModule.Servers.SqlManageServer.SQLManage.Settings.DefaultRules.RuleShrinkWeekly)
                         End If
-                    Case Engine.Base.DatabaseBASE.DatabaseTypeEnum.System
+                    Case Engine.Base.DatabaseBASE.DatabaseTypeEnum.SystemDatabase
                         ' System databases are matched by upper-cased name. Any other system
                         ' database gets no rule, although categories flagged for it were already
                         ' detached above.
@@ -589,7 +589,7 @@ Public Class frmActionMaintAndNotifAttach
             If Me.NotificationApplyToDatabases Then
                 ' System-database gate for notifications, matching the one used for maintenance. A
                 ' failed lookup is caught below and reported as a failure of this step.
-                If Not Me.NotificationApplyToSystemDatabases AndAlso CType(EnterpriseModule.Servers(strServerName).Databases.Item(strDatabaseName), BelvoNor.Engine.Pro.Database).Type = BelvoNor.Engine.Base.DatabaseBASE.DatabaseTypeEnum.System Then
+                If Not Me.NotificationApplyToSystemDatabases AndAlso CType(EnterpriseModule.Servers(strServerName).Databases.Item(strDatabaseName), BelvoNor.Engine.Pro.Database).Type = BelvoNor.Engine.Base.DatabaseBASE.DatabaseTypeEnum.SystemDatabase Then
                     Me.Finish(True, "Apply database notification is not required for system databases")
                     Exit Sub
                 Else

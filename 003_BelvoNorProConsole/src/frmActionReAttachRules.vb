@@ -65,7 +65,7 @@ Public Class frmActionReAttachRules
                                     ' three databases.
                                     If .Name.ToLower() = "master" Or .Name.ToLower() = "msdb" Or .Name.ToLower() = "tempdb" Then
                                         Select Case Me.RuleCategory
-                                            Case BelvoNor.Engine.Pro.MaintenanceRule.RuleCategoryEnum.Backup, BelvoNor.Engine.Pro.MaintenanceRule.RuleCategoryEnum.RuleCategoryLogBackup
+                                            Case BelvoNor.Engine.Pro.MaintenanceRule.RuleCategoryEnum.Backup, BelvoNor.Engine.Pro.MaintenanceRule.RuleCategoryEnum.Backup
                                                 ' Thrown inside the per-database Try, so it is shown
                                                 ' as that database's failed step and the loop goes
                                                 ' on.

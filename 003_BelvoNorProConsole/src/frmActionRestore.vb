@@ -250,7 +250,7 @@ Public Class frmActionRestore
             If Not VerifyBackupBeforeRestore() Then Exit Sub
             PreDatabaseRestore()
 
-            Dim enuRestoreType As DatabaseBASE.RestoreTypeEnum = DatabaseBASE.RestoreTypeEnum.Full
+            Dim enuRestoreType As DatabaseBASE.RestoreTypeEnum = DatabaseBASE.RestoreTypeEnum.DATABASE
             ' ExternalLog shares the single-file path but restores with the log restore type.
             If RestoreFromType = RestoreFromTypeEnum.ExternalLog Then
                 enuRestoreType = DatabaseBASE.RestoreTypeEnum.Log
@@ -302,13 +302,13 @@ Public Class frmActionRestore
                 Select Case objBackupHistory.Type
                     Case "DATA"
                         'Restore from full backup
-                        blnStatus = Me.RestoreFromFile(Me.RestoreFromServerName, Me.RestoreToServerName, RestoreFromDatabaseName, RestoreToDatabaseName, RestoreNewDatabase, strFileName, DatabaseBASE.RestoreTypeEnum.Full, True, System.DateTime.MinValue, Me.RestoreFromFilePosition)
+                        blnStatus = Me.RestoreFromFile(Me.RestoreFromServerName, Me.RestoreToServerName, RestoreFromDatabaseName, RestoreToDatabaseName, RestoreNewDatabase, strFileName, DatabaseBASE.RestoreTypeEnum.DATABASE, True, System.DateTime.MinValue, Me.RestoreFromFilePosition)
                         ' Any failed step stops the chain, but PostDatabaseRestore below still
                         ' runs on whatever state the database was left in.
                         If blnStatus = False Then Exit For
                     Case "DIFFERENTIAL"
                         'Restore from diferential backup
-                        blnStatus = Me.RestoreFromFile(Me.RestoreFromServerName, Me.RestoreToServerName, RestoreFromDatabaseName, RestoreToDatabaseName, False, strFileName, DatabaseBASE.RestoreTypeEnum.Full, True, System.DateTime.MinValue, Me.RestoreFromFilePosition)
+                        blnStatus = Me.RestoreFromFile(Me.RestoreFromServerName, Me.RestoreToServerName, RestoreFromDatabaseName, RestoreToDatabaseName, False, strFileName, DatabaseBASE.RestoreTypeEnum.DATABASE, True, System.DateTime.MinValue, Me.RestoreFromFilePosition)
                         If blnStatus = False Then Exit For
                     Case "LOG"
                         ' Only the log entry whose recorded name matches the chosen file gets the
@@ -352,7 +352,7 @@ Public Class frmActionRestore
                     Dim intCompressFlag As Integer = 0
                     If Me.DoBackupBeforeRestoreCompress = True Then intCompressFlag = 1
                     ' The compress option is passed as 1 or 0.
-                    CType(EnterpriseModule.Servers(RestoreToServerName).Databases(RestoreToDatabaseName), DatabaseBASE).DoBackup(DatabaseBASE.BackupTypeEnum.Full, Me.DoBackupBeforeRestoreLocation, Me.DoBackupBeforeRestoreExpirationDays, "", "", "", False, 0, 0, 0, intCompressFlag, Nothing, "", 1, DatabaseBASE.BackupToEnum.Disk, "", True)
+                    CType(EnterpriseModule.Servers(RestoreToServerName).Databases(RestoreToDatabaseName), DatabaseBASE).DoBackup(DatabaseBASE.BackupTypeEnum.D, Me.DoBackupBeforeRestoreLocation, Me.DoBackupBeforeRestoreExpirationDays, "", "", "", False, 0, 0, 0, intCompressFlag, Nothing, "", 1, DatabaseBASE.BackupToEnum.NativeSQL, "", True)
                     Me.Finish(True)
                 Catch ex As Exception
                     Me.Finish(False, ex.Message)
@@ -610,7 +610,7 @@ Public Class frmActionRestore
             If Not Me.KeepOpenWhenFinished Then
                 Me.Start("Setting database " & Me.RestoreToDatabaseName & " (" & Me.RestoreToServerName & ") to ONLINE")
                 Try
-                    objDatabase.Properties.Status = DatabasePropertiesBASE.StatusEnum.Normal
+                    objDatabase.Properties.Status = DatabasePropertiesBASE.StatusEnum.ONLINE
                     Me.Finish(True)
                 Catch ex As Exception
                     Me.Finish(False, ex.Message)
@@ -618,7 +618,7 @@ Public Class frmActionRestore
 
                 Try
                     'If database is still not online then it probably requires finishing restore operation
-                    If objDatabase.Properties.Status <> DatabasePropertiesBASE.StatusEnum.Normal Then
+                    If objDatabase.Properties.Status <> DatabasePropertiesBASE.StatusEnum.ONLINE Then
                         'Finish up the restore
                         Me.Start("Finishing unclosed restore operations on database " & Me.RestoreToDatabaseName & " (" & Me.RestoreToServerName & ")")
                         Try

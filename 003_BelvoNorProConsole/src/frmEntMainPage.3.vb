@@ -450,9 +450,9 @@ Partial Public Class frmEntMainPage
                 Case TreeSelection.TreeSelectionTypeEnum.Server
                     ' Restoring onto a server creates a new database, so the CreateDatabase
                     ' privilege is checked first.
-                    Servers.Item(UsrTreeServer1.SelectedItems.Item(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.CreateDatabase, True)
-                    Dim objRestoreWizard As New ezmsRestoreDatabaseWizard(UsrTreeServer1.SelectedItems.Item(0), DatabaseBASE.RestoreWizardTypeEnum.Registered)
-                    objRestoreWizard.Settings.Type = DatabaseBASE.RestoreWizardTypeEnum.Registered
+                    Servers.Item(UsrTreeServer1.SelectedItems.Item(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
+                    Dim objRestoreWizard As New ezmsRestoreDatabaseWizard(UsrTreeServer1.SelectedItems.Item(0), DatabaseBASE.RestoreWizardTypeEnum.NewRegister)
+                    objRestoreWizard.Settings.Type = DatabaseBASE.RestoreWizardTypeEnum.NewRegister
                     objRestoreWizard.InitPages()
                     If objRestoreWizard.ShowDialog = DialogResult.OK Then
                         Dim objRestoreFrom As frmActionRestore.RestoreFromTypeEnum
@@ -473,9 +473,9 @@ Partial Public Class frmEntMainPage
                 Case TreeSelection.TreeSelectionTypeEnum.Database
                     ' An in-place restore replaces an existing database, so AlterDatabase is
                     ' checked instead of CreateDatabase.
-                    Servers.Item(UsrTreeServer1.SelectedItems.Item(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.AlterDatabase, True)
-                    Dim objRestoreWizard As New ezmsRestoreDatabaseWizard(UsrTreeServer1.SelectedItems.Item(0), DatabaseBASE.RestoreWizardTypeEnum.In_Place)
-                    objRestoreWizard.Settings.Type = DatabaseBASE.RestoreWizardTypeEnum.In_Place
+                    Servers.Item(UsrTreeServer1.SelectedItems.Item(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DatabaseAdministrator, True)
+                    Dim objRestoreWizard As New ezmsRestoreDatabaseWizard(UsrTreeServer1.SelectedItems.Item(0), DatabaseBASE.RestoreWizardTypeEnum.Registered)
+                    objRestoreWizard.Settings.Type = DatabaseBASE.RestoreWizardTypeEnum.Registered
                     objRestoreWizard.InitPages()
                     If objRestoreWizard.ShowDialog = DialogResult.OK Then
                         Dim objRestoreFrom As frmActionRestore.RestoreFromTypeEnum

@@ -29,9 +29,9 @@ Partial Public Class frmEntMainPage
                 ' from the selected one.
                 Case TreeSelection.TreeSelectionTypeEnum.Server
 
-                    Servers((Me.UsrTreeServer1.SelectedItems(0)).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.Backup_Restore, True)
-                    objRestore = New ezmsRestoreDatabaseWizard(Me.UsrTreeServer1.SelectedItems(0), DatabaseBASE.RestoreWizardTypeEnum.PointInTime)
-                    objRestore.Settings.Type = DatabaseBASE.RestoreWizardTypeEnum.PointInTime
+                    Servers((Me.UsrTreeServer1.SelectedItems(0)).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DatabaseAdministrator, True)
+                    objRestore = New ezmsRestoreDatabaseWizard(Me.UsrTreeServer1.SelectedItems(0), DatabaseBASE.RestoreWizardTypeEnum.NewPointOfTime)
+                    objRestore.Settings.Type = DatabaseBASE.RestoreWizardTypeEnum.NewPointOfTime
                     objRestore.InitPages()
                     ' The backup set is picked from the database's history by the point in time
                     ' chosen in the wizard.
@@ -56,9 +56,9 @@ Partial Public Class frmEntMainPage
                 ' source and target names are identical.
                 Case TreeSelection.TreeSelectionTypeEnum.Database
 
-                    Servers(Me.UsrTreeServer1.SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.Backup_Restore, True)
-                    objRestore = New ezmsRestoreDatabaseWizard(Me.UsrTreeServer1.SelectedItems(0), DatabaseBASE.RestoreWizardTypeEnum.OverWriteExisting)
-                    objRestore.Settings.Type = DatabaseBASE.RestoreWizardTypeEnum.OverWriteExisting
+                    Servers(Me.UsrTreeServer1.SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DatabaseAdministrator, True)
+                    objRestore = New ezmsRestoreDatabaseWizard(Me.UsrTreeServer1.SelectedItems(0), DatabaseBASE.RestoreWizardTypeEnum.PointOfTime)
+                    objRestore.Settings.Type = DatabaseBASE.RestoreWizardTypeEnum.PointOfTime
                     objRestore.InitPages()
                     If objRestore.ShowDialog = DialogResult.OK Then
                         Backup = Servers(Me.UsrTreeServer1.SelectedItems(0).ServerName).Databases(Me.UsrTreeServer1.SelectedItems(0).DatabaseName).PointOfTimeLogFile(objRestore.Settings.RestorePointInTimeValue)
@@ -90,15 +90,15 @@ Partial Public Class frmEntMainPage
 
                     ' Restoring onto a server creates a database, so Create_Database is checked
                     ' here rather than Backup_Restore.
-                    Servers((Me.UsrTreeServer1.SelectedItems(0)).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.Create_Database, True)
-                    objRestore = New ezmsRestoreDatabaseWizard(Me.UsrTreeServer1.SelectedItems(0), DatabaseBASE.RestoreWizardTypeEnum.NewDatabase)
-                    objRestore.Settings.Type = DatabaseBASE.RestoreWizardTypeEnum.NewDatabaseExternal
+                    Servers((Me.UsrTreeServer1.SelectedItems(0)).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
+                    objRestore = New ezmsRestoreDatabaseWizard(Me.UsrTreeServer1.SelectedItems(0), DatabaseBASE.RestoreWizardTypeEnum.NewExternal)
+                    objRestore.Settings.Type = DatabaseBASE.RestoreWizardTypeEnum.NewExternal
                     objRestore.InitPages()
                     If objRestore.ShowDialog() = DialogResult.OK Then
                         RestoreAction = frmActionRestore.RestoreFromTypeEnum.ExternalData
                         ' Only log backups map to ExternalLog; every other backup type is restored
                         ' as data.
-                        If objRestore.ExtenranlBackupType = DatabaseBASE.BackupTypeEnum.Log Then
+                        If objRestore.ExtenranlBackupType = DatabaseBASE.BackupTypeEnum.L Then
                             RestoreAction = frmActionRestore.RestoreFromTypeEnum.ExternalLog
                         End If
                         ' An external file has no backup history, so position, point in time and
@@ -109,13 +109,13 @@ Partial Public Class frmEntMainPage
 
                 Case TreeSelection.TreeSelectionTypeEnum.Database
 
-                    Servers(Me.UsrTreeServer1.SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.Backup_Restore, True)
+                    Servers(Me.UsrTreeServer1.SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DatabaseAdministrator, True)
                     objRestore = New ezmsRestoreDatabaseWizard(Me.UsrTreeServer1.SelectedItems(0), DatabaseBASE.RestoreWizardTypeEnum.External)
                     objRestore.Settings.Type = DatabaseBASE.RestoreWizardTypeEnum.External
                     objRestore.InitPages()
                     If objRestore.ShowDialog = DialogResult.OK Then
                         RestoreAction = frmActionRestore.RestoreFromTypeEnum.ExternalData
-                        If objRestore.ExtenranlBackupType = DatabaseBASE.BackupTypeEnum.Log Then
+                        If objRestore.ExtenranlBackupType = DatabaseBASE.BackupTypeEnum.L Then
                             RestoreAction = frmActionRestore.RestoreFromTypeEnum.ExternalLog
                         End If
                         frm = New frmActionRestore(RestoreAction, Me.UsrTreeServer1.SelectedItems(0).ServerName, Me.UsrTreeServer1.SelectedItems(0).ServerName, Me.UsrTreeServer1.SelectedItems(0).DatabaseName, Me.UsrTreeServer1.SelectedItems(0).DatabaseName, False, objRestore.Settings.ExternalBackupFile, 0, Nothing, 0, "", "", objRestore.Settings.PerformBackup, objRestore.Settings.BackupLocation, objRestore.Settings.BackupExpirationDays, objRestore.Settings.BackupCompress, objRestore.Settings.KeepOpen)

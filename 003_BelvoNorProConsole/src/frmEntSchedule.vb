@@ -207,7 +207,7 @@ Public Class frmEntSchedule
                         Select Case objJob.CurrentExecutionStatus
                             ' Idle is treated the same as inProgress and Executing, so these jobs
                             ' are shown with the running icon and colour.
-                            Case BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.inProgress, BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Idle, BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Executing
+                            Case BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Executing, BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Idle, BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Executing
                                 If Not Me.m_bolFilterShowStatusRunning Then bolCondition = False
                                 lstItem.ImageKey = "running"
                                 lstItem.BackColor = Color.LightYellow
@@ -273,7 +273,7 @@ Public Class frmEntSchedule
 
                     If objJob.Enabled Then
                         Select Case objJob.CurrentExecutionStatus
-                            Case BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.inProgress, BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Idle, BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Executing
+                            Case BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Executing, BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Idle, BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Executing
                                 If Not Me.m_bolFilterShowStatusRunning Then bolCondition = False
                                 If lstItem.ImageKey <> "running" Then lstItem.ImageKey = "running"
                                 If lstItem.BackColor <> Color.LightYellow Then lstItem.BackColor = Color.LightYellow

@@ -326,13 +326,13 @@ Public Class frmEntStatus
                     End If
 
                     Select Case objServer.CurrentStatus
-                        Case SQLServerBASE.CurrentStatusEnum.Error_Server
+                        Case SQLServerBASE.CurrentStatusEnum.Error
                             strHTML.AppendLine("res:server_small_error")
-                        Case SQLServerBASE.CurrentStatusEnum.OK_Server
+                        Case SQLServerBASE.CurrentStatusEnum.Ok
                             strHTML.AppendLine("res:server_small_ok")
-                        Case SQLServerBASE.CurrentStatusEnum.Warning_Server
+                        Case SQLServerBASE.CurrentStatusEnum.Warning
                             strHTML.AppendLine("res:server_small_warning")
-                        Case SQLServerBASE.CurrentStatusEnum.Unknown_ServerOFF
+                        Case SQLServerBASE.CurrentStatusEnum.Disconnected
                             strHTML.AppendLine("res:server_small_unknown")
                     End Select
 
@@ -442,12 +442,12 @@ Public Class frmEntStatus
                     ' Information and OK both show the ok image. Any other severity keeps the
                     ' unknown image inside the link.
                     Select Case objServer.AlertStatusDatabases
-                        Case Alert.AlertSeverityEnum.Information_Database, _
-                                Alert.AlertSeverityEnum.OK_Database
+                        Case Alert.AlertSeverityEnum.INFORMATION, _
+                                Alert.AlertSeverityEnum.SUCCEEDED
                             strImage2 = "data_small_ok"
-                        Case Alert.AlertSeverityEnum.Warning_Database
+                        Case Alert.AlertSeverityEnum.WARNING
                             strImage2 = "data_small_warning"
-                        Case Alert.AlertSeverityEnum.Error_Database
+                        Case Alert.AlertSeverityEnum.ERROR
                             strImage2 = "data_small_error"
                     End Select
                     strDatabases.AppendLine("<img src='res:" & strImage2 & "'></img>")
@@ -477,13 +477,13 @@ Public Class frmEntStatus
                     End If
 
                     Select Case objServer.CurrentStatus
-                        Case SQLServerBASE.CurrentStatusEnum.Error_Server
+                        Case SQLServerBASE.CurrentStatusEnum.Error
                             strHTML.AppendLine("res:server_error")
-                        Case SQLServerBASE.CurrentStatusEnum.OK_Server
+                        Case SQLServerBASE.CurrentStatusEnum.Ok
                             strHTML.AppendLine("res:server_ok")
-                        Case SQLServerBASE.CurrentStatusEnum.Warning_Server
+                        Case SQLServerBASE.CurrentStatusEnum.Warning
                             strHTML.AppendLine("res:server_warning")
-                        Case SQLServerBASE.CurrentStatusEnum.Unknown_ServerOFF
+                        Case SQLServerBASE.CurrentStatusEnum.Disconnected
                             strHTML.AppendLine("res:server_unknown")
                     End Select
 
@@ -711,14 +711,14 @@ Public Class frmEntStatus
                     objText.Append("<B>Server Databases</B><br>")
                     objText.Append("<a id='" & objServer.Name & "' href='database_view'>")
                     Select Case objServer.AlertStatusDatabases
-                        Case Alert.AlertSeverityEnum.Information_Database, _
-                                Alert.AlertSeverityEnum.OK_Database
+                        Case Alert.AlertSeverityEnum.INFORMATION, _
+                                Alert.AlertSeverityEnum.SUCCEEDED
                             objImageDatabases = "data_small_ok"
                             objText.Append("All databases status is OK")
-                        Case Alert.AlertSeverityEnum.Warning_Database
+                        Case Alert.AlertSeverityEnum.WARNING
                             objImageDatabases = "data_small_warning"
                             objText.Append("Some databases have WARNINGS")
-                        Case Alert.AlertSeverityEnum.Error_Database
+                        Case Alert.AlertSeverityEnum.ERROR
                             objImageDatabases = "data_small_error"
                             objText.Append("Some databases have ERRORS")
                     End Select
@@ -926,7 +926,7 @@ Public Class frmEntStatus
 
                 ' Totals are read only when the cache status is known, and a failure resets both
                 ' to zero.
-                If objServer.Cache.CurrentStatus <> SQLServerBASE.CurrentStatusEnum.Unknown_ServerOFF Then
+                If objServer.Cache.CurrentStatus <> SQLServerBASE.CurrentStatusEnum.Disconnected Then
                     Try
                         '' Total disk size and connection count
                         For Each ld As LogicalDrive In objServer.Cache.LogicalDrives
@@ -1013,11 +1013,11 @@ Public Class frmEntStatus
                 strHTML.AppendLine("<img src='res:")
                 Try
                     Select Case objDatabase.CurrentStatus
-                        Case SQLServerBASE.CurrentStatusEnum.Error_Server
+                        Case SQLServerBASE.CurrentStatusEnum.Error
                             strHTML.AppendLine("res:data_small_error")
-                        Case SQLServerBASE.CurrentStatusEnum.Warning_Server
+                        Case SQLServerBASE.CurrentStatusEnum.Warning
                             strHTML.AppendLine("res:data_small_warning")
-                        Case SQLServerBASE.CurrentStatusEnum.OK_Server
+                        Case SQLServerBASE.CurrentStatusEnum.Ok
                             strHTML.AppendLine("res:data_small_ok")
                         Case Else
                             strHTML.AppendLine("res:data_small_unknown")
@@ -1114,11 +1114,11 @@ Public Class frmEntStatus
 
                 strHTML.AppendLine("<td width='50'><img src='res:")
                 Select Case objDatabase.CurrentStatus
-                    Case SQLServerBASE.CurrentStatusEnum.Error_Server
+                    Case SQLServerBASE.CurrentStatusEnum.Error
                         strHTML.AppendLine("res:data_error")
-                    Case SQLServerBASE.CurrentStatusEnum.Warning_Server
+                    Case SQLServerBASE.CurrentStatusEnum.Warning
                         strHTML.AppendLine("res:data_warning")
-                    Case SQLServerBASE.CurrentStatusEnum.OK_Server
+                    Case SQLServerBASE.CurrentStatusEnum.Ok
                         strHTML.AppendLine("res:data_ok")
                     Case Else
                         strHTML.AppendLine("res:data_unknown")
@@ -1561,19 +1561,19 @@ Public Class frmEntStatus
             Select Case enuCurrentStatus
                 ' Unknown_ServerOFF gets state "Error" and the gray colour, so the Errors button
                 ' hides and shows it later.
-                Case SQLServerBASE.CurrentStatusEnum.Unknown_ServerOFF
+                Case SQLServerBASE.CurrentStatusEnum.Disconnected
                     strState = "Error"
                     strColor = c_strStatusColorFail
                     If Not btInformation.Checked Then strDisplay = "none"
-                Case SQLServerBASE.CurrentStatusEnum.Error_Server
+                Case SQLServerBASE.CurrentStatusEnum.Error
                     strState = "Error"
                     strColor = c_strStatusColorError
                     If Not btErrors.Checked Then strDisplay = "none"
-                Case SQLServerBASE.CurrentStatusEnum.Warning_Server
+                Case SQLServerBASE.CurrentStatusEnum.Warning
                     strState = "Warning"
                     strColor = c_strStatusColorWarning
                     If Not btWarnings.Checked Then strDisplay = "none"
-                Case SQLServerBASE.CurrentStatusEnum.OK_Server
+                Case SQLServerBASE.CurrentStatusEnum.Ok
                     strState = "Ok"
                     strColor = c_strStatusColorOk
                     If Not btInformation.Checked Then strDisplay = "none"
@@ -1882,7 +1882,7 @@ Public Class frmEntStatus
 
                             ' A disconnected server is reported as Unknown_ServerOFF without
                             ' reading its cache.
-                            Dim enuCurrentStatus As SQLServerBASE.CurrentStatusEnum = SQLServerBASE.CurrentStatusEnum.Unknown_ServerOFF
+                            Dim enuCurrentStatus As SQLServerBASE.CurrentStatusEnum = SQLServerBASE.CurrentStatusEnum.Disconnected
                             If objServer.IsConnected Then
                                 enuCurrentStatus = objServer.Cache.CurrentStatus
                             End If
@@ -1890,11 +1890,11 @@ Public Class frmEntStatus
                             Select Case enuCurrentStatus
                                 ' Unknown_ServerOFF is counted with the errors in the toolbar
                                 ' totals.
-                                Case SQLServerBASE.CurrentStatusEnum.Error_Server, SQLServerBASE.CurrentStatusEnum.Unknown_ServerOFF
+                                Case SQLServerBASE.CurrentStatusEnum.Error, SQLServerBASE.CurrentStatusEnum.Disconnected
                                     intCountErrors += 1
-                                Case SQLServerBASE.CurrentStatusEnum.Warning_Server
+                                Case SQLServerBASE.CurrentStatusEnum.Warning
                                     intCountWarnings += 1
-                                Case SQLServerBASE.CurrentStatusEnum.OK_Server
+                                Case SQLServerBASE.CurrentStatusEnum.Ok
                                     intCountInfo += 1
                             End Select
 
@@ -1918,15 +1918,15 @@ Public Class frmEntStatus
                             ' skips, whatever the buttons show.
                             If objServer.IsConnected Then
                                 Select Case objServer.Cache.CurrentStatus
-                                    Case SQLServerBASE.CurrentStatusEnum.Error_Server, SQLServerBASE.CurrentStatusEnum.Unknown_ServerOFF
+                                    Case SQLServerBASE.CurrentStatusEnum.Error, SQLServerBASE.CurrentStatusEnum.Disconnected
                                         If Not btErrors.Checked Then
                                             Continue For
                                         End If
-                                    Case SQLServerBASE.CurrentStatusEnum.Warning_Server
+                                    Case SQLServerBASE.CurrentStatusEnum.Warning
                                         If Not btWarnings.Checked Then
                                             Continue For
                                         End If
-                                    Case SQLServerBASE.CurrentStatusEnum.OK_Server
+                                    Case SQLServerBASE.CurrentStatusEnum.Ok
                                         If Not btInformation.Checked Then
                                             Continue For
                                         End If
@@ -1974,11 +1974,11 @@ Public Class frmEntStatus
                                     End If
 
                                     Select Case objDatabase.Cache.CurrentStatus
-                                        Case SQLServerBASE.CurrentStatusEnum.Error_Server, SQLServerBASE.CurrentStatusEnum.Unknown_ServerOFF
+                                        Case SQLServerBASE.CurrentStatusEnum.Error, SQLServerBASE.CurrentStatusEnum.Disconnected
                                             intCountErrors += 1
-                                        Case SQLServerBASE.CurrentStatusEnum.Warning_Server
+                                        Case SQLServerBASE.CurrentStatusEnum.Warning
                                             intCountWarnings += 1
-                                        Case SQLServerBASE.CurrentStatusEnum.OK_Server
+                                        Case SQLServerBASE.CurrentStatusEnum.Ok
                                             intCountInfo += 1
                                     End Select
 
@@ -1997,15 +1997,15 @@ Public Class frmEntStatus
                                     End If
 
                                     Select Case objDatabase.Cache.CurrentStatus
-                                        Case SQLServerBASE.CurrentStatusEnum.Error_Server, SQLServerBASE.CurrentStatusEnum.Unknown_ServerOFF
+                                        Case SQLServerBASE.CurrentStatusEnum.Error, SQLServerBASE.CurrentStatusEnum.Disconnected
                                             If Not btErrors.Checked Then
                                                 Continue For
                                             End If
-                                        Case SQLServerBASE.CurrentStatusEnum.Warning_Server
+                                        Case SQLServerBASE.CurrentStatusEnum.Warning
                                             If Not btWarnings.Checked Then
                                                 Continue For
                                             End If
-                                        Case SQLServerBASE.CurrentStatusEnum.OK_Server
+                                        Case SQLServerBASE.CurrentStatusEnum.Ok
                                             If Not btInformation.Checked Then
                                                 Continue For
                                             End If
@@ -2178,7 +2178,7 @@ Public Class frmEntStatus
                         Me.Chart.SeriesCollection.Clear()
 
                         If objServer.IsConnected Then
-                            If objCache.CurrentStatus <> SQLServerBASE.CurrentStatusEnum.Unknown_ServerOFF Then
+                            If objCache.CurrentStatus <> SQLServerBASE.CurrentStatusEnum.Disconnected Then
                                 Me.Chart.Palette(0) = Color.FromArgb(198, 211, 50)
                                 Me.Chart.Palette(1) = Color.FromArgb(245, 168, 100)
                                 Me.Chart.Palette(2) = Color.FromArgb(249, 242, 155)
@@ -2251,7 +2251,7 @@ Public Class frmEntStatus
                         Me.Chart.SeriesCollection.Clear()
 
                         If objServer.IsConnected Then
-                            If objCache.CurrentStatus <> SQLServerBASE.CurrentStatusEnum.Unknown_ServerOFF Then
+                            If objCache.CurrentStatus <> SQLServerBASE.CurrentStatusEnum.Disconnected Then
                                 Me.Chart.Palette(0) = Color.FromArgb(198, 211, 50)
                                 Me.Chart.Palette(1) = Color.FromArgb(245, 168, 100)
                                 Me.Chart.Palette(2) = Color.FromArgb(249, 242, 155)
@@ -2323,7 +2323,7 @@ Public Class frmEntStatus
                             Dim objDatabase As Database = objServer.DatabasesCached().Item(strDatabase)
                             Dim objDatabaseCache As DatabaseCache = objDatabase.Cache
 
-                            If objDatabaseCache.ServerCurrentStatus <> SQLServerBASE.CurrentStatusEnum.Unknown_ServerOFF Then
+                            If objDatabaseCache.ServerCurrentStatus <> SQLServerBASE.CurrentStatusEnum.Disconnected Then
                                 Me.Chart.Palette(0) = Color.FromArgb(204, 202, 0)
                                 Me.Chart.Palette(1) = Color.FromArgb(255, 253, 102)
                                 Me.Chart.Palette(2) = Color.FromArgb(255, 128, 128)
@@ -2385,7 +2385,7 @@ Public Class frmEntStatus
                         If objServer.IsConnected Then
                             Dim objDatabase As Database = objServer.DatabasesCached().Item(strDatabase)
                             Dim objDatabaseCache As DatabaseCache = objDatabase.Cache
-                            If objDatabaseCache.ServerCurrentStatus <> SQLServerBASE.CurrentStatusEnum.Unknown_ServerOFF Then
+                            If objDatabaseCache.ServerCurrentStatus <> SQLServerBASE.CurrentStatusEnum.Disconnected Then
                                 Me.Chart.Palette(0) = Color.FromArgb(198, 211, 50)
                                 Me.Chart.Palette(1) = Color.FromArgb(245, 168, 100)
                                 Me.Chart.Palette(2) = Color.FromArgb(249, 242, 155)

@@ -110,7 +110,7 @@ Public Class frmMgmCenterServerDatabases
                         With objDatabases.Current
                             ' The filter is applied here while collecting, not on the rows already
                             ' displayed.
-                            If chkSystem.Checked OrElse .Type <> BelvoNor.Engine.Base.DatabaseBASE.DatabaseTypeEnum.System Then
+                            If chkSystem.Checked OrElse .Type <> BelvoNor.Engine.Base.DatabaseBASE.DatabaseTypeEnum.SystemDatabase Then
                                 Dim lngDbSize As Int64 = 0
                                 Dim lngDbDataSize As Int64 = 0
                                 Dim lngDbLogSize As Int64 = 0
@@ -131,13 +131,13 @@ Public Class frmMgmCenterServerDatabases
                                 objItem.SubItems.Add(.Remarks.ToString)
 
                                 ' Set color
-                                If .Type = BelvoNor.Engine.Base.DatabaseBASE.DatabaseTypeEnum.System Then
+                                If .Type = BelvoNor.Engine.Base.DatabaseBASE.DatabaseTypeEnum.SystemDatabase Then
                                     ' System databases
                                     Select Case .AlertSeverity
-                                        Case BelvoNor.Engine.Pro.Alert.AlertSeverityEnum.ALERT_ERROR
+                                        Case BelvoNor.Engine.Pro.Alert.AlertSeverityEnum.ERROR
                                             objItem.ImageKey = "SystemError"
                                             objItem.BackColor = Color.MistyRose
-                                        Case BelvoNor.Engine.Pro.Alert.AlertSeverityEnum.ALERT_WARNING
+                                        Case BelvoNor.Engine.Pro.Alert.AlertSeverityEnum.WARNING
                                             objItem.ImageKey = "SystemWarning"
                                             objItem.BackColor = Color.LightYellow
                                         Case Else
@@ -150,10 +150,10 @@ Public Class frmMgmCenterServerDatabases
                                 ElseIf .Status = BelvoNor.Engine.Base.DatabasePropertiesBASE.StatusEnum.Online Then
                                     ' Online                                                        
                                     Select Case .AlertSeverity
-                                        Case BelvoNor.Engine.Pro.Alert.AlertSeverityEnum.ALERT_ERROR
+                                        Case BelvoNor.Engine.Pro.Alert.AlertSeverityEnum.ERROR
                                             objItem.ImageKey = "DatabaseError"
                                             objItem.BackColor = Color.MistyRose
-                                        Case BelvoNor.Engine.Pro.Alert.AlertSeverityEnum.ALERT_WARNING
+                                        Case BelvoNor.Engine.Pro.Alert.AlertSeverityEnum.WARNING
                                             objItem.ImageKey = "DatabaseWarning"
                                             objItem.BackColor = Color.LightYellow
                                         Case Else
@@ -166,10 +166,10 @@ Public Class frmMgmCenterServerDatabases
                                     ' The counter above takes every status other than Online,
                                     ' unknown ones included.
                                     Select Case .AlertSeverity
-                                        Case BelvoNor.Engine.Pro.Alert.AlertSeverityEnum.ALERT_ERROR
+                                        Case BelvoNor.Engine.Pro.Alert.AlertSeverityEnum.ERROR
                                             objItem.ImageKey = "DatabaseErrorOffline"
                                             objItem.BackColor = Color.MistyRose
-                                        Case BelvoNor.Engine.Pro.Alert.AlertSeverityEnum.ALERT_WARNING
+                                        Case BelvoNor.Engine.Pro.Alert.AlertSeverityEnum.WARNING
                                             objItem.ImageKey = "DatabaseWarningOffline"
                                             objItem.BackColor = Color.LightYellow
                                         Case Else

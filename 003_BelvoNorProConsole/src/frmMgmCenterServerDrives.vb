@@ -88,7 +88,7 @@ Public Class frmMgmCenterServerDrives
                 'Abort if something failed
                 If Not CType(EnterpriseModule.Servers.Item(objSelectedItem.ServerName), SQLServerBASE).IsConnected Then Throw New Exception("Unable to establish connection to the server")
                 ' Drives are drawn in drive letter order, one chart each.
-                For Each objDrive As LogicalDrive In CType(EnterpriseModule.Servers.Item(objSelectedItem.ServerName), SQLServerBASE).Extended.LogicalDrivesSorted(LogicalDriveCollection.SortOrderEnum.Letter)
+                For Each objDrive As LogicalDrive In CType(EnterpriseModule.Servers.Item(objSelectedItem.ServerName), SQLServerBASE).Extended.LogicalDrivesSorted(LogicalDriveCollection.SortOrderEnum.ASC)
                     ' Exit the thread if somewhere requested termination
                     If uidSync <> frmMgmCenterServerDrives.m_uidSync Then
                         Exit Sub

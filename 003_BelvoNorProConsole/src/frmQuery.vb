@@ -608,17 +608,17 @@ Public Class frmQuery
                             Case TreeSelection.TreeSelectionTypeEnum.Server
                                 Me.Invoke(delAppendResult, "[" & Now.ToString() & "]: Executing query on server " & SelectedItems(0).ServerName & "..." & vbCrLf)
 
-                                Servers(SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.Query, True)
+                                Servers(SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MultiServerScripting, True)
                                 m_dsQuery = CType(Servers(SelectedItems(0).ServerName), SQLServerBASE).Query.GetDataSet(objExecuteQueryParams.Query, 6000, strDatabaseName, False, New QueryHandler(AddressOf SqlMessageHandler, AddressOf OleMessageHandler))
                             Case TreeSelection.TreeSelectionTypeEnum.Database
                                 Me.Invoke(delAppendResult, "[" & Now.ToString() & "]: Executing query on database " & SelectedItems(0).DatabaseName & " (" & SelectedItems(0).ServerName & "..." & vbCrLf)
 
-                                Servers(SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.Query, True)
+                                Servers(SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MultiServerScripting, True)
                                 m_dsQuery = CType(Servers(SelectedItems(0).ServerName), SQLServerBASE).Query.GetDataSet(objExecuteQueryParams.Query, 6000, strDatabaseName, False, New QueryHandler(AddressOf SqlMessageHandler, AddressOf OleMessageHandler))
                             Case TreeSelection.TreeSelectionTypeEnum.Table, TreeSelection.TreeSelectionTypeEnum.SystemTable
                                 Me.Invoke(delAppendResult, "[" & Now.ToString() & "]: Executing query on table " & SelectedItems(0).TableName & " ([" & SelectedItems(0).ServerName & "]\" & SelectedItems(0).DatabaseName & ")..." & vbCrLf)
 
-                                Servers(SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.Query, True)
+                                Servers(SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MultiServerScripting, True)
                                 m_dsQuery = CType(Servers(SelectedItems(0).ServerName), SQLServerBASE).Query.GetDataSet(objExecuteQueryParams.Query, 6000, strDatabaseName, False, New QueryHandler(AddressOf SqlMessageHandler, AddressOf OleMessageHandler))
                         End Select
 
@@ -673,13 +673,13 @@ Public Class frmQuery
                                     Select Case objSelect.SelectionType
                                         Case TreeSelection.TreeSelectionTypeEnum.Server
                                             Me.Invoke(delAppendResult, "[" & Now.ToString() & "]: Executing query on server " & objSelect.ServerName & "..." & vbCrLf)
-                                            Servers(objSelect.ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.Query, True)
+                                            Servers(objSelect.ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MultiServerScripting, True)
                                             dsWork = CType(Servers(objSelect.ServerName), SQLServerBASE).Query.GetDataSet(objExecuteQueryParams.Query, 6000, strDatabaseName, False, New QueryHandler(AddressOf SqlMessageHandler, AddressOf OleMessageHandler))
                                             bolServerColumn = True
 
                                         Case TreeSelection.TreeSelectionTypeEnum.Database
                                             Me.Invoke(delAppendResult, "[" & Now.ToString() & "]: Executing query on database " & objSelect.DatabaseName & "(" & objSelect.ServerName & ")..." & vbCrLf)
-                                            Servers(objSelect.ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.Query, True)
+                                            Servers(objSelect.ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MultiServerScripting, True)
                                             ' A Database selection always runs in its own
                                             ' database, not in the name shown in the toolbar.
                                             dsWork = CType(Servers(objSelect.ServerName), SQLServerBASE).Query.GetDataSet(objExecuteQueryParams.Query, 6000, objSelect.DatabaseName, False, New QueryHandler(AddressOf SqlMessageHandler, AddressOf OleMessageHandler))

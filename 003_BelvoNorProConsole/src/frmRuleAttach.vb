@@ -60,9 +60,9 @@ Public Class frmRuleAttach
 
                 ' *****************************
                 ' Add each rule to the screen
-                m_objCategoryProperty = New usrRuleLineCategory(Me, MaintenanceRule.RuleCategoryEnum.DatabaseProperties, Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.DatabaseProperties))
-                m_objCategoryBackup = New usrRuleLineCategory(Me, MaintenanceRule.RuleCategoryEnum.DatabaseBackup, Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.DatabaseBackup))
-                m_objCategoryOptimization = New usrRuleLineCategory(Me, MaintenanceRule.RuleCategoryEnum.DatabaseOptimization, Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.DatabaseOptimization))
+                m_objCategoryProperty = New usrRuleLineCategory(Me, MaintenanceRule.RuleCategoryEnum.Properties, Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.Properties))
+                m_objCategoryBackup = New usrRuleLineCategory(Me, MaintenanceRule.RuleCategoryEnum.Backup, Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.Backup))
+                m_objCategoryOptimization = New usrRuleLineCategory(Me, MaintenanceRule.RuleCategoryEnum.Optimization, Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.Optimization))
                 m_objCategoryUser = New usrRuleLineCategory(Me, MaintenanceRule.RuleCategoryEnum.UserDefined, Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined))
 
                 pnlContent.SuspendLayout()

@@ -158,7 +158,7 @@ Public Class usrDbSelection
                     Try
                         Dim objDatabase As BelvoNor.Engine.Pro.Database
                         For Each objDatabase In EnterpriseModule.Servers(objitem.ServerName).Databases.Values
-                            If objDatabase.Type = BelvoNor.Engine.Base.DatabaseBASE.DatabaseTypeEnum.System Then
+                            If objDatabase.Type = BelvoNor.Engine.Base.DatabaseBASE.DatabaseTypeEnum.SystemDatabase Then
                                 AddItem(objitem.ServerName, objDatabase.Name, "System")
                             Else
                                 AddItem(objitem.ServerName, objDatabase.Name, "Databases")

@@ -169,7 +169,7 @@ Partial Public Class usrMcAlerts
                                     Case Engine.Pro.Alert.AlertSeverityEnum.Warning
                                         lviCurrent.StateImageIndex = 2
                                         lviCurrent.BackColor = Color.LightYellow
-                                    Case Engine.Pro.Alert.AlertSeverityEnum.ERROR_Renamed
+                                    Case Engine.Pro.Alert.AlertSeverityEnum.ERROR
                                         lviCurrent.StateImageIndex = 3
                                         lviCurrent.BackColor = Color.MistyRose
                                     Case Else
@@ -388,8 +388,8 @@ Partial Public Class usrMcAlerts
             cmbFilterSeverity.Items.Add(Engine.Pro.Alert.AlertSeverityEnum.Information.ToString)
             cmbFilterSeverity.Items.Add(Engine.Pro.Alert.AlertSeverityEnum.Succeeded.ToString)
             cmbFilterSeverity.Items.Add(Engine.Pro.Alert.AlertSeverityEnum.Warning.ToString)
-            cmbFilterSeverity.Items.Add(Engine.Pro.Alert.AlertSeverityEnum.ERROR_Renamed.ToString)
-            cmbFilterSeverity.SelectedItem = Engine.Pro.Alert.AlertSeverityEnum.ERROR_Renamed.ToString
+            cmbFilterSeverity.Items.Add(Engine.Pro.Alert.AlertSeverityEnum.ERROR.ToString)
+            cmbFilterSeverity.SelectedItem = Engine.Pro.Alert.AlertSeverityEnum.ERROR.ToString
         Catch objException As Exception
             ActivityLogger.Exception(objException, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
         End Try

@@ -45,7 +45,7 @@ Partial Public Class usrRuleLineCategory
             Case MaintenanceRule.RuleCategoryEnum.Properties
                 lblCategoryTitle.Text = "DATABASE PROPERTIES RULE"
                 LoadPropertyRules()
-            Case MaintenanceRule.RuleCategoryEnum.User
+            Case MaintenanceRule.RuleCategoryEnum.UserDefined
                 lblCategoryTitle.Text = "USER DEFINED MAINTENANCE RULES"
                 LoadScheduleRules()
         End Select

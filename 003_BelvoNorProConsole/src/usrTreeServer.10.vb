@@ -224,8 +224,8 @@ Partial Public Class usrTreeServer
                         ' Both False skips every database, and a database missing from
                         ' Databases is skipped whenever either flag is False. It is queued
                         ' only when both are True.
-                        If objAttachSuitePrepareParams.IncludeUserDatabases = False AndAlso Not (Servers(objSelection.ServerName).Databases.ContainsKey(objSelection.DatabaseName) AndAlso CType(Servers(objSelection.ServerName).Databases.Item(objSelection.DatabaseName), DatabaseBASE).Type = DatabaseBASE.DatabaseTypeEnum.System) Then Continue For
-                        If objAttachSuitePrepareParams.IncludeSystemDatabases = False AndAlso Not (Servers(objSelection.ServerName).Databases.ContainsKey(objSelection.DatabaseName) AndAlso CType(Servers(objSelection.ServerName).Databases.Item(objSelection.DatabaseName), DatabaseBASE).Type <> DatabaseBASE.DatabaseTypeEnum.System) Then Continue For
+                        If objAttachSuitePrepareParams.IncludeUserDatabases = False AndAlso Not (Servers(objSelection.ServerName).Databases.ContainsKey(objSelection.DatabaseName) AndAlso CType(Servers(objSelection.ServerName).Databases.Item(objSelection.DatabaseName), DatabaseBASE).Type = DatabaseBASE.DatabaseTypeEnum.SystemDatabase) Then Continue For
+                        If objAttachSuitePrepareParams.IncludeSystemDatabases = False AndAlso Not (Servers(objSelection.ServerName).Databases.ContainsKey(objSelection.DatabaseName) AndAlso CType(Servers(objSelection.ServerName).Databases.Item(objSelection.DatabaseName), DatabaseBASE).Type <> DatabaseBASE.DatabaseTypeEnum.SystemDatabase) Then Continue For
                         objApplyNotificationSuiteStructure.ServerName = objSelection.ServerName
                         objApplyNotificationSuiteStructure.DatabaseName = objSelection.DatabaseName
                         objDynamicActionMethodCollection.AddAction("Attach database '" & objSelection.DatabaseName & "' ('" & objSelection.ServerName & "') to notification suite '" & objAttachSuitePrepareParams.RuleName & "'", New DynamicActionMethod.ActionMethod(AddressOf ApplyNotificationSuite), False, objApplyNotificationSuiteStructure)
@@ -233,8 +233,8 @@ Partial Public Class usrTreeServer
                         ' Database names come from the tree node text under this server, so
                         ' only databases shown in the tree are considered.
                         For Each objNode As TreeNode In NodesDatabases(objSelection.GroupName, objSelection.ServerName)
-                            If objAttachSuitePrepareParams.IncludeUserDatabases = False AndAlso Not (Servers(objSelection.ServerName).Databases.ContainsKey(objNode.Text) AndAlso Servers(objSelection.ServerName).Databases.Item(objNode.Text).Type = DatabaseBASE.DatabaseTypeEnum.System) Then Continue For
-                            If objAttachSuitePrepareParams.IncludeSystemDatabases = False AndAlso Not (Servers(objSelection.ServerName).Databases.ContainsKey(objNode.Text) AndAlso Servers(objSelection.ServerName).Databases.Item(objNode.Text).Type <> DatabaseBASE.DatabaseTypeEnum.System) Then Continue For
+                            If objAttachSuitePrepareParams.IncludeUserDatabases = False AndAlso Not (Servers(objSelection.ServerName).Databases.ContainsKey(objNode.Text) AndAlso Servers(objSelection.ServerName).Databases.Item(objNode.Text).Type = DatabaseBASE.DatabaseTypeEnum.SystemDatabase) Then Continue For
+                            If objAttachSuitePrepareParams.IncludeSystemDatabases = False AndAlso Not (Servers(objSelection.ServerName).Databases.ContainsKey(objNode.Text) AndAlso Servers(objSelection.ServerName).Databases.Item(objNode.Text).Type <> DatabaseBASE.DatabaseTypeEnum.SystemDatabase) Then Continue For
                             objApplyNotificationSuiteStructure.ServerName = objSelection.ServerName
                             objApplyNotificationSuiteStructure.DatabaseName = objNode.Text
                             objDynamicActionMethodCollection.AddAction("Attach database '" & objNode.Text & "' ('" & objSelection.ServerName & "') to notification suite '" & objAttachSuitePrepareParams.RuleName & "'", New DynamicActionMethod.ActionMethod(AddressOf ApplyNotificationSuite), False, objApplyNotificationSuiteStructure)
@@ -244,8 +244,8 @@ Partial Public Class usrTreeServer
                         ' each child node's text as the database name.
                         For Each objServerNode As TreeNode In Me.Nodes(objSelection.GroupName)
                             For Each objDatabaseNode As TreeNode In objServerNode.Nodes
-                                If objAttachSuitePrepareParams.IncludeUserDatabases = False AndAlso Not (Servers(objServerNode.Text).Databases.ContainsKey(objDatabaseNode.Text) AndAlso Servers(objServerNode.Text).Databases.Item(objDatabaseNode.Text).Type = DatabaseBASE.DatabaseTypeEnum.System) Then Continue For
-                                If objAttachSuitePrepareParams.IncludeSystemDatabases = False AndAlso Not (Servers(objServerNode.Text).Databases.ContainsKey(objDatabaseNode.Text) AndAlso Servers(objServerNode.Text).Databases.Item(objDatabaseNode.Text).Type <> DatabaseBASE.DatabaseTypeEnum.System) Then Continue For
+                                If objAttachSuitePrepareParams.IncludeUserDatabases = False AndAlso Not (Servers(objServerNode.Text).Databases.ContainsKey(objDatabaseNode.Text) AndAlso Servers(objServerNode.Text).Databases.Item(objDatabaseNode.Text).Type = DatabaseBASE.DatabaseTypeEnum.SystemDatabase) Then Continue For
+                                If objAttachSuitePrepareParams.IncludeSystemDatabases = False AndAlso Not (Servers(objServerNode.Text).Databases.ContainsKey(objDatabaseNode.Text) AndAlso Servers(objServerNode.Text).Databases.Item(objDatabaseNode.Text).Type <> DatabaseBASE.DatabaseTypeEnum.SystemDatabase) Then Continue For
                                 objApplyNotificationSuiteStructure.ServerName = objServerNode.Text
                                 objApplyNotificationSuiteStructure.DatabaseName = objDatabaseNode.Text
                                 objDynamicActionMethodCollection.AddAction("Attach database '" & objDatabaseNode.Text & "' ('" & objServerNode.Text & "') to notification suite '" & objAttachSuitePrepareParams.RuleName & "'", New DynamicActionMethod.ActionMethod(AddressOf ApplyNotificationSuite), False, objApplyNotificationSuiteStructure)

@@ -93,7 +93,7 @@ CType(My.Resources.Resource_Reports.ResourceManager.GetObject("note_pinned"), Dr
             For Each selSelectionItem As TreeSelection In attachStructure.SelectedItems
                 Dim notificationApplyStructure As New ApplyNotificationSuiteStructure
                 ' Server-level attachment, so DatabaseName is always left empty below.
-                notificationApplyStructure.AppliesTo = BelvoNor.Engine.Pro.CustomAlertDefinition.AlertAppliesToEnum.ServerOnly
+                notificationApplyStructure.AppliesTo = BelvoNor.Engine.Pro.CustomAlertDefinition.AlertAppliesToEnum.SERVER
                 notificationApplyStructure.RuleName = attachStructure.RuleName
                 notificationApplyStructure.NotificationEmail = attachStructure.NotificationEmail
                 notificationApplyStructure.NotificationEmailGroup = attachStructure.NotificationEmailGroup

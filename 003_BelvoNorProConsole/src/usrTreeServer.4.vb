@@ -83,7 +83,7 @@ Partial Public Class usrTreeServer
                     tnodTemp.Text &= objTableItem.TABLE_NAME
                     ' Table types other than base table, view and system table get no node.
                     Select Case objTableItem.TABLE_TYPE
-                        Case DatabaseSchemaItem.TableTypeEnum.BASE_TABLE
+                        Case DatabaseSchemaItem.TableTypeEnum.TABLE
                             tnodTemp.ImageKey = "Table"
                             tnodTemp.SelectedImageKey = "Table"
                             e.Node.Nodes.Add(tnodTemp)
@@ -91,7 +91,7 @@ Partial Public Class usrTreeServer
                             tnodTemp.ImageKey = "View"
                             tnodTemp.SelectedImageKey = "View"
                             e.Node.Nodes.Add(tnodTemp)
-                        Case DatabaseSchemaItem.TableTypeEnum.SYSTEM_TABLE
+                        Case DatabaseSchemaItem.TableTypeEnum.SYSTEM
                             tnodTemp.ImageKey = "SystemTable"
                             tnodTemp.SelectedImageKey = "SystemTable"
                             tnodSystemTables.Nodes.Add(tnodTemp)

@@ -135,7 +135,7 @@ Partial Public Class usrTreeServer
                     End Try
 
                     'IsReadOnly
-                    If objDatabase.Properties.Updateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.ReadOnly Then
+                    If objDatabase.Properties.Updateability = Engine.Base.DatabasePropertiesBASE.UpdateabilityEnum.READ_ONLY Then
                         ' Standby is checked only for read-only databases. A standby database is
                         ' labelled STANDBY rather than READ_ONLY.
                         If objDatabase.IsInStandby = True Then

@@ -200,9 +200,9 @@ Partial Public Class usrTreeServer
                 For Each serverName As String In selectedServersList
                     Try
                         Try
-                            EnterpriseModule.Servers(serverName).ValidateSecurityArray(New PrivilegesBASE.PrivilegesEnum() {PrivilegesBASE.PrivilegesEnum.main_modify, PrivilegesBASE.PrivilegesEnum.SuperUser})
+                            EnterpriseModule.Servers(serverName).ValidateSecurityArray(New PrivilegesBASE.PrivilegesEnum() {PrivilegesBASE.PrivilegesEnum.ServerAdministrator, PrivilegesBASE.PrivilegesEnum.GlobalSettingsManagement})
                         Catch excSec As Exception
-                            MsgBox("Only '" & PrivilegesBASE.PrivilegesEnum.main_modify.ToString & "' or '" & PrivilegesBASE.PrivilegesEnum.SuperUser.ToString & "' security privileges can modify/reconnect to servers, " & vbNewLine & "please select only servers that you have permissions on", MsgBoxStyle.Exclamation)
+                            MsgBox("Only '" & PrivilegesBASE.PrivilegesEnum.ServerAdministrator.ToString & "' or '" & PrivilegesBASE.PrivilegesEnum.GlobalSettingsManagement.ToString & "' security privileges can modify/reconnect to servers, " & vbNewLine & "please select only servers that you have permissions on", MsgBoxStyle.Exclamation)
                             ' A server without the privilege ends the whole loop, so servers after
                             ' it in the selection are neither removed nor reconnected. Servers
                             ' already handled stay reconnected.
@@ -338,7 +338,7 @@ Partial Public Class usrTreeServer
 
             ' The privilege check runs before the agent is touched. If it throws, the outer
             ' handler logs it and the stop is never attempted.
-            EnterpriseModule.Servers(Me.SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.main_modify, True)
+            EnterpriseModule.Servers(Me.SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
             DirectCast(EnterpriseModule.Servers(Me.SelectedItems(0).ServerName), SQLServerBASE).Agent.Service.Stop(True)
 
             MsgBox("SQL Server Agent service SUCCESSFULLY stopped", MsgBoxStyle.Information)
@@ -402,7 +402,7 @@ Partial Public Class usrTreeServer
             Else
                 ' Opening the management center requires main_register_unregister, not
                 ' main_modify.
-                EnterpriseModule.Servers(Me.SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.main_register_unregister, True)
+                EnterpriseModule.Servers(Me.SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerController, True)
                 Dim frm As New frmMgmCenterServer(Me.SelectedItems(0))
                 frm.Show()
             End If
@@ -423,7 +423,7 @@ Partial Public Class usrTreeServer
                 Throw New Exception("Please select a SERVER to perform this operation")
             End If
 
-            EnterpriseModule.Servers(Me.SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.main_modify, True)
+            EnterpriseModule.Servers(Me.SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
 
             Dim dlg As New ezmsCreateNewDBDialog(Me.usrTree.SelectedNode.Text)
 
@@ -455,7 +455,7 @@ Partial Public Class usrTreeServer
                 Throw New Exception("Please select a SERVER to perform this operation")
             End If
 
-            EnterpriseModule.Servers(Me.SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.main_modify, True)
+            EnterpriseModule.Servers(Me.SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
 
             Dim dlg As New ezmsAttachDatabaseDialog(Me.usrTree.SelectedNode.Text)
 

@@ -20,7 +20,7 @@ Partial Public Class usrTreeServer
                 ' One server and many servers both end in the same popup; a single service is
                 ' wrapped in a collection so the popup always receives a ServiceCollection.
                 Case 1
-                    Servers(SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerView, True)
+                    Servers(SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerController, True)
                     ' The cast to SQLServerBASE raises InvalidCastException for any other server
                     ' type, and the catch logs it before any popup appears.
                     Dim ezmsServiceStatusForm As New ezmsServiceStatusPopup(New ServiceCollection(CType(Servers(SelectedItems(0).ServerName), SQLServerBASE).Agent.Service))
@@ -30,7 +30,7 @@ Partial Public Class usrTreeServer
                     ' Each server's ServerView privilege is checked in the same pass that collects
                     ' its service, before the popup is built.
                     For Each item As TreeSelection In SelectedItems
-                        Servers(item.ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerView, True)
+                        Servers(item.ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerController, True)
                         services.Add(CType(Servers(item.ServerName), SQLServerBASE).Agent.Service)
                     Next
                     Dim ezmsServiceStatusForm As New ezmsServiceStatusPopup(services)
@@ -49,7 +49,7 @@ Partial Public Class usrTreeServer
                 Case 0
                     Throw New Exception("Please select at lease one server object for this operation")
                 Case 1
-                    Servers(SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerView, True)
+                    Servers(SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerController, True)
                     ' This matches the agent status handler, except that it collects the server's
                     ' own service instead of the agent's.
                     Dim ezmsServiceStatusForm As New ezmsServiceStatusPopup(New ServiceCollection(CType(Servers(SelectedItems(0).ServerName), SQLServerBASE).Service))
@@ -57,7 +57,7 @@ Partial Public Class usrTreeServer
                 Case Else
                     Dim services As New ServiceCollection
                     For Each item As TreeSelection In SelectedItems
-                        Servers(item.ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerView, True)
+                        Servers(item.ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerController, True)
                         services.Add(CType(Servers(item.ServerName), SQLServerBASE).Service)
                     Next
                     Dim ezmsServiceStatusForm As New ezmsServiceStatusPopup(services)
@@ -90,7 +90,7 @@ Partial Public Class usrTreeServer
             If SelectedItems.Count <> 1 Then Throw New Exception("Please select a single server for new query" & ControlChars.CrLf & "(For executing queries on multiple servers/databases, use button on the main menu: 'Multi-Server Scripting')")
             ' Opening a query window requires the InsertUpdDel privilege on the selected server,
             ' checked before the window is created.
-            Servers(SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.InsertUpdDel, True)
+            Servers(SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MultiServerScripting, True)
             ' The window receives the selected tree item itself rather than just the server name.
             Dim frmq As New frmQuery(SelectedItems(0))
             frmq.Show()
@@ -237,7 +237,7 @@ Partial Public Class usrTreeServer
             If SelectedItems.Count <> 1 Then Throw New Exception("Please select a single server to start explorer")
             If SelectedItems(0).SelectionType <> TreeSelection.TreeSelectionTypeEnum.Server Then Throw New Exception("Please select a single server to start explorer")
             ' The command shell requires the ManageTable privilege on the selected server.
-            Servers(SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ManageTable, True)
+            Servers(SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
             Dim commandS As New ezmsCommandShell(SelectedItems(0).ServerName)
             commandS.Show()
             commandS.Focus()
@@ -259,7 +259,7 @@ Partial Public Class usrTreeServer
             If SelectedItems.Count = 0 Then Throw New Exception("Invalid selection")
             If SelectedItems(0).SelectionType <> TreeSelection.TreeSelectionTypeEnum.Database Then Throw New Exception("Invalid selection, please select only database objects")
             Dim backupwiz As New ezmsBackupDatabaseWizard
-            backupwiz.Settings.Type = DatabaseBASE.BackupTypeEnum.DataOnly
+            backupwiz.Settings.Type = DatabaseBASE.BackupTypeEnum.D
             If backupwiz.ShowDialog() = DialogResult.OK Then
                 ' The type is read back from Settings after the dialog instead of reusing the
                 ' preset value, so whatever the wizard leaves in Settings is what the backup uses.
@@ -292,7 +292,7 @@ Partial Public Class usrTreeServer
             If SelectedItems(0).SelectionType <> TreeSelection.TreeSelectionTypeEnum.Database Then Throw New Exception("Invalid selection, please select only database objects")
 
             Dim backupwiz As New ezmsBackupDatabaseWizard
-            backupwiz.Settings.Type = DatabaseBASE.BackupTypeEnum.LogOnly
+            backupwiz.Settings.Type = DatabaseBASE.BackupTypeEnum.L
             If backupwiz.ShowDialog() = DialogResult.OK Then
                 Dim backup As New frmActionDbBackup(SelectedItems, backupwiz.Settings.Type)
                 backup.BackupLocation = backupwiz.Settings.Destination
@@ -322,7 +322,7 @@ Partial Public Class usrTreeServer
             If SelectedItems(0).SelectionType <> TreeSelection.TreeSelectionTypeEnum.Database Then Throw New Exception("Invalid selection, please select only database objects")
 
             Dim backupwiz As New ezmsBackupDatabaseWizard
-            backupwiz.Settings.Type = backupwiz.Settings.Type.DifferentialBackup
+            backupwiz.Settings.Type = backupwiz.Settings.Type.I
             If backupwiz.ShowDialog() = DialogResult.OK Then
                 Dim backup As New frmActionDbBackup(SelectedItems, backupwiz.Settings.Type)
                 backup.BackupLocation = backupwiz.Settings.Destination
@@ -433,7 +433,7 @@ Partial Public Class usrTreeServer
             ' This check reads the control's own SelectionType property, not the selected item's.
             If SelectionType <> TreeSelectionTypeEnum.Database Then Throw New Exception("Please select a single database object for this operation")
             ' Managing a database requires the ViewDefinition privilege on its server.
-            Servers(SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ViewDefinition, True)
+            Servers(SelectedItems(0).ServerName).ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
             Dim manageDatabase As New frmMgmCenterDatabase(SelectedItems(0))
             manageDatabase.Show()
         Catch ex As Exception

@@ -78,7 +78,7 @@ Partial Public Class usrTreeServer
                                                                 "(For executing queries on multiple servers/databases, use button on the main menu: 'Multi-Server Scripting')")
 
             ' The privilege check runs before the query form is built.
-            Servers(SelectedItems(0).ServerName).ValidateSecurity(BelvoNor.Engine.Base.PrivilegesBASE.PrivilegesEnum.SQLExecute, True)
+            Servers(SelectedItems(0).ServerName).ValidateSecurity(BelvoNor.Engine.Base.PrivilegesBASE.PrivilegesEnum.MultiServerScripting, True)
             Dim frm As New frmQuery(SelectedItems(0))
             frm.Show()
         Catch ex As Exception
