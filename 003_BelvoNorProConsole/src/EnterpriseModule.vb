@@ -204,6 +204,22 @@ Module EnterpriseModule
             End SyncLock
         End Sub
 
+        ''' <summary>
+        ''' Appends the message to the main page's activity log panel, on the form's thread;
+        ''' exceptions show in red, information in the panel's gray.
+        ''' </summary>
+        Private Sub WriteToConsoleActivityLog(ByVal strConsoleMessage As String, ByVal bolIsException As Boolean)
+            SyncLock m_objWriteToConsoleActivityLogLock
+                Try
+                    If Trim(strConsoleMessage) <> "" AndAlso GlobalMainPage IsNot Nothing AndAlso GlobalMainPage.IsHandleCreated Then
+                        Dim clrColor As Color = If(bolIsException, Color.Red, Color.Gray)
+                        GlobalMainPage.Invoke(New Action(Of String, Color)(AddressOf GlobalMainPage.WriteActivityLog), strConsoleMessage, clrColor)
+                    End If
+                Catch ex As Exception
+                End Try
+            End SyncLock
+        End Sub
+
         Public Sub VerifyLogFileRowCount()
             Try
                 ' The count runs on a thread-pool thread, so reading up to 50,000 lines does not

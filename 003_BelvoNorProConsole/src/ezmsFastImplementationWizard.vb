@@ -171,7 +171,7 @@ Partial Public Class ezmsFastImplementationWizard
             cmbMaintenanceApplySuiteName.Items.Add("Let BelvoNor Decide...")
             'Lets fille all the items first at the dropdown
             Dim i As MaintenanceSuite
-            For Each i In Enterprise.Servers.SqlManageServer.SQLManage.MaintenanceSuites
+            For Each i In EnterpriseModule.Servers.SqlManageServer.SQLManage.MaintenanceSuites
                 cmbMaintenanceApplySuiteName.Items.Add(i.Name)
             Next
 
@@ -192,7 +192,7 @@ Partial Public Class ezmsFastImplementationWizard
 
             cmbNotificationServerRuleName.Items.Add("BelvoNor Defaults...")
             'Lets fille all the items first at the dropdown
-            For Each i As CustomAlertDefinition In Enterprise.Servers.SqlManageServer.SQLManage.AlertCfgManager.AlertRules(CustomAlertDefinition.AlertAppliesToEnum.SERVER).Values
+            For Each i As CustomAlertDefinition In EnterpriseModule.Servers.SqlManageServer.SQLManage.AlertCfgManager.AlertRules(CustomAlertDefinition.AlertAppliesToEnum.SERVER).Values
                 cmbNotificationServerRuleName.Items.Add(i.Name)
             Next
 
@@ -211,7 +211,7 @@ Partial Public Class ezmsFastImplementationWizard
 
             cmbNotificationDatabaseRuleName.Items.Add("BelvoNor Defaults...")
             'Lets fille all the items first at the dropdown
-            For Each i As CustomAlertDefinition In Enterprise.Servers.SqlManageServer.SQLManage.AlertCfgManager.AlertRules(CustomAlertDefinition.AlertAppliesToEnum.DATABASE).Values
+            For Each i As CustomAlertDefinition In EnterpriseModule.Servers.SqlManageServer.SQLManage.AlertCfgManager.AlertRules(CustomAlertDefinition.AlertAppliesToEnum.DATABASE).Values
                 cmbNotificationDatabaseRuleName.Items.Add(i.Name)
             Next
 
@@ -243,7 +243,7 @@ Partial Public Class ezmsFastImplementationWizard
             cmbNotificationDatabaseEmailGroup.Items.Add("-- SELECT GROUP --")
             cmbNotificationServerEmailGroup.Items.Add("-- SELECT GROUP --")
             'Lets fille all the items first at the dropdown
-            For Each i As SmtpGroupSettings In Enterprise.Servers.SqlManageServer.SmtpGroups
+            For Each i As SmtpGroupSettings In EnterpriseModule.Servers.SqlManageServer.SmtpGroups
                 cmbNotificationDatabaseEmailGroup.Items.Add(i.Name)
                 cmbNotificationServerEmailGroup.Items.Add(i.Name)
             Next
@@ -332,7 +332,7 @@ Partial Public Class ezmsFastImplementationWizard
                     ' preview works on database-level selections.
                     Dim tsc As New TreeSelectionCollection()
                     For Each ts As TreeSelection In Me.SelectedItems
-                        For Each db As Database In Enterprise.Servers(ts.ServerName).Databases.Values
+                        For Each db As Database In EnterpriseModule.Servers(ts.ServerName).Databases.Values
                             tsc.Add(TreeSelection.TreeSelectionTypeEnum.Database, ts.GroupName, ts.ServerName, db.Name, "", db)
                         Next
                     Next

@@ -284,7 +284,7 @@ Public Class ezmsQueryResults
 
             ' Only stored-procedure lists depend on the server, so the rebuild is done only when
             ' one exists. Edits survive because the controls are rebuilt from the stored values.
-            For Each objParam As Engine.Pro.CustomAlertParam In AlertParams.Values
+            For Each objParam As CustomAlertParam In AlertParams.Values
                 If objParam.ControlType = AlertParamControlTypeEnum.LISTBOX AndAlso objParam.ListSource = AlertParamListSourceEnum.SELECT Then
                     InitializeParameters()
                     Exit For
@@ -312,7 +312,7 @@ Public Class ezmsQueryResults
 
             ' The stored parameter values are used, not the controls; ParamValueChangedHandler
             ' copies each edit back into AlertParams, so they match what the user last entered.
-            For Each objParameter As Engine.Pro.CustomAlertParam In AlertParams.Values
+            For Each objParameter As CustomAlertParam In AlertParams.Values
                 Select Case objParameter.ControlType
                     Case AlertParamControlTypeEnum.LISTBOX
                         strFinalQuery = strFinalQuery.Replace("@PARAM" & objParameter.ParamId.ToString, "N'" & Replace(objParameter.ListDefaultValue, "'", "''") & "'")

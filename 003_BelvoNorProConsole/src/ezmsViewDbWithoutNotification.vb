@@ -88,7 +88,7 @@ Public Class ezmsViewDbWithoutNotification
                     Case TreeSelection.TreeSelectionTypeEnum.Group
                         'get each server
                         For Each s As TreeNode In GlobalTreeServer(item.GroupName)
-                            For Each datab As Database In DirectCast(Servers(s.Text), Server).Databases.Values
+                            For Each datab As Database In DirectCast(Servers(s.Text), SQLServer).Databases.Values
                                 Dim bolCheck As Boolean = False
                                 ' A database counts as having notifications if any of its
                                 ' categories holds at least one alert; empty categories or no
@@ -106,7 +106,7 @@ Public Class ezmsViewDbWithoutNotification
                             Next
                         Next
                     Case TreeSelection.TreeSelectionTypeEnum.Server
-                        For Each datab As Database In DirectCast(Servers(item.ServerName), Server).Databases.Values
+                        For Each datab As Database In DirectCast(Servers(item.ServerName), SQLServer).Databases.Values
                             Dim bolCheck As Boolean = False
                             For Each cat As AlertCfgCategory In datab.AlertCfg.Values
                                 If bolCheck = True Then Exit For
@@ -124,7 +124,7 @@ Public Class ezmsViewDbWithoutNotification
                     Case TreeSelection.TreeSelectionTypeEnum.Database
                         Dim bolCheck As Boolean = False
                         ' Only the one chosen database is checked for this selection.
-                        For Each cat As AlertCfgCategory In DirectCast(Servers(item.ServerName), Server).Databases.Item(item.DatabaseName).AlertCfg.Values
+                        For Each cat As AlertCfgCategory In DirectCast(Servers(item.ServerName), SQLServer).Databases.Item(item.DatabaseName).AlertCfg.Values
                             If bolCheck = True Then Exit For
                             For Each alrt As AlertCfg In cat.Alerts.Values
                                 bolCheck = True

@@ -7,7 +7,7 @@ Imports BelvoNor.Engine.Base
 
 Imports LoggerNet
 
-Imports EnterpriseModule = BelvoNor.Pro.Console.WinMain
+Imports EnterpriseModule = BelvoNor.Pro.Console.EnterpriseModule
 
 ''' <summary>
 ''' Runs as a list of action steps. For each selected database it reads the current settings, clears

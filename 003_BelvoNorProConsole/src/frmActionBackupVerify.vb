@@ -7,7 +7,7 @@ Imports BelvoNor.Engine.Base
 
 Imports LoggerNet
 
-Imports EnterpriseModule = BelvoNor.Pro.Console.WinMain
+Imports EnterpriseModule = BelvoNor.Pro.Console.EnterpriseModule
 
 ''' <summary>
 ''' Reads the headers of one backup file on one server and keeps them in ServerFileHeaderCollection
