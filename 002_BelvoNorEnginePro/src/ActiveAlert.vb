@@ -204,7 +204,7 @@ Public Class ActiveAlert
         End If
     
         'security check
-        Server.ValidateSecurity(PrivilegesEnum.Alert_Dismiss, True)
+        Server.ValidateSecurity(PrivilegesEnum.NotificationController, True)
         ' Sets status 2 and end_date to the server's current time for this row only.
         Server.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_ALERTS SET current_status = 2, end_date = GETDATE() WHERE [id] = " & ID, 60, "", Nothing)
         Server.Audit("Alerts", _

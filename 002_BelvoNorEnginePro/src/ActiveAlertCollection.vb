@@ -259,7 +259,7 @@ Public Class ActiveAlertCollection
     Public Sub DismissAll(Optional ByVal objParam As Object = Nothing)
     
         'security check
-        Server.ValidateSecurity(PrivilegesEnum.Alert_Dismiss, True)
+        Server.ValidateSecurity(PrivilegesEnum.NotificationController, True)
     
         If Trim(DatabaseName) = "" Then
             'dismiss  server alerts

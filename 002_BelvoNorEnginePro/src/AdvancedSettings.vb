@@ -204,7 +204,7 @@ Public Class AdvancedSettings
     Public Sub SetValues(ByVal strDefaultBackupFolder As String, ByVal bolBackupFolderServer As Boolean, ByVal bolBackupFolderDatabase As Boolean, ByVal bolBackupFolderType As Boolean, ByVal bolBackupFolderDate As Boolean, ByVal bolExpiredDeletePhysical As Boolean, ByVal bolExpiredDeleteHistory As Boolean, ByVal bolInheritSettings As Boolean)
 
         ' Checks server-level privileges, then does the same work as SetValuesSecure.
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerSecurityLevel, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
 
         SetValuesSecure(strDefaultBackupFolder, bolBackupFolderServer, bolBackupFolderDatabase, bolBackupFolderType, bolBackupFolderDate, bolExpiredDeletePhysical, bolExpiredDeleteHistory, bolInheritSettings)
 
@@ -248,7 +248,7 @@ Public Class AdvancedSettings
 
     Public Sub Delete()
 
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerSecurityLevel, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
 
         Dim strQuery As String
 

@@ -184,12 +184,12 @@ Public Class AlertCfg
 
     ''' <summary>
     ''' Writes only when at least one value differs from memory; otherwise no query runs. Off the
-    ''' repository server, SimpleAdmin is required even when nothing has changed.
+    ''' repository server, NotificationController is required even when nothing has changed.
     ''' </summary>
     Public Overloads Sub Save(ByVal enuAlertSeverity As Alert.AlertSeverityEnum, ByVal bolAlertEmail As Boolean, ByVal strAlertEmailGroup As String, ByVal bolAlertEventLog As Boolean, ByVal bolAlertSnmp As Boolean, ByVal strParam1 As String, ByVal strParam2 As String, ByVal strParam3 As String, ByVal strParam4 As String, ByVal strParam5 As String, ByVal strParam6 As String, ByVal strParam7 As String, ByVal strParam8 As String, ByVal strParam9 As String, ByVal intTimeBasedInterval As Integer)
 
         If Not Server.SQLManage.IsSQLManageServer Then
-            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.SimpleAdmin, True)
+            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.NotificationController, True)
         End If
 
         ' VB Or does not short-circuit, so every comparison runs and parameters 1 to 9 must all
@@ -270,11 +270,11 @@ Public Class AlertCfg
     End Sub
 
     ''' <summary>
-    ''' Requires SimpleAdmin on every server, including the repository server, unlike Save.
+    ''' Requires NotificationController on every server, including the repository server, unlike Save.
     ''' </summary>
     Public Sub Remove()
 
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.SimpleAdmin, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.NotificationController, True)
         RemoveSecure()
 
     End Sub

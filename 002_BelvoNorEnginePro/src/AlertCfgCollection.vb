@@ -102,14 +102,14 @@ Public Class AlertCfgCollection
 
         If RuleName = "" Then
             If Not Server.SQLManage.IsSQLManageServer Then
-                Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.SimpleAdmin, True)
+                Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.NotificationController, True)
             End If
             If IsAlertRule Then
                 Throw New Exception("Alert rule name is blank")
             End If
         Else
             If Not Server.SQLManage.IsSQLManageServer Then
-                Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.SQLManageOperatorAdmin, True)
+                Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.NotificationAdministrator, True)
             End If
             If Not IsAlertRule Then
                 Throw New Exception("Alert rules are only valid for the repository server")

@@ -377,7 +377,7 @@ Public Class AlertCfgManager
 
                         objTempAlertRule = Me.AlertRules(IgnoreNullInteger(drRow.Item("applies_to")))(IgnoreNullString(drRow.Item("rule_name")))
 
-                        If Not objTempAlertRule.AttachedServers(IgnoreNullString(drRow.Item("server_name"))) Then
+                        If Not objTempAlertRule.AttachedServers.ContainsKey(IgnoreNullString(drRow.Item("server_name"))) Then
 
                             objTempAlertRule.AttachedServers.Add(IgnoreNullString(drRow.Item("server_name")))
 
@@ -390,7 +390,7 @@ Public Class AlertCfgManager
                             ' The server was attached a few lines above, on this same row, so the
                             ' AttachedServers lookup here can reach it. Moving the database step
                             ' before the server step would break that.
-                            If Not objTempAlertRule.AttachedServers(IgnoreNullString(drRow.Item("server_name"))).AttachedDatabases(IgnoreNullString(drRow.Item("database_name"))) Then
+                            If Not objTempAlertRule.AttachedServers(IgnoreNullString(drRow.Item("server_name"))).AttachedDatabases.ContainsKey(IgnoreNullString(drRow.Item("database_name"))) Then
 
                                 objTempAlertRule.AttachedServers(IgnoreNullString(drRow.Item("server_name"))).AttachedDatabases.Add(IgnoreNullString(drRow.Item("database_name")))
 
@@ -676,7 +676,7 @@ Public Class AlertCfgManager
         ' The indexer creates the per-database collection if it is missing, so only the category
         ' has to be checked here.
         If Not Me.DatabasesAlertsCategories(strDatabaseName).ContainsKey(objAlertCfgSource.Category) Then
-            Me.DatabasesAlertsCategories(strDatabaseName).Add(objAlertCfgSource.Category, New AlertCfgCategory(Me.Server, objAlertCfgSource.AppliesTo, objAlertCfgSource.Category))
+            Me.DatabasesAlertsCategories(strDatabaseName).Add(objAlertCfgSource.Category, New AlertCfgCategory(Me.Server, objAlertCfgSource.AppliesTo, objAlertCfgSource.Category, ""))
         End If
 
         If Me.DatabasesAlertsCategories(strDatabaseName)(objAlertCfgSource.Category).Alerts.ContainsKey(objAlertCfgSource.Name) Then
@@ -721,7 +721,7 @@ Public Class AlertCfgManager
         If Not Me.DatabasesAlertsCategories(strDatabaseName).ContainsKey(strCategoryName) Then
             ' New categories here are always DATABASE level, whereas the AlertCfg overload takes
             ' the level from its source.
-            Me.DatabasesAlertsCategories(strDatabaseName).Add(strCategoryName, New AlertCfgCategory(Me.Server, CustomAlertDefinition.AlertAppliesToEnum.DATABASE, strCategoryName))
+            Me.DatabasesAlertsCategories(strDatabaseName).Add(strCategoryName, New AlertCfgCategory(Me.Server, CustomAlertDefinition.AlertAppliesToEnum.DATABASE, strCategoryName, ""))
         End If
 
         ' RemoveSecure runs on any alert of the same name before the new one is added, so the call

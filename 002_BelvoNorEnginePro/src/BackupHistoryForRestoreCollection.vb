@@ -3,6 +3,10 @@ Imports BelvoNor.Engine.Base
 Public Class BackupHistoryForRestoreCollection
     Inherits BackupHistoryForRestoreCollectionBASE
 
+    Public Sub New(ByRef objServer As SQLServerBASE, ByVal strDatabaseName As String, ByVal intBackupSetId As Integer)
+        MyBase.New(objServer, strDatabaseName, intBackupSetId)
+    End Sub
+
     'Module level properties
     Protected Shadows ReadOnly Property Server() As SQLServer
         Get

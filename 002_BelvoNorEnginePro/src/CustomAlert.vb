@@ -239,7 +239,7 @@ Public Class CustomAlertParameter
                         If strDatabaseContext <> "" Then
                             ' The query is run only when this lookup on the context server
                             ' yields True; otherwise the fallback below applies.
-                            If Server.ServerCollection.Servers(strServerContext).Databases().Item(strDatabaseContext) Then
+                            If Server.ServerCollection.Servers(strServerContext).Databases().ContainsKey(strDatabaseContext) Then
                                 ' A query holding @DATABASE_NAME gets it replaced by a quoted
                                 ' Unicode literal and runs with no database context. For
                                 ' example, database O'Neil becomes N'O''Neil'. A query without

@@ -16,7 +16,7 @@ Public Class DrpRuleCollection
     Dim m_dicByString As Generic.Dictionary(Of String, DrpRule)
     Dim m_dicByInteger As Generic.Dictionary(Of Integer, DrpRule)
 
-    Public Sub New(ByRef objServer As BelvoNor.Engine.Base.SQLServer)
+    Public Sub New(ByRef objServer As SQLServer)
         m_objServer = objServer
         CreateCollections()
     End Sub
@@ -115,7 +115,7 @@ Public Class DrpRuleCollection
 
         ' The privilege check runs before the duplicate check, so an unprivileged caller fails
         ' even for a name that already exists.
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ALNETRO_DRP_MODIFY, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DisasterRecoveryManager, True)
 
         ' The duplicate check only sees the names loaded at construction or at the last AddNew. It
         ' uses the dictionary's default comparer, which is case-sensitive, so "Rule" and "rule"
@@ -191,7 +191,7 @@ Public Class DrpRuleDestinationServer
     Private m_intDrpRuleId As Integer
     Private m_strDestinationServerName As String
 
-    Public Sub New(ByRef objServer As BelvoNor.Engine.Base.SQLServer, ByVal intDrpRuleId As Integer, ByVal strDestinationServerName As String)
+    Public Sub New(ByRef objServer As SQLServer, ByVal intDrpRuleId As Integer, ByVal strDestinationServerName As String)
         m_objServer = objServer
         m_intDrpRuleId = intDrpRuleId
         m_strDestinationServerName = strDestinationServerName
@@ -228,7 +228,7 @@ Public Class DrpRuleDestinationServer
 #Region "Write Methods"
 
     Public Sub Save()
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ALNETRO_DRP_MODIFY, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DisasterRecoveryManager, True)
 
         Dim strSQL As String = ""
 
@@ -244,7 +244,7 @@ Public Class DrpRuleDestinationServer
     ''' keeps its entry until it is rebuilt.
     ''' </summary>
     Public Sub Remove()
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ALNETRO_DRP_MODIFY, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DisasterRecoveryManager, True)
 
         With Server.Query
             .ExecuteNonQuery("DELETE sqlmanage..EZMPR_DRP_RULE_DESTINATION_SERVERS WHERE [drp_rule_id] = " & DrpRuleId.ToString & " AND [destination_server_name] = N'" & Name.Replace("'", "''") & "'", 60, "", Nothing)
@@ -266,7 +266,7 @@ Public Class DrpRuleDestinationServerCollection
     Private m_objServer As SQLServer
     Private m_intDrpRuleId As Integer
 
-    Public Sub New(ByRef objServer As BelvoNor.Engine.Base.SQLServer, ByVal intDrpRuleId As Integer)
+    Public Sub New(ByRef objServer As SQLServer, ByVal intDrpRuleId As Integer)
         m_objServer = objServer
         m_intDrpRuleId = intDrpRuleId
 
@@ -314,7 +314,7 @@ Public Class DrpRuleDestinationServerCollection
 
     Public Sub AddNew(ByVal strDestinationServerName As String)
 
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ALNETRO_DRP_MODIFY, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DisasterRecoveryManager, True)
 
         ' An existing name is skipped silently. Because no stored value is generated, the new
         ' entry is added locally instead of reloading the collection.
@@ -342,7 +342,7 @@ Public Class DrpRuleSourceDatabase
     Private m_strSourceDatabaseBackupFolderLog As String
     Private m_strSourceDatabaseBackupFolderDiff As String
 
-    Public Sub New(ByRef objServer As BelvoNor.Engine.Base.SQLServer, ByVal intDrpRuleId As Integer, ByVal strSourceDatabaseName As String, ByVal strSourceDatabaseBackupFolderData As String, ByVal strSourceDatabaseBackupFolderLog As String, ByVal strSourceDatabaseBackupFolderDiff As String)
+    Public Sub New(ByRef objServer As SQLServer, ByVal intDrpRuleId As Integer, ByVal strSourceDatabaseName As String, ByVal strSourceDatabaseBackupFolderData As String, ByVal strSourceDatabaseBackupFolderLog As String, ByVal strSourceDatabaseBackupFolderDiff As String)
         m_objServer = objServer
         m_intDrpRuleId = intDrpRuleId
         m_strSourceDatabaseName = strSourceDatabaseName
@@ -414,7 +414,7 @@ Public Class DrpRuleSourceDatabase
     ''' </summary>
     Public Sub Save(ByVal strBackupFolderData As String, ByVal strBackupFolderLog As String, ByVal strBackupFolderDiff As String)
 
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ALNETRO_DRP_MODIFY, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DisasterRecoveryManager, True)
 
         Dim strSQL As String = ""
 
@@ -444,7 +444,7 @@ Public Class DrpRuleSourceDatabase
     ''' until it is rebuilt.
     ''' </summary>
     Public Sub Remove()
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ALNETRO_DRP_MODIFY, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DisasterRecoveryManager, True)
 
         With Server.Query
             .ExecuteNonQuery("DELETE sqlmanage..EZMPR_DRP_RULE_SOURCE_DATABASES WHERE [drp_rule_id] = " & DrpRuleId.ToString & " AND [source_database_name] = N'" & Name.Replace("'", "''") & "'", 60, "", Nothing)
@@ -467,7 +467,7 @@ Public Class DrpRuleSourceDatabaseCollection
     Private m_objServer As SQLServer
     Private m_intDrpRuleId As Integer
 
-    Public Sub New(ByRef objServer As BelvoNor.Engine.Base.SQLServer, ByVal intDrpRuleId As Integer)
+    Public Sub New(ByRef objServer As SQLServer, ByVal intDrpRuleId As Integer)
         m_objServer = objServer
         m_intDrpRuleId = intDrpRuleId
 
@@ -519,7 +519,7 @@ Public Class DrpRuleSourceDatabaseCollection
     ''' </summary>
     Public Sub AddNew(ByVal strSourceDatabaseName As String, ByVal strFolderData As String, ByVal strFolderLog As String, ByVal strFolderDiff As String)
 
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ALNETRO_DRP_MODIFY, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DisasterRecoveryManager, True)
 
         ' Entries hold their folders read-only, so after the UPDATE the whole collection is
         ' reloaded. Otherwise the cached entry would keep its old folders. The reload also picks

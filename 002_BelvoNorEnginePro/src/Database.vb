@@ -4,13 +4,16 @@ Partial Public Class Database
     Inherits DatabaseBASE
 
 #Region "Constructor"
+    Public Sub New(ByRef objServer As SQLServerBASE, ByVal strDatabaseName As String)
+        MyBase.New(objServer, strDatabaseName)
+    End Sub
 #End Region 'Constructor
 
 #Region "Public Members"
     ''' <summary>
     ''' Narrows the base server reference to the Pro SQLServer type that the members below rely on.
     ''' </summary>
-    Public ReadOnly Property Server() As SQLServer
+    Public Shadows ReadOnly Property Server() As SQLServer
         Get
             Return CType(MyBase.Server, SQLServer)
         End Get
@@ -18,7 +21,7 @@ Partial Public Class Database
 
     ''' <summary>
     ''' Maps the database's highest active alert severity to a server-style status. Any severity
-    ''' value outside the listed cases, or any exception, gives N_A.
+    ''' value outside the listed cases, or any exception, gives Disconnected.
     ''' </summary>
     Public ReadOnly Property CurrentStatus() As SQLServerBASE.CurrentStatusEnum
         Get
@@ -30,12 +33,12 @@ Partial Public Class Database
                     Case Alert.AlertSeverityEnum.WARNING
                         Return SQLServerBASE.CurrentStatusEnum.WARNING
                     Case Alert.AlertSeverityEnum.ERROR
-                        Return SQLServerBASE.CurrentStatusEnum.CRITICAL
+                        Return SQLServerBASE.CurrentStatusEnum.[Error]
                     Case Else
-                        Return SQLServerBASE.CurrentStatusEnum.N_A
+                        Return SQLServerBASE.CurrentStatusEnum.Disconnected
                 End Select
             Catch ex As Exception
-                Return SQLServerBASE.CurrentStatusEnum.N_A
+                Return SQLServerBASE.CurrentStatusEnum.Disconnected
             End Try
         End Get
     End Property
@@ -64,10 +67,10 @@ Partial Public Class Database
             Return m_strRemarks
         End Get
         Set(ByVal strRemarks As String)
-            ' The privilege check runs before the activation check, so a caller without Alter
+            ' The privilege check runs before the activation check, so a caller without DatabaseController
             ' rights fails before activation is looked at. The activation check is skipped on the
             ' SQLManage server itself.
-            Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.Alter)
+            Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
             If Not Me.Server.SQLManage.IsSQLManageServer AndAlso Not Me.Server.SQLManage.Activation.Valid Then Throw New Exception(String.Concat("Activation error: ", CStr(Me.Server.SQLManage.Activation.Message)))
 
             Dim strSQLCd As String = ""
@@ -129,7 +132,7 @@ Partial Public Class Database
     ''' bolThrowExceptionOnFailure. Rules attached before a failure stay attached.
     ''' </summary>
     Public Sub ApplyDefaultMaintenanceSuite(Optional ByVal bolThrowExceptionOnFailure As Boolean = False)
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.Modify_Job)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceController, True)
 
         Try
             Dim bolSB1Db As Boolean = Me.IsSB1Db
@@ -217,7 +220,7 @@ Partial Public Class Database
     ''' attaches nothing. The privilege check throws even when bolThrowExceptionOnFailure is False.
     ''' </summary>
     Public Sub ApplyMaintenanceSuite(ByVal strMaintenanceSuiteName As String, Optional ByVal bolThrowExceptionOnFailure As Boolean = False)
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.Modify_Job)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceController, True)
 
         Try
             Dim drRow As DataRow
@@ -258,7 +261,7 @@ Partial Public Class Database
     End Sub
 
     Public Sub RemoveAllDatabaseAlerts()
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.Alter_Alert)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.NotificationController, True)
         ' Deletes only the alert configuration rows for this database.
         Me.Server.Query.ExecuteNonQuery(String.Concat("DELETE sqlmanage..ET_ALERTS_CFG WHERE applies_to = ", CType(CustomAlertDefinition.AlertAppliesToEnum.DATABASE, Integer), " AND applies_to_name = N'", Replace(Name, "'", "''"), "'"))
     End Sub
@@ -268,7 +271,7 @@ Partial Public Class Database
     ''' server itself.
     ''' </summary>
     Public Overrides Sub CloseUnfinishedRestore()
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.Alter_Data)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DatabaseAdministrator, True)
         If Not Me.Server.SQLManage.IsSQLManageServer AndAlso Not Me.Server.SQLManage.Activation.Valid Then Throw New Exception(String.Concat("Activation key is invalid (", CStr(Me.Server.SQLManage.Activation.Message), ")"))
         MyBase.CloseUnfinishedRestore()
     End Sub
@@ -296,7 +299,7 @@ Partial Public Class Database
                 Try
                     ' Sorting by severity descending picks the highest active severity value for
                     ' this database.
-                    m_enuAlertSeverity = CType(Server.Query.ExecuteScalar(String.Concat("SELECT TOP 1 [severity] FROM sqlmanage..ET_ALERTS WHERE applies_to = ", CType(CustomAlertDefinition.AlertAppliesToEnum.DATABASE, Integer), " AND applies_to_name = N'", Replace(Name, "'", "''"), "' AND current_status = ", CType(CustomAlertDefinition.CurrentStatusEnum.Active, Integer), " ORDER BY severity DESC"), 60, True, "", True, Nothing), Alert.AlertSeverityEnum)
+                    m_enuAlertSeverity = CType(Server.Query.ExecuteScalar(String.Concat("SELECT TOP 1 [severity] FROM sqlmanage..ET_ALERTS WHERE applies_to = ", CType(CustomAlertDefinition.AlertAppliesToEnum.DATABASE, Integer), " AND applies_to_name = N'", Replace(Name, "'", "''"), "' AND current_status = ", CType(Alert.AlertStatusEnum.ACTIVE, Integer), " ORDER BY severity DESC"), 60, True, "", True, Nothing), Alert.AlertSeverityEnum)
                     m_bolAlertSeverityCache = True
                 Catch ex As Exception
                     ' A failed query reports INFORMATION and leaves the cache flag clear, so the
@@ -436,11 +439,11 @@ Partial Public Class Database
         Return CType(DatabaseCommands.IntegrityCheckCommand(Name, enuRepairType, bolWithIndex), String)
     End Function
 
-    Public Function RestoreFileList(ByVal intBackupSetId As Integer) As BackupHistoryForRestoreCollection
+    Public Shadows Function RestoreFileList(ByVal intBackupSetId As Integer) As BackupHistoryForRestoreCollection
         Return New BackupHistoryForRestoreCollection(Server, Name, intBackupSetId)
     End Function
 
-    Public ReadOnly Property Summary() As DatabaseSummary
+    Public Shadows ReadOnly Property Summary() As DatabaseSummary
         Get
             Return New DatabaseSummary(Server, Me)
         End Get
@@ -483,7 +486,7 @@ Partial Public Class Database
                 For Each objRuleAttachedServer As AlertRuleAttachedServer In objAlertCfgRule.AttachedServers.Values
                     ' Attached servers with a different name are skipped by the empty branch.
                     If Not objRuleAttachedServer.Name.ToUpper = Me.Server.Name.ToUpper Then
-                    ElseIf objRuleAttachedServer.AttachedDatabases.Item(Me.Name) Then
+                    ElseIf objRuleAttachedServer.AttachedDatabases.ContainsKey(Me.Name) Then
                         Return objAlertCfgRule.Name
                     End If
                 Next

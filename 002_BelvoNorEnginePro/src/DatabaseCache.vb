@@ -20,7 +20,7 @@ Public Class DatabaseCache
 
     ''' <summary>
     ''' Steps run in order, and the first failure stops the rest. Earlier steps keep their new
-    ''' values, later ones keep their old values, and the status becomes N_A.
+    ''' values, later ones keep their old values, and the status becomes Disconnected.
     ''' </summary>
     Public Sub UpdateAllCache()
         Try
@@ -29,7 +29,7 @@ Public Class DatabaseCache
             UpdateCacheConnections()
             UpdateCacheProperties()
         Catch ex As Exception
-            Me.m_enuCurrentStatus = SQLServerBASE.CurrentStatusEnum.N_A
+            Me.m_enuCurrentStatus = SQLServerBASE.CurrentStatusEnum.Disconnected
         End Try
     End Sub
 

@@ -46,11 +46,10 @@ Public Class DatabaseCollection
 #End Region
 #Region " Properties "
     ''' <summary>
-    ''' This default property hides the dictionary indexer, so Me(name) returns a Boolean. It
-    ''' matches the name as given, all lower case or all upper case. Me.Item(name) still reads the
-    ''' dictionary by the exact key.
+    ''' Shadows the base ContainsKey. It matches the name as given, all lower case or all upper
+    ''' case. Me(name) and Me.Item(name) read the dictionary by the exact key.
     ''' </summary>
-    Default Public Property ContainsKey(ByVal strKeyName As String) As Boolean
+    Public Shadows Property ContainsKey(ByVal strKeyName As String) As Boolean
         Get
             If MyBase.ContainsKey(strKeyName) = True Or MyBase.ContainsKey(strKeyName.ToLower) = True Or MyBase.ContainsKey(strKeyName.ToUpper) = True Then
                 Return True
@@ -94,7 +93,7 @@ Public Class DatabaseCollection
         For Each drwHelper In dtbHelper.Rows
             ' Goes through the case-trying lookup above, so a database already held under its
             ' lower or upper case name is not added again.
-            If Me(IgnoreNullString(drwHelper.Item("name"), "")) = False Then
+            If Me.ContainsKey(IgnoreNullString(drwHelper.Item("name"), "")) = False Then
                 Dim strKeyName As String = IgnoreNullString(drwHelper.Item("name"), "")
                 Me.Add(strKeyName, New Database(Me.Server, IgnoreNullString(drwHelper.Item("name"), "")))
             End If
@@ -167,12 +166,12 @@ Public Class DatabaseCollection
                     End Select
                     Select Case IgnoreNullString(drwHelper2.Item("updateability"), "")
                         Case "READ_ONLY"
-                            dtvUpdateability = DatabasePropertiesBASE.UpdateabilityEnum.[ReadOnly]
+                            dtvUpdateability = DatabasePropertiesBASE.UpdateabilityEnum.READ_ONLY
                         Case "READ_WRITE"
-                            dtvUpdateability = DatabasePropertiesBASE.UpdateabilityEnum.ReadWrite
+                            dtvUpdateability = DatabasePropertiesBASE.UpdateabilityEnum.READ_WRITE
                     End Select
                     If IgnoreNullString(drwHelper2.Item("name"), "") <> "" Then
-                        If Me(IgnoreNullString(drwHelper2.Item("name"), "")) = True Then
+                        If Me.ContainsKey(IgnoreNullString(drwHelper2.Item("name"), "")) = True Then
                             Me.Item(IgnoreNullString(drwHelper2.Item("name"), "")).SetStatusCache(dtsStatus)
                             Me.Item(IgnoreNullString(drwHelper2.Item("name"), "")).SetUpdateabilityCache(dtvUpdateability)
                             ' A NULL severity becomes -1 before the cast, for example when
@@ -193,7 +192,7 @@ Public Class DatabaseCollection
                 ' ever set to True here.
                 For Each drwHelper3 In Me.Server.ServerCollection.SqlManageServer.Query.ExecuteDataSelect("SELECT [database_name] FROM sqlmanage..ET_RULE_ATTACH WHERE [server_name] = N'" & Replace(Me.Server.Name, "'", "''") & "' GROUP BY [database_name]", 60, "", True, Nothing).Rows
                     If IgnoreNullString(drwHelper3.Item("database_name"), "") <> "" Then
-                        If Me(IgnoreNullString(drwHelper3.Item("database_name"), "")) = True Then
+                        If Me.ContainsKey(IgnoreNullString(drwHelper3.Item("database_name"), "")) = True Then
                             Me.Item(IgnoreNullString(drwHelper3.Item("database_name"), "")).HasAttachments = True
                         End If
                     End If

@@ -19,7 +19,7 @@ Public Class DatabaseProperties
                    Optional ByVal enuRecursiveTriggersEnabled As OnOffEnum = OnOffEnum.UNKNOWN, _
                    Optional ByVal enuTornPageDetection As OnOffEnum = OnOffEnum.[ON], _
                    Optional ByVal enuCloseCursorsOnCommit As OnOffEnum = OnOffEnum.UNKNOWN, _
-                   Optional ByVal enuLocalCursorDefault As CursorEnum = CursorEnum.GLOBAL_CURSOR, _
+                   Optional ByVal enuLocalCursorDefault As CursorEnum = CursorEnum.[GLOBAL], _
                    Optional ByVal enuAnsiNullDefault As OnOffEnum = OnOffEnum.UNKNOWN, _
                    Optional ByVal enuAnsiNullEnabled As OnOffEnum = OnOffEnum.UNKNOWN, _
                    Optional ByVal enuAnsiPaddingEnabled As OnOffEnum = OnOffEnum.UNKNOWN, _
@@ -91,9 +91,9 @@ Public Class DatabaseProperties
                 ' current value sends nothing, skips the permission check and leaves rules
                 ' attached.
                 If m_enuStatus <> Value Then
-                    ' Status, user access and updateability check MODIFY_DEFINITION. The other
-                    ' options check ALTER_. The check runs before any statement is sent.
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.MODIFY_DEFINITION, True)
+                    ' Status, user access and updateability check DatabaseAdministrator. The other
+                    ' options check DatabaseController. The check runs before any statement is sent.
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseAdministrator, True)
                     ' This reads the old status, because the field is only overwritten at the end
                     ' of the setter.
                     If (m_enuStatus = StatusEnum.RESTORING) Then
@@ -115,8 +115,8 @@ Public Class DatabaseProperties
                     If MyBase.DetachRuleOnChange Then
                         ' A database may have no Properties policy, so the lookup is tested before
                         ' use. It is repeated on the next line rather than held in a variable.
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -140,15 +140,15 @@ Public Class DatabaseProperties
             ' Same guard as Status: with no server or name, only the field is set.
             If Not (Server Is Nothing) And Not (MyBase.DatabaseName = "") Then
                 If m_enuRecovery <> Value Then
-                    ' Recovery needs MODIFY_DEFINITION, like Status.
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.MODIFY_DEFINITION, True)
+                    ' Recovery needs DatabaseAdministrator, like Status.
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseAdministrator, True)
                     ' The enum name follows SET RECOVERY. For example, SIMPLE on a database named
                     ' a]b sends: ALTER DATABASE [a]]b] SET RECOVERY SIMPLE WITH ROLLBACK
                     ' IMMEDIATE.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET RECOVERY " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -171,14 +171,14 @@ Public Class DatabaseProperties
             If Not (Server Is Nothing) And Not (MyBase.DatabaseName = "") Then
                 ' An unchanged value sends nothing and keeps the rules attached.
                 If m_enuUserAccess <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.MODIFY_DEFINITION, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseAdministrator, True)
                     ' The member name is the whole keyword, for example "SET RESTRICTED_USER".
                     ' Together with ROLLBACK IMMEDIATE, SINGLE_USER disconnects other sessions
                     ' instead of waiting for them to leave.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -198,13 +198,13 @@ Public Class DatabaseProperties
             If Not (Server Is Nothing) And Not (MyBase.DatabaseName = "") Then
                 ' An unchanged value sends nothing and keeps the rules attached.
                 If m_enuUpdateability <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.MODIFY_DEFINITION, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseAdministrator, True)
                     ' READ_ONLY and READ_WRITE are sent as the bare keyword. Other sessions are
                     ' rolled back at once rather than blocking the switch.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -220,15 +220,15 @@ Public Class DatabaseProperties
         End Get
         Set(ByVal Value As OnOffEnum)
             If Not (Server Is Nothing) And Not (MyBase.DatabaseName = "") Then
-                ' From here on, the setters check ALTER_ instead of MODIFY_DEFINITION.
+                ' From here on, the setters check DatabaseController instead of DatabaseAdministrator.
                 If m_enuAutoClose <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.ALTER_, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
                     ' OnOffEnum.[ON] converts to the string "ON", since the brackets are only VB
                     ' escaping. OFF gives "SET AUTO_CLOSE OFF".
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET AUTO_CLOSE " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -245,13 +245,13 @@ Public Class DatabaseProperties
         Set(ByVal Value As OnOffEnum)
             If Not (Server Is Nothing) And Not (MyBase.DatabaseName = "") Then
                 If m_enuAutoCreateStatistics <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.ALTER_, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
                     ' The keyword is AUTO_CREATE_STATISTICS, followed by ON or OFF from the enum
                     ' name.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET AUTO_CREATE_STATISTICS " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -268,12 +268,12 @@ Public Class DatabaseProperties
         Set(ByVal Value As OnOffEnum)
             If Not (Server Is Nothing) And Not (MyBase.DatabaseName = "") Then
                 If m_enuAutoShrink <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.ALTER_, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
                     ' The keyword is AUTO_SHRINK, followed by ON or OFF from the enum name.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET AUTO_SHRINK " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -290,13 +290,13 @@ Public Class DatabaseProperties
         Set(ByVal Value As OnOffEnum)
             If Not (Server Is Nothing) And Not (MyBase.DatabaseName = "") Then
                 If m_enuAutoUpdateStatistics <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.ALTER_, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
                     ' The keyword is AUTO_UPDATE_STATISTICS, followed by ON or OFF from the enum
                     ' name.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET AUTO_UPDATE_STATISTICS " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -313,12 +313,12 @@ Public Class DatabaseProperties
         Set(ByVal Value As OnOffEnum)
             If Not (Server Is Nothing) And Not (MyBase.DatabaseName = "") Then
                 If m_enuRecursiveTriggersEnabled <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.ALTER_, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
                     ' The keyword is RECURSIVE_TRIGGERS, followed by ON or OFF from the enum name.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET RECURSIVE_TRIGGERS " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -337,13 +337,13 @@ Public Class DatabaseProperties
                 ' The backing field is m_enuTornPageDetection, without the Enabled suffix that the
                 ' property has.
                 If m_enuTornPageDetection <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.ALTER_, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
                     ' The keyword is TORN_PAGE_DETECTION, followed by ON or OFF from the enum
                     ' name.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET TORN_PAGE_DETECTION " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -360,13 +360,13 @@ Public Class DatabaseProperties
         Set(ByVal Value As OnOffEnum)
             If Not (Server Is Nothing) And Not (MyBase.DatabaseName = "") Then
                 If m_enuCloseCursorsOnCommit <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.ALTER_, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
                     ' The property name does not match the keyword. CloseCursorsOnCommit maps to
                     ' CURSOR_CLOSE_ON_COMMIT.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET CURSOR_CLOSE_ON_COMMIT " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -383,13 +383,13 @@ Public Class DatabaseProperties
         Set(ByVal Value As CursorEnum)
             If Not (Server Is Nothing) And Not (MyBase.DatabaseName = "") Then
                 If m_enuLocalCursorDefault <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.ALTER_, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
                     ' The CursorEnum member name is placed after CURSOR_DEFAULT as written, so
                     ' renaming a CursorEnum member changes the statement.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET CURSOR_DEFAULT " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -406,13 +406,13 @@ Public Class DatabaseProperties
         Set(ByVal Value As OnOffEnum)
             If Not (Server Is Nothing) And Not (MyBase.DatabaseName = "") Then
                 If m_enuAnsiNullDefault <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.ALTER_, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
                     ' The keyword is ANSI_NULL_DEFAULT, singular, unlike the ANSI_NULLS option
                     ' below.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET ANSI_NULL_DEFAULT " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -431,12 +431,12 @@ Public Class DatabaseProperties
                 ' The field name is plural here, while the constructor parameter is
                 ' enuAnsiNullEnabled.
                 If m_enuAnsiNullsEnabled <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.ALTER_, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
                     ' AnsiNullsEnabled maps to ANSI_NULLS.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET ANSI_NULLS " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -453,12 +453,12 @@ Public Class DatabaseProperties
         Set(ByVal Value As OnOffEnum)
             If Not (Server Is Nothing) And Not (MyBase.DatabaseName = "") Then
                 If m_enuAnsiPaddingEnabled <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.ALTER_, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
                     ' The keyword is ANSI_PADDING, followed by ON or OFF from the enum name.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET ANSI_PADDING " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -475,12 +475,12 @@ Public Class DatabaseProperties
         Set(ByVal Value As OnOffEnum)
             If Not (Server Is Nothing) And Not (MyBase.DatabaseName = "") Then
                 If m_enuAnsiWarningsEnabled <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.ALTER_, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
                     ' The keyword is ANSI_WARNINGS, followed by ON or OFF from the enum name.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET ANSI_WARNINGS " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -497,13 +497,13 @@ Public Class DatabaseProperties
         Set(ByVal Value As OnOffEnum)
             If Not (Server Is Nothing) And Not (MyBase.DatabaseName = "") Then
                 If m_enuArithmeticAbortEnabled <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.ALTER_, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
                     ' The property name does not match the keyword. ArithmeticAbortEnabled maps to
                     ' ARITHABORT.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET ARITHABORT " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -520,13 +520,13 @@ Public Class DatabaseProperties
         Set(ByVal Value As OnOffEnum)
             If Not (Server Is Nothing) And Not (MyBase.DatabaseName = "") Then
                 If m_enuNullConcat <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.ALTER_, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
                     ' The property name does not match the keyword. NullConcat maps to
                     ' CONCAT_NULL_YIELDS_NULL.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET CONCAT_NULL_YIELDS_NULL " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -543,12 +543,12 @@ Public Class DatabaseProperties
         Set(ByVal Value As OnOffEnum)
             If Not (Server Is Nothing) And Not (MyBase.DatabaseName = "") Then
                 If m_enuNumericRoundAbortEnabled <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.ALTER_, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
                     ' NumericRoundAbortEnabled maps to NUMERIC_ROUNDABORT.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET NUMERIC_ROUNDABORT " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If
@@ -565,13 +565,13 @@ Public Class DatabaseProperties
         Set(ByVal Value As OnOffEnum)
             If Not (Server Is Nothing) And Not (MyBase.DatabaseName = "") Then
                 If m_enuQuotedIdentifiersEnabled <> Value Then
-                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.ALTER_, True)
+                    Server.ValidateSecurity(Base.PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
                     ' The keyword is QUOTED_IDENTIFIER, singular, while the property name is
                     ' plural.
                     Server.Query.ExecuteNonQuery("ALTER DATABASE [" & MyBase.DatabaseName.Replace("]", "]]") & "] SET QUOTED_IDENTIFIER " & Value.ToString() & " WITH ROLLBACK IMMEDIATE", 6000, "", Nothing)
                     If MyBase.DetachRuleOnChange Then
-                        If (Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
-                            Server.Databases(MyBase.DatabaseName).Policies(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
+                        If (Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties) Is Nothing = False) Then
+                            Server.Databases(MyBase.DatabaseName).RuleAttachment(MaintenanceRule.RuleCategoryEnum.Properties).DetachCategoryRules()
                         End If
                     End If
                 End If

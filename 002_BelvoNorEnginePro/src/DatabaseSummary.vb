@@ -6,15 +6,19 @@ Public Class DatabaseSummary
 	Private m_strActivationStatus As String
 	Private m_strRemarks As String
 
+	Public Sub New(ByRef objServer As SQLServerBASE, ByRef objDatabase As DatabaseBASE)
+		MyBase.New(objServer, objDatabase)
+	End Sub
+
 	'overriden SQL Server object to cast to correct type
-	Protected ReadOnly Property Server() As SQLServer
+	Protected Shadows ReadOnly Property Server() As SQLServer
 		Get
 			Return CType(MyBase.Server, SQLServer)
 		End Get
 	End Property
 
 	'overriden Database object to cast to correct type
-	Protected ReadOnly Property Database() As Database
+	Protected Shadows ReadOnly Property Database() As Database
 		Get
 			Return CType(MyBase.Database, Database)
 		End Get

@@ -56,7 +56,7 @@ Public Class DefaultRule
                ' Any lookup error counts as existing, so only a lookup that returns Nothing
                ' reports the rule as absent.
                Try
-                   If Server.ServerCollection.SqlManageServer.MaintenanceRules(Category).Item(Name) Is Nothing Then
+                   If Server.ServerCollection.SqlManageServer.MaintenanceRules(Category).Rule(Name) Is Nothing Then
                        Return False
                    End If
                    Return True

@@ -227,7 +227,7 @@ Public Class DrpRule
 		Set(ByVal bolDrpRuleEnabled As Boolean)
 			' Changing Enabled saves at once, with every other field at its current value. The
 			' privilege check runs here and again inside Save.
-			Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DrpRulesEdit, True)
+			Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DisasterRecoveryManager, True)
 			Me.Save(Me.Name, _
 						bolDrpRuleEnabled, _
 						Me.SourceServer, _
@@ -499,7 +499,7 @@ Public Class DrpRule
 					ByVal intActiveEndTime As Integer _
 		)
 		' The privilege check runs before anything is compared or written.
-		Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DrpRulesEdit, True)
+		Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DisasterRecoveryManager, True)
 
 		Dim strSqlQuery As String = ""
 
@@ -589,7 +589,7 @@ Public Class DrpRule
 	Public Sub Remove()
 		' Each destination server and each source database is removed first. The rule row is
 		' deleted last.
-		Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DrpRulesEdit, True)
+		Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DisasterRecoveryManager, True)
 
 		Dim objDrpRuleDestinationServer As DrpRuleDestinationServer
 		For Each objDrpRuleDestinationServer In Me.DestinationServers.Values
@@ -793,11 +793,11 @@ Public Class DrpRule
 		'convert drp backup type to backup type
 		Select Case Me.BackupType
 			Case DrpBackupTypeEnum.DATA
-				enuDrpBackupType = BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.BACKUP_DATA
+				enuDrpBackupType = BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.D
 			Case DrpBackupTypeEnum.LOG
-				enuDrpBackupType = BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.BACKUP_LOG
+				enuDrpBackupType = BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.L
 			Case DrpBackupTypeEnum.DIFF
-				enuDrpBackupType = BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.BACKUP_INC_DIFF
+				enuDrpBackupType = BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum.I
 		End Select
 
 		' ExistingOnly gives 0 and 0, ForceIfNeeded gives 1 and 0, and ForceAlways gives 1 and

@@ -123,7 +123,7 @@ Public Class FtpSettings
     ''' </summary>
     Public Sub Delete()
 
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerSecurityLevel, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
 
         DeleteSecure()
 

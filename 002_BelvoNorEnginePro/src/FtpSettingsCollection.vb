@@ -104,7 +104,7 @@ Public Class FtpSettingsCollection
     ''' </summary>
     Public Sub SetFtp(ByVal strFtpSettingsName As String, ByVal strFtpServerName As String, ByVal strFtpUploadFolder As String, ByVal strFtpUserName As String, ByVal strFtpPassword As String)
 
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerSecurityLevel, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
 
         SetFtpSecure(strFtpSettingsName, strFtpServerName, strFtpUploadFolder, strFtpUserName, strFtpPassword)
 

@@ -125,7 +125,7 @@ Public Class MaintenanceSuiteRuleCollection
     Public Sub AddRule( _
     ByVal strRuleName As String, _
     ByVal enuRuleCategory As MaintenanceRule.RuleCategoryEnum)
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DBAPrivileges, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
         If Not Server.SQLManage.IsSQLManageServer Then
             If Not Server.SQLManage.Activation.Valid Then
                 Throw New Exception("Activation error: " & Server.SQLManage.Activation.Message)

@@ -139,7 +139,7 @@ Public Class MaintenanceRule
         Set(ByVal Value As Boolean)
 
             ' Validate security
-            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureSqlManage, True)
+            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
 
             ' Update
             Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_RULES SET last_update = GETDATE(), sequential_rule = " & BooleanToBit(Value) & " WHERE [id] = " & Id.ToString, 60, "", Nothing)
@@ -163,45 +163,45 @@ Public Class MaintenanceRule
                 Case RuleCategoryEnum.Properties
 
                     ' Build
-                    If Not ActionProperties.Properties.Status = DatabasePropertiesBASE.StatusEnum.NA Then _
+                    If Not ActionProperties.Properties.Status = DatabasePropertiesBASE.StatusEnum.UNKNOWN Then _
                         strDescription &= ", Status: " & ActionProperties.Properties.Status.ToString
-                    If Not ActionProperties.Properties.Recovery = DatabasePropertiesBASE.RecoveryModelEnum.NA Then _
+                    If Not ActionProperties.Properties.Recovery = DatabasePropertiesBASE.RecoveryModelEnum.UNKNOWN Then _
                         strDescription &= ", Recovery: " & ActionProperties.Properties.Recovery.ToString
-                    If Not ActionProperties.Properties.Updateability = DatabasePropertiesBASE.UpdateabilityEnum.NA Then _
+                    If Not ActionProperties.Properties.Updateability = DatabasePropertiesBASE.UpdateabilityEnum.UNKNOWN Then _
                         strDescription &= ", Updateability: " & ActionProperties.Properties.Updateability.ToString
-                    If Not ActionProperties.Properties.UserAccess = DatabasePropertiesBASE.UserAccessEnum.NA Then _
+                    If Not ActionProperties.Properties.UserAccess = DatabasePropertiesBASE.UserAccessEnum.UNKNOWN Then _
                         strDescription &= ", UserAccess: " & ActionProperties.Properties.UserAccess.ToString
-                    If Not ActionProperties.Properties.AutoClose = DatabasePropertiesBASE.OnOffEnum.NA Then _
+                    If Not ActionProperties.Properties.AutoClose = DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then _
                         strDescription &= ", AutoClose: " & ActionProperties.Properties.AutoClose.ToString
-                    If Not ActionProperties.Properties.AutoShrink = DatabasePropertiesBASE.OnOffEnum.NA Then _
+                    If Not ActionProperties.Properties.AutoShrink = DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then _
                         strDescription &= ", AutoShrink: " & ActionProperties.Properties.AutoShrink.ToString
-                    If Not ActionProperties.Properties.AutoCreateStatistics = DatabasePropertiesBASE.OnOffEnum.NA Then _
+                    If Not ActionProperties.Properties.AutoCreateStatistics = DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then _
                         strDescription &= ", AutoCreateStatistics: " & ActionProperties.Properties.AutoCreateStatistics.ToString
-                    If Not ActionProperties.Properties.AutoUpdateStatistics = DatabasePropertiesBASE.OnOffEnum.NA Then _
+                    If Not ActionProperties.Properties.AutoUpdateStatistics = DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then _
                         strDescription &= ", AutoUpdateStatistics: " & ActionProperties.Properties.AutoUpdateStatistics.ToString
-                    If Not ActionProperties.Properties.RecursiveTriggersEnabled = DatabasePropertiesBASE.OnOffEnum.NA Then _
+                    If Not ActionProperties.Properties.RecursiveTriggersEnabled = DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then _
                         strDescription &= ", RecursiveTriggersEnabled: " & ActionProperties.Properties.RecursiveTriggersEnabled.ToString
-                    If Not ActionProperties.Properties.TornPageDetectionEnabled = DatabasePropertiesBASE.OnOffEnum.NA Then _
+                    If Not ActionProperties.Properties.TornPageDetectionEnabled = DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then _
                         strDescription &= ", TornPageDetectionEnabled: " & ActionProperties.Properties.TornPageDetectionEnabled.ToString
-                    If Not ActionProperties.Properties.CloseCursorsOnCommit = DatabasePropertiesBASE.OnOffEnum.NA Then _
+                    If Not ActionProperties.Properties.CloseCursorsOnCommit = DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then _
                         strDescription &= ", CloseCursorsOnCommit: " & ActionProperties.Properties.CloseCursorsOnCommit.ToString
-                    If Not ActionProperties.Properties.LocalCursorDefault = DatabasePropertiesBASE.CursorEnum.NA Then _
+                    If Not ActionProperties.Properties.LocalCursorDefault = DatabasePropertiesBASE.CursorEnum.UNKNOWN Then _
                         strDescription &= ", LocalCursorDefault: " & ActionProperties.Properties.LocalCursorDefault.ToString
-                    If Not ActionProperties.Properties.AnsiNullDefault = DatabasePropertiesBASE.OnOffEnum.NA Then _
+                    If Not ActionProperties.Properties.AnsiNullDefault = DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then _
                         strDescription &= ", AnsiNullDefault: " & ActionProperties.Properties.AnsiNullDefault.ToString
-                    If Not ActionProperties.Properties.AnsiNullsEnabled = DatabasePropertiesBASE.OnOffEnum.NA Then _
+                    If Not ActionProperties.Properties.AnsiNullsEnabled = DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then _
                         strDescription &= ", AnsiNullsEnabled: " & ActionProperties.Properties.AnsiNullsEnabled.ToString
-                    If Not ActionProperties.Properties.AnsiPaddingEnabled = DatabasePropertiesBASE.OnOffEnum.NA Then _
+                    If Not ActionProperties.Properties.AnsiPaddingEnabled = DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then _
                         strDescription &= ", AnsiPaddingEnabled: " & ActionProperties.Properties.AnsiPaddingEnabled.ToString
-                    If Not ActionProperties.Properties.AnsiWarningsEnabled = DatabasePropertiesBASE.OnOffEnum.NA Then _
+                    If Not ActionProperties.Properties.AnsiWarningsEnabled = DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then _
                         strDescription &= ", AnsiWarningsEnabled: " & ActionProperties.Properties.AnsiWarningsEnabled.ToString
-                    If Not ActionProperties.Properties.ArithmeticAbortEnabled = DatabasePropertiesBASE.OnOffEnum.NA Then _
+                    If Not ActionProperties.Properties.ArithmeticAbortEnabled = DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then _
                         strDescription &= ", ArithmeticAbortEnabled: " & ActionProperties.Properties.ArithmeticAbortEnabled.ToString
-                    If Not ActionProperties.Properties.NullConcat = DatabasePropertiesBASE.OnOffEnum.NA Then _
+                    If Not ActionProperties.Properties.NullConcat = DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then _
                         strDescription &= ", NullConcat: " & ActionProperties.Properties.NullConcat.ToString
-                    If Not ActionProperties.Properties.NumericRoundAbortEnabled = DatabasePropertiesBASE.OnOffEnum.NA Then _
+                    If Not ActionProperties.Properties.NumericRoundAbortEnabled = DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then _
                         strDescription &= ", NumericRoundAbortEnabled: " & ActionProperties.Properties.NumericRoundAbortEnabled.ToString
-                    If Not ActionProperties.Properties.QuotedIdentifiersEnabled = DatabasePropertiesBASE.OnOffEnum.NA Then _
+                    If Not ActionProperties.Properties.QuotedIdentifiersEnabled = DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then _
                         strDescription &= ", QuotedIdentifiersEnabled: " & ActionProperties.Properties.QuotedIdentifiersEnabled.ToString
                     ' Each property clause starts with ", ", and this strips the first one. For
                     ' example ", Status: <value>, AutoClose: <value>" becomes "Status: <value>,
@@ -221,11 +221,11 @@ Public Class MaintenanceRule
                     End If
 
                     Select Case ActionBackup.BackupType
-                        Case DatabaseBASE.BackupTypeEnum.Data
+                        Case DatabaseBASE.BackupTypeEnum.D
                             strDescription &= " FULL DATA backup"
-                        Case DatabaseBASE.BackupTypeEnum.Log
+                        Case DatabaseBASE.BackupTypeEnum.L
                             strDescription &= " Transaction LOG backup"
-                        Case DatabaseBASE.BackupTypeEnum.Differential
+                        Case DatabaseBASE.BackupTypeEnum.I
                             strDescription &= " Differential DATA backup"
                     End Select
 
@@ -298,11 +298,11 @@ Public Class MaintenanceRule
                         Case "INTEGRITY"
                             strDescription &= " Perform database integrity check"
                             Select Case ActionIntegrity.RepairType
-                                Case DatabaseBASE.IntegrityRepairType.Fast
+                                Case DatabaseBASE.IntegrityRepairType.REPAIR_FAST
                                     strDescription &= " with basic non-risky repair option (REPAIR_FAST)"
-                                Case DatabaseBASE.IntegrityRepairType.Standard
+                                Case DatabaseBASE.IntegrityRepairType.REPAIR_REBUILD
                                     strDescription &= " with basic repair, including indexes (REPAIR_REBUILD)"
-                                Case DatabaseBASE.IntegrityRepairType.Full
+                                Case DatabaseBASE.IntegrityRepairType.REPAIR_ALLOW_DATA_LOSS
                                     strDescription &= " with advanced repair, including structure and indexes (REPAIR_ALLOW_DATA_LOSS)"
                             End Select
 
@@ -423,7 +423,7 @@ Public Class MaintenanceRule
         Set(ByVal Value As String)
 
             ' Validate security
-            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureSqlManage, True)
+            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
 
             ' Update
             Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_RULES SET last_update = GETDATE(), rule_suffix = N'" & Trim(Value).Replace("'", "''") & "' WHERE [id] = " & Id.ToString, 60, "", Nothing)
@@ -459,7 +459,7 @@ Public Class MaintenanceRule
         Set(ByVal Value As String)
 
             ' Validate security
-            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureSqlManage, True)
+            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
 
             ' Update
             Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_RULES SET last_update = GETDATE(), success_command = N'" & Trim(Value).Replace("'", "''") & "' WHERE [id] = " & Id.ToString, 60, "", Nothing)
@@ -485,7 +485,7 @@ Public Class MaintenanceRule
         Set(ByVal Value As SqlJobStep.StepSubSystemEnum)
 
             ' Validate security
-            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureSqlManage, True)
+            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
 
             ' Update
             Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_RULES SET last_update = GETDATE(), success_type = " & Value & " WHERE [id] = " & Id.ToString, 60, "", Nothing)
@@ -507,7 +507,7 @@ Public Class MaintenanceRule
         Set(ByVal Value As String)
 
             ' Validate security
-            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureSqlManage, True)
+            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
 
             ' Update
             Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_RULES SET last_update = GETDATE(), success_database = N'" & Trim(Value).Replace("'", "''") & "' WHERE [id] = " & Id.ToString, 60, "", Nothing)
@@ -533,7 +533,7 @@ Public Class MaintenanceRule
         Set(ByVal Value As String)
 
             ' Validate security
-            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureSqlManage, True)
+            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
 
             ' Update
             Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_RULES SET last_update = GETDATE(), fail_command = N'" & Trim(Value).Replace("'", "''") & "' WHERE [id] = " & Id.ToString, 60, "", Nothing)
@@ -558,7 +558,7 @@ Public Class MaintenanceRule
         Set(ByVal Value As SqlJobStep.StepSubSystemEnum)
 
             ' Validate security
-            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureSqlManage, True)
+            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
 
             ' Update
             Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_RULES SET last_update = GETDATE(), fail_type = " & Value & " WHERE [id] = " & Id.ToString, 60, "", Nothing)
@@ -580,7 +580,7 @@ Public Class MaintenanceRule
         Set(ByVal Value As String)
 
             ' Validate security
-            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureSqlManage, True)
+            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
 
             ' Update
             Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_RULES SET last_update = GETDATE(), fail_database = N'" & Trim(Value).Replace("'", "''") & "' WHERE [id] = " & Id.ToString, 60, "", Nothing)
@@ -647,7 +647,7 @@ Public Class MaintenanceRule
         If objSchedule Is Nothing Then Throw New Exception("Schedule value is invalid")
 
         ' Validate security
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureSqlManage, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
 
         ' Update
         Dim strSQL As String = ""
@@ -741,7 +741,7 @@ Public Class MaintenanceRule
         Set(ByVal Value As MaintenanceRuleActionBase)
 
             ' Validate security
-            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureSqlManage, True)
+            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
 
             ' Update
             Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_RULES SET action_id = " & Value.Update & " WHERE [id] = " & Id.ToString, 60, "", Nothing)
@@ -769,7 +769,7 @@ Public Class MaintenanceRule
         Set(ByVal Value As MaintenanceRuleActionProperties)
 
             ' Validate security
-            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureSqlManage, True)
+            Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
 
             ' Update
             Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_RULES SET action_id = " & Value.Update & " WHERE [id] = " & Id.ToString, 60, "", Nothing)
@@ -917,13 +917,13 @@ Public Class MaintenanceRule
 #Region " DetachJob "
 
     ''' <summary>
-    ''' Attach and detach need the ConfigureJobs privilege, while repository writes need
-    ''' ConfigureSqlManage.
+    ''' Attach and detach need the MaintenanceController privilege, while repository writes need
+    ''' MaintenanceAdministrator.
     ''' </summary>
     Public Sub DetachJob(ByVal strDatabaseName As String)
 
         ' Validate security
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureJobs, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceController, True)
 
         ' Decide on job type
         Select Case Category
@@ -951,7 +951,7 @@ Public Class MaintenanceRule
     Public Sub AttachJob(ByVal strDatabaseName As String)
 
         ' Validate security
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureJobs, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceController, True)
 
         ' Make sure we do have the required license
         If Server.SQLManage.IsSQLManageServer = False Then
@@ -988,7 +988,7 @@ Public Class MaintenanceRule
     ''' to it directly.
     ''' </summary>
     Private Sub AttachPropertyRule(ByVal strDatabaseName As String)
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureJobs, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceController, True)
         With ActionProperties
             .ActionSQL(Server.Databases.Item(strDatabaseName))
         End With
@@ -1001,7 +1001,7 @@ Public Class MaintenanceRule
     Private Sub AttachParallelJob(ByVal strDatabaseName As String)
 
         ' Validate security
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureJobs, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceController, True)
 
         ' Detach sequential job (if exists)
         DetachSequentialJob(strDatabaseName)
@@ -1071,7 +1071,7 @@ Public Class MaintenanceRule
         Dim intSuccessStepId As Integer = 0
         Dim intFailStepId As Integer = 0
         ' The handler steps are created before the database step so their ids are known. Those ids
-        ' are then passed as GoToStepId targets when the database step is added or updated.
+        ' are then passed as GoToStep targets when the database step is added or updated.
         If Not SuccessCommand = "" Then
 
             ' Create/update on success step
@@ -1081,9 +1081,9 @@ Public Class MaintenanceRule
                     "[EZMENT_OnSuccess] " & Name, _
                     SuccessType, _
                     SuccessCommand, _
-                    SqlJobStep.OnStepActionEnum.QuitWithSuccess, _
+                    SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, _
                     0, _
-                    SqlJobStep.OnStepActionEnum.QuitWithSuccess, _
+                    SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, _
                     0, _
                     SuccessDatabase, _
                     "", _
@@ -1096,9 +1096,9 @@ Public Class MaintenanceRule
                     SuccessDatabase, _
                     SuccessCommand, _
                     0, _
-                    SqlJobStep.OnStepActionEnum.QuitWithSuccess, _
+                    SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, _
                     0, _
-                    SqlJobStep.OnStepActionEnum.QuitWithSuccess, _
+                    SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, _
                     0, _
                     0 _
                 )
@@ -1117,9 +1117,9 @@ Public Class MaintenanceRule
                     "[EZMENT_OnFail] " & Name, _
                     FailType, _
                     FailCommand, _
-                    SqlJobStep.OnStepActionEnum.QuitWithFailure, _
+                    SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, _
                     0, _
-                    SqlJobStep.OnStepActionEnum.QuitWithFailure, _
+                    SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, _
                     0, _
                     FailDatabase, _
                     "", _
@@ -1132,9 +1132,9 @@ Public Class MaintenanceRule
                     FailDatabase, _
                     FailCommand, _
                     0, _
-                    SqlJobStep.OnStepActionEnum.QuitWithFailure, _
+                    SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, _
                     0, _
-                    SqlJobStep.OnStepActionEnum.QuitWithFailure, _
+                    SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, _
                     0, _
                     0 _
                 )
@@ -1144,12 +1144,12 @@ Public Class MaintenanceRule
         End If
 
         ' Decide on action for check step
-        Dim OnSuccessAction As SqlJobStep.OnStepActionEnum = SqlJobStep.OnStepActionEnum.QuitWithSuccess
-        Dim OnFailAction As SqlJobStep.OnStepActionEnum = SqlJobStep.OnStepActionEnum.QuitWithFailure
-        ' GoToStepId is used only when a handler step exists. With id 0 the step quits with the
+        Dim OnSuccessAction As SqlJobStep.OnStepActionEnum = SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess
+        Dim OnFailAction As SqlJobStep.OnStepActionEnum = SqlJobStep.OnStepActionEnum.QuitJobReportingFailure
+        ' GoToStep is used only when a handler step exists. With id 0 the step quits with the
         ' plain success or failure result instead.
-        If intSuccessStepId > 0 Then OnSuccessAction = SqlJobStep.OnStepActionEnum.GoToStepId
-        If intFailStepId > 0 Then OnFailAction = SqlJobStep.OnStepActionEnum.GoToStepId
+        If intSuccessStepId > 0 Then OnSuccessAction = SqlJobStep.OnStepActionEnum.GoToStep
+        If intFailStepId > 0 Then OnFailAction = SqlJobStep.OnStepActionEnum.GoToStep
 
         ' Read backup step from job
         Dim objStep2DB As SqlJobStep = objJob.Steps.Step("[" & strDatabaseName & "] " & Name)
@@ -1285,7 +1285,7 @@ Public Class MaintenanceRule
     Private Sub DetachParallelJob(ByVal strDatabaseName As String)
 
         ' Validate security
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureJobs, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceController, True)
 
         ' Detach
         Dim strJobName As String = ""
@@ -1308,7 +1308,7 @@ Public Class MaintenanceRule
     Private Sub AttachSequentialJob(ByVal strDatabaseName As String)
 
         ' Validate security
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureJobs, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceController, True)
 
         ' Detach parallel job (if exists)
         DetachParallelJob(strDatabaseName)
@@ -1357,7 +1357,7 @@ Public Class MaintenanceRule
 
         ' Read backup step from job
         Dim objStep2DB As SqlJobStep = objJob.Steps.Step("[" & strDatabaseName & "] " & Name)
-        ' The database step gets NOP for both outcomes and no target ids. Routing to the handler
+        ' The database step gets GoToNextStep for both outcomes and no target ids. Routing to the handler
         ' steps is done only by the monitor step.
         If objStep2DB Is Nothing Then
 
@@ -1366,9 +1366,9 @@ Public Class MaintenanceRule
                 "[" & strDatabaseName & "] " & Name, _
                 SqlJobStep.StepSubSystemEnum.TSQL, _
                 strCommand, _
-                SqlJobStep.OnStepActionEnum.NOP, _
+                SqlJobStep.OnStepActionEnum.GoToNextStep, _
                 0, _
-                SqlJobStep.OnStepActionEnum.NOP, _
+                SqlJobStep.OnStepActionEnum.GoToNextStep, _
                 0, _
                 strDatabaseName, _
                 "", _
@@ -1384,9 +1384,9 @@ Public Class MaintenanceRule
                 strDatabaseName, _
                 strCommand, _
                 0, _
-                SqlJobStep.OnStepActionEnum.NOP, _
+                SqlJobStep.OnStepActionEnum.GoToNextStep, _
                 0, _
-                SqlJobStep.OnStepActionEnum.NOP, _
+                SqlJobStep.OnStepActionEnum.GoToNextStep, _
                 0, _
                 0 _
             )
@@ -1397,8 +1397,8 @@ Public Class MaintenanceRule
         Dim intSuccessStepId As Integer = 0
         Dim intFailStepId As Integer = 0
         ' The handler steps are shared by all databases in the job. When the command is empty, a
-        ' leftover step is deleted and the monitor falls back to QuitWithSuccess or
-        ' QuitWithFailure.
+        ' leftover step is deleted and the monitor falls back to QuitJobReportingSuccess or
+        ' QuitJobReportingFailure.
         Dim objStep As SqlJobStep = objJob.Steps.Step("[EZMENT_OnSuccess] " & Name)
         If Not SuccessCommand = "" Then
 
@@ -1408,9 +1408,9 @@ Public Class MaintenanceRule
                     "[EZMENT_OnSuccess] " & Name, _
                     SuccessType, _
                     SuccessCommand, _
-                    SqlJobStep.OnStepActionEnum.QuitWithSuccess, _
+                    SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, _
                     0, _
-                    SqlJobStep.OnStepActionEnum.QuitWithSuccess, _
+                    SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, _
                     0, _
                     SuccessDatabase, _
                     "", _
@@ -1423,9 +1423,9 @@ Public Class MaintenanceRule
                     SuccessDatabase, _
                     SuccessCommand, _
                     0, _
-                    SqlJobStep.OnStepActionEnum.QuitWithSuccess, _
+                    SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, _
                     0, _
-                    SqlJobStep.OnStepActionEnum.QuitWithSuccess, _
+                    SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, _
                     0, _
                     0 _
                 )
@@ -1445,9 +1445,9 @@ Public Class MaintenanceRule
                     "[EZMENT_OnFail] " & Name, _
                     FailType, _
                     FailCommand, _
-                    SqlJobStep.OnStepActionEnum.QuitWithFailure, _
+                    SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, _
                     0, _
-                    SqlJobStep.OnStepActionEnum.QuitWithFailure, _
+                    SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, _
                     0, _
                     FailDatabase, _
                     "", _
@@ -1460,9 +1460,9 @@ Public Class MaintenanceRule
                     FailDatabase, _
                     FailCommand, _
                     0, _
-                    SqlJobStep.OnStepActionEnum.QuitWithFailure, _
+                    SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, _
                     0, _
-                    SqlJobStep.OnStepActionEnum.QuitWithFailure, _
+                    SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, _
                     0, _
                     0 _
                 )
@@ -1477,10 +1477,10 @@ Public Class MaintenanceRule
         End If
 
         ' Decide on actions
-        Dim OnSuccessAction As SqlJobStep.OnStepActionEnum = SqlJobStep.OnStepActionEnum.QuitWithSuccess
-        Dim OnFailAction As SqlJobStep.OnStepActionEnum = SqlJobStep.OnStepActionEnum.QuitWithFailure
-        If intSuccessStepId > 0 Then OnSuccessAction = SqlJobStep.OnStepActionEnum.GoToStepId
-        If intFailStepId > 0 Then OnFailAction = SqlJobStep.OnStepActionEnum.GoToStepId
+        Dim OnSuccessAction As SqlJobStep.OnStepActionEnum = SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess
+        Dim OnFailAction As SqlJobStep.OnStepActionEnum = SqlJobStep.OnStepActionEnum.QuitJobReportingFailure
+        If intSuccessStepId > 0 Then OnSuccessAction = SqlJobStep.OnStepActionEnum.GoToStep
+        If intFailStepId > 0 Then OnFailAction = SqlJobStep.OnStepActionEnum.GoToStep
 
         ' Monitor step
         Dim objStepMonitor As SqlJobStep = objJob.Steps.Step("[EZMENT_MonitorStep] " & Name)
@@ -1578,7 +1578,7 @@ Public Class MaintenanceRule
     Private Sub DetachSequentialJob(ByVal strDatabaseName As String)
 
         ' Validate security
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureJobs, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceController, True)
 
         ' Get a reference
         Dim objJob As SqlJob = Nothing
@@ -1607,7 +1607,7 @@ Public Class MaintenanceRule
     Private Sub DetachSequentialJobAction(ByVal objJob As SqlJob, ByVal strDatabaseName As String)
 
         ' Validate security
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureJobs, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceController, True)
 
         ' Delete backup step
         If Not objJob Is Nothing Then
@@ -1649,7 +1649,7 @@ Public Class MaintenanceRule
     Public Sub Delete()
 
         ' Validate security
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureSqlManage, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
 
         ' Get script and execute
         Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("DELETE sqlmanage..ET_SCHEDULE WHERE [id] = " & ScheduleId.ToString, 60, "", Nothing)

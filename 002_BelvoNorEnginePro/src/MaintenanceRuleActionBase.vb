@@ -279,7 +279,7 @@ Public Class MaintenanceRuleActionBase
         Dim strTempSQL() As String
 
         ' Create Update string and save it
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.Admin, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
         ' Check activation of the client
         If (Not Server.SQLManage.IsSQLManageServer() AndAlso Not Server.SQLManage.Activation.Valid()) Then
             Throw New Exception("Activation error: " & Server.SQLManage.Activation.Message)

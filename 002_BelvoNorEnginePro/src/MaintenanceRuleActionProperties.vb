@@ -39,95 +39,95 @@ Public Class MaintenanceRuleActionProperties
     End Property
 
     ''' <summary>
-    ''' One "Label: Value" line ending in CRLF is written for each property that is not NotSet,
-    ''' in a fixed order. If every property is NotSet, the result is an empty string. Values
+    ''' One "Label: Value" line ending in CRLF is written for each property that is not UNKNOWN,
+    ''' in a fixed order. If every property is UNKNOWN, the result is an empty string. Values
     ''' come from the enum's ToString, so they are member names.
     ''' </summary>
     Public ReadOnly Property Description() As String
         Get
             Dim strDescription As String = ""
 
-            If Me.Properties.Status <> DatabasePropertiesBASE.StatusEnum.NotSet Then
+            If Me.Properties.Status <> DatabasePropertiesBASE.StatusEnum.UNKNOWN Then
                 strDescription &= "Status: " & Me.Properties.Status.ToString() & vbCrLf
             End If
 
-            If Me.Properties.Recovery <> DatabasePropertiesBASE.RecoveryModelEnum.NotSet Then
+            If Me.Properties.Recovery <> DatabasePropertiesBASE.RecoveryModelEnum.UNKNOWN Then
                 strDescription &= "Recovery: " & Me.Properties.Recovery.ToString() & vbCrLf
             End If
 
-            If Me.Properties.UserAccess <> DatabasePropertiesBASE.UserAccessEnum.NotSet Then
+            If Me.Properties.UserAccess <> DatabasePropertiesBASE.UserAccessEnum.UNKNOWN Then
                 strDescription &= "UserAccess: " & Me.Properties.UserAccess.ToString() & vbCrLf
             End If
 
-            If Me.Properties.Updateability <> DatabasePropertiesBASE.UpdateabilityEnum.NotSet Then
+            If Me.Properties.Updateability <> DatabasePropertiesBASE.UpdateabilityEnum.UNKNOWN Then
                 strDescription &= "Updateability: " & Me.Properties.Updateability.ToString() & vbCrLf
             End If
 
-            If Me.Properties.AutoClose <> DatabasePropertiesBASE.OnOffEnum.NotSet Then
+            If Me.Properties.AutoClose <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then
                 strDescription &= "AutoClose: " & Me.Properties.AutoClose.ToString() & vbCrLf
             End If
 
-            If Me.Properties.AutoCreateStatistics <> DatabasePropertiesBASE.OnOffEnum.NotSet Then
+            If Me.Properties.AutoCreateStatistics <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then
                 strDescription &= "AutoCreateStatistics: " & Me.Properties.AutoCreateStatistics.ToString() & vbCrLf
             End If
 
-            If Me.Properties.AutoShrink <> DatabasePropertiesBASE.OnOffEnum.NotSet Then
+            If Me.Properties.AutoShrink <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then
                 strDescription &= "AutoShrink: " & Me.Properties.AutoShrink.ToString() & vbCrLf
             End If
 
-            If Me.Properties.AutoUpdateStatistics <> DatabasePropertiesBASE.OnOffEnum.NotSet Then
+            If Me.Properties.AutoUpdateStatistics <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then
                 strDescription &= "AutoUpdateStatistics: " & Me.Properties.AutoUpdateStatistics.ToString() & vbCrLf
             End If
 
             ' The label differs from the property name, as do several below
             ' (CloseCursorOnCommit, AnsiNulls, AnsiPadding and others).
-            If Me.Properties.RecursiveTriggersEnabled <> DatabasePropertiesBASE.OnOffEnum.NotSet Then
+            If Me.Properties.RecursiveTriggersEnabled <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then
                 strDescription &= "RecursiveTriggers: " & Me.Properties.RecursiveTriggersEnabled.ToString() & vbCrLf
             End If
 
-            If Me.Properties.TornPageDetectionEnabled <> DatabasePropertiesBASE.OnOffEnum.NotSet Then
+            If Me.Properties.TornPageDetectionEnabled <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then
                 strDescription &= "TornPageDetection: " & Me.Properties.TornPageDetectionEnabled.ToString() & vbCrLf
             End If
 
-            If Me.Properties.CloseCursorsOnCommit <> DatabasePropertiesBASE.OnOffEnum.NotSet Then
+            If Me.Properties.CloseCursorsOnCommit <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then
                 strDescription &= "CloseCursorOnCommit: " & Me.Properties.CloseCursorsOnCommit.ToString() & vbCrLf
             End If
 
-            ' LocalCursorDefault uses CursorEnum, not OnOffEnum, so its values and its NotSet
+            ' LocalCursorDefault uses CursorEnum, not OnOffEnum, so its values and its UNKNOWN
             ' member come from that enum.
-            If Me.Properties.LocalCursorDefault <> DatabasePropertiesBASE.CursorEnum.NotSet Then
+            If Me.Properties.LocalCursorDefault <> DatabasePropertiesBASE.CursorEnum.UNKNOWN Then
                 strDescription &= "LocalCursorDefault: " & Me.Properties.LocalCursorDefault.ToString() & vbCrLf
             End If
 
-            If Me.Properties.AnsiNullDefault <> DatabasePropertiesBASE.OnOffEnum.NotSet Then
+            If Me.Properties.AnsiNullDefault <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then
                 strDescription &= "AnsiNullDefault: " & Me.Properties.AnsiNullDefault.ToString() & vbCrLf
             End If
 
-            If Me.Properties.AnsiNullsEnabled <> DatabasePropertiesBASE.OnOffEnum.NotSet Then
+            If Me.Properties.AnsiNullsEnabled <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then
                 strDescription &= "AnsiNulls: " & Me.Properties.AnsiNullsEnabled.ToString() & vbCrLf
             End If
 
-            If Me.Properties.AnsiPaddingEnabled <> DatabasePropertiesBASE.OnOffEnum.NotSet Then
+            If Me.Properties.AnsiPaddingEnabled <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then
                 strDescription &= "AnsiPadding: " & Me.Properties.AnsiPaddingEnabled.ToString() & vbCrLf
             End If
 
-            If Me.Properties.AnsiWarningsEnabled <> DatabasePropertiesBASE.OnOffEnum.NotSet Then
+            If Me.Properties.AnsiWarningsEnabled <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then
                 strDescription &= "AnsiWarnings: " & Me.Properties.AnsiWarningsEnabled.ToString() & vbCrLf
             End If
 
-            If Me.Properties.ArithmeticAbortEnabled <> DatabasePropertiesBASE.OnOffEnum.NotSet Then
+            If Me.Properties.ArithmeticAbortEnabled <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then
                 strDescription &= "ArithmeticAbort: " & Me.Properties.ArithmeticAbortEnabled.ToString() & vbCrLf
             End If
 
-            If Me.Properties.NullConcat <> DatabasePropertiesBASE.OnOffEnum.NotSet Then
+            If Me.Properties.NullConcat <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then
                 strDescription &= "NullConcat: " & Me.Properties.NullConcat.ToString() & vbCrLf
             End If
 
-            If Me.Properties.NumericRoundAbortEnabled <> DatabasePropertiesBASE.OnOffEnum.NotSet Then
+            If Me.Properties.NumericRoundAbortEnabled <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then
                 strDescription &= "NumericRoundAbort: " & Me.Properties.NumericRoundAbortEnabled.ToString() & vbCrLf
             End If
 
-            If Me.Properties.QuotedIdentifiersEnabled <> DatabasePropertiesBASE.OnOffEnum.NotSet Then
+            If Me.Properties.QuotedIdentifiersEnabled <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN Then
                 strDescription &= "QuotedIdentifiers: " & Me.Properties.QuotedIdentifiersEnabled.ToString() & vbCrLf
             End If
 
@@ -147,9 +147,9 @@ Public Class MaintenanceRuleActionProperties
                 ' These are the values used when no stored row is found: Online, Full,
                 ' MultiUser, ReadWrite, AutoClose Off, AutoCreateStatistics On, AutoShrink
                 ' Off, AutoUpdateStatistics On and TornPageDetection On. Everything else is
-                ' NotSet, so ActionSQL leaves those options alone on the target database. The
+                ' UNKNOWN, so ActionSQL leaves those options alone on the target database. The
                 ' arguments are positional and must follow the constructor's parameter order.
-                m_objProperties = New DatabaseProperties(DatabasePropertiesBASE.StatusEnum.Online, DatabasePropertiesBASE.RecoveryModelEnum.Full, DatabasePropertiesBASE.UserAccessEnum.MultiUser, DatabasePropertiesBASE.UpdateabilityEnum.ReadWrite, DatabasePropertiesBASE.OnOffEnum.Off, DatabasePropertiesBASE.OnOffEnum.On, DatabasePropertiesBASE.OnOffEnum.Off, DatabasePropertiesBASE.OnOffEnum.On, DatabasePropertiesBASE.OnOffEnum.NotSet, DatabasePropertiesBASE.OnOffEnum.On, DatabasePropertiesBASE.OnOffEnum.NotSet, DatabasePropertiesBASE.CursorEnum.NotSet, DatabasePropertiesBASE.OnOffEnum.NotSet, DatabasePropertiesBASE.OnOffEnum.NotSet, DatabasePropertiesBASE.OnOffEnum.NotSet, DatabasePropertiesBASE.OnOffEnum.NotSet, DatabasePropertiesBASE.OnOffEnum.NotSet, DatabasePropertiesBASE.OnOffEnum.NotSet, DatabasePropertiesBASE.OnOffEnum.NotSet, DatabasePropertiesBASE.OnOffEnum.NotSet)
+                m_objProperties = New DatabaseProperties(DatabasePropertiesBASE.StatusEnum.Online, DatabasePropertiesBASE.RecoveryModelEnum.Full, DatabasePropertiesBASE.UserAccessEnum.MULTI_USER, DatabasePropertiesBASE.UpdateabilityEnum.READ_WRITE, DatabasePropertiesBASE.OnOffEnum.Off, DatabasePropertiesBASE.OnOffEnum.On, DatabasePropertiesBASE.OnOffEnum.Off, DatabasePropertiesBASE.OnOffEnum.On, DatabasePropertiesBASE.OnOffEnum.UNKNOWN, DatabasePropertiesBASE.OnOffEnum.On, DatabasePropertiesBASE.OnOffEnum.UNKNOWN, DatabasePropertiesBASE.CursorEnum.UNKNOWN, DatabasePropertiesBASE.OnOffEnum.UNKNOWN, DatabasePropertiesBASE.OnOffEnum.UNKNOWN, DatabasePropertiesBASE.OnOffEnum.UNKNOWN, DatabasePropertiesBASE.OnOffEnum.UNKNOWN, DatabasePropertiesBASE.OnOffEnum.UNKNOWN, DatabasePropertiesBASE.OnOffEnum.UNKNOWN, DatabasePropertiesBASE.OnOffEnum.UNKNOWN, DatabasePropertiesBASE.OnOffEnum.UNKNOWN)
             End If
             Return m_objProperties
         End Get
@@ -191,10 +191,10 @@ Public Class MaintenanceRuleActionProperties
     ''' <summary>
     ''' All twenty properties are overwritten, so any argument the caller leaves out is reset to
     ''' its default rather than kept. For example, calling with only enuStatus sets AutoClose to
-    ''' On and AnsiNullDefault to NotSet, whatever was loaded. The result is saved at once
+    ''' On and AnsiNullDefault to UNKNOWN, whatever was loaded. The result is saved at once
     ''' through Update.
     ''' </summary>
-    Public Sub UpdateProperties(Optional ByVal enuStatus As DatabasePropertiesBASE.StatusEnum = DatabasePropertiesBASE.StatusEnum.Online, Optional ByVal enuRecovery As DatabasePropertiesBASE.RecoveryModelEnum = DatabasePropertiesBASE.RecoveryModelEnum.Full, Optional ByVal enuUserAccess As DatabasePropertiesBASE.UserAccessEnum = DatabasePropertiesBASE.UserAccessEnum.MultiUser, Optional ByVal enuUpdateability As DatabasePropertiesBASE.UpdateabilityEnum = DatabasePropertiesBASE.UpdateabilityEnum.ReadWrite, Optional ByVal enuAutoClose As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.On, Optional ByVal enuAutoCreateStatistics As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.On, Optional ByVal enuAutoShrink As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.Off, Optional ByVal enuAutoUpdateStatistics As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.On, Optional ByVal enuRecursiveTriggersEnabled As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.NotSet, Optional ByVal enuTornPageDetection As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.On, Optional ByVal enuCloseCursorsOnCommit As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.NotSet, Optional ByVal enuLocalCursorDefault As DatabasePropertiesBASE.CursorEnum = DatabasePropertiesBASE.CursorEnum.NotSet, Optional ByVal enuAnsiNullDefault As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.NotSet, Optional ByVal enuAnsiNullEnabled As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.NotSet, Optional ByVal enuAnsiPaddingEnabled As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.NotSet, Optional ByVal enuAnsiWarningsEnabled As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.NotSet, Optional ByVal enuArithmeticAbortEnabled As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.NotSet, Optional ByVal enuNullConcat As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.NotSet, Optional ByVal enuNumericRoundAbortEnabled As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.NotSet, Optional ByVal enuQuotedIdentifiersEnabled As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.NotSet)
+    Public Sub UpdateProperties(Optional ByVal enuStatus As DatabasePropertiesBASE.StatusEnum = DatabasePropertiesBASE.StatusEnum.Online, Optional ByVal enuRecovery As DatabasePropertiesBASE.RecoveryModelEnum = DatabasePropertiesBASE.RecoveryModelEnum.Full, Optional ByVal enuUserAccess As DatabasePropertiesBASE.UserAccessEnum = DatabasePropertiesBASE.UserAccessEnum.MULTI_USER, Optional ByVal enuUpdateability As DatabasePropertiesBASE.UpdateabilityEnum = DatabasePropertiesBASE.UpdateabilityEnum.READ_WRITE, Optional ByVal enuAutoClose As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.On, Optional ByVal enuAutoCreateStatistics As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.On, Optional ByVal enuAutoShrink As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.Off, Optional ByVal enuAutoUpdateStatistics As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.On, Optional ByVal enuRecursiveTriggersEnabled As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Optional ByVal enuTornPageDetection As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.On, Optional ByVal enuCloseCursorsOnCommit As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Optional ByVal enuLocalCursorDefault As DatabasePropertiesBASE.CursorEnum = DatabasePropertiesBASE.CursorEnum.UNKNOWN, Optional ByVal enuAnsiNullDefault As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Optional ByVal enuAnsiNullEnabled As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Optional ByVal enuAnsiPaddingEnabled As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Optional ByVal enuAnsiWarningsEnabled As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Optional ByVal enuArithmeticAbortEnabled As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Optional ByVal enuNullConcat As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Optional ByVal enuNumericRoundAbortEnabled As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.UNKNOWN, Optional ByVal enuQuotedIdentifiersEnabled As DatabasePropertiesBASE.OnOffEnum = DatabasePropertiesBASE.OnOffEnum.UNKNOWN)
         Me.Properties.Status = enuStatus
         Me.Properties.Recovery = enuRecovery
         Me.Properties.UserAccess = enuUserAccess
@@ -223,8 +223,8 @@ Public Class MaintenanceRuleActionProperties
     End Sub
 
     Public Function Update() As Integer
-        ' The ConfigureServer privilege is checked before any SQL is built or run.
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureServer, True)
+        ' The MaintenanceAdministrator privilege is checked before any SQL is built or run.
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
 
         Dim strSQL As String = ""
         ' An id of 0 marks an action that has not been saved yet. It is inserted here and
@@ -257,90 +257,90 @@ Public Class MaintenanceRuleActionProperties
     End Function
 
     ''' <summary>
-    ''' Only properties that are set (not NotSet) and that differ from the database's current
-    ''' value are assigned. NotSet means "leave as is". Equal values are skipped, so no
+    ''' Only properties that are set (not UNKNOWN) and that differ from the database's current
+    ''' value are assigned. UNKNOWN means "leave as is". Equal values are skipped, so no
     ''' assignment is made for them. The properties are handled in a fixed order, starting with
     ''' Status, Recovery, UserAccess and Updateability.
     ''' </summary>
     Public Sub ActionSQL(ByRef objDatabase As Database)
         ' And evaluates both comparisons even when the first is False.
-        If Me.Properties.Status <> DatabasePropertiesBASE.StatusEnum.NotSet And objDatabase.PropertiesForRule.Status <> Me.Properties.Status Then
+        If Me.Properties.Status <> DatabasePropertiesBASE.StatusEnum.UNKNOWN And objDatabase.PropertiesForRule.Status <> Me.Properties.Status Then
             objDatabase.PropertiesForRule.Status = Me.Properties.Status
         End If
 
-        If Me.Properties.Recovery <> DatabasePropertiesBASE.RecoveryModelEnum.NotSet And objDatabase.PropertiesForRule.Recovery <> Me.Properties.Recovery Then
+        If Me.Properties.Recovery <> DatabasePropertiesBASE.RecoveryModelEnum.UNKNOWN And objDatabase.PropertiesForRule.Recovery <> Me.Properties.Recovery Then
             objDatabase.PropertiesForRule.Recovery = Me.Properties.Recovery
         End If
 
-        If Me.Properties.UserAccess <> DatabasePropertiesBASE.UserAccessEnum.NotSet And objDatabase.PropertiesForRule.UserAccess <> Me.Properties.UserAccess Then
+        If Me.Properties.UserAccess <> DatabasePropertiesBASE.UserAccessEnum.UNKNOWN And objDatabase.PropertiesForRule.UserAccess <> Me.Properties.UserAccess Then
             objDatabase.PropertiesForRule.UserAccess = Me.Properties.UserAccess
         End If
 
-        If Me.Properties.Updateability <> DatabasePropertiesBASE.UpdateabilityEnum.NotSet And objDatabase.PropertiesForRule.Updateability <> Me.Properties.Updateability Then
+        If Me.Properties.Updateability <> DatabasePropertiesBASE.UpdateabilityEnum.UNKNOWN And objDatabase.PropertiesForRule.Updateability <> Me.Properties.Updateability Then
             objDatabase.PropertiesForRule.Updateability = Me.Properties.Updateability
         End If
 
-        If Me.Properties.AutoClose <> DatabasePropertiesBASE.OnOffEnum.NotSet And objDatabase.PropertiesForRule.AutoClose <> Me.Properties.AutoClose Then
+        If Me.Properties.AutoClose <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN And objDatabase.PropertiesForRule.AutoClose <> Me.Properties.AutoClose Then
             objDatabase.PropertiesForRule.AutoClose = Me.Properties.AutoClose
         End If
 
-        If Me.Properties.AutoCreateStatistics <> DatabasePropertiesBASE.OnOffEnum.NotSet And objDatabase.PropertiesForRule.AutoCreateStatistics <> Me.Properties.AutoCreateStatistics Then
+        If Me.Properties.AutoCreateStatistics <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN And objDatabase.PropertiesForRule.AutoCreateStatistics <> Me.Properties.AutoCreateStatistics Then
             objDatabase.PropertiesForRule.AutoCreateStatistics = Me.Properties.AutoCreateStatistics
         End If
 
-        If Me.Properties.AutoShrink <> DatabasePropertiesBASE.OnOffEnum.NotSet And objDatabase.PropertiesForRule.AutoShrink <> Me.Properties.AutoShrink Then
+        If Me.Properties.AutoShrink <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN And objDatabase.PropertiesForRule.AutoShrink <> Me.Properties.AutoShrink Then
             objDatabase.PropertiesForRule.AutoShrink = Me.Properties.AutoShrink
         End If
 
-        If Me.Properties.AutoUpdateStatistics <> DatabasePropertiesBASE.OnOffEnum.NotSet And objDatabase.PropertiesForRule.AutoUpdateStatistics <> Me.Properties.AutoUpdateStatistics Then
+        If Me.Properties.AutoUpdateStatistics <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN And objDatabase.PropertiesForRule.AutoUpdateStatistics <> Me.Properties.AutoUpdateStatistics Then
             objDatabase.PropertiesForRule.AutoUpdateStatistics = Me.Properties.AutoUpdateStatistics
         End If
 
-        If Me.Properties.RecursiveTriggersEnabled <> DatabasePropertiesBASE.OnOffEnum.NotSet And objDatabase.PropertiesForRule.RecursiveTriggersEnabled <> Me.Properties.RecursiveTriggersEnabled Then
+        If Me.Properties.RecursiveTriggersEnabled <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN And objDatabase.PropertiesForRule.RecursiveTriggersEnabled <> Me.Properties.RecursiveTriggersEnabled Then
             objDatabase.PropertiesForRule.RecursiveTriggersEnabled = Me.Properties.RecursiveTriggersEnabled
         End If
 
-        If Me.Properties.TornPageDetectionEnabled <> DatabasePropertiesBASE.OnOffEnum.NotSet And objDatabase.PropertiesForRule.TornPageDetectionEnabled <> Me.Properties.TornPageDetectionEnabled Then
+        If Me.Properties.TornPageDetectionEnabled <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN And objDatabase.PropertiesForRule.TornPageDetectionEnabled <> Me.Properties.TornPageDetectionEnabled Then
             objDatabase.PropertiesForRule.TornPageDetectionEnabled = Me.Properties.TornPageDetectionEnabled
         End If
 
-        If Me.Properties.CloseCursorsOnCommit <> DatabasePropertiesBASE.OnOffEnum.NotSet And objDatabase.PropertiesForRule.CloseCursorsOnCommit <> Me.Properties.CloseCursorsOnCommit Then
+        If Me.Properties.CloseCursorsOnCommit <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN And objDatabase.PropertiesForRule.CloseCursorsOnCommit <> Me.Properties.CloseCursorsOnCommit Then
             objDatabase.PropertiesForRule.CloseCursorsOnCommit = Me.Properties.CloseCursorsOnCommit
         End If
 
-        If Me.Properties.LocalCursorDefault <> DatabasePropertiesBASE.CursorEnum.NotSet And objDatabase.PropertiesForRule.LocalCursorDefault <> Me.Properties.LocalCursorDefault Then
+        If Me.Properties.LocalCursorDefault <> DatabasePropertiesBASE.CursorEnum.UNKNOWN And objDatabase.PropertiesForRule.LocalCursorDefault <> Me.Properties.LocalCursorDefault Then
             objDatabase.PropertiesForRule.LocalCursorDefault = Me.Properties.LocalCursorDefault
         End If
 
-        If Me.Properties.AnsiNullDefault <> DatabasePropertiesBASE.OnOffEnum.NotSet And objDatabase.PropertiesForRule.AnsiNullDefault <> Me.Properties.AnsiNullDefault Then
+        If Me.Properties.AnsiNullDefault <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN And objDatabase.PropertiesForRule.AnsiNullDefault <> Me.Properties.AnsiNullDefault Then
             objDatabase.PropertiesForRule.AnsiNullDefault = Me.Properties.AnsiNullDefault
         End If
 
-        If Me.Properties.AnsiNullsEnabled <> DatabasePropertiesBASE.OnOffEnum.NotSet And objDatabase.PropertiesForRule.AnsiNullsEnabled <> Me.Properties.AnsiNullsEnabled Then
+        If Me.Properties.AnsiNullsEnabled <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN And objDatabase.PropertiesForRule.AnsiNullsEnabled <> Me.Properties.AnsiNullsEnabled Then
             objDatabase.PropertiesForRule.AnsiNullsEnabled = Me.Properties.AnsiNullsEnabled
         End If
 
-        If Me.Properties.AnsiPaddingEnabled <> DatabasePropertiesBASE.OnOffEnum.NotSet And objDatabase.PropertiesForRule.AnsiPaddingEnabled <> Me.Properties.AnsiPaddingEnabled Then
+        If Me.Properties.AnsiPaddingEnabled <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN And objDatabase.PropertiesForRule.AnsiPaddingEnabled <> Me.Properties.AnsiPaddingEnabled Then
             objDatabase.PropertiesForRule.AnsiPaddingEnabled = Me.Properties.AnsiPaddingEnabled
         End If
 
-        If Me.Properties.AnsiWarningsEnabled <> DatabasePropertiesBASE.OnOffEnum.NotSet And objDatabase.PropertiesForRule.AnsiWarningsEnabled <> Me.Properties.AnsiWarningsEnabled Then
+        If Me.Properties.AnsiWarningsEnabled <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN And objDatabase.PropertiesForRule.AnsiWarningsEnabled <> Me.Properties.AnsiWarningsEnabled Then
             objDatabase.PropertiesForRule.AnsiWarningsEnabled = Me.Properties.AnsiWarningsEnabled
         End If
 
-        If Me.Properties.ArithmeticAbortEnabled <> DatabasePropertiesBASE.OnOffEnum.NotSet And objDatabase.PropertiesForRule.ArithmeticAbortEnabled <> Me.Properties.ArithmeticAbortEnabled Then
+        If Me.Properties.ArithmeticAbortEnabled <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN And objDatabase.PropertiesForRule.ArithmeticAbortEnabled <> Me.Properties.ArithmeticAbortEnabled Then
             objDatabase.PropertiesForRule.ArithmeticAbortEnabled = Me.Properties.ArithmeticAbortEnabled
         End If
 
-        If Me.Properties.NullConcat <> DatabasePropertiesBASE.OnOffEnum.NotSet And objDatabase.PropertiesForRule.NullConcat <> Me.Properties.NullConcat Then
+        If Me.Properties.NullConcat <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN And objDatabase.PropertiesForRule.NullConcat <> Me.Properties.NullConcat Then
             objDatabase.PropertiesForRule.NullConcat = Me.Properties.NullConcat
         End If
 
-        If Me.Properties.NumericRoundAbortEnabled <> DatabasePropertiesBASE.OnOffEnum.NotSet And objDatabase.PropertiesForRule.NumericRoundAbortEnabled <> Me.Properties.NumericRoundAbortEnabled Then
+        If Me.Properties.NumericRoundAbortEnabled <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN And objDatabase.PropertiesForRule.NumericRoundAbortEnabled <> Me.Properties.NumericRoundAbortEnabled Then
             objDatabase.PropertiesForRule.NumericRoundAbortEnabled = Me.Properties.NumericRoundAbortEnabled
         End If
 
-        If Me.Properties.QuotedIdentifiersEnabled <> DatabasePropertiesBASE.OnOffEnum.NotSet And objDatabase.PropertiesForRule.QuotedIdentifiersEnabled <> Me.Properties.QuotedIdentifiersEnabled Then
+        If Me.Properties.QuotedIdentifiersEnabled <> DatabasePropertiesBASE.OnOffEnum.UNKNOWN And objDatabase.PropertiesForRule.QuotedIdentifiersEnabled <> Me.Properties.QuotedIdentifiersEnabled Then
             objDatabase.PropertiesForRule.QuotedIdentifiersEnabled = Me.Properties.QuotedIdentifiersEnabled
         End If
     End Sub

@@ -97,7 +97,7 @@ Public Class MaintenanceRuleCollection
     End Sub
 
     Private Sub Add(ByVal intRuleId As Integer, ByVal strRuleName As String, ByVal enuRuleCategory As MaintenanceRule.RuleCategoryEnum, ByVal strRuleSuffix As String, ByVal intScheduleId As Integer, ByVal intActionId As Integer, ByVal strRuleDescription As String)
-        List.Add(New MaintenanceRule(Server, intRuleId, strRuleName, enuRuleCategory, strRuleSuffix, intScheduleId, intActionId, strRuleDescription))
+        List.Add(New MaintenanceRule(Server, intRuleId, strRuleName, enuRuleCategory, strRuleSuffix, intScheduleId, intActionId, strRuleDescription, "", -1, "", "", -1, "", False))
     End Sub
 
     Private Sub Add(ByVal intRuleId As Integer, ByVal strRuleName As String, ByVal enuRuleCategory As MaintenanceRule.RuleCategoryEnum, ByVal strRuleSuffix As String, ByVal intScheduleId As Integer, ByVal intActionId As Integer, ByVal strRuleDescription As String, ByVal strSuccessCommand As String, ByVal enuSuccessType As SqlJobStep.StepSubSystemEnum, ByVal strSuccessDatabase As String, ByVal strFailCommand As String, ByVal enuFailType As SqlJobStep.StepSubSystemEnum, ByVal strFailDatabase As String, ByVal bolSequentialRule As Boolean)

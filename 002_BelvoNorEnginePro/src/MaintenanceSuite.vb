@@ -49,11 +49,11 @@ Public Class MaintenanceSuite
 #Region " Functions "
 
     ''' <summary>
-    ''' Requires the SrvRuleSuite_DEL privilege, then deletes every row with this suite name.
+    ''' Requires the MaintenanceAdministrator privilege, then deletes every row with this suite name.
     ''' Collections that already hold this object keep it.
     ''' </summary>
     Public Sub Delete()
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.SrvRuleSuite_DEL, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
         Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("DELETE sqlmanage..ET_RULES_SUITE WHERE [suite_name] = N'" & Replace(Name, "'", "''") & "'")
     End Sub
 

@@ -9,6 +9,11 @@ Imports BelvoNor.Engine.Base
 Public Class SQLManageSettings
         Inherits SQLManageSettingsBASE
 
+    Private m_objDefaultRuleCollection As DefaultRuleCollection
+
+    Public Sub New(ByRef objServer As SQLServerBASE)
+        MyBase.New(objServer)
+    End Sub
 
 #Region " properties "
 
@@ -80,7 +85,7 @@ Public Class SQLManageSettings
 
 #Region " private "
 
-    Public ReadOnly Property Tables() As TableCollection
+    Public Shadows ReadOnly Property Tables() As TableCollection
         Get
 
             ' The collection is built on the first read only. Every later read returns the same
@@ -98,7 +103,7 @@ Public Class SQLManageSettings
         End Get
     End Property
 
-    Public ReadOnly Property SP() As StoredProcedureCollection
+    Public Shadows ReadOnly Property SP() As StoredProcedureCollection
         Get
 
             ' The collection is filled once per instance, on the first read. For the repository

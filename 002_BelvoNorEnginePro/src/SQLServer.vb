@@ -63,7 +63,7 @@ Partial Public Class SQLServer
 
     Public Overrides Sub SetServerGroupName(ByVal strNewServerGroupName As String)
         If Not SQLManage.IsSQLManageServer Then
-            ValidateSecurity(PrivilegesBASE.PrivilegesEnum.CREATE_EDIT_DELETE_SERVER, True)
+            ValidateSecurity(PrivilegesBASE.PrivilegesEnum.GlobalSettingsManagement, True)
             'implement code for storing the group name in the repository only if necessary
             ServerCollection.SqlManageServer.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_SERVERS SET server_group_name = N'" & Trim(strNewServerGroupName).Replace("'", "''") & "' WHERE server_name = N'" & Replace(Me.Name, "'", "''") & "'")
         End If
@@ -77,8 +77,8 @@ Partial Public Class SQLServer
         Get
             Try
                 Dim strSql As String = ""
-                Dim enuServerSeverity As CurrentStatusEnum = CurrentStatusEnum.KO
-                Dim enuDatabaseSeverity As CurrentStatusEnum = CurrentStatusEnum.KO
+                Dim enuServerSeverity As CurrentStatusEnum = CurrentStatusEnum.[Error]
+                Dim enuDatabaseSeverity As CurrentStatusEnum = CurrentStatusEnum.[Error]
                 strSql = "SELECT " & vbNewLine _
                        & "(SELECT TOP 1 ISNULL([severity], 0) FROM sqlmanage..ET_ALERTS WHERE current_status = 1 AND applies_to = 0 ORDER BY severity DESC) AS [server_severity], " & vbNewLine _
                        & "(SELECT TOP 1 ISNULL([severity], 0) FROM sqlmanage..ET_ALERTS WHERE current_status = 1 AND applies_to = 1 ORDER BY severity DESC) AS [database_severity]"
@@ -88,18 +88,18 @@ Partial Public Class SQLServer
                     Exit For
                 Next
                 Select Case enuServerSeverity
-                    Case CurrentStatusEnum.WARN, CurrentStatusEnum.CRITICAL, CurrentStatusEnum.KO
+                    Case CurrentStatusEnum.Warning, CurrentStatusEnum.[Error], CurrentStatusEnum.[Error]
                         Return enuServerSeverity
                     Case Else
                         Select Case enuDatabaseSeverity
-                            Case CurrentStatusEnum.WARN, CurrentStatusEnum.CRITICAL
-                                Return CurrentStatusEnum.WARN
+                            Case CurrentStatusEnum.Warning, CurrentStatusEnum.[Error]
+                                Return CurrentStatusEnum.Warning
                             Case Else
                                 Return CurrentStatusEnum.OK
                         End Select
                 End Select
             Catch ex As Exception
-                Return CurrentStatusEnum.KO
+                Return CurrentStatusEnum.[Error]
             End Try
         End Get
     End Property
@@ -188,7 +188,7 @@ Partial Public Class SQLServer
     'Method 
     Public Overloads Sub DismissAlert(ByVal intAlertId As Integer)
         '--- raise an exception if the user did not log in
-        ValidateSecurity(PrivilegesBASE.PrivilegesEnum.WRITE_ALERTS, True)
+        ValidateSecurity(PrivilegesBASE.PrivilegesEnum.NotificationController, True)
         Query.ExecuteNonQuery("SET NOCOUNT ON UPDATE sqlmanage..ET_ALERTS SET current_status = 2, end_date = GETDATE() WHERE [id] = " & intAlertId)
     End Sub
 #End Region
@@ -361,7 +361,7 @@ Partial Public Class SQLServer
     'Method 
     Public Sub RemoveAllDatabasesAlerts()
         '--- raise an exception if the user did not log in
-        ValidateSecurity(PrivilegesBASE.PrivilegesEnum.WRITE_ALERTS, True)
+        ValidateSecurity(PrivilegesBASE.PrivilegesEnum.NotificationController, True)
         Query.ExecuteNonQuery("SET NOCOUNT ON " & vbNewLine & _
                               "DELETE sqlmanage..ET_ALERTS_CFG WHERE applies_to = 1")
     End Sub
@@ -374,7 +374,7 @@ Partial Public Class SQLServer
     'Method 
     Public Overloads Sub RemoveAllServerAlerts()
         '--- raise an exception if the user did not log in
-        ValidateSecurity(PrivilegesBASE.PrivilegesEnum.WRITE_ALERTS, True)
+        ValidateSecurity(PrivilegesBASE.PrivilegesEnum.NotificationController, True)
         Query.ExecuteNonQuery("SET NOCOUNT ON " & vbNewLine & _
                               "DELETE sqlmanage..ET_ALERTS_CFG WHERE applies_to = 0")
     End Sub
@@ -385,7 +385,7 @@ Partial Public Class SQLServer
     Public Overrides Sub DeleteBackupHistory(ByVal intMediaSetId As Integer)
         If Not SQLManage.Activation.Valid Then Throw New Exception("Activation error: " & SQLManage.Activation.Message)
         '--- raise an exception if the user did not log in
-        ValidateSecurity(PrivilegesBASE.PrivilegesEnum.WRITE_BACKUPS, True)
+        ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DatabaseAdministrator, True)
         MyBase.DeleteBackupHistory(intMediaSetId)
     End Sub
 
@@ -475,16 +475,16 @@ Partial Public Class SQLServer
         If Not Agent.IsJobExists("EZMENT_AlertManagerActions") Then
             Agent.SqlJobs.AddJobSecure("EZMENT_AlertManagerActions", True, "AlneTro SQL. Alert manager actions, this is a non scheduled job dedicated to execute actions requested by alerts.", "AlneTro SQL - Monitoring", "", 1)
             objJob = Agent.SqlJobs.Job("EZMENT_AlertManagerActions")
-            objJob.Steps.AddStepSecure("EZMENT_AlertManagerActions_Step", SqlJobStep.StepSubSystemEnum.TSQL, strSql, SqlJobStep.OnStepActionEnum.QUIT_WITH_SUCCESS, 0, SqlJobStep.OnStepActionEnum.QUIT_WITH_FAILURE, 0, "sqlmanage", "", 3, 10, 0)
+            objJob.Steps.AddStepSecure("EZMENT_AlertManagerActions_Step", SqlJobStep.StepSubSystemEnum.TSQL, strSql, SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, 0, SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, 0, "sqlmanage", "", 3, 10, 0)
         Else
             'Update it if it exists
             objJob = Agent.SqlJobs.Job("EZMENT_AlertManagerActions")
             If objJob.Steps.Step("EZMENT_AlertManagerActions_Step") Is Nothing Then
-                objJob.Steps.AddStepSecure("EZMENT_AlertManagerActions_Step", SqlJobStep.StepSubSystemEnum.TSQL, strSql, SqlJobStep.OnStepActionEnum.QUIT_WITH_SUCCESS, 0, SqlJobStep.OnStepActionEnum.QUIT_WITH_FAILURE, 0, "sqlmanage", "", 3, 10, 0)
+                objJob.Steps.AddStepSecure("EZMENT_AlertManagerActions_Step", SqlJobStep.StepSubSystemEnum.TSQL, strSql, SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, 0, SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, 0, "sqlmanage", "", 3, 10, 0)
             Else
                 If Not objJob.Steps.Step("EZMENT_AlertManagerActions_Step").Command.Contains("EXEC sqlmanage..EZMPS_EXECUTE_ALERT_ACTIONS") Or objJob.Steps.Step("EZMENT_AlertManagerActions_Step").SubSystem <> SqlJobStep.StepSubSystemEnum.TSQL Or objJob.Steps.Step("EZMENT_AlertManagerActions_Step").DatabaseName <> "sqlmanage" Then
                     'Update only if it needs modification
-                    objJob.Steps.Step("EZMENT_AlertManagerActions_Step").UpdateJobStepSecure("EZMENT_AlertManagerActions_Step", SqlJobStep.StepSubSystemEnum.TSQL, "sqlmanage", strSql, 0, SqlJobStep.OnStepActionEnum.QUIT_WITH_SUCCESS, 0, SqlJobStep.OnStepActionEnum.QUIT_WITH_FAILURE, 3, 10)
+                    objJob.Steps.Step("EZMENT_AlertManagerActions_Step").UpdateJobStepSecure("EZMENT_AlertManagerActions_Step", SqlJobStep.StepSubSystemEnum.TSQL, "sqlmanage", strSql, 0, SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, 0, SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, 3, 10)
                 End If
             End If
         End If
@@ -502,7 +502,7 @@ Partial Public Class SQLServer
         If Not Agent.IsJobExists("EZMENT_AlertManager") Then
             Agent.SqlJobs.AddJobSecure("EZMENT_AlertManager", True, "AlneTro SQL. Alert manager, this is a non scheduled job dedicated to loop while checking for active alerts.", "AlneTro SQL - Monitoring", "", 1)
             objJob = Agent.SqlJobs.Job("EZMENT_AlertManager")
-            objJob.Steps.AddStepSecure("EZMENT_AlertManager_Step", SqlJobStep.StepSubSystemEnum.TSQL, strSql, SqlJobStep.OnStepActionEnum.QUIT_WITH_SUCCESS, 0, SqlJobStep.OnStepActionEnum.QUIT_WITH_FAILURE, 0, "sqlmanage", "", 3, 10, 0)
+            objJob.Steps.AddStepSecure("EZMENT_AlertManager_Step", SqlJobStep.StepSubSystemEnum.TSQL, strSql, SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, 0, SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, 0, "sqlmanage", "", 3, 10, 0)
             'We add a schedule for starting the job upon SQL Agent start
             objJob.Schedules.AddScheduleSecure("EZMENT_AlertManager_SCHED", True, 64, 0, 0, 0, 0, 0, TranslateDateToInteger(Now()), 99991231, 0, 235959)
             bolDone = True
@@ -510,12 +510,12 @@ Partial Public Class SQLServer
             'Update it if it exists
             objJob = Agent.SqlJobs.Job("EZMENT_AlertManager")
             If objJob.Steps.Step("EZMENT_AlertManager_Step") Is Nothing Then
-                objJob.Steps.AddStepSecure("EZMENT_AlertManager_Step", SqlJobStep.StepSubSystemEnum.TSQL, strSql, SqlJobStep.OnStepActionEnum.QUIT_WITH_SUCCESS, 0, SqlJobStep.OnStepActionEnum.QUIT_WITH_FAILURE, 0, "sqlmanage", "", 3, 10, 0)
+                objJob.Steps.AddStepSecure("EZMENT_AlertManager_Step", SqlJobStep.StepSubSystemEnum.TSQL, strSql, SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, 0, SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, 0, "sqlmanage", "", 3, 10, 0)
                 bolDone = True
             Else
                 If Not objJob.Steps.Step("EZMENT_AlertManager_Step").Command.Contains("EXEC sqlmanage..EZMPS_MONITOR_ALL_ALERTS") Or objJob.Steps.Step("EZMENT_AlertManager_Step").SubSystem <> SqlJobStep.StepSubSystemEnum.TSQL Or objJob.Steps.Step("EZMENT_AlertManager_Step").DatabaseName <> "sqlmanage" Then
                     'Update only if it needs modification
-                    objJob.Steps.Step("EZMENT_AlertManager_Step").UpdateJobStepSecure("EZMENT_AlertManager_Step", SqlJobStep.StepSubSystemEnum.TSQL, "sqlmanage", strSql, 0, SqlJobStep.OnStepActionEnum.QUIT_WITH_SUCCESS, 0, SqlJobStep.OnStepActionEnum.QUIT_WITH_FAILURE, 3, 10)
+                    objJob.Steps.Step("EZMENT_AlertManager_Step").UpdateJobStepSecure("EZMENT_AlertManager_Step", SqlJobStep.StepSubSystemEnum.TSQL, "sqlmanage", strSql, 0, SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, 0, SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, 3, 10)
                     bolDone = True
                 End If
             End If
@@ -738,7 +738,7 @@ Partial Public Class SQLServer
     'Method 
     Public Overrides Sub RecreateSQLManageSPs()
         'validate security 
-        ValidateSecurity(PrivilegesBASE.PrivilegesEnum.CREATE_EDIT_DELETE_DATABASE, True)
+        ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
         'Drop and recreate all stored procedures 
         For Each objSP As StoredProcedure In SQLManage.Settings.SP
             If objSP.Exists Then
@@ -848,7 +848,7 @@ Partial Public Class SQLServer
 
 #Region " Server Summary "
     'Property 
-    Public ReadOnly Property ServerSummary() As SQLServerSummary
+    Public Shadows ReadOnly Property ServerSummary() As SQLServerSummary
         Get
             Return New SQLServerSummary(Me)
         End Get
@@ -898,8 +898,8 @@ Partial Public Class SQLServer
     Public Sub CreateNewDatabase(ByVal strNewDatabaseName As String, _
                                  ByVal strDataFilesLocation As String, _
                                  ByVal strLogFilesLocation As String)
-        ValidateSecurity(PrivilegesBASE.PrivilegesEnum.CREATE_EDIT_DELETE_DATABASE, True)
-        If Databases()(strNewDatabaseName) Then Throw New Exception("Database '" & strNewDatabaseName & "' already exists on the server")
+        ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
+        If Databases().ContainsKey(strNewDatabaseName) Then Throw New Exception("Database '" & strNewDatabaseName & "' already exists on the server")
         'verify directory
         Extended.VerifyDirectory(strDataFilesLocation)
         Extended.VerifyDirectory(strLogFilesLocation)
@@ -917,8 +917,8 @@ Partial Public Class SQLServer
     'Method 
     Public Sub AttachDatabase(ByVal strAttachedDatabaseName As String, _
                               ByVal strDataFileName As String)
-        ValidateSecurity(PrivilegesBASE.PrivilegesEnum.CREATE_EDIT_DELETE_DATABASE, True)
-        If Databases()(strAttachedDatabaseName) Then Throw New Exception("Database '" & strAttachedDatabaseName & "' already exists on the server")
+        ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
+        If Databases().ContainsKey(strAttachedDatabaseName) Then Throw New Exception("Database '" & strAttachedDatabaseName & "' already exists on the server")
         Dim strSql As String = ""
         strSql = "EXEC master..sp_attach_single_file_db @dbname = N'" & Replace(strAttachedDatabaseName, "'", "''") & "', @physname = N'" & Replace(strDataFileName, "'", "''") & "'"
         Query.ExecuteNonQuery(strSql, 300)
@@ -926,7 +926,7 @@ Partial Public Class SQLServer
 
     'Method 
     Public Sub AttachDatabase(ByVal strDatabaseName As String, ByVal colDatabaseFiles As Collection)
-        If Databases()(strDatabaseName) Then Throw New Exception("Database '" & strDatabaseName & "' already exists on the server")
+        If Databases().ContainsKey(strDatabaseName) Then Throw New Exception("Database '" & strDatabaseName & "' already exists on the server")
         Dim strSql As String = ""
         strSql = "EXEC master..sp_attach_db N'" & Replace(Trim(strDatabaseName), "'", "''") & "'"
         For Each strPath As String In colDatabaseFiles
@@ -947,8 +947,8 @@ Partial Public Class SQLServer
                                 Optional ByVal strDataFileGrowth As String = "", _
                                 Optional ByVal strLogFileGrowth As String = "", _
                                 Optional ByVal strCollation As String = "")
-        ValidateSecurity(PrivilegesBASE.PrivilegesEnum.CREATE_EDIT_DELETE_DATABASE, True)
-        If Databases()(strNewDatabaseName) Then Throw New Exception("Database " & strNewDatabaseName & " already exist on the server")
+        ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
+        If Databases().ContainsKey(strNewDatabaseName) Then Throw New Exception("Database " & strNewDatabaseName & " already exist on the server")
         'verify directory
         Extended.VerifyDirectory(strDataLocation)
         Extended.VerifyDirectory(strLogLocation)
@@ -1106,7 +1106,7 @@ Partial Public Class SQLServer
     Public ReadOnly Property AttachedNotificationRuleName() As String
         Get
             For Each objRule As AlertCfgRule In ServerCollection.SqlManageServer.SQLManage.AlertCfgManager.AlertRules(CustomAlertDefinition.AlertAppliesToEnum.SERVER).Values
-                If objRule.AttachedServers.Item(Me.Name.ToUpper) Then Return objRule.Name
+                If objRule.AttachedServers.ContainsKey(Me.Name.ToUpper) Then Return objRule.Name
             Next
             Return ""
         End Get

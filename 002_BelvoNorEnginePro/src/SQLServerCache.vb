@@ -42,7 +42,7 @@ Public Class SQLServerCache
         Catch ex As Exception
             ' Any failure marks the server OFFLINE. Values read by earlier steps stay updated
             ' and the rest keep their previous values.
-            m_enuCurrentStatus = SQLServerBASE.CurrentStatusEnum.OFFLINE
+            m_enuCurrentStatus = SQLServerBASE.CurrentStatusEnum.Disconnected
         Finally
             ' Cleared even after an error, so the next call can refresh again.
             m_bolUpdating = False

@@ -9,6 +9,10 @@ Public Class SQLServerSummary : Inherits SQLServerSummaryBASE
     Private m_strActivationStatus As String
     Private m_strServerRemarks As String
 
+    Public Sub New(ByRef objServer As SQLServerBASE)
+        MyBase.New(objServer)
+    End Sub
+
     Protected Overloads ReadOnly Property Server() As SQLServer
         Get
             Return DirectCast(MyBase.Server, SQLServer)

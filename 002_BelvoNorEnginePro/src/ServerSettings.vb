@@ -181,7 +181,7 @@ Public Class ServerSettings
       ByVal intBackupCompressionLevel As Integer, _
       ByVal bolInheritDefaults As Boolean)
       '----------------------------
-      Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerSettings, True)
+      Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
       '----------------------------
       Dim strStatement As String = "" & _
          "DELETE sqlmanage.." & Me.BaseTable & " " & vbCrLf & _
@@ -208,7 +208,7 @@ Public Class ServerSettings
    '----------------------------
    Public Sub Delete()
       '----------------------------
-      Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerSettings, True)
+      Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
       '----------------------------
       Me.Server.Query.ExecuteNonQuery("DELETE sqlmanage.." & Me.BaseTable, 60, "", Nothing)
       '----------------------------

@@ -59,7 +59,7 @@ Public Class SmtpGroupSettings
    '----------------------------
    Public Sub Delete()
       '----------------------------
-      Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerSettings, True)
+      Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
       '----------------------------
       Me.Server.Query.ExecuteNonQuery("DELETE sqlmanage.." & Me.BaseTable & " WHERE recipient_group = N'" & Me.Name.Replace("'", "''") & "'", 60, "", Nothing)
       '----------------------------

@@ -74,7 +74,7 @@ Public Class SmtpRecipientSettings
    '----------------------------
    Public Sub Delete()
       '----------------------------
-      Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerSettings, True)
+      Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
       ' Delete checks the privilege before deleting; DeleteSecure by itself runs no check.
       Me.DeleteSecure()
       '----------------------------

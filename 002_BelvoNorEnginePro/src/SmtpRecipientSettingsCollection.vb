@@ -81,7 +81,7 @@ Public Class SmtpRecipientSettingsCollection
       ByVal strRecipientAddress As String, _
       ByVal strRecipientGroup As String)
       '----------------------------
-      Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerSettings, True)
+      Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
       '----------------------------
       Me.SetRecipientSecure(strRecipientName, strRecipientAddress, strRecipientGroup)
       '----------------------------

@@ -131,7 +131,7 @@ Public Class SmtpSettings
       ByVal strFromAddress As String, _
       ByVal bolInheritDefaults As Boolean)
       '----------------------------
-      Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerSettings, True)
+      Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
       Me.SetValuesSecure(strServerName, strUserName, strPassword, strFromAddress, bolInheritDefaults)
       '----------------------------
    End Sub
@@ -181,7 +181,7 @@ Public Class SmtpSettings
    '----------------------------
    Public Sub ClearValues()
       '----------------------------
-      Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerSettings, True)
+      Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
       ' Removes every row of the table, not only the settings this instance loaded.
       Me.Server.Query.ExecuteNonQuery("DELETE sqlmanage..[" & Me.BaseTable & "]", 60, "", Nothing)
       '----------------------------

@@ -1,6 +1,10 @@
 Public Class StoredProcedure
     Inherits BelvoNor.Engine.Base.StoredProcedureBASE
 
+    Public Sub New(ByRef objServer As BelvoNor.Engine.Base.SQLServerBASE, ByVal strSpName As String, ByVal strSpResource As String, ByVal intRequiredVersion As Integer)
+        MyBase.New(objServer, strSpName, strSpResource, intRequiredVersion)
+    End Sub
+
 #Region " Properties "
 
     Protected Shadows ReadOnly Property Server() As SQLServer

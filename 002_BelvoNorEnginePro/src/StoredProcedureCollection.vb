@@ -1,5 +1,9 @@
 Public Class StoredProcedureCollection : Inherits BelvoNor.Engine.Base.StoredProcedureCollectionBASE
 
+    Public Sub New(ByRef objServer As BelvoNor.Engine.Base.SQLServerBASE)
+        MyBase.New(objServer)
+    End Sub
+
     Protected Overloads ReadOnly Property Server() As BelvoNor.Engine.Pro.SQLServer
         Get
             Return DirectCast(MyBase.Server, SQLServer)

@@ -1,6 +1,10 @@
 Public Class Table
     Inherits BelvoNor.Engine.Base.TableBASE
 
+    Public Sub New(ByRef objServer As BelvoNor.Engine.Base.SQLServerBASE, ByVal strDatabaseName As String, ByVal strTableName As String, ByVal intRequiredVersion As Integer, ByVal bolIsUserTable As Boolean, ByVal bolIsServerTable As Boolean)
+        MyBase.New(objServer, strDatabaseName, strTableName, intRequiredVersion, bolIsUserTable, bolIsServerTable)
+    End Sub
+
 #Region " Properties "
 
     Protected Shadows ReadOnly Property Server() As SQLServer
@@ -36,6 +40,10 @@ End Class
 
 Public Class TableCollection
     Inherits BelvoNor.Engine.Base.TableCollectionBASE
+
+    Public Sub New(ByRef objServer As BelvoNor.Engine.Base.SQLServerBASE, ByVal strDatabaseName As String)
+        MyBase.New(objServer, strDatabaseName)
+    End Sub
 
 #Region "Properties"
 

@@ -127,7 +127,7 @@ Public Class SnmpSettings
          ByVal bolInheritDefaults As Boolean)
 
         'This function should always start running the validation function
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureBekServer, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
 
         ' SetValuesSecure performs no privilege check, so call it directly only where the
         ' privilege has already been validated.
@@ -182,7 +182,7 @@ Public Class SnmpSettings
     Public Sub ClearValues()
 
         'This function should always start running the validation function
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureBekServer, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
 
         ' Deleting every row means a later load finds no settings.
         Server.Query.ExecuteNonQuery("DELETE sqlmanage..[" & BaseTable & "]", 60, "", Nothing)

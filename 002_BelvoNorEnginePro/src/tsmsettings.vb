@@ -124,7 +124,7 @@ Public Class TsmSettings
          ByVal bolInheritDefaults As Boolean)
 
         'Any protected function should always begin by calling validate security routines.
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureBekServer, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
 
         ' SetValuesSecure does no privilege check of its own, so call it directly only where the
         ' privilege has already been validated.
@@ -199,7 +199,7 @@ Public Class TsmSettings
     Public Sub ClearValues()
 
         'Any protected function should always begin by calling validate security routines.
-        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ConfigureBekServer, True)
+        Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
 
         'Execute alter
         Server.Query.ExecuteNonQuery("DELETE sqlmanage..[" & BaseTable & "]", 60, "", Nothing)
