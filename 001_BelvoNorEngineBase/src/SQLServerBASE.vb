@@ -920,7 +920,7 @@ Public Class SQLServerBASE
     ''' Get a new instance of a service that can be installed on the server.
     ''' This service usualy used for new installations
     ''' </summary>
-    Default Public ReadOnly Property Service(ByVal strServiceName As String) As Service
+    Public ReadOnly Property Service(ByVal strServiceName As String) As Service
         Get
             ' A new object is made on each call and nothing is cached.
             Return New Service(Me, strServiceName)
