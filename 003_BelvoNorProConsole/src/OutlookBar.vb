@@ -69,9 +69,9 @@ Public Class OutlookBarButtonCollection
 End Class
 
 ''' <summary>
-''' The main window's left menu bar: a stack of gradient buttons, ButtonHeight high each, of which
-''' one is selected. A click selects the button and raises ButtonClicked. Colours left Empty take
-''' the bar's own defaults.
+''' The main window's left menu bar: under a grip that resizes it, a stack of gradient buttons,
+''' ButtonHeight high each, of which one is selected. A click selects the button and raises
+''' ButtonClicked. Colours left Empty take the bar's own defaults.
 ''' </summary>
 Public Class OutlookBar
     Inherits Control
@@ -82,6 +82,10 @@ Public Class OutlookBar
     Private m_objSelectedButton As OutlookBarButton
     Private m_objHoveringButton As OutlookBarButton
     Private m_intButtonHeight As Integer = 35
+    Private Const c_intGripHeight As Integer = 3
+    Private m_intDragStartY As Integer = -1
+    Private m_intDragStartHeight As Integer
+    Private m_objToolTip As New ToolTip
 
     Private m_clrHoveringTop As Color = Color.Empty
     Private m_clrHoveringBottom As Color = Color.Empty
@@ -233,31 +237,46 @@ Public Class OutlookBar
     End Function
 
     ''' <summary>
-    ''' The visible buttons in order; the i-th of them fills row i.
+    ''' Where each visible button is drawn. Below the grip the bar holds as many rows as its
+    ''' height allows; when the buttons outnumber the rows, the last row shows the rest as icons.
     ''' </summary>
-    Private Function VisibleButtons() As List(Of OutlookBarButton)
+    Private Function ButtonBounds() As List(Of KeyValuePair(Of OutlookBarButton, Rectangle))
+        Dim lstBounds As New List(Of KeyValuePair(Of OutlookBarButton, Rectangle))
         Dim lstVisible As New List(Of OutlookBarButton)
         For Each objButton As OutlookBarButton In m_colButtons
             If objButton.Visible Then lstVisible.Add(objButton)
         Next
-        Return lstVisible
+
+        Dim intRows As Integer = Math.Max(1, (Me.Height - c_intGripHeight) \ Math.Max(1, m_intButtonHeight))
+        Dim intFullRows As Integer = lstVisible.Count
+        If lstVisible.Count > intRows Then intFullRows = intRows - 1
+
+        For intIndex As Integer = 0 To lstVisible.Count - 1
+            Dim rctButton As Rectangle
+            If intIndex < intFullRows Then
+                rctButton = New Rectangle(0, c_intGripHeight + intIndex * m_intButtonHeight, Me.Width, m_intButtonHeight)
+            Else
+                rctButton = New Rectangle((intIndex - intFullRows) * m_intButtonHeight, c_intGripHeight + intFullRows * m_intButtonHeight, m_intButtonHeight, m_intButtonHeight)
+            End If
+            lstBounds.Add(New KeyValuePair(Of OutlookBarButton, Rectangle)(lstVisible(intIndex), rctButton))
+        Next
+        Return lstBounds
     End Function
 
-    Private Function ButtonAt(ByVal intY As Integer) As OutlookBarButton
-        Dim lstVisible As List(Of OutlookBarButton) = VisibleButtons()
-        Dim intRow As Integer = intY \ Math.Max(1, m_intButtonHeight)
-        If intY < 0 OrElse intRow >= lstVisible.Count Then Return Nothing
-        Return lstVisible(intRow)
+    Private Function ButtonAt(ByVal ptLocation As Point) As OutlookBarButton
+        For Each objBounds As KeyValuePair(Of OutlookBarButton, Rectangle) In ButtonBounds()
+            If objBounds.Value.Contains(ptLocation) Then Return objBounds.Key
+        Next
+        Return Nothing
     End Function
 
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-        Dim lstVisible As List(Of OutlookBarButton) = VisibleButtons()
         Dim clrLine As Color = ColorOrDefault(m_clrLineColor, SystemColors.ControlDark)
         e.Graphics.Clear(ColorOrDefault(m_clrPassiveBottom, SystemColors.Control))
 
-        For intRow As Integer = 0 To lstVisible.Count - 1
-            Dim objButton As OutlookBarButton = lstVisible(intRow)
-            Dim rctButton As New Rectangle(0, intRow * m_intButtonHeight, Me.Width, m_intButtonHeight)
+        For Each objBounds As KeyValuePair(Of OutlookBarButton, Rectangle) In ButtonBounds()
+            Dim objButton As OutlookBarButton = objBounds.Key
+            Dim rctButton As Rectangle = objBounds.Value
             Dim enuState As ButtonState = ButtonState.Passive
             If objButton Is m_objSelectedButton Then
                 enuState = ButtonState.Selected
@@ -288,15 +307,19 @@ Public Class OutlookBar
                 e.Graphics.FillRectangle(brsButton, rctButton)
             End Using
             Using penLine As New Pen(clrLine)
-                e.Graphics.DrawLine(penLine, 0, rctButton.Bottom - 1, Me.Width, rctButton.Bottom - 1)
+                e.Graphics.DrawLine(penLine, rctButton.Left, rctButton.Bottom - 1, rctButton.Right, rctButton.Bottom - 1)
             End Using
 
+            ' A button in the icon row shows its icon only; its caption is the tooltip.
+            Dim intIconSize As Integer = Math.Min(24, m_intButtonHeight - 4)
             Dim intTextLeft As Integer = 8
             If objButton.Image IsNot Nothing Then
-                Dim intIconSize As Integer = Math.Min(24, m_intButtonHeight - 4)
-                e.Graphics.DrawIcon(objButton.Image, New Rectangle(8, rctButton.Top + (m_intButtonHeight - intIconSize) \ 2, intIconSize, intIconSize))
+                Dim intIconLeft As Integer = rctButton.Left + 8
+                If rctButton.Width < Me.Width Then intIconLeft = rctButton.Left + (rctButton.Width - intIconSize) \ 2
+                e.Graphics.DrawIcon(objButton.Image, New Rectangle(intIconLeft, rctButton.Top + (m_intButtonHeight - intIconSize) \ 2, intIconSize, intIconSize))
                 intTextLeft = 16 + intIconSize
             End If
+            If rctButton.Width < Me.Width Then Continue For
 
             Dim clrText As Color = Me.ForeColor
             If enuState = ButtonState.Selected Then clrText = ColorOrDefault(m_clrForeColorSelected, Me.ForeColor)
@@ -308,12 +331,42 @@ Public Class OutlookBar
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Dragging the grip at the top resizes the bar by whole buttons; the main page keeps the
+    ''' height in My.Settings.MainMenuBarHeight.
+    ''' </summary>
+    Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        MyBase.OnMouseDown(e)
+        If e.Button = MouseButtons.Left AndAlso e.Y < c_intGripHeight Then
+            m_intDragStartY = Control.MousePosition.Y
+            m_intDragStartHeight = Me.Height
+        End If
+    End Sub
+
+    Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+        MyBase.OnMouseUp(e)
+        m_intDragStartY = -1
+    End Sub
+
     Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
         MyBase.OnMouseMove(e)
-        Dim objButton As OutlookBarButton = ButtonAt(e.Y)
+        If m_intDragStartY >= 0 Then
+            Dim intRows As Integer = (m_intDragStartHeight - c_intGripHeight - (Control.MousePosition.Y - m_intDragStartY) + m_intButtonHeight \ 2) \ Math.Max(1, m_intButtonHeight)
+            Me.Height = c_intGripHeight + Math.Max(1, Math.Min(m_colButtons.Count, intRows)) * m_intButtonHeight
+            Return
+        End If
+
+        Dim objButton As OutlookBarButton = ButtonAt(e.Location)
+        If e.Y < c_intGripHeight Then
+            Me.Cursor = Cursors.SizeNS
+        ElseIf objButton Is Nothing Then
+            Me.Cursor = Cursors.Default
+        Else
+            Me.Cursor = Cursors.Hand
+        End If
         If objButton IsNot m_objHoveringButton Then
             m_objHoveringButton = objButton
-            Me.Cursor = If(objButton Is Nothing, Cursors.Default, Cursors.Hand)
+            m_objToolTip.SetToolTip(Me, If(objButton Is Nothing, "", objButton.Text))
             Me.Invalidate()
         End If
     End Sub
@@ -326,7 +379,7 @@ Public Class OutlookBar
 
     Protected Overrides Sub OnMouseClick(ByVal e As MouseEventArgs)
         MyBase.OnMouseClick(e)
-        Dim objButton As OutlookBarButton = ButtonAt(e.Y)
+        Dim objButton As OutlookBarButton = ButtonAt(e.Location)
         If e.Button = MouseButtons.Left AndAlso objButton IsNot Nothing Then
             Me.SelectedButton = objButton
             RaiseEvent ButtonClicked(Me, objButton)
