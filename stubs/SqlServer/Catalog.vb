@@ -98,9 +98,9 @@ Public Module Catalog
                 Next
             Case "sysfiles"
                 Dim lngSize = If(File.Exists(strFile), New FileInfo(strFile).Length, 0)
-                Dim lngLog = If(File.Exists(strFile & "-journal"), New FileInfo(strFile & "-journal").Length, 0)
+                Dim lngLog = If(File.Exists(strFile & "-wal"), New FileInfo(strFile & "-wal").Length, 0)
                 rows.Add({1, 1, (lngSize + 8191) \ 8192, -1, 10, 1048578, 0, strDbName, strFile})
-                rows.Add({2, 0, (lngLog + 8191) \ 8192, -1, 10, 1048642, 0, strDbName & "_log", strFile & "-journal"})
+                rows.Add({2, 0, (lngLog + 8191) \ 8192, -1, 10, 1048642, 0, strDbName & "_log", strFile & "-wal"})
             Case "sysfilegroups"
                 rows.Add({1, 0, 16, "PRIMARY"})
             Case "sysusers"

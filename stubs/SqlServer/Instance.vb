@@ -17,6 +17,7 @@ Public Class Instance
     Public Sub Start()
         Directory.CreateDirectory(Folder)
         Using c = Open()
+            Scalar(c, "PRAGMA journal_mode = WAL")
             Exec(c, "CREATE TABLE IF NOT EXISTS sysdatabases (name nvarchar(128) COLLATE NOCASE PRIMARY KEY, dbid int, sid varbinary(85), mode smallint, status int, status2 int, crdate datetime, reserved datetime, category int, cmptlevel tinyint, filename nvarchar(260), version smallint)")
             Exec(c, "CREATE TABLE IF NOT EXISTS dboptions (dbname nvarchar(128) COLLATE NOCASE, prop nvarchar(128) COLLATE NOCASE, value, PRIMARY KEY (dbname, prop))")
         End Using
@@ -67,7 +68,6 @@ Public Class Instance
 
     ''' <summary>The file of a database, or Nothing when the instance has no such database.</summary>
     Public Function DatabaseFile(ByVal strName As String) As String
-        If String.Equals(strName, "master", StringComparison.OrdinalIgnoreCase) Then Return Path.Combine(Folder, "master.sqlite")
         Using c = Open()
             Dim v = Scalar(c, "SELECT filename FROM sysdatabases WHERE name = @p0", strName)
             Return If(v Is Nothing OrElse IsDBNull(v), Nothing, CStr(v))
@@ -76,6 +76,17 @@ Public Class Instance
 
     Public Function HasDatabase(ByVal strName As String) As Boolean
         Return DatabaseFile(strName) IsNot Nothing
+    End Function
+
+    Public Function DatabaseNames() As List(Of String)
+        Using c = Open(), cmd = c.CreateCommand()
+            cmd.CommandText = "SELECT name FROM sysdatabases ORDER BY dbid"
+            Dim l As New List(Of String)
+            Using r = cmd.ExecuteReader()
+                While r.Read() : l.Add(r.GetString(0)) : End While
+            End Using
+            Return l
+        End Using
     End Function
 
     ''' <summary>The database's proper name as listed, or Nothing.</summary>
@@ -97,6 +108,7 @@ Public Class Instance
             Next
             Using f As New SqliteConnection("Data Source=" & strFile)
                 f.Open()
+                Scalar(f, "PRAGMA journal_mode = WAL")
                 Exec(f, "CREATE TABLE IF NOT EXISTS __procs (name nvarchar(128) COLLATE NOCASE PRIMARY KEY, id int, crdate datetime, body ntext)")
             End Using
         End Using

@@ -109,6 +109,9 @@ Partial Public Class Session
         Catch ex As SqliteException
             PendingError = Nothing
             Report(FromSqlite(ex), f, s)
+        Catch ex As Exception When Not (TypeOf ex Is TSqlError OrElse TypeOf ex Is ReturnSignal OrElse TypeOf ex Is BreakSignal)
+            Program.Log(Instance, ex.ToString())
+            Throw New TSqlError(50000, 16, "The stand-in failed on this statement (not supported by the stand-in): " & ex.Message, True)
         End Try
     End Sub
 
@@ -201,7 +204,7 @@ Partial Public Class Session
             Case TypeOf s Is UseStatement : Use(CType(s, UseStatement).DatabaseName.Value)
             Case TypeOf s Is ExecuteStatement : RunExecute(CType(s, ExecuteStatement).ExecuteSpecification, f)
             Case TypeOf s Is BeginTransactionStatement
-                If TranCount = 0 Then Run("BEGIN")
+                If TranCount = 0 Then BeginTransaction()
                 TranCount += 1
             Case TypeOf s Is CommitTransactionStatement
                 If TranCount = 0 Then Throw New TSqlError(3902, 16, "The COMMIT TRANSACTION request has no corresponding BEGIN TRANSACTION.")
@@ -361,7 +364,14 @@ Partial Public Class Session
         Dim spec = s.InsertSpecification
         Dim t As New Translator(Me, f)
         Dim strTarget = t.TableName(CType(spec.Target, NamedTableReference).SchemaObject)
-        Dim strCols = If(spec.Columns.Count = 0, "", " (" & String.Join(", ", spec.Columns.Select(Function(c) Quote(c.MultiPartIdentifier.Identifiers.Last().Value))) & ")")
+        Dim cols = spec.Columns.Select(Function(c) c.MultiPartIdentifier.Identifiers.Last().Value).ToList()
+        If cols.Count = 0 Then
+            ' without a column list T-SQL fills every column but the IDENTITY one
+            Dim strSchema = strTarget.Substring(0, strTarget.IndexOf("."c))
+            Dim info = Query("PRAGMA " & strSchema & ".table_info(" & strTarget.Substring(strSchema.Length + 1) & ")").Rows
+            If info.Any(Function(r) AsText(r(2)) = "INTEGER" AndAlso CLng(r(5)) = 1) Then cols = info.Where(Function(r) AsText(r(2)) <> "INTEGER" OrElse CLng(r(5)) <> 1).Select(Function(r) AsText(r(1))).ToList()
+        End If
+        Dim strCols = If(cols.Count = 0, "", " (" & String.Join(", ", cols.Select(Function(c) Quote(c))) & ")")
         Dim strSql = t.Statement(s) & "INSERT INTO " & strTarget & strCols & " "
         Select Case True
             Case TypeOf spec.InsertSource Is ValuesInsertSource

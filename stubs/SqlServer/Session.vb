@@ -78,19 +78,34 @@ Partial Public Class Session
 
     ''' <summary>Attaches a database's file under its own name; returns that name.</summary>
     Public Function Attach(ByVal strDb As String) As String
-        Dim strName As String = Nothing
-        If m_attached.TryGetValue(strDb, strName) Then Return strName
-        strName = Instance.DatabaseName(strDb)
+        Dim strFile As String = Nothing, strName = Instance.DatabaseName(strDb)
         If strName Is Nothing Then Throw New TSqlError(911, 16, "Database '" & strDb & "' does not exist. Make sure that the name is entered correctly.")
-        If m_attached.Count >= 9 AndAlso TranCount = 0 Then
+        If AsText(Instance.DatabaseProperty(strName, "Status")) = "OFFLINE" Then Throw New TSqlError(942, 14, "Database '" & strName & "' cannot be opened because it is offline.")
+        ' a database dropped and made again under the same name has a new file
+        If m_attached.TryGetValue(strName, strFile) AndAlso strFile = Instance.DatabaseFile(strName) Then Return strName
+        If strFile IsNot Nothing Then Detach(strName)
+        If TranCount > 0 Then Throw New TSqlError(50000, 16, "Database '" & strName & "' was not open when the transaction began (not supported by the stand-in).")
+        If m_attached.Count >= 9 Then
             For Each k In m_attached.Keys.ToList()
                 Run("DETACH DATABASE " & Quote(k)) : m_attached.Remove(k)
             Next
         End If
         Run("ATTACH DATABASE @f AS " & Quote(strName), New Dictionary(Of String, Object) From {{"@f", Instance.DatabaseFile(strName)}})
-        m_attached(strName) = strName
+        m_attached(strName) = Instance.DatabaseFile(strName)
         Return strName
     End Function
+
+    ''' <summary>SQLite cannot attach inside a transaction: BEGIN TRAN opens the databases first.</summary>
+    Public Sub BeginTransaction()
+        Dim names = Instance.DatabaseNames().OrderBy(Function(n) If(n.Equals(Database, StringComparison.OrdinalIgnoreCase), 0, If(m_attached.ContainsKey(n), 1, 2))).Take(9).ToList()
+        For Each k In m_attached.Keys.ToList()
+            If Not names.Contains(k, StringComparer.OrdinalIgnoreCase) Then Detach(k)
+        Next
+        For Each n In names
+            If AsText(Instance.DatabaseProperty(n, "Status")) <> "OFFLINE" Then Attach(n)
+        Next
+        Run("BEGIN")
+    End Sub
 
     Public Sub Detach(ByVal strDb As String)
         If m_attached.Remove(strDb) Then Run("DETACH DATABASE " & Quote(strDb))

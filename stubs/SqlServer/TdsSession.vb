@@ -40,6 +40,8 @@ Public Class TdsSession
             Loop
         Catch ex As IOException
         Catch ex As ObjectDisposedException
+        Catch ex As Exception
+            Program.Log(m_instance, ex.ToString())
         Finally
             If m_session IsNot Nothing Then m_session.Dispose()
             m_client.Close()

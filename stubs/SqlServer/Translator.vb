@@ -50,7 +50,7 @@ Public Class Translator
         Select Case True
             Case TypeOf t Is NamedTableReference
                 Dim n = CType(t, NamedTableReference)
-                Return TableName(n.SchemaObject) & If(n.Alias Is Nothing, If(n.SchemaObject.DatabaseIdentifier Is Nothing, "", " AS " & Quote(n.SchemaObject.BaseIdentifier.Value)), " AS " & Quote(n.Alias.Value))
+                Return TableName(n.SchemaObject) & " AS " & Quote(If(n.Alias, n.SchemaObject.BaseIdentifier).Value)
             Case TypeOf t Is QualifiedJoin
                 Dim j = CType(t, QualifiedJoin)
                 Dim strJoin = Choose(j.QualifiedJoinType + 1, " JOIN ", " LEFT JOIN ", " RIGHT JOIN ", " FULL JOIN ").ToString()
@@ -251,7 +251,8 @@ Public Class Translator
                     Case "SUBSTRING" : Return "substr(" & String.Join(", ", f.Parameters.Select(Function(x) Expr(x))) & ")"
                     Case "DATEADD", "DATEDIFF", "DATEPART", "DATENAME"
                         ' the first argument names a date part, not a column
-                        Dim strPart = CType(f.Parameters(0), ColumnReferenceExpression).MultiPartIdentifier.Identifiers(0).Value
+                        Dim a = f.Parameters(0)
+                        Dim strPart = String.Concat(Enumerable.Range(a.FirstTokenIndex, a.LastTokenIndex - a.FirstTokenIndex + 1).Select(Function(i) a.ScriptTokenStream(i).Text))
                         Return "tsql('" & strName & "', '" & strPart.Replace("'", "") & "'" & String.Concat(f.Parameters.Skip(1).Select(Function(x) ", " & Expr(x))) & ")"
                 End Select
                 If s_native.Contains(strName) Then Return strName & "(" & String.Join(", ", f.Parameters.Select(Function(x) Expr(x))) & ")"

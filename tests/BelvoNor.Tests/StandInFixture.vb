@@ -23,6 +23,7 @@ Public Class StandInFixture
         Dim strDir = AppDomain.CurrentDomain.BaseDirectory
         Do Until File.Exists(Path.Combine(strDir, "stubs", "SqlServer", "SqlServer.vbproj"))
             strDir = Path.GetDirectoryName(strDir.TrimEnd(Path.DirectorySeparatorChar))
+            If strDir Is Nothing Then Throw New InvalidOperationException("stubs/SqlServer not found above " & AppDomain.CurrentDomain.BaseDirectory)
         Loop
         Dim strExe = Path.Combine(strDir, "stubs", "SqlServer", "bin", "Debug", "net48", "SqlServer.exe")
         m_process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("mono", """" & strExe & """ """ & strSettings & """") With {.UseShellExecute = False})

@@ -1,0 +1,112 @@
+Imports System.Data.SqlClient
+Imports BelvoNor.Engine.Base
+
+''' <summary>
+''' The SQL Server stand-in (stubs/SqlServer) as the program reaches it: through SQLServerBASE.Query
+''' and plain SqlClient connections.
+''' </summary>
+<Collection("StandIn")>
+Public Class StandInTests
+    Private ReadOnly m_objStandIn As StandInFixture
+    Private ReadOnly m_objServer As SQLServerBASE
+
+    Public Sub New(ByVal objStandIn As StandInFixture)
+        m_objStandIn = objStandIn
+        m_objServer = New SQLServerBASE(objStandIn.ServerName(1), True, StandInFixture.Login, StandInFixture.Password, False, True, False, False, False, "")
+    End Sub
+
+    Private Function Open() As SqlConnection
+        Dim objConnection As New SqlConnection(m_objStandIn.ConnectionString(1) & " Pooling=false;")
+        objConnection.Open()
+        Return objConnection
+    End Function
+
+    <Fact>
+    Public Sub ConnectionCheckAcceptsTheSqlLoginAndRefusesAWrongPassword()
+        Assert.True(m_objServer.Query.CheckSQLConnection())
+        Dim objWrong As New SQLServerBASE(m_objStandIn.ServerName(1), True, StandInFixture.Login, "wrong", False, False, False, False, False, "")
+        Assert.False(objWrong.Query.CheckSQLConnection())
+    End Sub
+
+    <Fact>
+    Public Sub IfElseInsideWhileTakesTheBranchOfEachPass()
+        Assert.Equal("eoeo", m_objServer.Query.ExecuteScalar("DECLARE @i int, @s nvarchar(10) SET @i = 0 SET @s = N'' " &
+            "WHILE @i < 4 BEGIN IF @i % 2 = 0 SET @s = @s + N'e' ELSE SET @s = @s + N'o' SET @i = @i + 1 END SELECT @s"))
+    End Sub
+
+    <Fact>
+    Public Sub ProcedureTakesPositionalDefaultAndOutputArguments()
+        m_objServer.Query.ExecuteNonQuery("IF DB_ID(N'si_proc') IS NULL CREATE DATABASE [si_proc]")
+        m_objServer.Query.ExecuteNonQuery("IF OBJECT_ID(N'si_proc..P_DOUBLE') IS NOT NULL DROP PROCEDURE P_DOUBLE", 60, "si_proc")
+        m_objServer.Query.ExecuteNonQuery("CREATE PROCEDURE P_DOUBLE @a int, @b nvarchar(10) = N'dflt', @c int OUTPUT AS SET @c = @a * 2 SELECT @b AS b RETURN 7", 60, "si_proc")
+
+        Dim objData = m_objServer.Query.GetDataSet("DECLARE @r int, @o int EXEC @r = si_proc..P_DOUBLE 5, @c = @o OUTPUT SELECT @r AS r, @o AS o")
+
+        Assert.Equal("dflt", objData.Tables(0).Rows(0)("b"))
+        Assert.Equal(New Object() {7, 10}, objData.Tables(1).Rows(0).ItemArray)
+    End Sub
+
+    <Fact>
+    Public Sub TempTableBelongsToTheConnectionThatMadeIt()
+        Using objOwner = Open(), objOther = Open()
+            Call New SqlCommand("CREATE TABLE #si_t (id int IDENTITY(1, 1), name nvarchar(20)) INSERT #si_t VALUES (N'a') INSERT INTO #si_t (name) SELECT name FROM #si_t", objOwner).ExecuteNonQuery()
+
+            Assert.Equal(2, New SqlCommand("SELECT MAX(id) FROM #si_t WHERE name = N'A'", objOwner).ExecuteScalar())
+            Dim objError = Assert.Throws(Of SqlException)(Function() New SqlCommand("SELECT COUNT(*) FROM #si_t", objOther).ExecuteScalar())
+            Assert.Equal(208, objError.Number)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RaisedErrorReachesTheClientWhileTheBatchGoesOn()
+        Using objConnection = Open()
+            Dim objError = Assert.Throws(Of SqlException)(Function() New SqlCommand("RAISERROR(N'bad %s', 16, 1, N'thing') CREATE TABLE #si_after (id int)", objConnection).ExecuteNonQuery())
+            Assert.Equal(16, objError.Class)
+            Assert.Equal("bad thing", objError.Errors(0).Message)
+            Assert.Equal(0, New SqlCommand("SELECT COUNT(*) FROM #si_after", objConnection).ExecuteScalar())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StatementItCannotRunIsAnErrorNotASuccess()
+        Dim objError = Assert.Throws(Of SqlException)(Function() m_objServer.Query.ExecuteNonQuery("CREATE TRIGGER T_SI ON si_x FOR INSERT AS PRINT 1"))
+        Assert.Equal(50000, objError.Number)
+        Assert.Contains("not supported by the stand-in", objError.Errors(0).Message)
+    End Sub
+
+    <Fact>
+    Public Sub RolledBackInsertLeavesNoRow()
+        m_objServer.Query.ExecuteNonQuery("IF OBJECT_ID(N'tempdb..si_tx') IS NULL CREATE TABLE tempdb..si_tx (id int)")
+        m_objServer.Query.ExecuteNonQuery("BEGIN TRAN INSERT tempdb..si_tx VALUES (1) ROLLBACK TRAN")
+        Assert.Equal(0, m_objServer.Query.ExecuteScalar("SELECT COUNT(*) FROM tempdb..si_tx"))
+    End Sub
+
+    <Fact>
+    Public Sub RepositoryTableIsCreatedThenVerifiedWithANewColumn()
+        m_objServer.Query.ExecuteNonQuery("IF DB_ID(N'sqlmanage') IS NULL CREATE DATABASE [sqlmanage]")
+        Dim objTable As New TableBASE(m_objServer, "sqlmanage", "ET_SI_TABLE", 1, True, False)
+        objTable.Columns.Add("id", "int", 0, False, True, True)
+        objTable.Columns.Add("server_name", "nvarchar", 50)
+        Assert.Equal("CREATED", objTable.Verify())
+
+        objTable.Columns.Add("active", "bit")
+        Assert.Equal("EXISTS", objTable.Verify())
+        m_objServer.Query.ExecuteNonQuery("INSERT sqlmanage..ET_SI_TABLE VALUES (N'one', 1)")
+        Assert.Equal(True, m_objServer.Query.ExecuteScalar("SELECT active FROM sqlmanage..ET_SI_TABLE WHERE id = @@IDENTITY"))
+    End Sub
+
+    <Fact>
+    Public Sub DatabaseSetOfflineShowsInPropertiesAndCannotBeUsed()
+        m_objServer.Query.ExecuteNonQuery("IF DB_ID(N'si_offline') IS NULL CREATE DATABASE [si_offline]")
+        m_objServer.Query.ExecuteNonQuery("ALTER DATABASE [si_offline] SET OFFLINE WITH ROLLBACK IMMEDIATE")
+
+        Assert.Equal("OFFLINE", m_objServer.Query.ExecuteScalar("SELECT DATABASEPROPERTYEX(name, N'Status') FROM master..sysdatabases WHERE name = N'si_offline'"))
+        Assert.Equal(942, Assert.Throws(Of SqlException)(Function() m_objServer.Query.ExecuteNonQuery("USE [si_offline]")).Number)
+        m_objServer.Query.ExecuteNonQuery("ALTER DATABASE [si_offline] SET ONLINE")
+    End Sub
+
+    <Fact>
+    Public Sub ParameterizedStatementRunsAsSpExecuteSql()
+        Assert.Equal(42L, m_objServer.Query.ExecuteScalar("SELECT @a + 1", 60, True, "", False, Nothing, New SqlParameter() {New SqlParameter("@a", 41L)}))
+    End Sub
+End Class
