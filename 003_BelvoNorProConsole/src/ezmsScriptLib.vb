@@ -90,7 +90,7 @@ Public Class ezmsScriptLib
             Dim treeparent As New TreeNode("Categories")
             Me.TreeView1.Nodes.Add(treeparent)
             Dim objScript As Script
-            For Each objScript In ScriptSerialization.multiScript()
+            For Each objScript In ScriptSerialization.multiScript
                 ' Category nodes are added with the category as key, and Find searches all levels,
                 ' so each category appears once however many scripts share it.
                 If Me.TreeView1.Nodes.Find(objScript.Category, True).Length <= 0 Then
@@ -222,7 +222,7 @@ Public Class ezmsScriptLib
             objScriptSerialization = ObjScriptMultiple
             Dim mycolumn As ListViewItem = Nothing
             Dim objScript As Script
-            For Each objScript In objScriptSerialization.multiScript()
+            For Each objScript In objScriptSerialization.multiScript
                 If Category <> "ALL" Then
                     If objScript.Category = Category Then
                         ' The item's own text stays blank under the zero-width first column, so

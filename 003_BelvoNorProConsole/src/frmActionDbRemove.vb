@@ -74,7 +74,7 @@ Public Class frmActionDbRemove
                             Me.Start("Performing " & objSelection.DatabaseName & " DATA backup before " & Me.RemoveType.ToString)
                             Try
                                 'Execute database backup
-                                EnterpriseModule.Servers(objSelection.ServerName).Databases(objSelection.DatabaseName).DoBackup(DatabaseBASE.BackupTypeEnum.D)
+                                EnterpriseModule.Servers(objSelection.ServerName).Databases(objSelection.DatabaseName).DoBackup(New DatabaseBASE.DatabaseBackupSettings With {.Type = DatabaseBASE.BackupTypeEnum.D, .Expiration = 1})
                                 'Finish
                                 Me.Finish(True)
                             Catch ex As Exception

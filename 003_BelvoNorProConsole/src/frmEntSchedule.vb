@@ -700,7 +700,7 @@ Public Class frmEntSchedule
         Try
             If Me.lstJobs.SelectedItems.Count <> 1 Then Throw New Exception("You can only view history of a single job at a time")
 
-            Dim objJob As New BelvoNor.Engine.Base.SqlJob
+            Dim objJob As BelvoNor.Engine.Base.SqlJob
             objJob = Servers(Me.lstJobs.SelectedItems(0).SubItems(Me.lstJobs.Columns.IndexOfKey("clmServerName")).Text).Agent.SqlJobs.Job(Me.lstJobs.SelectedItems(0).SubItems(Me.lstJobs.Columns.IndexOfKey("clmJobName")).Text)
             Dim frmJob As New ezmsEditSqlJob(objJob, False)
             frmJob.StartTab = ezmsEditSqlJob.EditJobStartTabEnum.History
@@ -709,6 +709,74 @@ Public Class frmEntSchedule
         Catch eX As Exception
             ActivityLogger.Exception(eX, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
         End Try
+    End Sub
+
+    ' The five job commands below are wired with AddHandler in the constructor.
+    Private Sub ctxStartJob_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Try
+            RunSelectedJobsAction("Start")
+        Catch eX As Exception
+            ActivityLogger.Exception(eX, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+    Private Sub ctxStopJob_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Try
+            RunSelectedJobsAction("Stop")
+        Catch eX As Exception
+            ActivityLogger.Exception(eX, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+    Private Sub ctxDisableJob_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Try
+            RunSelectedJobsAction("Disable")
+        Catch eX As Exception
+            ActivityLogger.Exception(eX, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+    Private Sub ctxEnableJob_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Try
+            RunSelectedJobsAction("Enable")
+        Catch eX As Exception
+            ActivityLogger.Exception(eX, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+    Private Sub ctxDeleteJob_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Try
+            If Me.lstJobs.SelectedItems.Count = 0 Then Throw New Exception("Please select at least one job to delete")
+            If MsgBox("Are you sure you wish to DELETE all selected jobs?" & vbCrLf & "This operation cannot be undone.", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
+            RunSelectedJobsAction("Delete")
+        Catch eX As Exception
+            ActivityLogger.Exception(eX, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Queues one action per selected job, the job's own Start/Stop/Enable/Disable/Delete, runs
+    ''' them in the action dialog and then reloads the list so the new states show. A job that can
+    ''' no longer be found is skipped.
+    ''' </summary>
+    Private Sub RunSelectedJobsAction(ByVal strAction As String)
+        If Me.lstJobs.SelectedItems.Count = 0 Then Throw New Exception("Please select at least one job to " & strAction.ToLower)
+        Dim objActions As New DynamicActionMethodCollection(strAction & " Jobs", strAction & " the selected jobs", My.Resources.table_sql_run)
+        For Each item As ListViewItem In Me.lstJobs.SelectedItems
+            Dim objJob As BelvoNor.Engine.Base.SqlJob = Servers(item.SubItems(Me.lstJobs.Columns.IndexOfKey("clmServerName")).Text).Agent.SqlJobs.Job(item.SubItems(Me.lstJobs.Columns.IndexOfKey("clmJobName")).Text)
+            If objJob Is Nothing Then Continue For
+            Dim strTitle As String = strAction & " job '" & objJob.Name & "' (on server '" & objJob.ServerName & "')"
+            Select Case strAction
+                Case "Start"
+                    objActions.AddAction(strTitle, AddressOf objJob.StartJob, False, objJob)
+                Case "Stop"
+                    objActions.AddAction(strTitle, AddressOf objJob.StopJob, False, objJob)
+                Case "Enable"
+                    objActions.AddAction(strTitle, AddressOf objJob.EnableJob, False, objJob)
+                Case "Disable"
+                    objActions.AddAction(strTitle, AddressOf objJob.DisableJob, False, objJob)
+                Case "Delete"
+                    objActions.AddAction(strTitle, AddressOf objJob.Delete, False, objJob)
+            End Select
+        Next
+        Dim objForm As New DynamicActionForm(objActions)
+        objForm.ShowDialog(Me)
+        GlobalTreeServer_TreeAfterSelect(Me, Nothing)
     End Sub
 
 

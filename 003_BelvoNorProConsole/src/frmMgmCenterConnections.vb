@@ -182,6 +182,25 @@ Partial Public Class frmMgmCenterConnections
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Wired with AddHandler in the constructor. Kills the selected connections by their SPID
+    ''' (SubItems(1)) after confirmation, then reloads the list.
+    ''' </summary>
+    Private Sub ctxKillConnection_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            If Me.lstConnections.SelectedItems.Count = 0 Then Throw New Exception("Please select at least one connection to kill")
+            Dim dlResult As DialogResult = MsgBox("Are you sure you wish to KILL the " & Me.lstConnections.SelectedItems.Count.ToString & " selected connection(s)?", MsgBoxStyle.Question + MsgBoxStyle.YesNo)
+            If dlResult = Windows.Forms.DialogResult.Yes Then
+                For Each objItem As ListViewItem In Me.lstConnections.SelectedItems
+                    EnterpriseModule.Servers.Item(Me.SelectedItem.ServerName).KillProcess(CInt(objItem.SubItems(1).Text))
+                Next
+                Me.RefreshValues(Me.SelectedItem)
+            End If
+        Catch ex As Exception
+            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
 #End Region
 
     Private Sub lstConnections_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstConnections.ColumnClick

@@ -242,6 +242,33 @@ Public Class frmMgmCenterDatabaseFiles
         EnterpriseModule.Servers(SelectedItem.ServerName).AttachDatabase(SelectedItem.DatabaseName, colDatabaseFiles)
     End Sub
 
+    ''' <summary>
+    ''' Wired with AddHandler in the constructor. A file can only be moved while its database is
+    ''' detached, so the steps are detach, move, re-attach with the new path; a failed detach or
+    ''' move stops before the next step.
+    ''' </summary>
+    Private Sub ctxMoveDatabaseFile_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            If lstFiles.SelectedItems.Count <> 1 Then Throw New Exception("Please select a single database file to move")
+            Dim dlg As New dlgMoveDatabaseFile(SelectedItem.ServerName, SelectedItem.DatabaseName, lstFiles.SelectedItems(0).SubItems(3).Text)
+            dlg.ShowDialog(Me)
+            If dlg.Cancelled Then Exit Sub
+            m_strOriginalFileName = dlg.CurrentFile
+            m_strFinalFileName = dlg.NewFileLocation & GetFileName(dlg.CurrentFile)
+            If MsgBox("Database " & SelectedItem.DatabaseName & " will be detached while its file is moved to" & vbCrLf & m_strFinalFileName & vbCrLf & "and attached again afterwards. Continue?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
+            Dim objActions As New DynamicActionMethodCollection("Move Database File", "Move a database file of " & SelectedItem.DatabaseName & " (" & SelectedItem.ServerName & ")", My.Resources.folder_database)
+            Dim objDatabase As Database = EnterpriseModule.Servers(SelectedItem.ServerName).Databases(SelectedItem.DatabaseName)
+            objActions.AddAction("Detach database " & SelectedItem.DatabaseName, AddressOf objDatabase.Detach, True)
+            objActions.AddAction("Move file " & m_strOriginalFileName & " to " & m_strFinalFileName, AddressOf MoveDatabaseFile, True)
+            objActions.AddAction("Attach database " & SelectedItem.DatabaseName, AddressOf ReAttachDatabase, True)
+            Dim frmActions As New DynamicActionForm(objActions)
+            frmActions.ShowDialog(Me)
+            RefreshValues(SelectedItem)
+        Catch ex As Exception
+            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
     Public Sub PrepareCloseForm()
         Try
             EnterpriseModule.GlobalTreeServer.Focus()

@@ -351,6 +351,45 @@ Public Class frmMgmCenterLocks
         AddHandler ctxKillBlockingProcess.Click, AddressOf ctxKillBlockingProcess_Click
     End Sub
 
+    ''' <summary>
+    ''' Wired with AddHandler in the constructor: kills the sessions that own the selected locks.
+    ''' </summary>
+    Private Sub ctxKillProcess_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            KillSelectedProcesses(clmLockSpid.Index, "process")
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodInfo.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Wired with AddHandler in the constructor: kills the sessions that block the selected locks.
+    ''' </summary>
+    Private Sub ctxKillBlockingProcess_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            KillSelectedProcesses(clmBlockingProcessId.Index, "blocking process")
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodInfo.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Reads a session id from the given column of each selected row (0 means none, and each id
+    ''' is killed once), asks for confirmation, kills them on the selected server and reloads.
+    ''' </summary>
+    Private Sub KillSelectedProcesses(ByVal intColumn As Integer, ByVal strWhat As String)
+        If lstLocks.SelectedItems.Count = 0 Then Throw New Exception("Please select at least one lock")
+        Dim lstSpids As New List(Of Integer)
+        For Each objItem As ListViewItem In lstLocks.SelectedItems
+            Dim intSpid As Integer = CInt(objItem.SubItems(intColumn).Text)
+            If intSpid > 0 AndAlso Not lstSpids.Contains(intSpid) Then lstSpids.Add(intSpid)
+        Next
+        If lstSpids.Count = 0 Then Throw New Exception("The selected locks have no " & strWhat)
+        If MsgBox("Are you sure you wish to KILL " & strWhat & " " & String.Join(", ", lstSpids) & "?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
+        For Each intSpid As Integer In lstSpids
+            Servers(SelectedItem.ServerName).KillProcess(intSpid)
+        Next
+        RefreshValues(SelectedItem)
+    End Sub
+
 #Region "Filter Functions"
 
     Private Sub LoadFilterTypeList()

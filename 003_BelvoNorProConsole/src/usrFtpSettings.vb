@@ -160,6 +160,22 @@ Public Class usrFtpSettings
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Wired with AddHandler in the constructor. Uploads the test file through the saved location
+    ''' shown in the details, so unsaved edits are not what is tested.
+    ''' </summary>
+    Private Sub btnTestFtp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Try
+            If Trim(txtFtpLocationName.Text) = "" OrElse Servers.SqlManageServer.FtpSettings.Item(Trim(txtFtpLocationName.Text)) Is Nothing Then Throw New Exception("Please select a saved FTP location to test")
+            If Trim(txtTextFileUpload.Text) = "" Then Throw New Exception("Please select a file to upload")
+            Servers.SqlManageServer.FtpSettings.Item(Trim(txtFtpLocationName.Text)).UploadFile(Trim(txtTextFileUpload.Text))
+            MsgBox("The file was uploaded SUCCESSFULLY to FTP location '" & Trim(txtFtpLocationName.Text) & "'.", MsgBoxStyle.Information)
+        Catch exp As System.Exception
+            ActivityLogger.Exception(exp, Me.GetType.Name, _
+              MethodInfo.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
     Private Sub btnTestFileUploadBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestFileUploadBrowse.Click
         Try
             Dim dlgFD As OpenFileDialog = New OpenFileDialog

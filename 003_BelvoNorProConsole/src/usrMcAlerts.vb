@@ -371,6 +371,27 @@ Partial Public Class usrMcAlerts
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Wired with AddHandler in the constructors and called by the Delete key. Dismisses each
+    ''' selected alert (subitem 1 the ID, subitem 2 the server), reading each server's active alerts
+    ''' once, then reloads the list.
+    ''' </summary>
+    Private Sub ctxDismissAlerts_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            If lstAlerts.SelectedItems.Count = 0 Then Throw New Exception("No alerts were selected")
+            If MsgBox("Are you sure you wish to DISMISS the " & lstAlerts.SelectedItems.Count.ToString & " selected alert(s)?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
+            Dim dicAlerts As New Dictionary(Of String, Engine.Pro.ActiveAlertCollection)
+            For Each lviCurrent As ListViewItem In lstAlerts.SelectedItems
+                Dim strServerName As String = lviCurrent.SubItems(2).Text
+                If Not dicAlerts.ContainsKey(strServerName) Then dicAlerts.Add(strServerName, Servers(strServerName).ActiveAlerts(True, "", -1, -1))
+                dicAlerts(strServerName).Item(CInt(lviCurrent.SubItems(1).Text)).Dismiss()
+            Next
+            RefreshValues(SelectedItems)
+        Catch objException As Exception
+            ActivityLogger.Exception(objException, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
     Private Sub chkShowDatabaseAlerts_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             RefreshValues(SelectedItems)

@@ -418,6 +418,60 @@ Public Class usrMcIndexOptim
         AddHandler ctxRebuildIndexes.Click, AddressOf ctxRebuildIndexes_Click
     End Sub
 
+    ''' <summary>
+    ''' Wired with AddHandler in the constructor: defragments the selected indexes.
+    ''' </summary>
+    Private Sub ctxDefragIndexes_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            OptimizeSelectedIndexes(BelvoNor.Engine.Base.SQLServerBASE.IndexOptimizationActionEnum.DEFRAG)
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Wired with AddHandler in the constructor: rebuilds the selected indexes.
+    ''' </summary>
+    Private Sub ctxRebuildIndexes_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        Try
+            OptimizeSelectedIndexes(BelvoNor.Engine.Base.SQLServerBASE.IndexOptimizationActionEnum.REBUILD)
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Queues one IndexOptimize action per selected index (subitems 1 server, 2 database, 3
+    ''' schema, 4 table, 5 index) in the action dialog, then reloads the list. The privilege is the
+    ''' one Index.Defrag and Index.Rebuild check; a rebuild first asks for the fill factor
+    ''' (0 keeps each index's own).
+    ''' </summary>
+    Private Sub OptimizeSelectedIndexes(ByVal enuAction As BelvoNor.Engine.Base.SQLServerBASE.IndexOptimizationActionEnum)
+        If lstIndexes.SelectedItems.Count = 0 Then Throw New Exception("Please select at least one index")
+        Dim intFillFactor As Integer = 0
+        If enuAction = BelvoNor.Engine.Base.SQLServerBASE.IndexOptimizationActionEnum.REBUILD Then
+            Dim dlgFillFactor As New ezmsRebuildSelectedIndexes
+            If dlgFillFactor.ShowDialog(Me.ParentForm) <> DialogResult.OK Then Exit Sub
+            intFillFactor = dlgFillFactor.FillFactor
+        End If
+        Dim objActions As New DynamicActionMethodCollection("Index Optimization", enuAction.ToString & " the selected indexes", My.Resources.gear_preferences)
+        For Each lviCurrent As ListViewItem In lstIndexes.SelectedItems
+            Dim objServer As BelvoNor.Engine.Base.SQLServerBASE = Servers(lviCurrent.SubItems(1).Text)
+            objServer.ValidateSecurity(BelvoNor.Engine.Base.PrivilegesBASE.PrivilegesEnum.DatabaseController, True)
+            Dim stuIndex As New BelvoNor.Engine.Base.SQLServerBASE.IndexOptimizationStructure
+            stuIndex.OptimizationType = enuAction
+            stuIndex.DatabaseName = lviCurrent.SubItems(2).Text
+            stuIndex.TableSchema = lviCurrent.SubItems(3).Text
+            stuIndex.TableName = lviCurrent.SubItems(4).Text
+            stuIndex.IndexName = lviCurrent.SubItems(5).Text
+            stuIndex.FillFactor = intFillFactor
+            objActions.AddAction(enuAction.ToString & " index [" & stuIndex.IndexName & "] on table [" & stuIndex.TableName & "] (" & lviCurrent.SubItems(1).Text & ")", AddressOf objServer.IndexOptimize, False, stuIndex)
+        Next
+        Dim frmActions As New DynamicActionForm(objActions)
+        frmActions.ShowDialog(Me.ParentForm)
+        RefreshValues(SelectedItem)
+    End Sub
+
     Private Sub lstIndexes_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstIndexes.ColumnClick
         Try
 

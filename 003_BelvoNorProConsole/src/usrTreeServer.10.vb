@@ -242,7 +242,7 @@ Partial Public Class usrTreeServer
                     Case TreeSelection.TreeSelectionTypeEnum.Group
                         ' In a group, each server node's text is taken as the server name and
                         ' each child node's text as the database name.
-                        For Each objServerNode As TreeNode In Me.Nodes(objSelection.GroupName)
+                        For Each objServerNode As TreeNode In Me.NodesServers(objSelection.GroupName)
                             For Each objDatabaseNode As TreeNode In objServerNode.Nodes
                                 If objAttachSuitePrepareParams.IncludeUserDatabases = False AndAlso Not (Servers(objServerNode.Text).Databases.ContainsKey(objDatabaseNode.Text) AndAlso Servers(objServerNode.Text).Databases.Item(objDatabaseNode.Text).Type = DatabaseBASE.DatabaseTypeEnum.SystemDatabase) Then Continue For
                                 If objAttachSuitePrepareParams.IncludeSystemDatabases = False AndAlso Not (Servers(objServerNode.Text).Databases.ContainsKey(objDatabaseNode.Text) AndAlso Servers(objServerNode.Text).Databases.Item(objDatabaseNode.Text).Type <> DatabaseBASE.DatabaseTypeEnum.SystemDatabase) Then Continue For

@@ -111,7 +111,7 @@ CType(My.Resources.Resource_Reports.ResourceManager.GetObject("note_pinned"), Dr
                     Case TreeSelection.TreeSelectionTypeEnum.Group
                         ' A group selection expands to one action per server node under that
                         ' group, so a group of 5 servers yields 5 attach actions.
-                        For Each expNode As TreeNode In Me.NodesGroups(selSelectionItem.GroupName)
+                        For Each expNode As TreeNode In Me.NodesGroups(selSelectionItem.GroupName).Nodes
                             notificationApplyStructure.ServerName = expNode.Text
                             notificationApplyStructure.DatabaseName = ""
                             notificationApplyMethods.AddAction("Attach server '" & expNode.Text & "' to notification suite '" & attachStructure.RuleName & "'", _
@@ -345,6 +345,44 @@ CType(My.Resources.Resource_Reports.ResourceManager.GetObject("note_pinned"), Dr
     End Sub
 
 
+    ''' <summary>
+    ''' Callback for the dismiss-database-alerts action form: one dismiss-all action per database
+    ''' the selection stands for.
+    ''' </summary>
+    Private Function RemoveDatabaseActiveAlertsPrepare(ByVal objParam As Object) As DynamicActionMethodCollection
+        Try
+            Dim objActions As New DynamicActionMethodCollection
+            For Each objPair As KeyValuePair(Of String, String) In SelectedDatabases(CType(objParam, TreeSelectionCollection))
+                Dim colAlerts As BelvoNor.Engine.Pro.ActiveAlertCollection = Servers(objPair.Key).ActiveAlerts(False, objPair.Value, "", -1, -1)
+                objActions.AddAction("Dismiss all active alerts of database '" & objPair.Value & "' ('" & objPair.Key & "')", AddressOf colAlerts.DismissAll, False)
+            Next
+            Return objActions
+        Catch ex As Exception
+            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, _
+                System.Reflection.MethodInfo.GetCurrentMethod.Name)
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Callback for the dismiss-server-alerts action form: one dismiss-all action per server the
+    ''' selection stands for (a blank database name scopes the collection to server alerts).
+    ''' </summary>
+    Private Function RemoveServersActiveAlertsPrepare(ByVal objParam As Object) As DynamicActionMethodCollection
+        Try
+            Dim objActions As New DynamicActionMethodCollection
+            For Each strServerName As String In SelectedServers(CType(objParam, TreeSelectionCollection))
+                Dim colAlerts As BelvoNor.Engine.Pro.ActiveAlertCollection = Servers(strServerName).ActiveAlerts(False, "", -1, -1)
+                objActions.AddAction("Dismiss all active alerts of server '" & strServerName & "'", AddressOf colAlerts.DismissAll, False)
+            Next
+            Return objActions
+        Catch ex As Exception
+            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, _
+                System.Reflection.MethodInfo.GetCurrentMethod.Name)
+            Return Nothing
+        End Try
+    End Function
+
     Private Sub mnuSeekForDatabaseWithOutMaintenanceRulesToolStripMenuItem_Click(ByVal sender As Object, _
      ByVal e As System.EventArgs) Handles mnuSeekForDatabaseWithOutMaintenanceRulesToolStripMenuItem.Click, ShowDatabasesWithNoMaintenanceRulesToolStripMenuItem.Click
         Try
@@ -521,6 +559,40 @@ CType(My.Resources.Resource_Reports.ResourceManager.GetObject("note_pinned"), Dr
                     System.Reflection.MethodInfo.GetCurrentMethod.Name)
             End Try
         End Sub
+
+        ''' <summary>
+        ''' Makes the tree's server nodes match the Servers collection: every registered server gets a
+        ''' node under its group (showing ServerWorking until its first refresh), and the nodes of
+        ''' servers no longer registered, or now in another group, are removed together with their
+        ''' refresh entries. The tree is changed on its own thread through Invoke.
+        ''' </summary>
+        Private Sub PopulateServers()
+            If EnterpriseModule.Servers Is Nothing Then Exit Sub
+            Dim lstStaleNodes As New List(Of String())
+            For Each nodGroup As TreeNode In Me.TreeServer.NodesGroups
+                For Each nodServer As TreeNode In nodGroup.Nodes
+                    Dim objServer As BelvoNor.Engine.Pro.SQLServer = EnterpriseModule.Servers(nodServer.Text)
+                    If objServer Is Nothing OrElse GroupNodeName(objServer.ServerGroupName) <> nodGroup.Name Then lstStaleNodes.Add(New String() {nodGroup.Name, nodServer.Text})
+                Next
+            Next
+            For Each arrNode As String() In lstStaleNodes
+                Me.TreeServer.Invoke(New TreeRemoveServerNodeDelegate(AddressOf Me.TreeServer.TreeRemoveServerNode), arrNode(0), arrNode(1))
+            Next
+            For Each objServer As BelvoNor.Engine.Pro.SQLServer In EnterpriseModule.Servers.Servers.Values
+                Dim strGroupName As String = GroupNodeName(objServer.ServerGroupName)
+                If Not (Me.TreeServer.NodesGroups.ContainsKey(strGroupName) AndAlso Me.TreeServer.NodesGroups(strGroupName).Nodes.ContainsKey(strGroupName & "|" & objServer.Name)) Then
+                    Me.TreeServer.Invoke(New TreeVerifyServerNodeDelegate(AddressOf Me.TreeServer.TreeVerifyServerNode), strGroupName, objServer.Name, "ServerWorking", "", objServer)
+                End If
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' The group node key the tree methods use: an empty group is the default group.
+        ''' </summary>
+        Private Function GroupNodeName(ByVal strGroupName As String) As String
+            If strGroupName = "" Then Return "- Default Servers Group -"
+            Return strGroupName
+        End Function
 
         Public Sub RefreshServers()
             Try

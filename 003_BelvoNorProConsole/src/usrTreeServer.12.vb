@@ -84,6 +84,102 @@ Partial Public Class usrTreeServer
 
 #End Region
 
+#Region "Public Class Methods"
+        ''' <summary>
+        ''' Brings this server's node and its database nodes up to date. The server image follows
+        ''' the connection and the worst active alert (ServerWorking during the first pass), its
+        ''' tooltip the server's remarks. Database nodes follow the server's databases, without
+        ''' system or sample databases unless the View menu shows them; each image is made of the
+        ''' kind (System/Database), the worst active alert (Warning/Error), a suspect or not-online
+        ''' status and whether maintenance rules are attached (Attached), which the tooltip lists. A
+        ''' call made while a pass runs returns at once. The tree is changed through Invoke.
+        ''' </summary>
+        Public Sub RefreshServer()
+            If m_bolCurrentlyRefreshing Then Exit Sub
+            Try
+                m_bolCurrentlyRefreshing = True
+                Dim objServer As SQLServer = Servers(ServerName)
+                If objServer Is Nothing Then Exit Sub
+                If m_bolFirstRun Then
+                    TreeServer.Invoke(New TreeVerifyServerNodeDelegate(AddressOf TreeServer.TreeVerifyServerNode), ServerGroupName, ServerName, "ServerWorking", "", objServer)
+                    m_bolFirstRun = False
+                End If
+
+                'server node
+                If Not objServer.IsConnected Then
+                    TreeServer.Invoke(New TreeVerifyServerNodeDelegate(AddressOf TreeServer.TreeVerifyServerNode), ServerGroupName, ServerName, "ServerExclamation", "Unable to establish connection to the server", objServer)
+                    TreeServer.Invoke(New TreeRemoveAllDatabasesNodesDelegate(AddressOf TreeServer.TreeRemoveAllDatabasesNodes), ServerGroupName, ServerName)
+                    Exit Sub
+                End If
+                Dim strServerImageKey As String = "Server"
+                Select Case objServer.CurrentStatus
+                    Case BelvoNor.Engine.Base.SQLServerBASE.CurrentStatusEnum.Warning
+                        strServerImageKey = "ServerWarning"
+                    Case BelvoNor.Engine.Base.SQLServerBASE.CurrentStatusEnum.Error
+                        strServerImageKey = "ServerError"
+                End Select
+                Dim strServerRemarks As String = ""
+                Try
+                    strServerRemarks = objServer.SQLManage.ServerDetails.Remarks
+                Catch ex As Exception
+                End Try
+                TreeServer.Invoke(New TreeVerifyServerNodeDelegate(AddressOf TreeServer.TreeVerifyServerNode), ServerGroupName, ServerName, strServerImageKey, strServerRemarks, objServer)
+
+                'database nodes
+                Dim colDatabases As DatabaseCollection = objServer.DatabasesCached()
+                For Each objDatabase As Database In colDatabases.Values
+                    Dim bolShow As Boolean = True
+                    If objDatabase.Type = BelvoNor.Engine.Base.DatabaseBASE.DatabaseTypeEnum.SystemDatabase Then bolShow = My.Settings.ShowSystemDatabase
+                    If objDatabase.Type = BelvoNor.Engine.Base.DatabaseBASE.DatabaseTypeEnum.DemoDatabase Then bolShow = My.Settings.ShowSampleDatabase
+                    If Not bolShow Then
+                        TreeServer.Invoke(New TreeRemoveDatabaseNodeDelegate(AddressOf TreeServer.TreeRemoveDatabaseNode), ServerGroupName, ServerName, objDatabase.Name)
+                        Continue For
+                    End If
+
+                    Dim strMaintTooltip As String = ""
+                    If AttachedRules IsNot Nothing Then
+                        For Each objAttachment As RuleAttachment In AttachedRules
+                            If String.Compare(objAttachment.ServerName, ServerName, True) = 0 AndAlso objAttachment.DatabaseName = objDatabase.Name Then
+                                strMaintTooltip &= ControlChars.NewLine & objAttachment.RuleCategory.ToString & " rule: " & objAttachment.RuleName
+                            End If
+                        Next
+                    End If
+
+                    ' The cached severity is cleared so each pass reads the current alerts.
+                    objDatabase.AlertSeverityCacheClear()
+                    Dim strImageKey As String = "Database"
+                    If objDatabase.Type = BelvoNor.Engine.Base.DatabaseBASE.DatabaseTypeEnum.SystemDatabase Then strImageKey = "System"
+                    Select Case objDatabase.AlertSeverity
+                        Case Alert.AlertSeverityEnum.WARNING
+                            strImageKey &= "Warning"
+                        Case Alert.AlertSeverityEnum.ERROR
+                            strImageKey &= "Error"
+                    End Select
+                    If strImageKey.StartsWith("Database") AndAlso objDatabase.Status = BelvoNor.Engine.Base.DatabasePropertiesBASE.StatusEnum.SUSPECT Then
+                        strImageKey &= "Suspect"
+                    ElseIf strImageKey.StartsWith("Database") AndAlso objDatabase.Status <> BelvoNor.Engine.Base.DatabasePropertiesBASE.StatusEnum.ONLINE Then
+                        strImageKey = "DatabaseOffline"
+                    ElseIf strMaintTooltip <> "" Then
+                        strImageKey &= "Attached"
+                    End If
+
+                    TreeServer.Invoke(New TreeVerifyDatabaseNodeDelegate(AddressOf TreeServer.TreeVerifyDatabaseNode), ServerGroupName, ServerName, objDatabase.Name, strImageKey, objDatabase.Remarks, strMaintTooltip, objDatabase)
+                Next
+
+                ' Nodes of databases the server no longer has are removed.
+                Dim lstRemovedDatabases As New List(Of String)
+                For Each nodDatabase As TreeNode In TreeServer.NodesDatabases(ServerGroupName, ServerName)
+                    If Not colDatabases.ContainsKey(nodDatabase.Text) Then lstRemovedDatabases.Add(nodDatabase.Text)
+                Next
+                For Each strDatabaseName As String In lstRemovedDatabases
+                    TreeServer.Invoke(New TreeRemoveDatabaseNodeDelegate(AddressOf TreeServer.TreeRemoveDatabaseNode), ServerGroupName, ServerName, strDatabaseName)
+                Next
+            Finally
+                m_bolCurrentlyRefreshing = False
+            End Try
+        End Sub
+#End Region
+
     End Class
 
 #End Region

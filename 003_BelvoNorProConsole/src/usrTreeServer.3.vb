@@ -301,6 +301,19 @@ Partial Public Class usrTreeServer
         TreeServerRefreshSpecific(CType(objParam, String))
     End Sub
 
+    ''' <summary>
+    ''' Refreshes one server's node and databases now, outside the auto-refresh passes. A server
+    ''' the refresh collection does not hold yet is left to the next pass.
+    ''' </summary>
+    Public Sub TreeServerRefreshSpecific(ByVal strServerName As String)
+        Try
+            If TreeServerCollection.TreeServerDictionary.ContainsKey(strServerName) Then TreeServerCollection.TreeServerDictionary(strServerName).RefreshServer()
+        Catch objException As Exception
+            'In Case of Error
+            ActivityLogger.Exception(objException, Me.GetType().Name, System.Reflection.MethodInfo.GetCurrentMethod().Name)
+        End Try
+    End Sub
+
     Public Sub TreeServerRefreshStart()
         'Start Server Tree Auto Refresh
         Try

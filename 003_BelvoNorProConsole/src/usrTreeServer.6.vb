@@ -36,7 +36,7 @@ Partial Public Class usrTreeServer
                     txtSummary.SelectedText &= colSelectedItems(0).GroupName
                     txtSummary.SelectedText &= vbNewLine
 
-                    For Each servnode As TreeNode In usrTree.Item(colSelectedItems(0).GroupName)
+                    For Each servnode As TreeNode In NodesServers(colSelectedItems(0).GroupName)
                         Try
                             serversCount += 1
                             databaseCount += EnterpriseModule.Servers(servnode.Text).Databases.Count
@@ -84,7 +84,7 @@ Partial Public Class usrTreeServer
                     txtSummary.SelectedText &= vbNewLine
 
                     For Each gro As TreeSelection In colSelectedItems
-                        For Each servnode As TreeNode In usrTree.Item(gro.GroupName)
+                        For Each servnode As TreeNode In NodesServers(gro.GroupName)
                             Try
                                 serversCount += 1
                                 databaseCount += EnterpriseModule.Servers(servnode.Text).Databases.Count
@@ -368,7 +368,7 @@ Partial Public Class usrTreeServer
                         Case TreeSelection.TreeSelectionTypeEnum.Server
                             selection.Add(TreeSelection.TreeSelectionTypeEnum.Server, item.GroupName, item.ServerName, item.DatabaseName, item.TableName, item.ItemObject)
                         Case TreeSelection.TreeSelectionTypeEnum.Group
-                            For Each srvNode As TreeNode In usrTree.Item(item.GroupName)
+                            For Each srvNode As TreeNode In NodesServers(item.GroupName)
                                 ' Tag must be exactly SQLServer. Nodes tagged with any other type,
                                 ' including derived types, are skipped.
                                 If srvNode.Tag.GetType Is GetType(BelvoNor.Engine.Pro.SQLServer) Then

@@ -50,7 +50,7 @@ Partial Public Class usrTreeServer
                             Next
                         Case TreeSelection.TreeSelectionTypeEnum.Group
                             'Add all children
-                            For Each objGroup As TreeNode In Me.Item(objItem.GroupName)
+                            For Each objGroup As TreeNode In Me.NodesServers(objItem.GroupName)
                                 For Each objServerNode As TreeNode In NodesDatabases(objItem.GroupName, objGroup.Text)
                                     If objServerNode.Tag.GetType Is GetType(Database) Then
                                         objSelection.Add(TreeSelection.TreeSelectionTypeEnum.Database, objItem.GroupName, objGroup.Text, objServerNode.Text, "", objServerNode.Tag)
@@ -158,6 +158,82 @@ Partial Public Class usrTreeServer
 
     End Sub
 
+    ''' <summary>
+    ''' Callback for the apply-suite action form. For each database the selection stands for
+    ''' (system databases only when the dialog allowed them) it queues, per category the suite
+    ''' holds, a detach of the database's current rules in that category, then an attach of each of
+    ''' the suite's rules, so the suite replaces those categories. Any exception is logged and
+    ''' Nothing is returned, as in the notification siblings.
+    ''' </summary>
+    Private Function AttachMaintenanceSuiteManualPrepare(ByVal objParam As Object) As DynamicActionMethodCollection
+        Try
+            Dim objAttachSuite As AttachSuitePrepareStructure = CType(objParam, AttachSuitePrepareStructure)
+            Dim objActions As New DynamicActionMethodCollection
+            Dim colSuiteRules As MaintenanceSuiteRuleCollection = Servers.SqlManageServer.SQLManage.MaintenanceSuites(objAttachSuite.RuleName).Rules
+            For Each objPair As KeyValuePair(Of String, String) In SelectedDatabases(objAttachSuite.SelectedItems)
+                Dim objDatabase As Database = Servers(objPair.Key).Databases(objPair.Value)
+                If Not objAttachSuite.IncludeSystemDatabases AndAlso objDatabase.Type = BelvoNor.Engine.Base.DatabaseBASE.DatabaseTypeEnum.SystemDatabase Then Continue For
+                Dim lstCategories As New List(Of MaintenanceRule.RuleCategoryEnum)
+                For Each objSuiteRule As MaintenanceSuiteRule In colSuiteRules
+                    Dim colAttached As MaintenanceRuleAttachCollection = objDatabase.RuleAttachment(objSuiteRule.Category)
+                    If Not lstCategories.Contains(objSuiteRule.Category) Then
+                        lstCategories.Add(objSuiteRule.Category)
+                        objActions.AddAction("Detach current " & objSuiteRule.Category.ToString & " rules from database '" & objPair.Value & "' ('" & objPair.Key & "')", New DynamicActionMethod.ActionMethod(AddressOf colAttached.DetachCategoryRules), False)
+                    End If
+                    objActions.AddAction("Attach " & objSuiteRule.Category.ToString & " rule '" & objSuiteRule.Name & "' to database '" & objPair.Value & "' ('" & objPair.Key & "')", New DynamicActionMethod.ActionMethod(AddressOf colAttached.Attach), False, objSuiteRule.Name)
+                Next
+            Next
+            Return objActions
+        Catch ex As Exception
+            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The (server, database) pairs a selection stands for: a selected database itself, the
+    ''' database nodes of a selected server, the database nodes of every server of a selected group.
+    ''' </summary>
+    Private Function SelectedDatabases(ByVal colSelection As TreeSelectionCollection) As List(Of KeyValuePair(Of String, String))
+        Dim lstDatabases As New List(Of KeyValuePair(Of String, String))
+        For Each objSelection As TreeSelection In colSelection
+            Select Case objSelection.SelectionType
+                Case TreeSelection.TreeSelectionTypeEnum.Database
+                    lstDatabases.Add(New KeyValuePair(Of String, String)(objSelection.ServerName, objSelection.DatabaseName))
+                Case TreeSelection.TreeSelectionTypeEnum.Server
+                    For Each objDatabaseNode As TreeNode In NodesDatabases(objSelection.GroupName, objSelection.ServerName)
+                        If TypeOf objDatabaseNode.Tag Is Database Then lstDatabases.Add(New KeyValuePair(Of String, String)(objSelection.ServerName, objDatabaseNode.Text))
+                    Next
+                Case TreeSelection.TreeSelectionTypeEnum.Group
+                    For Each objServerNode As TreeNode In NodesServers(objSelection.GroupName)
+                        For Each objDatabaseNode As TreeNode In objServerNode.Nodes
+                            If TypeOf objDatabaseNode.Tag Is Database Then lstDatabases.Add(New KeyValuePair(Of String, String)(objServerNode.Text, objDatabaseNode.Text))
+                        Next
+                    Next
+            End Select
+        Next
+        Return lstDatabases
+    End Function
+
+    ''' <summary>
+    ''' The server names a selection stands for: a selected server, or every server of a selected
+    ''' group. Database selections stand for none.
+    ''' </summary>
+    Private Function SelectedServers(ByVal colSelection As TreeSelectionCollection) As List(Of String)
+        Dim lstServers As New List(Of String)
+        For Each objSelection As TreeSelection In colSelection
+            Select Case objSelection.SelectionType
+                Case TreeSelection.TreeSelectionTypeEnum.Server
+                    lstServers.Add(objSelection.ServerName)
+                Case TreeSelection.TreeSelectionTypeEnum.Group
+                    For Each objServerNode As TreeNode In NodesServers(objSelection.GroupName)
+                        lstServers.Add(objServerNode.Text)
+                    Next
+            End Select
+        Next
+        Return lstServers
+    End Function
+
     Private Sub cmbServerApplyMaintenanceSuiteDatabases_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbServerApplyMaintenanceSuiteDatabases.SelectedIndexChanged
         Try
             ' True only during the reset in AttachMaintenanceSuite's Finally, so that reset never
@@ -191,7 +267,7 @@ Partial Public Class usrTreeServer
 
 #Region "Notifications Menu"
 
-    Private Sub RemoveDatabaseNotificationSettings()
+    Friend Sub RemoveDatabaseNotificationSettings()
 
         Try
 
@@ -267,7 +343,7 @@ Partial Public Class usrTreeServer
 
     End Sub
 
-    Private Sub RemoveServerNotificationSettings()
+    Friend Sub RemoveServerNotificationSettings()
 
         Try
 
@@ -326,6 +402,61 @@ Partial Public Class usrTreeServer
             EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Callback for the remove-database-notifications action form: for each database the
+    ''' selection stands for, one action per alert setting it has and one per notification suite it
+    ''' is attached to, so nothing re-applies the removed settings.
+    ''' </summary>
+    Private Function RemoveDatabaseNotificationSettingsPrepare(ByVal objParam As Object) As DynamicActionMethodCollection
+        Try
+            Dim objActions As New DynamicActionMethodCollection
+            For Each objPair As KeyValuePair(Of String, String) In SelectedDatabases(CType(objParam, TreeSelectionCollection))
+                For Each objCategory As AlertCfgCategory In CType(Servers(objPair.Key).SQLManage.AlertCfgManager.DatabasesAlertsCategories(objPair.Value), SortedDictionary(Of String, AlertCfgCategory)).Values
+                    For Each objAlert As AlertCfg In CType(objCategory.Alerts, SortedDictionary(Of String, AlertCfg)).Values
+                        objActions.AddAction("Remove notification '" & objAlert.Name & "' from database '" & objPair.Value & "' ('" & objPair.Key & "')", AddressOf objAlert.Remove, False)
+                    Next
+                Next
+                For Each objAlertCfgRule As AlertCfgRule In Servers.SqlManageServer.SQLManage.AlertCfgManager.AlertRules(CustomAlertDefinition.AlertAppliesToEnum.DATABASE).Values
+                    If objAlertCfgRule.AttachedServers.ContainsKey(objPair.Key) AndAlso objAlertCfgRule.AttachedServers.Item(objPair.Key).AttachedDatabases.ContainsKey(objPair.Value) Then
+                        Dim objAttachedDatabase As AlertRuleAttachedDatabase = objAlertCfgRule.AttachedServers.Item(objPair.Key).AttachedDatabases.Item(objPair.Value)
+                        objActions.AddAction("Detach database '" & objPair.Value & "' ('" & objPair.Key & "') from notification suite '" & objAlertCfgRule.Name & "'", AddressOf objAttachedDatabase.Detach, False)
+                    End If
+                Next
+            Next
+            Return objActions
+        Catch ex As Exception
+            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Server counterpart of RemoveDatabaseNotificationSettingsPrepare, for the servers a server or
+    ''' group selection stands for.
+    ''' </summary>
+    Private Function RemoveServerNotificationSettingsPrepare(ByVal objParam As Object) As DynamicActionMethodCollection
+        Try
+            Dim objActions As New DynamicActionMethodCollection
+            For Each strServerName As String In SelectedServers(CType(objParam, TreeSelectionCollection))
+                For Each objCategory As AlertCfgCategory In CType(Servers(strServerName).SQLManage.AlertCfgManager.ServerAlertsCategories, SortedDictionary(Of String, AlertCfgCategory)).Values
+                    For Each objAlert As AlertCfg In CType(objCategory.Alerts, SortedDictionary(Of String, AlertCfg)).Values
+                        objActions.AddAction("Remove notification '" & objAlert.Name & "' from server '" & strServerName & "'", AddressOf objAlert.Remove, False)
+                    Next
+                Next
+                For Each objAlertCfgRule As AlertCfgRule In Servers.SqlManageServer.SQLManage.AlertCfgManager.AlertRules(CustomAlertDefinition.AlertAppliesToEnum.SERVER).Values
+                    If objAlertCfgRule.AttachedServers.ContainsKey(strServerName) Then
+                        Dim objAttachedServer As AlertRuleAttachedServer = objAlertCfgRule.AttachedServers.Item(strServerName)
+                        objActions.AddAction("Detach server '" & strServerName & "' from notification suite '" & objAlertCfgRule.Name & "'", AddressOf objAttachedServer.Detach, False)
+                    End If
+                Next
+            Next
+            Return objActions
+        Catch ex As Exception
+            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
+            Return Nothing
+        End Try
+    End Function
 
     ''' <summary>
     ''' objParam must be an ApplyNotificationSuiteStructure, or the cast throws. Its fields are

@@ -294,6 +294,28 @@ Public Class usrTsmConfiguration
 
     End Sub
 
+    ''' <summary>
+    ''' Wired with AddHandler in the constructors. Tests a connection with the values on the form,
+    ''' through the server being edited (the repository server for the defaults); an empty node
+    ''' means the server's own name.
+    ''' </summary>
+    Private Sub btnTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Try
+
+            Dim objServer As BelvoNor.Engine.Pro.SQLServer = Servers.SqlManageServer
+            If Me.ServerName <> "" Then objServer = Servers.Item(Me.ServerName)
+
+            objServer.TsmConnectionTest(Trim(Me.txtServerNodeCustomName.Text), Trim(Me.txtServerNodePassword.Text), Trim(Me.txtTsmConfigurationFile.Text))
+
+            MsgBox("TSM connection test SUCCEEDED", MsgBoxStyle.Information)
+
+        Catch ex As Exception
+            'Log any exceptions
+            ActivityLogger.Exception(ex, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
+
+        End Try
+    End Sub
+
     Private Sub btnSaveSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveSettings.Click
         Try
 
