@@ -343,7 +343,7 @@ Public Class ezmsDrpRuleWizard
                     ' A new rule gets a default schedule. Its active window starts today, as the
                     ' integer from TranslateDateToInteger, and ends at 99991231, running from 0 to
                     ' 235959 each day.
-                    m_objSchedule.Schedule = New BelvoNor.Engine.Base.SqlJobSchedule(4, 1, 8, 5, 0, 0, EnterpriseModule.TranslateDateToInteger(Now()), 99991231, 0, 235959)
+                    m_objSchedule.Schedule = New BelvoNor.Engine.Base.SqlJobSchedule(4, 1, 8, 5, 0, 0, CInt(EnterpriseModule.TranslateDateToInteger(Now())), 99991231, 0, 235959)
                 End If
             End If
             Return m_objSchedule

@@ -192,7 +192,7 @@ Partial Public Class ezmsFastImplementationWizard
 
             cmbNotificationServerRuleName.Items.Add("BelvoNor Defaults...")
             'Lets fille all the items first at the dropdown
-            For Each i As CustomAlertDefinition In EnterpriseModule.Servers.SqlManageServer.SQLManage.AlertCfgManager.AlertRules(CustomAlertDefinition.AlertAppliesToEnum.SERVER).Values
+            For Each i As AlertCfgRule In EnterpriseModule.Servers.SqlManageServer.SQLManage.AlertCfgManager.AlertRules(CustomAlertDefinition.AlertAppliesToEnum.SERVER).Values
                 cmbNotificationServerRuleName.Items.Add(i.Name)
             Next
 
@@ -211,7 +211,7 @@ Partial Public Class ezmsFastImplementationWizard
 
             cmbNotificationDatabaseRuleName.Items.Add("BelvoNor Defaults...")
             'Lets fille all the items first at the dropdown
-            For Each i As CustomAlertDefinition In EnterpriseModule.Servers.SqlManageServer.SQLManage.AlertCfgManager.AlertRules(CustomAlertDefinition.AlertAppliesToEnum.DATABASE).Values
+            For Each i As AlertCfgRule In EnterpriseModule.Servers.SqlManageServer.SQLManage.AlertCfgManager.AlertRules(CustomAlertDefinition.AlertAppliesToEnum.DATABASE).Values
                 cmbNotificationDatabaseRuleName.Items.Add(i.Name)
             Next
 

@@ -140,6 +140,10 @@ Public Class ezmsImportRepository
                             XmlNodesRules = objXmlRule.SelectNodes("ActionProp")
                         End If
                         InsertRule(objaction, objSchedules, XmlNodesRules, objXmlRule)
+                    ElseIf Not objXmlRule.Item("ActionProp") Is Nothing Then
+                        ' The export leaves rule_category out of properties rules (category 0)
+                        ' and writes their ActionProp instead.
+                        InsertRule(objaction, objSchedules, objXmlRule.SelectNodes("ActionProp"), objXmlRule)
                     End If
 
                 Next
@@ -350,6 +354,104 @@ Public Class ezmsImportRepository
 
 
     End Sub
+    '*********************************
+    ''' <summary>
+    ''' Queues the import of one exported rule: the rule's own elements, its Actions and Schedules
+    ''' (other categories) or its ActionProp (properties rules, category 0), gathered into the
+    ''' structure ImportMaintenanceRule takes. A missing element counts as empty or 0. A failure
+    ''' skips only this rule, as in InsertRuleSuite.
+    ''' </summary>
+    Private Sub InsertRule(ByVal objActions As Xml.XmlNodeList, ByVal objSchedules As Xml.XmlNodeList, ByVal objActionProps As Xml.XmlNodeList, ByVal objRule As Xml.XmlElement)
+        Try
+            Dim objAction As Xml.XmlNode = Nothing
+            Dim objSchedule As Xml.XmlNode = Nothing
+            Dim objActionProp As Xml.XmlNode = Nothing
+            If objActions IsNot Nothing AndAlso objActions.Count > 0 Then objAction = objActions(0)
+            If objSchedules IsNot Nothing AndAlso objSchedules.Count > 0 Then objSchedule = objSchedules(0)
+            If objActionProps IsNot Nothing AndAlso objActionProps.Count > 0 Then objActionProp = objActionProps(0)
+
+            Dim objImportRule As New Import.stuImportParam
+            With objImportRule
+                .IntParam1 = CheckValueInt(NodeText(objAction, "param_int_1"))
+                .IntParam2 = CheckValueInt(NodeText(objAction, "param_int_2"))
+                .IntParam3 = CheckValueInt(NodeText(objAction, "param_int_3"))
+                .IntParam4 = CheckValueInt(NodeText(objAction, "param_int_4"))
+                .IntParam5 = CheckValueInt(NodeText(objAction, "param_int_5"))
+                .IntParam6 = CheckValueInt(NodeText(objAction, "param_int_6"))
+                .IntParam7 = CheckValueInt(NodeText(objAction, "param_int_7"))
+                .IntParam8 = CheckValueInt(NodeText(objAction, "param_int_8"))
+                .BolParam1 = NodeText(objAction, "param_bit_1") = "True" Or NodeText(objAction, "param_bit_1") = "1"
+                .BolParam2 = NodeText(objAction, "param_bit_2") = "True" Or NodeText(objAction, "param_bit_2") = "1"
+                .BolParam3 = NodeText(objAction, "param_bit_3") = "True" Or NodeText(objAction, "param_bit_3") = "1"
+                .BolParam4 = NodeText(objAction, "param_bit_4") = "True" Or NodeText(objAction, "param_bit_4") = "1"
+                .BolParam5 = NodeText(objAction, "param_bit_5") = "True" Or NodeText(objAction, "param_bit_5") = "1"
+                .StrParam1 = NodeText(objAction, "param_nvarchar_1")
+                .StrParam2 = NodeText(objAction, "param_nvarchar_2")
+                .StrParam3 = NodeText(objAction, "param_nvarchar_3")
+                .StrParam4 = NodeText(objAction, "param_nvarchar_4")
+                .StrParam5 = NodeText(objAction, "param_nvarchar_5")
+
+                .FreqType = CheckValueInt(NodeText(objSchedule, "freq_type"))
+                .FreqInterval = CheckValueInt(NodeText(objSchedule, "freq_interval"))
+                .FreqSubdayType = CheckValueInt(NodeText(objSchedule, "freq_subday_type"))
+                .FreqSubdayInterval = CheckValueInt(NodeText(objSchedule, "freq_subday_interval"))
+                .FreqRelativeInterval = CheckValueInt(NodeText(objSchedule, "freq_relative_interval"))
+                .FreqRecurrenceFactor = CheckValueInt(NodeText(objSchedule, "freq_recurrence_factor"))
+                .ActiveStartDate = CheckValueInt(NodeText(objSchedule, "active_start_date"))
+                .ActiveEndDate = CheckValueInt(NodeText(objSchedule, "active_end_date"))
+                .ActiveStartTime = CheckValueInt(NodeText(objSchedule, "active_start_time"))
+                .ActiveEndTime = CheckValueInt(NodeText(objSchedule, "active_end_time"))
+
+                .rule_category = CheckValueInt(NodeText(objRule, "rule_category"))
+                .rule_name = NodeText(objRule, "rule_name")
+                .rule_desc = NodeText(objRule, "rule_desc")
+                .rule_suffix = NodeText(objRule, "rule_suffix")
+                .last_update = Now
+                .rule_uid = NodeText(objRule, "rule_uid")
+                .success_command = NodeText(objRule, "success_command")
+                .success_type = CheckValueInt(NodeText(objRule, "success_type"))
+                .success_database = NodeText(objRule, "success_database")
+                .fail_command = NodeText(objRule, "fail_command")
+                .fail_type = CheckValueInt(NodeText(objRule, "fail_type"))
+                .fail_database = NodeText(objRule, "fail_database")
+                .sequential_rule = CheckValueInt(NodeText(objRule, "sequential_rule"))
+
+                .Status = CheckValueInt(NodeText(objActionProp, "Status"))
+                .Recovery = CheckValueInt(NodeText(objActionProp, "Recovery"))
+                .UserAccess = CheckValueInt(NodeText(objActionProp, "UserAccess"))
+                .Updateability = CheckValueInt(NodeText(objActionProp, "Updateability"))
+                .AutoClose = CheckValueInt(NodeText(objActionProp, "AutoClose"))
+                .AutoCreateStatistics = CheckValueInt(NodeText(objActionProp, "AutoCreateStatistics"))
+                .AutoShrink = CheckValueInt(NodeText(objActionProp, "AutoShrink"))
+                .AutoUpdateStatistics = CheckValueInt(NodeText(objActionProp, "AutoUpdateStatistics"))
+                .RecursiveTriggersEnabled = CheckValueInt(NodeText(objActionProp, "RecursiveTriggersEnabled"))
+                .TornPageDetectionEnabled = CheckValueInt(NodeText(objActionProp, "TornPageDetectionEnabled"))
+                .CloseCursorsOnCommit = CheckValueInt(NodeText(objActionProp, "CloseCursorsOnCommit"))
+                .LocalCursorDefault = CheckValueInt(NodeText(objActionProp, "LocalCursorDefault"))
+                .AnsiNullDefault = CheckValueInt(NodeText(objActionProp, "AnsiNullDefault"))
+                .AnsiNullsEnabled = CheckValueInt(NodeText(objActionProp, "AnsiNullsEnabled"))
+                .AnsiPaddingEnabled = CheckValueInt(NodeText(objActionProp, "AnsiPaddingEnabled"))
+                .AnsiWarningsEnabled = CheckValueInt(NodeText(objActionProp, "AnsiWarningsEnabled"))
+                .ArithmeticAbortEnabled = CheckValueInt(NodeText(objActionProp, "ArithmeticAbortEnabled"))
+                .NullConcat = CheckValueInt(NodeText(objActionProp, "NullConcat"))
+                .NumericRoundAbortEnabled = CheckValueInt(NodeText(objActionProp, "NumericRoundAbortEnabled"))
+                .QuotedIdentifiersEnabled = CheckValueInt(NodeText(objActionProp, "QuotedIdentifiersEnabled"))
+            End With
+            Dim objImportControl As New Import(EnterpriseModule.Servers.SqlManageServer)
+            m_colActions.AddAction("Importing:" + objImportRule.rule_name, AddressOf objImportControl.ImportMaintenanceRule, False, objImportRule)
+
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The text of a child element, or "" when the node or the element is missing.
+    ''' </summary>
+    Private Function NodeText(ByVal objNode As Xml.XmlNode, ByVal strName As String) As String
+        If objNode Is Nothing OrElse objNode.Item(strName) Is Nothing Then Return ""
+        Return objNode.Item(strName).InnerText
+    End Function
     '*********************************
     Private Sub InsertRuleSuite(ByVal objRule As Xml.XmlElement)
         Dim mSuite_name As String

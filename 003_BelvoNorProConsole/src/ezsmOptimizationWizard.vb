@@ -1216,7 +1216,7 @@ Public Class ezsmOptimizationWizard
                         strDescription = "Database reindex optimization"
 
                         'SCHEDULE-------------
-                        m_objSchedule.Schedule = New BelvoNor.Engine.BASE.SqlJobSchedule(8, 64, 1, 0, 0, 0, TranslateDateToInteger(Now), 99991231, 40000, 235959)
+                        m_objSchedule.Schedule = New BelvoNor.Engine.BASE.SqlJobSchedule(8, 64, 1, 0, 0, 0, CInt(TranslateDateToInteger(Now)), 99991231, 40000, 235959)
 
                     Case OptimizationTypeEnum.SHRINK
                         'MAIN NAME-------------------------
@@ -1229,7 +1229,7 @@ Public Class ezsmOptimizationWizard
                         strDescription = "Database shrink optimization"
 
                         'SCHEDULE-------------
-                        m_objSchedule.Schedule = New BelvoNor.Engine.BASE.SqlJobSchedule(8, 64, 1, 0, 0, 0, TranslateDateToInteger(Now), 99991231, 190000, 235959)
+                        m_objSchedule.Schedule = New BelvoNor.Engine.BASE.SqlJobSchedule(8, 64, 1, 0, 0, 0, CInt(TranslateDateToInteger(Now)), 99991231, 190000, 235959)
 
                     Case OptimizationTypeEnum.STATISTICS
                         'MAIN NAME-------------------------
@@ -1242,7 +1242,7 @@ Public Class ezsmOptimizationWizard
                         strDescription = "Database statistics optimization"
 
                         'SCHEDULE-------------
-                        m_objSchedule.Schedule = New BelvoNor.Engine.BASE.SqlJobSchedule(8, 64, 1, 0, 0, 0, TranslateDateToInteger(Now), 99991231, 213000, 235959)
+                        m_objSchedule.Schedule = New BelvoNor.Engine.BASE.SqlJobSchedule(8, 64, 1, 0, 0, 0, CInt(TranslateDateToInteger(Now)), 99991231, 213000, 235959)
 
                     Case OptimizationTypeEnum.INTEGRITY
                         'MAIN NAME-------------------------
@@ -1255,7 +1255,7 @@ Public Class ezsmOptimizationWizard
                         strDescription = "Database integrity check"
 
                         'SCHEDULE-------------
-                        m_objSchedule.Schedule = New BelvoNor.Engine.BASE.SqlJobSchedule(8, 64, 1, 0, 0, 0, TranslateDateToInteger(Now), 99991231, 10000, 235959)
+                        m_objSchedule.Schedule = New BelvoNor.Engine.BASE.SqlJobSchedule(8, 64, 1, 0, 0, 0, CInt(TranslateDateToInteger(Now)), 99991231, 10000, 235959)
                 End Select
 
             End If

@@ -72,7 +72,7 @@ Public Class ezsmWizard
         Else
             ' When a name is given, the rule looked up by that name replaces any objEditRule
             ' passed in.
-            objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.BACKUP).Item(strRuleName)
+            objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.BACKUP).Rule(strRuleName)
             strTitle = strRuleName
             strDlgTitle = "Edit Backup Maintenance Rule Wizard"
             strNewRuleSuffix = objEditRule.RuleSuffix
@@ -81,7 +81,7 @@ Public Class ezsmWizard
 
         ' A new default schedule is built on every call, for new and edited rules alike. It starts
         ' on the date TranslateDateToInteger gives for Now.
-        Dim myDialog2 As ezmsDbBackupRuleWizard = New ezmsDbBackupRuleWizard(False, strDlgTitle, strDlgTitle, False, objEditRule, strTitle, strNewRuleSuffix, "", New SqlJobSchedule(SqlJobSchedule.WeekDaysEnum.Sun, SqlJobSchedule.RecurrrencyTypeEnum.Weekly, 1, 0, 0, 0, EnterpriseModule.TranslateDateToInteger(Now), 99991231, 210000, 235959))
+        Dim myDialog2 As ezmsDbBackupRuleWizard = New ezmsDbBackupRuleWizard(False, strDlgTitle, strDlgTitle, False, objEditRule, strTitle, strNewRuleSuffix, "", New SqlJobSchedule(SqlJobSchedule.WeekDaysEnum.Sun, SqlJobSchedule.RecurrrencyTypeEnum.Weekly, 1, 0, 0, 0, CInt(EnterpriseModule.TranslateDateToInteger(Now)), 99991231, 210000, 235959))
         ' Nothing is saved unless the dialog returns OK. BackupRuleWizard then finds the rule
         ' again by strRuleName.
         If myDialog2.ShowDialog = DialogResult.OK Then
@@ -116,7 +116,7 @@ Public Class ezsmWizard
                 ' The edit branch below works on the rule found here by name. This lookup sits
                 ' outside the inner Try blocks, so an exception from it is only logged by the
                 ' outer catch, with no message box.
-                objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.BACKUP).Item(strRuleName)
+                objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.BACKUP).Rule(strRuleName)
                 strTitle = strRuleName
                 strDlgTitle = "Edit Backup Maintenance Rule Wizard"
                 strNewRuleSuffix = objEditRule.RuleSuffix
@@ -237,7 +237,7 @@ Public Class ezsmWizard
                 strNewRuleSuffix = "PROP"
                 strMnghtRuleDescription = "Database Properties"
             Else
-                objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.PROPERTIES).Item(strRuleName)
+                objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.PROPERTIES).Rule(strRuleName)
                 strTitle = strRuleName
                 strDlgTitle = "Edit Property Rule Wizard"
                 strNewRuleSuffix = objEditRule.RuleSuffix
@@ -310,7 +310,7 @@ Public Class ezsmWizard
                 Try
                     ' Here the lookup sits inside the inner Try, so an exception from it is shown
                     ' in the failure message box rather than only logged.
-                    objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.PROPERTIES).Item(strRuleName)
+                    objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.PROPERTIES).Rule(strRuleName)
                     objEditRule.RuleSuffix = objWizard.RuleSuffix
                     ' UpdateProperties takes the 20 properties positionally, in the same order as
                     ' the assignments in the create branch. A property added to one list must be
@@ -381,7 +381,7 @@ Public Class ezsmWizard
             strNewRuleSuffix = "CR_" & strTemp
             strMnghtRuleDescription = "User defined"
         Else
-            objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined).Item(strRuleName)
+            objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined).Rule(strRuleName)
             strTitle = strRuleName
             strDlgTitle = "Edit User Maintenance Rule Wizard"
             strNewRuleSuffix = objEditRule.RuleSuffix
@@ -390,7 +390,7 @@ Public Class ezsmWizard
 
         ' The default schedule is rebuilt on every call, starting on the date
         ' TranslateDateToInteger gives for Now.
-        Dim myDialog2 As ezsmMaintenaceRule = New ezsmMaintenaceRule(objEditRule, New SqlJobSchedule(SqlJobSchedule.WeekDaysEnum.Sat, SqlJobSchedule.RecurrrencyTypeEnum.Weekly, 1, 0, 16, 0, EnterpriseModule.TranslateDateToInteger(Now), 99991231, 230000, 235959), strTitle, strNewRuleSuffix, strMnghtRuleDescription)
+        Dim myDialog2 As ezsmMaintenaceRule = New ezsmMaintenaceRule(objEditRule, New SqlJobSchedule(SqlJobSchedule.WeekDaysEnum.Sat, SqlJobSchedule.RecurrrencyTypeEnum.Weekly, 1, 0, 16, 0, CInt(EnterpriseModule.TranslateDateToInteger(Now)), 99991231, 230000, 235959), strTitle, strNewRuleSuffix, strMnghtRuleDescription)
         If myDialog2.ShowDialog = DialogResult.OK Then
             UserDefinedMaintenanceRuleRuleWizard(myDialog2, strRuleName)
         End If
@@ -421,11 +421,11 @@ Public Class ezsmWizard
                     ' all its paths, and the user still sees the create-failure message.
                     If objWizard.UserPaths.Count > 0 Then
                         For Each path As UserPath In objWizard.UserPaths
-                            EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined).Item(objWizard.RuleName).Paths.AddPath(path.Type, path.Value, path.Description)
+                            EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined).Rule(objWizard.RuleName).Paths.AddPath(path.Type, path.Value, path.Description)
                         Next
                         ' BackupLocation is set only when there is at least one path. With no
                         ' paths, the rule's Paths object is left untouched.
-                        EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined).Item(objWizard.RuleName).Paths.BackupLocation = objWizard.BackupLocation
+                        EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined).Rule(objWizard.RuleName).Paths.BackupLocation = objWizard.BackupLocation
                     End If
                     MsgBox("User-Defined Maintenance Rule (" & objWizard.RuleName & ") was SUCCESSFULLY created", MsgBoxStyle.Information)
                 Catch ex As Exception
@@ -439,7 +439,7 @@ Public Class ezsmWizard
 
                     ' The lookup is inside the inner Try, so an exception from it reaches the
                     ' failure message box.
-                    objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined).Item(strRuleName)
+                    objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined).Rule(strRuleName)
                     ' The rule keeps its name on edit; only suffix, order, schedule, action, paths
                     ' and commands change.
                     objEditRule.RuleSuffix = objWizard.RuleSuffix
@@ -516,7 +516,7 @@ Public Class ezsmWizard
                 strTitle = strNewRuleName & num1.ToString
                 strDlgTitle = "New Database Optimization Rule Wizard"
             Else
-                objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.OPTIMIZATION).Item(strRuleName)
+                objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.OPTIMIZATION).Rule(strRuleName)
                 strTitle = strRuleName
                 strDlgTitle = "Edit Database Optimization Rule Wizard"
                 strNewRuleSuffix = objEditRule.RuleSuffix
@@ -525,7 +525,7 @@ Public Class ezsmWizard
 
             ' The default schedule is rebuilt on every call, starting on the date
             ' TranslateDateToInteger gives for Now.
-            Dim myDialog2 As ezsmOptimizationWizard = New ezsmOptimizationWizard(ezsmOptimizationWizard.CommandLineTypeEnum.Failed, objEditRule, New SqlJobSchedule(SqlJobSchedule.WeekDaysEnum.Sun, SqlJobSchedule.RecurrrencyTypeEnum.Weekly, 1, 0, 0, 0, EnterpriseModule.TranslateDateToInteger(Now), 99991231, 40000, 235959), strTitle, strNewRuleSuffix, strMnghtRuleDescription)
+            Dim myDialog2 As ezsmOptimizationWizard = New ezsmOptimizationWizard(ezsmOptimizationWizard.CommandLineTypeEnum.Failed, objEditRule, New SqlJobSchedule(SqlJobSchedule.WeekDaysEnum.Sun, SqlJobSchedule.RecurrrencyTypeEnum.Weekly, 1, 0, 0, 0, CInt(EnterpriseModule.TranslateDateToInteger(Now)), 99991231, 40000, 235959), strTitle, strNewRuleSuffix, strMnghtRuleDescription)
             If myDialog2.ShowDialog = DialogResult.OK Then
                 OptimizationRuleWizard(myDialog2, strRuleName)
             End If
@@ -596,7 +596,7 @@ Public Class ezsmWizard
 
                     ' The lookup is inside the inner Try, so an exception from it reaches the
                     ' failure message box.
-                    objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.OPTIMIZATION).Item(strRuleName)
+                    objEditRule = EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.OPTIMIZATION).Rule(strRuleName)
                     ' The rule keeps its name on edit; objWizard.RuleName is used only in the
                     ' messages.
                     objEditRule.RuleSuffix = objWizard.RuleSuffix

@@ -154,7 +154,7 @@ Public Class frmActionAttachRules
                                         If Not objDatabase.RuleAttachment(enuCategory).Item(CType(objControl, usrRuleLine).RuleName) Is Nothing Then
                                             objDatabase.RuleAttachment(enuCategory).Item(CType(objControl, usrRuleLine).RuleName).Detach()
                                         Else
-                                            EnterpriseModule.Servers(objSelection.ServerName).MaintenanceRules(enuCategory).Item(CType(objControl, usrRuleLine).RuleName).DetachJob(objSelection.DatabaseName)
+                                            EnterpriseModule.Servers(objSelection.ServerName).MaintenanceRules(enuCategory).Rule(CType(objControl, usrRuleLine).RuleName).DetachJob(objSelection.DatabaseName)
                                         End If
 
                                         Finish(True)

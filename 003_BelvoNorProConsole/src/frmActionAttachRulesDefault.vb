@@ -95,7 +95,7 @@ Public Class frmActionAttachRulesDefault
         Try
             ' The name is checked against the rules defined on the managing server, not against
             ' what the database already has attached.
-            If EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(enuRuleCategory).Item(strRuleName) IsNot Nothing Then
+            If EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(enuRuleCategory).Rule(strRuleName) IsNot Nothing Then
                 Me.Start("Attaching " & enuRuleCategory.ToString & " rule """ & strRuleName & """ to database " & objDatabase.Name & " (" & strServerName & ")")
                 Try
                     ' An attach failure closes the open step as failed, and the caller goes on

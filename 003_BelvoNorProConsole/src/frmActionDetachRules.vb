@@ -102,7 +102,7 @@ Public Class frmActionDetachRules
                             End Try
                         Else
                             Try
-                                EnterpriseModule.Servers(OneSelection.ServerName).MaintenanceRules(enuCategory).Item(CType(ctl, usrRuleLine).RuleName).DetachJob(OneSelection.DatabaseName)
+                                EnterpriseModule.Servers(OneSelection.ServerName).MaintenanceRules(enuCategory).Rule(CType(ctl, usrRuleLine).RuleName).DetachJob(OneSelection.DatabaseName)
                             Catch exJob As Exception
                                 EnterpriseModule.ActivityLogger.Exception(exJob, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name)
                             End Try

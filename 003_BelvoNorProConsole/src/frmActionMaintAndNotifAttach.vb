@@ -825,7 +825,7 @@ Public Class frmActionMaintAndNotifAttach
             ' server the database is on. A rule that is not found is skipped with no progress
             ' step. Errors from the lookup are written to the activity log and are not shown in
             ' the progress list.
-            If Not EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(enuRuleCategory).Item(strRuleName) Is Nothing Then
+            If Not EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(enuRuleCategory).Rule(strRuleName) Is Nothing Then
                 Me.Start("Attaching " & CType(enuRuleCategory, MaintenanceRule.RuleCategoryEnum).ToString & " rule """ & strRuleName & """ to database " & objDatabase.Name & " (" & strServerName & ")")
                 Try
                     ' A failed attach is reported for this rule only; the caller goes on to the

@@ -282,6 +282,41 @@ Public Class frmBackupRestoreCenterTasks
 
     End Sub
 
+    ''' <summary>
+    ''' Wired with AddHandler in the constructor. Runs the task of the clicked link by its id:
+    ''' restores (database selection) or new databases from backups (server selection) through the
+    ''' main page, a new backup rule through the rule wizard, the Maintenance Rules page, and the
+    ''' immediate backups through the tree's backup commands. Disabled links raise nothing.
+    ''' </summary>
+    Private Sub HtmlWindow1_LinkClicked(ByVal sender As Object, ByVal args As HTMLayout.LinkClickedEventArgs)
+        If Not args.Sinking Then
+            Exit Sub
+        End If
+        Try
+            Select Case args.Id
+                Case "lnkRestoreRegistered", "lnkCreateFromRegistered"
+                    GlobalMainPage.RestoreRegistered()
+                Case "lnkRestoreExternal", "lnkCreateFromExternal"
+                    GlobalMainPage.RestoreExternal()
+                Case "lnkRestorePot", "lnkCreateFromPot"
+                    GlobalMainPage.RestorePointOfTime()
+                Case "lnkNewBackupRule"
+                    Dim objWizard As New ezsmWizard(Me)
+                    objWizard.NewBackUpRule()
+                Case "lnkAttachRules"
+                    GlobalMainPage.SetMainMenuSelection("Maintenance Rules")
+                Case "lnkImmediateBackupFull"
+                    GlobalTreeServer.mnuDataBackup_Click(Me, EventArgs.Empty)
+                Case "lnkImmediateBackupLog"
+                    GlobalTreeServer.mnuLogBackup_Click(Me, EventArgs.Empty)
+                Case "lnkImmediateBackupDiff"
+                    GlobalTreeServer.mnuDifferentialBackup_Click(Me, EventArgs.Empty)
+            End Select
+        Catch ex As Exception
+            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
     '2/18/09
     Private Sub HtmlWindow1_ResourceRequested(ByVal sender As Object, ByVal args As HTMLayout.ResourceRequestedEventArgs) Handles HtmlWindow1.ResourceRequested
         Try

@@ -521,6 +521,36 @@ Partial Public Class frmEntMainPage
 
 #End Region
 
+    ''' <summary>
+    ''' Shows the page of the main menu button, by its text; Management Center follows the tree
+    ''' selection. One page instance is kept per type (GetOpenFormType). Also called directly at
+    ''' start-up and through SetMainMenuSelection, so the button is selected here as well.
+    ''' </summary>
+    Private Sub mnuMainMenuBar_ButtonClicked(ByVal sender As Object, ByVal e As OutlookBarButton) Handles mnuMainMenuBar.ButtonClicked
+        Try
+            If e Is Nothing Then Exit Sub
+            If mnuMainMenuBar.SelectedButton IsNot e Then mnuMainMenuBar.SelectedButton = e
+            Select Case e.Text
+                Case "Dashboard"
+                    SetSelectedMdi(GetOpenFormType(GetType(frmEntStatus)), e.Text)
+                Case "Management Center"
+                    MainSelectionManagementCenter()
+                Case "Scheduled Operations"
+                    SetSelectedMdi(GetOpenFormType(GetType(frmEntSchedule)), e.Text)
+                Case "Disaster Recovery"
+                    SetSelectedMdi(GetOpenFormType(GetType(frmBackupRestoreCenterTasks)), e.Text)
+                Case "Multi-Server Scripting"
+                    SetSelectedMdi(GetOpenFormType(GetType(frmQuery)), e.Text)
+                Case "Maintenance Rules"
+                    SetSelectedMdi(GetOpenFormType(GetType(frmRuleAttach)), e.Text)
+                Case "Notification Settings"
+                    SetSelectedMdi(GetOpenFormType(GetType(ezmsNotificationSettings)), e.Text)
+            End Select
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
     Public Sub SetMainMenuSelection(ByVal objParam As Object)
         Try
             SetMainMenuSelection(CStr(objParam))

@@ -125,7 +125,7 @@ Public Class frmEntSchedule
                                 End If
 
                             Case TreeSelection.TreeSelectionTypeEnum.Database
-                                If Servers(objTreeSelection.ServerName).IsConnected AndAlso Servers(objTreeSelection.ServerName).IsDatabaseExist(objTreeSelection.DatabaseName) Then
+                                If Servers(objTreeSelection.ServerName).IsConnected AndAlso Servers(objTreeSelection.ServerName).Databases.ContainsKey(objTreeSelection.DatabaseName) Then
                                     For Each objSqlJob As BelvoNor.Engine.Base.SqlJob In Servers(objTreeSelection.ServerName).Agent.SqlJobsDatabase(objTreeSelection.DatabaseName)
                                         objSqlJobCollection.Add(objSqlJob)
                                     Next
