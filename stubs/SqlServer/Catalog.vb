@@ -11,7 +11,8 @@ Public Module Catalog
         {"sysfiles", "fileid smallint, groupid smallint, size int, maxsize int, growth int, status int, perf int, name" & Text & ", filename nvarchar(260) COLLATE NOCASE"},
         {"sysfilegroups", "groupid smallint, allocpolicy smallint, status int, groupname" & Text},
         {"sysusers", "uid smallint, status smallint, name" & Text & ", createdate datetime, updatedate datetime, gid smallint, hasdbaccess int, islogin int, isntname int, isntgroup int, isntuser int, issqluser int, isaliased int, issqlrole int, isapprole int"},
-        {"syslogins", "status smallint, createdate datetime, updatedate datetime, name" & Text & ", dbname" & Text & ", password" & Text & ", language" & Text & ", denylogin int, hasaccess int, isntname int, isntgroup int, isntuser int, sysadmin int, securityadmin int, serveradmin int, setupadmin int, processadmin int, diskadmin int, dbcreator int, bulkadmin int, loginname" & Text},
+        {"fn_helpcollations", "name" & Text & ", description nvarchar(1000)"},
+        {"syslogins", "status smallint, createdate datetime, updatedate datetime, accdate datetime, name" & Text & ", dbname" & Text & ", password" & Text & ", language" & Text & ", denylogin int, hasaccess int, isntname int, isntgroup int, isntuser int, sysadmin int, securityadmin int, serveradmin int, setupadmin int, processadmin int, diskadmin int, dbcreator int, bulkadmin int, loginname" & Text},
         {"sysprocesses", "spid smallint, kpid smallint, blocked smallint, waittime bigint, lastwaittype nchar(32), waitresource nchar(256), dbid smallint, uid smallint, cpu int, physical_io bigint, memusage int, login_time datetime, last_batch datetime, ecid smallint, open_tran smallint, status nchar(30), hostname nchar(128), program_name nchar(128), hostprocess nchar(10), cmd nchar(16), nt_domain nchar(128), nt_username nchar(128), net_address nchar(12), net_library nchar(12), loginame" & Text},
         {"syslockinfo", "rsc_text nchar(32), rsc_dbid smallint, rsc_indid smallint, rsc_objid int, rsc_type tinyint, rsc_flag tinyint, req_mode tinyint, req_status tinyint, req_refcnt smallint, req_lifetime int, req_spid int, req_ecid int, req_ownertype smallint, req_transactionID bigint"},
         {"TABLES", "TABLE_CATALOG" & Text & ", TABLE_SCHEMA" & Text & ", TABLE_NAME" & Text & ", TABLE_TYPE varchar(10)"}}
@@ -121,6 +122,9 @@ Public Module Catalog
                         rows.Add({"", s.DatabaseId(x.Database), 0, 0, 2, 0, 3, 1, 1, 0, x.Spid, 0, 4, 0})
                     End If
                 Next
+            Case "fn_helpcollations"
+                ' the one collation the stand-in has: text compares without case
+                rows.Add({"SQL_Latin1_General_CP1_CI_AS", "Latin1-General, case-insensitive, accent-sensitive"})
             Case "tables"
                 For Each t In tables
                     rows.Add({strDbName, "dbo", t(0), If(CStr(t(1)) = "table", "BASE TABLE", "VIEW")})

@@ -81,7 +81,8 @@ Partial Public Class Session
     Private Sub Report(ByVal ex As TSqlError, ByVal f As Frame, ByVal s As TSqlStatement)
         If ex.Severity > 10 Then BatchFailed = True
         LastError = ex.Number
-        If ex.Message.Contains("not supported by the stand-in") Then Program.Log(Instance, ex.Message & If(s Is Nothing OrElse f?.Text Is Nothing, "", ": " & f.Text.Substring(s.StartOffset, s.FragmentLength)))
+        ' the instance's error log: every error with the statement that raised it
+        Program.Log(Instance, "Msg " & ex.Number & ": " & ex.Message & If(s Is Nothing OrElse f?.Text Is Nothing, "", " | " & f.Text.Substring(s.StartOffset, s.FragmentLength)))
         Out.Message(ex.Number, ex.Severity, ex.Message, If(f?.ProcName, ""), If(s Is Nothing, 1, s.StartLine))
     End Sub
 
@@ -266,7 +267,7 @@ Partial Public Class Session
                 Dim fc = CType(s, FetchCursorStatement)
                 Dim c = GetCursor(fc)
                 If fc.FetchType IsNot Nothing AndAlso fc.FetchType.Orientation = FetchOrientation.First Then c.Position = 0
-                If fc.FetchType IsNot Nothing AndAlso fc.FetchType.Orientation > FetchOrientation.First Then Unsupported("FETCH " & fc.FetchType.Orientation.ToString().ToUpperInvariant())
+                If fc.FetchType IsNot Nothing AndAlso fc.FetchType.Orientation > FetchOrientation.Next Then Unsupported("FETCH " & fc.FetchType.Orientation.ToString().ToUpperInvariant())
                 If c.Rows Is Nothing Then Throw New TSqlError(16917, 16, "Cursor is not open.")
                 If c.Position < c.Rows.Count Then
                     For i = 0 To fc.IntoVariables.Count - 1
@@ -363,7 +364,7 @@ Partial Public Class Session
     Private Sub RunInsert(ByVal s As InsertStatement, ByVal f As Frame)
         Dim spec = s.InsertSpecification
         Dim t As New Translator(Me, f)
-        Dim strTarget = t.TableName(CType(spec.Target, NamedTableReference).SchemaObject)
+        Dim strTarget = t.Target(spec.Target)
         Dim cols = spec.Columns.Select(Function(c) c.MultiPartIdentifier.Identifiers.Last().Value).ToList()
         If cols.Count = 0 Then
             ' without a column list T-SQL fills every column but the IDENTITY one
@@ -405,7 +406,8 @@ Partial Public Class Session
 
     ''' <summary>The target of UPDATE/DELETE ... FROM: its SQLite name and the alias it has in FROM.</summary>
     Private Function FromTarget(ByVal spec As UpdateDeleteSpecificationBase, ByVal t As Translator, ByRef strAlias As String) As String
-        Dim target = CType(spec.Target, NamedTableReference).SchemaObject
+        Dim target = TryCast(spec.Target, NamedTableReference)?.SchemaObject
+        If target Is Nothing Then strAlias = CType(spec.Target, VariableTableReference).Variable.Name : Return t.Target(spec.Target)
         strAlias = target.BaseIdentifier.Value
         If spec.FromClause Is Nothing OrElse target.DatabaseIdentifier IsNot Nothing Then Return t.TableName(target)
         For Each r In Flatten(spec.FromClause.TableReferences)

@@ -46,6 +46,12 @@ Public Class Translator
         Return Quote(m_session.Attach(strDb)) & "." & Quote(strBase)
     End Function
 
+    ''' <summary>The table an INSERT, UPDATE or DELETE writes: a named table or a table variable.</summary>
+    Public Function Target(ByVal t As TableReference) As String
+        If TypeOf t Is VariableTableReference Then Return "temp." & Quote(CType(t, VariableTableReference).Variable.Name)
+        Return TableName(CType(t, NamedTableReference).SchemaObject)
+    End Function
+
     Private Function Table(ByVal t As TableReference) As String
         Select Case True
             Case TypeOf t Is NamedTableReference
@@ -62,6 +68,13 @@ Public Class Translator
             Case TypeOf t Is QueryDerivedTable
                 Dim d = CType(t, QueryDerivedTable)
                 Return "(" & Query(d.QueryExpression) & ") AS " & Quote(d.Alias.Value)
+            Case TypeOf t Is VariableTableReference
+                Dim v = CType(t, VariableTableReference)
+                Return "temp." & Quote(v.Variable.Name) & " AS " & Quote(If(v.Alias?.Value, v.Variable.Name))
+            Case TypeOf t Is BuiltInFunctionTableReference
+                Dim b = CType(t, BuiltInFunctionTableReference)
+                If Not b.Name.Value.Equals("fn_helpcollations", StringComparison.OrdinalIgnoreCase) Then Throw NotSupported(t)
+                Return Catalog.Snapshot(m_session, "master", b.Name.Value) & If(b.Alias Is Nothing, "", " AS " & Quote(b.Alias.Value))
             Case TypeOf t Is JoinParenthesisTableReference
                 Return "(" & Table(CType(t, JoinParenthesisTableReference).Join) & ")"
         End Select
