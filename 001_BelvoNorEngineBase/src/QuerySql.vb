@@ -1,4 +1,5 @@
 Imports System.Data.SqlClient
+Imports System.Reflection
 
 Public Class QuerySql
     Inherits Query
@@ -45,7 +46,9 @@ Public Class QuerySql
     ''' Runs one statement on a connection from QuerySqlConnection and hands it back. The
     ''' connection's database is changed to strDatabaseContext for the statement and set back
     ''' afterwards, so the pooled connection returns as it was taken. The handler's
-    ''' SqlInfoMessageEventHandler receives the server's messages while the statement runs.
+    ''' SqlInfoMessageEventHandler receives the server's messages one by one while the statement
+    ''' runs, errors up to class 16 among them (its callers read Class 16 as a failure); without a
+    ''' handler, and above class 16, errors are thrown.
     ''' </summary>
     Private Function Execute(ByVal strSQL As String, ByVal intQueryTimeOut As Integer, ByVal strDatabaseContext As String, ByVal bolWrapTransaction As Boolean, ByVal objQueryHandler As QueryHandler, ByVal objParameters As SqlParameter(), ByVal delRun As Func(Of SqlCommand, Object)) As Object
         Dim objConnection As New QuerySqlConnection(Server)
@@ -60,8 +63,14 @@ Public Class QuerySql
             If strError <> "" Then Throw New Exception(strError)
 
             strDatabase = objConnection.Connection.Database
-            If objQueryHandler IsNot Nothing Then objHandler = objQueryHandler.SqlInfoMessageHandler
-            If objHandler IsNot Nothing Then AddHandler objConnection.Connection.InfoMessage, objHandler
+            If objQueryHandler IsNot Nothing AndAlso objQueryHandler.SqlInfoMessageHandler IsNot Nothing Then
+                objHandler = Sub(objSender As Object, e As SqlInfoMessageEventArgs)
+                                 MendMessage(GetType(SqlInfoMessageEventArgs).GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).First(Function(objField) objField.FieldType Is GetType(SqlException)).GetValue(e))
+                                 objQueryHandler.SqlInfoMessageHandler.Invoke(objSender, e)
+                             End Sub
+                AddHandler objConnection.Connection.InfoMessage, objHandler
+                objConnection.Connection.FireInfoMessageEventOnUserErrors = True
+            End If
             If strDatabaseContext <> "" Then objConnection.Connection.ChangeDatabase(strDatabaseContext)
             If bolWrapTransaction Then objTransaction = objConnection.Connection.BeginTransaction()
 
@@ -72,7 +81,8 @@ Public Class QuerySql
 
             Execute = delRun(objCommand)
             If objTransaction IsNot Nothing Then objTransaction.Commit()
-        Catch
+        Catch objException As Exception
+            If TypeOf objException Is SqlException Then MendMessage(objException)
             If objTransaction IsNot Nothing Then
                 Try
                     objTransaction.Rollback()
@@ -83,7 +93,10 @@ Public Class QuerySql
         Finally
             ' The caller may pass the same SqlParameter objects again to another statement.
             objCommand.Parameters.Clear()
-            If objHandler IsNot Nothing Then RemoveHandler objConnection.Connection.InfoMessage, objHandler
+            If objHandler IsNot Nothing Then
+                RemoveHandler objConnection.Connection.InfoMessage, objHandler
+                objConnection.Connection.FireInfoMessageEventOnUserErrors = False
+            End If
             Try
                 If strDatabase <> "" AndAlso objConnection.State = ConnectionState.Open AndAlso objConnection.Connection.Database <> strDatabase Then objConnection.Connection.ChangeDatabase(strDatabase)
             Catch
@@ -93,5 +106,14 @@ Public Class QuerySql
             objConnection.CloseConnection()
         End Try
     End Function
+
+    ''' <summary>
+    ''' Mono's SqlClient repeats the server's text in SqlException.Message, and so in
+    ''' SqlInfoMessageEventArgs.Message: there, Message is the base text, a line break and the
+    ''' errors' messages, unless the base text is its default one, which is set here.
+    ''' </summary>
+    Private Shared Sub MendMessage(ByVal objException As SqlException)
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then GetType(Exception).GetField("_message", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(objException, "SQL Exception has occured.")
+    End Sub
 
 End Class
