@@ -73,6 +73,145 @@ Partial Public Class clsActionLogin
         Login(Nothing)
     End Sub
 
+    ''' <summary>
+    ''' Verifies, and installs where missing, what BelvoNor Pro needs on the server: the connection,
+    ''' the sqlmanage database and its tables (the repository's own tables on the repository server,
+    ''' the per-server tables elsewhere). On the repository it then brings the default maintenance
+    ''' rules and the SAP suite up to date and imports the default alert definitions; on a managed
+    ''' server it checks the server details, the extension, the product's stored procedures, the SQL
+    ''' Server Agent and the product's jobs, and copies the repository's alert definitions. Returns
+    ''' False when the server cannot be used (no connection, database or tables); the later steps
+    ''' only report their failures.
+    ''' </summary>
+    Public Function Login(ByRef objAction As ezmsActionBase) As Boolean
+        ActionStart("Connecting to server '" & Server.Name & "'", objAction)
+        Try
+            If Not Server.IsConnected Then Throw New Exception("Unable to establish connection to the server")
+            ActionFinish(True, , objAction)
+
+            ActionStart("Verify BelvoNor Pro database on server '" & Server.Name & "'", objAction)
+            If Server.Databases.ContainsKey("sqlmanage") Then
+                ActionFinish(True, , objAction)
+            Else
+                Server.SQLManage.CreateDatabase()
+                ActionFinish(True, "Database sqlmanage was created", objAction)
+            End If
+
+            ActionStart("Verify BelvoNor Pro tables on server '" & Server.Name & "'", objAction)
+            For Each objTable As Table In Server.SQLManage.Settings.Tables
+                If (Server.SQLManage.IsSQLManageServer AndAlso objTable.IsServerTable) OrElse (Not Server.SQLManage.IsSQLManageServer AndAlso objTable.IsUserTable) Then
+                    objTable.Verify()
+                    objTable.SetCurrentVersion()
+                End If
+            Next
+            ActionFinish(True, , objAction)
+        Catch ex As Exception
+            ActionFinish(False, ex.Message, objAction)
+            Return False
+        End Try
+
+        ActionStart("Upgrade previous notification settings on server '" & Server.Name & "'", objAction)
+        Try
+            If Server.SQLManage.AlertCfgManager.UpgradePreviousAlertsConfiguration() Then
+                ActionFinish(True, "Notification settings were upgraded", objAction)
+            Else
+                ActionFinish(True, , objAction)
+            End If
+        Catch ex As Exception
+            ActionFinish(False, ex.Message, objAction)
+        End Try
+
+        If Server.SQLManage.IsSQLManageServer Then
+            For Each objRule As DefaultRule In Server.SQLManage.Settings.DefaultRules
+                If Not objRule.Exist OrElse objRule.CurrentVersion < objRule.RequiredVersion Then
+                    ActionStart("Install default maintenance rule '" & objRule.Name & "' (" & objRule.Category.ToString & ")", objAction)
+                    Try
+                        objRule.Recreate()
+                        ActionFinish(True, , objAction)
+                    Catch ex As Exception
+                        ActionFinish(False, ex.Message, objAction)
+                    End Try
+                End If
+            Next
+            If Not Server.SQLManage.Settings.IsSb1SuiteExists Then
+                ActionStart("Install the SAP Business One maintenance suite", objAction)
+                Try
+                    Server.SQLManage.Settings.VerifySb1Suite()
+                    ActionFinish(True, , objAction)
+                Catch ex As Exception
+                    ActionFinish(False, ex.Message, objAction)
+                End Try
+            End If
+            ImportDefaultAlertsDefinition(objAction)
+        Else
+            ActionStart("Verify BelvoNor Pro server details on server '" & Server.Name & "'", objAction)
+            Try
+                If Server.SQLManage.ServerDetails.RepositoryServer = "" Then Server.SQLManage.ServerDetails.UpdateRepository(Server.ServerCollection.SqlManageServer.Name)
+                ActionFinish(True, , objAction)
+            Catch ex As Exception
+                ActionFinish(False, ex.Message, objAction)
+            End Try
+
+            VerifyAlneTroExtension(objAction)
+
+            ' A procedure is (re)created when it is missing or older than the version it requires.
+            For Each objProcedure As StoredProcedure In Server.SQLManage.Settings.SP
+                Try
+                    If Not objProcedure.Exists Then
+                        ActionStart("Install stored procedure '" & objProcedure.Name & "' on server '" & Server.Name & "'", objAction)
+                        objProcedure.Create()
+                        ActionFinish(True, , objAction)
+                    ElseIf objProcedure.CurrentVersion < objProcedure.RequiredVersion Then
+                        ActionStart("Upgrade stored procedure '" & objProcedure.Name & "' on server '" & Server.Name & "'", objAction)
+                        objProcedure.Remove()
+                        objProcedure.Create()
+                        ActionFinish(True, , objAction)
+                    End If
+                Catch ex As Exception
+                    ActionFinish(False, ex.Message, objAction)
+                End Try
+            Next
+
+            ' Express editions have no SQL Server Agent, so neither the agent nor the jobs apply.
+            If Not Server.IsEditionSqlExpress Then
+                ActionStart("Verify that SQL Server Agent is started on server '" & Server.Name & "'", objAction)
+                Try
+                    VerifySqlAgentStarted()
+                    If Server.Agent.Service.Status = ServiceProcess.ServiceControllerStatus.Running Then
+                        ActionFinish(True, , objAction)
+                    Else
+                        ActionFinish(False, "SQL Server Agent is not running", objAction)
+                    End If
+                Catch ex As Exception
+                    ActionFinish(False, ex.Message, objAction)
+                End Try
+
+                ActionStart("Verify BelvoNor Pro jobs on server '" & Server.Name & "'", objAction)
+                Try
+                    Server.VerifyAlneTroJobNames()
+                    Server.VerifyExpiredBackupJob()
+                    Server.VerifyAlertActionJob()
+                    Server.VerifyAlertManagerJob()
+                    Server.VerifyAlertManagerJobCheck()
+                    ActionFinish(True, , objAction)
+                Catch ex As Exception
+                    ActionFinish(False, ex.Message, objAction)
+                End Try
+            End If
+
+            ActionStart("Synchronize notification definitions to server '" & Server.Name & "'", objAction)
+            Try
+                Server.SQLManage.AlertSettings.Synchronize(CustomAlertDefinition.AlertAppliesToEnum.SERVER)
+                Server.SQLManage.AlertSettings.Synchronize(CustomAlertDefinition.AlertAppliesToEnum.DATABASE)
+                ActionFinish(True, , objAction)
+            Catch ex As Exception
+                ActionFinish(False, ex.Message, objAction)
+            End Try
+        End If
+
+        Return True
+    End Function
+
 #Region " Verify Registration "
 
     ''' <summary>

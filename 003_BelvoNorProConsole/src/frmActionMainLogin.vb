@@ -251,9 +251,53 @@ Public Class frmActionMainLogin
 
 #End Region
 
+#Region "SQLManageMainLogin"
+
+    ''' <summary>
+    ''' Repository login: connects to the repository server, verifies or creates the repository
+    ''' (clsActionLogin.Login), loads the servers registered in it into the Servers collection (only
+    ''' those the user may browse; each one's own login runs afterwards, silently) and applies the
+    ''' user's security restrictions to the main page. Anything that leaves no usable repository
+    ''' throws, and StartExecution turns it into LoginException.
+    ''' </summary>
+    Private Sub SQLManageMainLogin()
+
+        Start("Connecting to repository server " & Server.Name)
+        If Not Server.IsConnected Then Throw New Exception("Unable to establish connection to the repository server " & Server.Name)
+        Finish(True)
+
+        If Not (New clsActionLogin(Server)).Login(Me) Then
+            Throw New Exception("The BelvoNor Pro repository on server " & Server.Name & " could not be verified")
+        End If
+
+        For Each objRegisteredServer As BelvoNor.Engine.Pro.SQLManageRegisteredServer In Server.SQLManage.RepositoryRegisteredServers
+            Start("Loading registered server " & objRegisteredServer.ServerName)
+            Try
+                If Not Server.SQLManage.SecurityValidation.AllowBrowsing(objRegisteredServer.ServerName, False) Then
+                    Finish(True, "Server '" & objRegisteredServer.ServerName & "' is not allowed by your security roles and was skipped")
+                Else
+                    ' An empty status means the server answered; otherwise it is kept, disconnected.
+                    Dim strStatus As String = EnterpriseModule.Servers.Add(objRegisteredServer.ServerName, objRegisteredServer.SqlAuthentication, objRegisteredServer.UserName, _
+                        objRegisteredServer.Password, objRegisteredServer.UseOleDb, objRegisteredServer.ServerGroupName, EnterpriseModule.AD)
+                    Finish(strStatus = "", strStatus)
+                End If
+            Catch ex As Exception
+                Finish(False, ex.Message)
+            End Try
+        Next
+
+        Start("Loading security settings")
+        If GlobalMainPage IsNot Nothing Then GlobalMainPage.Invoke(New MethodInvoker(AddressOf GlobalMainPage.LoadSecurityRestrictions))
+        Finish(True)
+
+    End Sub
+
+#End Region
+
 #End Region
 
 #Region "StartExecution"
+
 
     Protected Overrides Sub StartExecution()
 
