@@ -13,7 +13,7 @@ Public Class Functions
         "CONVERT", "GETDATE", "GETUTCDATE", "DATEADD", "DATEDIFF", "DATEPART", "YEAR", "MONTH", "DAY", "LEN", "CHARINDEX", "LEFT", "RIGHT",
         "SPACE", "REPLICATE", "STR", "DB_NAME", "DB_ID", "OBJECT_ID", "SERVERPROPERTY", "DATABASEPROPERTYEX", "DATABASEPROPERTY",
         "SUSER_SNAME", "SUSER_NAME", "USER_NAME", "HOST_NAME", "APP_NAME", "NEWID", "ISNUMERIC", "ISDATE", "FLOOR", "CEILING",
-        "POWER", "DATALENGTH", "QUOTENAME", "IS_SRVROLEMEMBER", "FILE_NAME", "SCOPE_IDENTITY", "CHAR", "ASCII", "REVERSE", "STUFF"}
+        "POWER", "DATALENGTH", "QUOTENAME", "IS_SRVROLEMEMBER", "FILE_NAME", "INDEXPROPERTY", "SCOPE_IDENTITY", "CHAR", "ASCII", "REVERSE", "STUFF"}
 
     Public Shared Function Has(ByVal strName As String) As Boolean
         Return s_names.Contains(strName)
@@ -85,6 +85,9 @@ Public Class Functions
             Case "POWER" : Return Math.Pow(CDbl(a(0)), CDbl(a(1)))
             Case "QUOTENAME" : Return If(IsDBNull(a(0)), DBNull.Value, CObj("[" & Str(a(0)).Replace("]", "]]") & "]"))
             Case "FILE_NAME" : Return If(CLng(a(0)) = 1, s.Database, If(CLng(a(0)) = 2, s.Database & "_log", DBNull.Value))
+            Case "INDEXPROPERTY"
+                ' SQLite's indexes: no fill factor set, none clustered, none a statistics object
+                Return If({"indexfillfactor", "isclustered", "isstatistics", "isautostatistics", "ishypothetical"}.Contains(Str(a(2)).ToLowerInvariant()), CObj(0), DBNull.Value)
             Case "CHAR" : Return ChrW(CInt(a(0))).ToString()
             Case "ASCII" : Return If(Str(a(0)).Length = 0, DBNull.Value, CObj(AscW(Str(a(0))(0))))
             Case "REVERSE" : Return StrReverse(Str(a(0)))

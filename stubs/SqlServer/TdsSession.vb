@@ -171,7 +171,7 @@ Public Class TdsSession
         Dim intStart = CInt(BitConverter.ToUInt32(body, 0))   ' ALL_HEADERS length
         Dim strDbBefore = m_session.Database
         m_session.Out = Me
-        m_session.Cancelled = Function() m_client.Available > 0 AndAlso PeekAttention()
+        m_session.Cancelled = Function() m_attention OrElse (m_client.Available > 0 AndAlso PeekAttention())
         Select Case bytType
             Case 1 : m_session.RunBatch(Encoding.Unicode.GetString(body, intStart, body.Length - intStart))
             Case 3 : Rpc(body, intStart)
