@@ -112,7 +112,7 @@ Public Class QuerySql
     ''' SqlInfoMessageEventArgs.Message: there, Message is the base text, a line break and the
     ''' errors' messages, unless the base text is its default one, which is set here.
     ''' </summary>
-    Private Shared Sub MendMessage(ByVal objException As SqlException)
+    Friend Shared Sub MendMessage(ByVal objException As SqlException)
         If Type.GetType("Mono.Runtime") IsNot Nothing Then GetType(Exception).GetField("_message", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(objException, "SQL Exception has occured.")
     End Sub
 

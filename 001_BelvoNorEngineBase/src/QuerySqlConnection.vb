@@ -59,7 +59,10 @@ Public Class QuerySqlConnection
                 m_isConnectionOpen.Set()
             End If
         Catch ex As Exception
+            If TypeOf ex Is SqlException Then QuerySql.MendMessage(ex)
             m_strException = ex.Message
+            ' A refused open ends the wait too, instead of leaving it to the connection timeout.
+            m_isConnectionOpen.Set()
         End Try
     End Sub
 

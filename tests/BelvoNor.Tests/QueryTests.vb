@@ -8,10 +8,12 @@ Imports BelvoNor.Engine.Base
 <Collection("StandIn")>
 Public Class QueryTests
 
+    Private ReadOnly m_strServerName As String
     Private ReadOnly m_objServer As SQLServerBASE
 
     Public Sub New(ByVal objStandIn As StandInFixture)
-        m_objServer = New SQLServerBASE(objStandIn.ServerName(2), True, StandInFixture.Login, StandInFixture.Password, False, True, False, False, False, "")
+        m_strServerName = objStandIn.ServerName(2)
+        m_objServer = New SQLServerBASE(m_strServerName, True, StandInFixture.Login, StandInFixture.Password, False, True, False, False, False, "")
     End Sub
 
     <Fact>
@@ -52,6 +54,17 @@ Public Class QueryTests
         Dim objException As SqlException = Assert.Throws(Of SqlException)(Function() m_objServer.Query.ExecuteNonQuery("RAISERROR(N'query test failure', 16, 1)"))
 
         Assert.Equal("query test failure", objException.Message)
+    End Sub
+
+    <Fact>
+    Public Sub RefusedLoginFailsAtOnceWithTheServersMessage()
+        Dim objWrong As New SQLServerBASE(m_strServerName, True, StandInFixture.Login, "wrong", False, False, False, False, False, "")
+        Dim dtmStart As DateTime = Now
+
+        Dim objException As Exception = Assert.ThrowsAny(Of Exception)(Function() objWrong.Query.CheckSQLConnection(True))
+
+        Assert.Equal("Login failed for user 'sa'.", objException.Message)
+        Assert.True((Now - dtmStart).TotalSeconds < 5)
     End Sub
 
     <Fact>
