@@ -252,16 +252,16 @@ Public Class Element
 
     Private Function MatchesStep(ByVal strStep As String) As Boolean
         Dim intPos As Integer = 0
-        Dim strTag As String = ReadName(strStep, intPos)
+        Dim strTag As String = HtmlParser.ReadName(strStep, intPos, "-_*|$")
         If strTag <> "" AndAlso strTag <> "*" AndAlso Not String.Equals(strTag, Tag, StringComparison.OrdinalIgnoreCase) Then Return False
         While intPos < strStep.Length
             Dim chrKind As Char = strStep(intPos)
             intPos += 1
             Select Case chrKind
                 Case "#"c
-                    If ReadName(strStep, intPos) <> Id Then Return False
+                    If HtmlParser.ReadName(strStep, intPos, "-_*|$") <> Id Then Return False
                 Case "."c
-                    Dim strClass As String = ReadName(strStep, intPos)
+                    Dim strClass As String = HtmlParser.ReadName(strStep, intPos, "-_*|$")
                     If Array.IndexOf((If(Attributes("class"), "")).Split(" "c), strClass) < 0 Then Return False
                 Case "["c
                     Dim intEnd As Integer = strStep.IndexOf("]"c, intPos)
@@ -279,14 +279,6 @@ Public Class Element
             End Select
         End While
         Return True
-    End Function
-
-    Private Shared Function ReadName(ByVal strText As String, ByRef intPos As Integer) As String
-        Dim intStart As Integer = intPos
-        While intPos < strText.Length AndAlso (Char.IsLetterOrDigit(strText(intPos)) OrElse "-_*|$".IndexOf(strText(intPos)) >= 0)
-            intPos += 1
-        End While
-        Return strText.Substring(intStart, intPos - intStart)
     End Function
 
     ''' <summary>The first element with the given id here or below, or Nothing.</summary>

@@ -103,9 +103,10 @@ Friend NotInheritable Class HtmlParser
         Next
     End Sub
 
-    Private Shared Function ReadName(ByVal strHtml As String, ByRef intPos As Integer) As String
+    ''' <summary>Letters, digits and the extra characters given, from intPos on.</summary>
+    Friend Shared Function ReadName(ByVal strHtml As String, ByRef intPos As Integer, Optional ByVal strExtra As String = "-_:") As String
         Dim intStart As Integer = intPos
-        While intPos < strHtml.Length AndAlso (Char.IsLetterOrDigit(strHtml(intPos)) OrElse "-_:".IndexOf(strHtml(intPos)) >= 0)
+        While intPos < strHtml.Length AndAlso (Char.IsLetterOrDigit(strHtml(intPos)) OrElse strExtra.IndexOf(strHtml(intPos)) >= 0)
             intPos += 1
         End While
         Return strHtml.Substring(intStart, intPos - intStart)
