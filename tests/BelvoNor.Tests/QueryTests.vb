@@ -68,6 +68,16 @@ Public Class QueryTests
     End Sub
 
     <Fact>
+    Public Sub ServerSetToOleDbFailsWithoutEndingTheProcess()
+        Dim objOle As New SQLServerBASE(m_strServerName, True, StandInFixture.Login, StandInFixture.Password, False, False, True, False, False, "")
+
+        Assert.False(objOle.Query.CheckSQLConnection())
+        Assert.Throws(Of NotSupportedException)(Function() objOle.Query.ExecuteScalar("SELECT 1"))
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+    End Sub
+
+    <Fact>
     Public Sub StatementStopsAtItsTimeOut()
         Dim dtmStart As DateTime = Now
 
