@@ -105,7 +105,7 @@ Public Class frmMgmCenterServerDatabases
                     Throw New Exception("Unable to establish connection to the server")
                 End If
 
-                Using objDatabases As Dictionary(Of String, BelvoNor.Engine.Pro.Database).ValueCollection.Enumerator = Servers.Item(objSelectedItem.ServerName).DatabasesWithAdvanced.Values.GetEnumerator
+                Using objDatabases As IEnumerator(Of BelvoNor.Engine.Pro.Database) = Servers.Item(objSelectedItem.ServerName).DatabasesWithAdvanced.Values.GetEnumerator
                     While objDatabases.MoveNext
                         With objDatabases.Current
                             ' The filter is applied here while collecting, not on the rows already
