@@ -24,7 +24,9 @@ Public Class Instance
         ' tempdb starts empty with each start, as it does on the real server
         If HasDatabase("tempdb") Then DropDatabase("tempdb")
         For Each strDb In New String() {"master", "tempdb", "model", "msdb"}
-            If Not HasDatabase(strDb) Then CreateDatabase(strDb)
+            If HasDatabase(strDb) Then Continue For
+            CreateDatabase(strDb)
+            If strDb = "msdb" Then RunScript(strDb, "msdb.sql")
         Next
         Dim l As New TcpListener(IPAddress.Loopback, Port)
         l.Start()
@@ -37,6 +39,16 @@ Public Class Instance
                                           Loop
                                       End Sub) With {.IsBackground = True}
         t.Start()
+    End Sub
+
+    ''' <summary>Runs one of the stand-in's own T-SQL scripts in a database; errors go to the log.</summary>
+    Public Sub RunScript(ByVal strDb As String, ByVal strResource As String)
+        Dim log As New MessageLog
+        Using st = GetType(Instance).Assembly.GetManifestResourceStream(strResource), r As New StreamReader(st), s As New Session(Me, NextSpid(), Login, strDb, Name, "stand-in")
+            s.Out = log
+            s.RunBatch(r.ReadToEnd())
+        End Using
+        If log.Failed Then Program.Log(Me, strResource & ": " & log.Text.ToString())
     End Sub
 
     Public Function NextSpid() As Integer

@@ -14,6 +14,7 @@ Module Program
             instances.Add(New Instance(f(0), CInt(f(1)), f(2), f(3), Path.Combine(strBase, f(4))))
         Next
         s_logFile = Path.Combine(strBase, "SqlServer.log")
+        Agent.Register()
         For Each i In instances
             i.Start()
             Console.WriteLine(i.Name & " 127.0.0.1," & i.Port & " login " & i.Login & " state " & i.Folder)

@@ -206,7 +206,9 @@ Public Class Translator
             Case TypeOf e Is IntegerLiteral, TypeOf e Is NumericLiteral, TypeOf e Is RealLiteral, TypeOf e Is MoneyLiteral
                 Return CType(e, Literal).Value
             Case TypeOf e Is BinaryLiteral
+                ' a short 0x... literal is mostly a number (flags, versions); a long one is binary
                 Dim v = CType(e, BinaryLiteral).Value.Substring(2)
+                If v.Length > 0 AndAlso v.Length <= 15 Then Return System.Convert.ToInt64(v, 16).ToString()
                 Return "X'" & If(v.Length Mod 2 = 1, "0", "") & v & "'"
             Case TypeOf e Is DefaultLiteral
                 Return "DEFAULT"

@@ -1,0 +1,181 @@
+' Stands in for Microsoft SQL Server: SQL Server Agent. Jobs live in msdb (msdb.sql); a started
+' job runs its steps on a session of its own, follows each step's success and failure actions and
+' writes sysjobhistory, sysjobsteps and sysjobservers as it goes.
+
+''' <summary>Messages of a session that no client reads: kept for the job history.</summary>
+Public Class MessageLog
+    Implements IResults
+    Public ReadOnly Text As New StringBuilder
+    Public Failed As Boolean
+
+    Public Sub Rows(ByVal rs As ResultTable) Implements IResults.Rows
+    End Sub
+
+    Public Sub Message(ByVal intNumber As Integer, ByVal intClass As Integer, ByVal strText As String, ByVal strProc As String, ByVal intLine As Integer) Implements IResults.Message
+        If intClass > 10 Then Failed = True
+        Text.Append(If(intClass > 10, "Msg " & intNumber & ", Sev " & intClass & ": ", "") & strText & " ")
+    End Sub
+
+    Public Sub Done(ByVal lngCount As Long, ByVal bolCount As Boolean, ByVal bolInProc As Boolean, ByVal bolError As Boolean) Implements IResults.Done
+    End Sub
+
+    Public Sub DatabaseChanged(ByVal strNew As String, ByVal strOld As String) Implements IResults.DatabaseChanged
+    End Sub
+End Class
+
+Public Module Agent
+    ''' <summary>Running jobs by instance and job id: the step each one is on.</summary>
+    Private ReadOnly s_running As New Dictionary(Of String, Session)(StringComparer.OrdinalIgnoreCase)
+
+    Public Sub Register()
+        Builtins.Procedures("xp_sqlagent_enum_jobs") = AddressOf EnumJobs
+        Builtins.Procedures("sp_start_job") = AddressOf StartJob
+        Builtins.Procedures("sp_stop_job") = AddressOf StopJob
+    End Sub
+
+    Private Function Key(ByVal s As Session, ByVal strJobId As String) As String
+        Return s.Instance.Name & "|" & strJobId
+    End Function
+
+    Private Function Arg(ByVal args As List(Of ProcArgument), ByVal strName As String, ByVal intPosition As Integer) As Object
+        Dim a = args.FirstOrDefault(Function(x) String.Equals(x.Name, strName, StringComparison.OrdinalIgnoreCase))
+        If a Is Nothing AndAlso intPosition < args.Count AndAlso String.IsNullOrEmpty(args(intPosition).Name) Then a = args(intPosition)
+        Return If(a?.Value, DBNull.Value)
+    End Function
+
+    ''' <summary>The job's id and name from @job_name or @job_id, or error 14262.</summary>
+    Private Function FindJob(ByVal s As Session, ByVal args As List(Of ProcArgument)) As Object()
+        Dim p As New Dictionary(Of String, Object) From {{"@n", Arg(args, "@job_name", 0)}, {"@i", Arg(args, "@job_id", 1)}}
+        Dim rs = s.Query("SELECT job_id, name, start_step_id FROM msdb.sysjobs WHERE name = @n OR job_id = @i COLLATE NOCASE", p)
+        If rs.Rows.Count = 0 Then Throw New TSqlError(14262, 16, "The specified @job_name ('" & Session.AsText(p("@n")) & "') does not exist.")
+        Return rs.Rows(0)
+    End Function
+
+    Private Function EnumJobs(ByVal s As Session, ByVal args As List(Of ProcArgument), ByVal f As Frame) As Integer
+        s.Attach("msdb")
+        Dim rs = s.Query("SELECT j.job_id, IFNULL(v.last_run_date, 0), IFNULL(v.last_run_time, 0), 0, 0, 0, 0, 0, NULL, 0, 0, 0, 4 " &
+                         "FROM msdb.sysjobs j LEFT JOIN msdb.sysjobservers v ON j.job_id = v.job_id")
+        Dim names = {"job_id", "last_run_date", "last_run_time", "next_run_date", "next_run_time", "next_run_schedule_id", "requested_to_run", "request_source", "request_source_id", "running", "current_step", "current_retry_attempt", "job_state"}
+        For i = 0 To names.Length - 1 : rs.Columns(i).Name = names(i) : Next
+        rs.Columns(0).Type = TdsType.Guid : rs.Columns(0).Size = 16
+        For Each row In rs.Rows
+            Dim job As Session = Nothing
+            SyncLock s_running
+                s_running.TryGetValue(Key(s, CStr(row(0))), job)
+            End SyncLock
+            ' job_state 1 = executing, 4 = idle
+            If job IsNot Nothing Then row(9) = 1L : row(10) = CLng(job.RowCount) : row(12) = 1L
+        Next
+        s.Out.Rows(rs)
+        Return 0
+    End Function
+
+    Private Function StopJob(ByVal s As Session, ByVal args As List(Of ProcArgument), ByVal f As Frame) As Integer
+        s.Attach("msdb")
+        Dim job = FindJob(s, args)
+        Dim running As Session = Nothing
+        SyncLock s_running
+            s_running.TryGetValue(Key(s, CStr(job(0))), running)
+        End SyncLock
+        If running Is Nothing Then Throw New TSqlError(22022, 16, "SQLServerAgent Error: Request to stop job " & CStr(job(1)) & " refused because the job is not currently running.")
+        running.Cancelled = Function() True
+        s.Out.Message(0, 0, "Job '" & CStr(job(1)) & "' stopped successfully.", f.ProcName, 1)
+        Return 0
+    End Function
+
+    Private Function StartJob(ByVal s As Session, ByVal args As List(Of ProcArgument), ByVal f As Frame) As Integer
+        s.Attach("msdb")
+        Dim job = FindJob(s, args)
+        Dim strKey = Key(s, CStr(job(0)))
+        Dim runner As New Session(s.Instance, s.Instance.NextSpid(), s.Login, "msdb", s.Instance.Name, "SQLAgent - TSQL JobStep")
+        SyncLock s_running
+            If s_running.ContainsKey(strKey) Then Throw New TSqlError(22022, 16, "SQLServerAgent Error: Request to run job " & CStr(job(1)) & " refused because the job is already running.")
+            s_running(strKey) = runner
+        End SyncLock
+        Dim strStep = Session.AsText(Arg(args, "@step_name", 3))
+        Dim t As New Threading.Thread(Sub() RunJob(runner, CStr(job(0)), CStr(job(1)), CInt(job(2)), strStep, s.Login, strKey)) With {.IsBackground = True}
+        t.Start()
+        s.Out.Message(0, 0, "Job '" & CStr(job(1)) & "' started successfully.", f.ProcName, 1)
+        Return 0
+    End Function
+
+    Private Function DateInt(ByVal d As DateTime) As Long
+        Return d.Year * 10000L + d.Month * 100 + d.Day
+    End Function
+
+    Private Function TimeInt(ByVal d As DateTime) As Long
+        Return d.Hour * 10000L + d.Minute * 100 + d.Second
+    End Function
+
+    Private Function DurationInt(ByVal t As TimeSpan) As Long
+        Return CLng(Math.Floor(t.TotalHours)) * 10000L + t.Minutes * 100 + t.Seconds
+    End Function
+
+    Private Sub RunJob(ByVal s As Session, ByVal strJobId As String, ByVal strJobName As String, ByVal intStep As Integer, ByVal strStartStep As String, ByVal strInvoker As String, ByVal strKey As String)
+        Dim started = Now, bolSucceeded As Boolean, intLast As Integer, strLastName As String = ""
+        Try
+            s.Attach("msdb")
+            Dim steps = s.Query("SELECT step_id, step_name, subsystem, command, database_name, on_success_action, on_success_step_id, on_fail_action, on_fail_step_id, retry_attempts " &
+                                "FROM msdb.sysjobsteps WHERE job_id = @j ORDER BY step_id", New Dictionary(Of String, Object) From {{"@j", strJobId}}).Rows
+            If strStartStep <> "" Then intStep = CInt(If(steps.FirstOrDefault(Function(r) String.Equals(CStr(r(1)), strStartStep, StringComparison.OrdinalIgnoreCase))?(0), intStep))
+            Do
+                Dim row = steps.FirstOrDefault(Function(r) CInt(r(0)) = intStep)
+                If row Is Nothing OrElse s.Cancelled() Then Exit Do
+                intLast = intStep : strLastName = CStr(row(1)) : s.RowCount = intStep
+                Dim log As New MessageLog, stepStart = Now
+                s.Out = log
+                RunStep(s, Session.AsText(row(2)), Session.AsText(row(3)), Session.AsText(row(4)), log)
+                Dim bolOk = Not log.Failed AndAlso Not s.Cancelled()
+                Dim strMessage = "Executed as user: " & strInvoker & ". " & log.Text.ToString() & If(bolOk, "The step succeeded.", "The step failed.")
+                History(s, strJobId, intStep, strLastName, strMessage, If(bolOk, 1, 0), stepStart)
+                s.Run("UPDATE msdb.sysjobsteps SET last_run_outcome = @o, last_run_duration = @d, last_run_date = @rd, last_run_time = @rt WHERE job_id = @j AND step_id = @s",
+                      New Dictionary(Of String, Object) From {{"@o", If(bolOk, 1, 0)}, {"@d", DurationInt(Now - stepStart)}, {"@rd", DateInt(stepStart)}, {"@rt", TimeInt(stepStart)}, {"@j", strJobId}, {"@s", intStep}})
+                ' actions: 1 quit with success, 2 quit with failure, 3 next step, 4 go to the step given
+                Dim intAction = CInt(If(bolOk, row(5), row(7)))
+                Select Case intAction
+                    Case 1 : bolSucceeded = True : Exit Do
+                    Case 3 : intStep += 1 : bolSucceeded = bolOk
+                    Case 4 : intStep = CInt(If(bolOk, row(6), row(8))) : bolSucceeded = bolOk
+                    Case Else : bolSucceeded = False : Exit Do
+                End Select
+            Loop
+            Dim strOutcome = If(s.Cancelled(), "The job was stopped prior to completion by User " & strInvoker & ".", "The job " & If(bolSucceeded, "succeeded", "failed") & ".") &
+                             "  The Job was invoked by User " & strInvoker & ".  The last step to run was step " & intLast & " (" & strLastName & ")."
+            Dim intStatus = If(s.Cancelled(), 3, If(bolSucceeded, 1, 0))
+            History(s, strJobId, 0, "(Job outcome)", strOutcome, intStatus, started)
+            Dim p As New Dictionary(Of String, Object) From {{"@o", intStatus}, {"@m", strOutcome}, {"@rd", DateInt(started)}, {"@rt", TimeInt(started)}, {"@d", DurationInt(Now - started)}, {"@j", strJobId}}
+            If s.Run("UPDATE msdb.sysjobservers SET last_run_outcome = @o, last_outcome_message = @m, last_run_date = @rd, last_run_time = @rt, last_run_duration = @d WHERE job_id = @j", p) = 0 Then
+                s.Run("INSERT INTO msdb.sysjobservers VALUES (@j, 0, @o, @m, @rd, @rt, @d)", p)
+            End If
+        Catch ex As Exception
+            Program.Log(s.Instance, "job " & strJobName & ": " & ex.ToString())
+        Finally
+            SyncLock s_running : s_running.Remove(strKey) : End SyncLock
+            s.Dispose()
+        End Try
+    End Sub
+
+    Private Sub RunStep(ByVal s As Session, ByVal strSubsystem As String, ByVal strCommand As String, ByVal strDatabase As String, ByVal log As MessageLog)
+        Select Case strSubsystem.ToUpperInvariant()
+            Case "TSQL"
+                s.BatchFailed = False
+                s.RunBatch("USE [" & strDatabase.Replace("]", "]]") & "]")
+                If Not log.Failed Then s.RunBatch(strCommand)
+            Case "CMDEXEC"
+                Dim p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("/bin/sh", "-c """ & strCommand.Replace("\", "\\").Replace("""", "\""") & """") With {
+                    .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+                log.Text.Append(p.StandardOutput.ReadToEnd() & p.StandardError.ReadToEnd())
+                p.WaitForExit()
+                If p.ExitCode <> 0 Then log.Message(0, 16, "Process Exit Code " & p.ExitCode & ".", "", 0)
+            Case Else
+                log.Message(50000, 16, "Job step subsystem " & strSubsystem & " is not supported by the stand-in.", "", 0)
+        End Select
+    End Sub
+
+    Private Sub History(ByVal s As Session, ByVal strJobId As String, ByVal intStep As Integer, ByVal strStepName As String, ByVal strMessage As String, ByVal intStatus As Integer, ByVal started As DateTime)
+        s.Run("INSERT INTO msdb.sysjobhistory (job_id, step_id, step_name, sql_message_id, sql_severity, message, run_status, run_date, run_time, run_duration, retries_attempted, server) " &
+              "VALUES (@j, @s, @n, 0, 0, @m, @st, @rd, @rt, @d, 0, @sv)", New Dictionary(Of String, Object) From {
+              {"@j", strJobId}, {"@s", intStep}, {"@n", strStepName}, {"@m", If(strMessage.Length > 1024, strMessage.Substring(0, 1024), strMessage)}, {"@st", intStatus},
+              {"@rd", DateInt(started)}, {"@rt", TimeInt(started)}, {"@d", DurationInt(Now - started)}, {"@sv", s.Instance.Name}})
+    End Sub
+End Module
