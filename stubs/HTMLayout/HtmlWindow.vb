@@ -151,14 +151,22 @@ Public Class HtmlWindow
         m_bolRequesting = True
         Try
             Dim lstUrls As New List(Of String)
+            Dim arrAsked As Element()
             SyncLock Element.SyncRoot
-                For Each objImage As Element In m_lstPending
+                arrAsked = m_lstPending.ToArray
+                For Each objImage As Element In arrAsked
                     If Not lstUrls.Contains(objImage.Attributes("src")) Then lstUrls.Add(objImage.Attributes("src"))
                 Next
             End SyncLock
             For Each strUrl As String In lstUrls
                 RaiseEvent ResourceRequested(Me, New ResourceRequestedEventArgs(strUrl))
             Next
+            ' Each picture is asked for once: one not provided stays empty.
+            SyncLock Element.SyncRoot
+                For Each objImage As Element In arrAsked
+                    m_lstPending.Remove(objImage)
+                Next
+            End SyncLock
         Finally
             m_bolRequesting = False
         End Try
