@@ -186,17 +186,17 @@ Partial Public Class clsActionLogin
                     ActionFinish(False, ex.Message, objAction)
                 End Try
 
+                ' Each job is verified on its own, so one failure does not keep the others out.
                 ActionStart("Verify BelvoNor Pro jobs on server '" & Server.Name & "'", objAction)
-                Try
-                    Server.VerifyAlneTroJobNames()
-                    Server.VerifyExpiredBackupJob()
-                    Server.VerifyAlertActionJob()
-                    Server.VerifyAlertManagerJob()
-                    Server.VerifyAlertManagerJobCheck()
-                    ActionFinish(True, , objAction)
-                Catch ex As Exception
-                    ActionFinish(False, ex.Message, objAction)
-                End Try
+                Dim strJobErrors As String = ""
+                For Each objVerifyJob As Action In New Action() {AddressOf Server.VerifyAlneTroJobNames, AddressOf Server.VerifyExpiredBackupJob, AddressOf Server.VerifyAlertActionJob, AddressOf Server.VerifyAlertManagerJob, AddressOf Server.VerifyAlertManagerJobCheck}
+                    Try
+                        objVerifyJob()
+                    Catch ex As Exception
+                        strJobErrors &= ex.Message & " "
+                    End Try
+                Next
+                ActionFinish(strJobErrors = "", Trim(strJobErrors), objAction)
             End If
 
             ActionStart("Synchronize notification definitions to server '" & Server.Name & "'", objAction)
