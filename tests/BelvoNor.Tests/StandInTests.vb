@@ -106,6 +106,26 @@ Public Class StandInTests
     End Sub
 
     <Fact>
+    Public Sub StartedJobFollowsItsStepActionsAndWritesHistory()
+        Call New SqlJobCollection(m_objServer).AddJobSecure("si_job", True, "stand-in test", "si_category", StandInFixture.Login)
+        Dim objJob = (New SqlJobCollection(m_objServer, Nothing, "si_job"))("si_job")
+        objJob.Steps.AddStepSecure("fails", SqlJobStep.StepSubSystemEnum.TSQL, "RAISERROR(N'step one fails', 16, 1)", SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, 0, SqlJobStep.OnStepActionEnum.GoToStep, 3, "tempdb", "", 0, 0)
+        objJob.Steps.AddStepSecure("skipped", SqlJobStep.StepSubSystemEnum.TSQL, "SELECT 1", SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, 0, SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, 0, "tempdb", "", 0, 0)
+        objJob.Steps.AddStepSecure("recovers", SqlJobStep.StepSubSystemEnum.TSQL, "PRINT N'done'", SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, 0, SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, 0, "tempdb", "", 0, 0)
+
+        objJob.StartJobSecure()
+
+        Dim started = Now, colHistory As SqlJobHistoryCollection
+        Do
+            Threading.Thread.Sleep(200)
+            colHistory = (New SqlJobCollection(m_objServer, Nothing, "si_job"))("si_job").History
+        Loop Until colHistory.Cast(Of SqlJobHistory).Any(Function(h) h.StepId = 0) OrElse (Now - started).TotalSeconds > 20
+        Dim history = colHistory.Cast(Of SqlJobHistory).OrderBy(Function(h) h.StepId).ToList()
+        Assert.Equal({0, 1, 3}, history.Select(Function(h) h.StepId))
+        Assert.Equal(New SqlJob.SqlJobLastRunOutcomeEnum() {SqlJob.SqlJobLastRunOutcomeEnum.Succeeded, SqlJob.SqlJobLastRunOutcomeEnum.Failed, SqlJob.SqlJobLastRunOutcomeEnum.Succeeded}, history.Select(Function(h) h.RunStatus))
+    End Sub
+
+    <Fact>
     Public Sub ParameterizedStatementRunsAsSpExecuteSql()
         Assert.Equal(42L, m_objServer.Query.ExecuteScalar("SELECT @a + 1", 60, True, "", False, Nothing, New SqlParameter() {New SqlParameter("@a", 41L)}))
     End Sub
