@@ -121,8 +121,9 @@ Public Class StandInTests
             colHistory = (New SqlJobCollection(m_objServer, Nothing, "si_job"))("si_job").History
         Loop Until colHistory.Cast(Of SqlJobHistory).Any(Function(h) h.StepId = 0) OrElse (Now - started).TotalSeconds > 20
         Dim history = colHistory.Cast(Of SqlJobHistory).OrderBy(Function(h) h.StepId).ToList()
-        Assert.Equal({0, 1, 3}, history.Select(Function(h) h.StepId))
-        Assert.Equal(New SqlJob.SqlJobLastRunOutcomeEnum() {SqlJob.SqlJobLastRunOutcomeEnum.Succeeded, SqlJob.SqlJobLastRunOutcomeEnum.Failed, SqlJob.SqlJobLastRunOutcomeEnum.Succeeded}, history.Select(Function(h) h.RunStatus))
+        Assert.Equal({0, 1, 3}, history.Select(Function(h) h.StepId).ToArray())
+        ' run_status: 1 succeeded, 0 failed
+        Assert.Equal({1, 0, 1}, history.Select(Function(h) CInt(h.RunStatus)).ToArray())
     End Sub
 
     <Fact>
