@@ -1,0 +1,15 @@
+#!/usr/bin/env bash
+# Starts the console as a user runs it: the SQL Server stand-in on loopback, Xvfb when no display
+# is set, and the console under Mono (building first if needed).
+set -euo pipefail
+cd "$(dirname "$0")"
+command -v mono >/dev/null && command -v Xvfb >/dev/null && command -v xauth >/dev/null || {
+  apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq mono-complete xvfb xauth >/dev/null; }
+exe=003_BelvoNorProConsole/src/bin/Debug/net48/BelvoNorProConsole.exe
+[ -f "$exe" ] || dotnet build BelvoNor.sln -nologo -v q
+stubs/SqlServer/start.sh
+if [ -z "${DISPLAY:-}" ]; then
+  Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
+  export DISPLAY=:99
+fi
+MONO_IOMAP=all exec mono "$exe"
