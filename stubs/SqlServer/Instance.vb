@@ -109,10 +109,10 @@ Public Class Instance
         End Using
     End Function
 
-    Public Sub CreateDatabase(ByVal strName As String)
+    Public Sub CreateDatabase(ByVal strName As String, Optional ByVal strRestoredFile As String = Nothing)
         Using c = Open()
             Dim intId = CInt(Scalar(c, "SELECT IFNULL(MAX(dbid), 0) + 1 FROM sysdatabases"))
-            Dim strFile = If(strName.ToLowerInvariant() = "master", Path.Combine(Folder, "master.sqlite"), Path.Combine(Folder, "db" & intId & "_" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".sqlite"))
+            Dim strFile = If(strRestoredFile, If(strName.ToLowerInvariant() = "master", Path.Combine(Folder, "master.sqlite"), Path.Combine(Folder, "db" & intId & "_" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".sqlite")))
             Exec(c, "INSERT INTO sysdatabases (name, dbid, mode, status, status2, crdate, category, cmptlevel, filename, version) VALUES (@p0, @p1, 0, 16, 1090519040, @p2, 0, 90, @p3, 611)", strName, intId, Session.AsText(Now), strFile)
             For Each kv In {({"Status", "ONLINE"}), ({"Updateability", "READ_WRITE"}), ({"UserAccess", "MULTI_USER"}), ({"Recovery", If(strName.ToLowerInvariant() = "tempdb", "SIMPLE", "FULL")}),
                             ({"Collation", "SQL_Latin1_General_CP1_CI_AS"}), ({"IsAutoCreateStatistics", "1"}), ({"IsAutoUpdateStatistics", "1"})}
@@ -124,6 +124,27 @@ Public Class Instance
                 Exec(f, "CREATE TABLE IF NOT EXISTS __procs (name nvarchar(128) COLLATE NOCASE PRIMARY KEY, id int, crdate datetime, body ntext)")
             End Using
         End Using
+    End Sub
+
+    ''' <summary>A restored database: its data in a new file, under the name given.</summary>
+    Public Sub RestoreDatabase(ByVal strName As String, ByVal data As Byte())
+        Dim strOld = DatabaseFile(strName)
+        Dim strFile = Path.Combine(Folder, "db" & Guid.NewGuid().ToString("N").Substring(0, 12) & ".sqlite")
+        File.WriteAllBytes(strFile, data)
+        Using f As New SqliteConnection("Data Source=" & strFile)
+            f.Open()
+            Scalar(f, "PRAGMA journal_mode = WAL")
+        End Using
+        If strOld Is Nothing Then
+            CreateDatabase(strName, strFile)
+        Else
+            Using c = Open()
+                Exec(c, "UPDATE sysdatabases SET filename = @p1 WHERE name = @p0", strName, strFile)
+            End Using
+            For Each strSuffix In {"", "-wal", "-shm"}
+                If File.Exists(strOld & strSuffix) Then File.Delete(strOld & strSuffix)
+            Next
+        End If
     End Sub
 
     Public Sub DropDatabase(ByVal strName As String)

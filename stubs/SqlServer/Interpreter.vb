@@ -131,6 +131,10 @@ Partial Public Class Session
         Return v
     End Function
 
+    Public Function Evaluate(ByVal e As ScalarExpression, ByVal f As Frame) As Object
+        Return Eval(e, f)
+    End Function
+
     Private Function Test(ByVal b As BooleanExpression, ByVal f As Frame) As Boolean
         Dim t As New Translator(Me, f)
         Dim v = Scalar("SELECT CASE WHEN " & t.Bool(b) & " THEN 1 ELSE 0 END", t.Params)

@@ -15,6 +15,7 @@ Module Program
         Next
         s_logFile = Path.Combine(strBase, "SqlServer.log")
         Agent.Register()
+        Backup.Register()
         For Each i In instances
             i.Start()
             Console.WriteLine(i.Name & " 127.0.0.1," & i.Port & " login " & i.Login & " state " & i.Folder)

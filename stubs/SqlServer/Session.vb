@@ -80,7 +80,10 @@ Partial Public Class Session
     Public Function Attach(ByVal strDb As String) As String
         Dim strFile As String = Nothing, strName = Instance.DatabaseName(strDb)
         If strName Is Nothing Then Throw New TSqlError(911, 16, "Database '" & strDb & "' does not exist. Make sure that the name is entered correctly.")
-        If AsText(Instance.DatabaseProperty(strName, "Status")) = "OFFLINE" Then Throw New TSqlError(942, 14, "Database '" & strName & "' cannot be opened because it is offline.")
+        Select Case AsText(Instance.DatabaseProperty(strName, "Status"))
+            Case "OFFLINE" : Throw New TSqlError(942, 14, "Database '" & strName & "' cannot be opened because it is offline.")
+            Case "RESTORING" : Throw New TSqlError(927, 14, "Database '" & strName & "' cannot be opened. It is in the middle of a restore.")
+        End Select
         ' a database dropped and made again under the same name has a new file
         If m_attached.TryGetValue(strName, strFile) AndAlso strFile = Instance.DatabaseFile(strName) Then Return strName
         If strFile IsNot Nothing Then Detach(strName)
@@ -102,7 +105,7 @@ Partial Public Class Session
             If Not names.Contains(k, StringComparer.OrdinalIgnoreCase) Then Detach(k)
         Next
         For Each n In names
-            If AsText(Instance.DatabaseProperty(n, "Status")) <> "OFFLINE" Then Attach(n)
+            If AsText(Instance.DatabaseProperty(n, "Status")) = "ONLINE" Then Attach(n)
         Next
         Run("BEGIN")
     End Sub
