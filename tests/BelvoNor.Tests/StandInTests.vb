@@ -127,6 +127,20 @@ Public Class StandInTests
     End Sub
 
     <Fact>
+    Public Sub RestoreBringsBackTheRowsThatWereBackedUp()
+        Dim strFile = IO.Path.Combine(m_objStandIn.Folder, "si_bk.bak")
+        m_objServer.Query.ExecuteNonQuery("CREATE DATABASE [si_bk]")
+        m_objServer.Query.ExecuteNonQuery("CREATE TABLE si_bk..t (v int) INSERT si_bk..t VALUES (1)")
+        m_objServer.Query.ExecuteNonQuery("BACKUP DATABASE [si_bk] TO DISK = N'" & strFile & "' WITH INIT")
+        m_objServer.Query.ExecuteNonQuery("INSERT si_bk..t VALUES (2)")
+
+        m_objServer.Query.ExecuteNonQuery("RESTORE DATABASE [si_bk] FROM DISK = N'" & strFile & "' WITH REPLACE")
+
+        Assert.Equal(1, m_objServer.Query.ExecuteScalar("SELECT SUM(v) FROM si_bk..t"))
+        Assert.Equal(1, m_objServer.Query.ExecuteScalar("SELECT COUNT(*) FROM msdb..restorehistory h JOIN msdb..backupset b ON h.backup_set_id = b.backup_set_id WHERE h.destination_database_name = N'si_bk'"))
+    End Sub
+
+    <Fact>
     Public Sub ParameterizedStatementRunsAsSpExecuteSql()
         Assert.Equal(42L, m_objServer.Query.ExecuteScalar("SELECT @a + 1", 60, True, "", False, Nothing, New SqlParameter() {New SqlParameter("@a", 41L)}))
     End Sub
