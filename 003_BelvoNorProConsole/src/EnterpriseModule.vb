@@ -213,7 +213,7 @@ Module EnterpriseModule
                 Try
                     If Trim(strConsoleMessage) <> "" AndAlso GlobalMainPage IsNot Nothing AndAlso GlobalMainPage.IsHandleCreated Then
                         Dim clrColor As Color = If(bolIsException, Color.Red, Color.Gray)
-                        GlobalMainPage.Invoke(New Action(Of String, Color)(AddressOf GlobalMainPage.WriteActivityLog), strConsoleMessage, clrColor)
+                        GlobalMainPage.BeginInvoke(New Action(Of String, Color)(AddressOf GlobalMainPage.WriteActivityLog), strConsoleMessage, clrColor)
                     End If
                 Catch ex As Exception
                 End Try
