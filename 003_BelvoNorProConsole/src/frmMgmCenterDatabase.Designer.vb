@@ -21,6 +21,7 @@ Partial Class frmMgmCenterDatabase
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmMgmCenterDatabase))
         Me.pnlDockPanel = New WeifenLuo.WinFormsUI.Docking.DockPanel
+        Me.pnlDockPanel.Theme = New DockPanelTheme.PlainTheme()
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip
         Me.mnuOptions = New System.Windows.Forms.ToolStripDropDownButton
         Me.mnuSaveLayout = New System.Windows.Forms.ToolStripMenuItem
