@@ -158,6 +158,6 @@ Partial Class ezmsPopupDialogOkCancel
     Public WithEvents pnlContent As System.Windows.Forms.Panel
     Private WithEvents pnlBottom As System.Windows.Forms.Panel
     Private WithEvents label2 As System.Windows.Forms.Label
-    Private WithEvents btnOk As System.Windows.Forms.Button
-    Private WithEvents btnCancel As System.Windows.Forms.Button
+    Protected WithEvents btnOk As System.Windows.Forms.Button
+    Protected WithEvents btnCancel As System.Windows.Forms.Button
 End Class
