@@ -1,0 +1,10 @@
+CREATE PROCEDURE EP_READTEXT
+	@FILE_NAME NVARCHAR(1200)
+AS
+-- Returns the lines of the text file @FILE_NAME on this server.
+SET NOCOUNT ON
+DECLARE @SQL NVARCHAR(2000)
+CREATE TABLE #text (line NVARCHAR(4000))
+SET @SQL = N'BULK INSERT #text FROM N''' + REPLACE(@FILE_NAME, N'''', N'''''') + N''''
+EXEC (@SQL)
+SELECT line FROM #text

@@ -1,0 +1,39 @@
+CREATE PROCEDURE EZME_ALERT_SENDMAIL
+	@RECIPIENT_GROUP NVARCHAR(400),
+	@SUBJECT NVARCHAR(512),
+	@BODY NVARCHAR(4000),
+	@PRIORITY INT = 1
+AS
+-- Mails every recipient of @RECIPIENT_GROUP (ET_SMTP_RECIPIENTS) through this server's SMTP
+-- settings (ET_SMTP_SERVER; the login is kept encrypted with the console's SMTP key).
+SET NOCOUNT ON
+DECLARE @SMTP NVARCHAR(820), @FROM NVARCHAR(400), @USER NVARCHAR(800), @PASSWORD NVARCHAR(800), @AUTH BIT, @NAME NVARCHAR(400), @TO NVARCHAR(800)
+SELECT TOP 1 @SMTP = smtp_server_name + CASE WHEN smtp_port > 0 THEN N':' + CAST(smtp_port AS NVARCHAR(10)) ELSE N'' END, @FROM = smtp_from_addr,
+	@AUTH = ISNULL(require_authentication, 0), @USER = ISNULL(smtp_username, N''), @PASSWORD = ISNULL(smtp_password, N'')
+FROM sqlmanage..ET_SMTP_SERVER
+IF ISNULL(@SMTP, N'') = N''
+BEGIN
+	RAISERROR(N'No SMTP server is set for this server.', 16, 1)
+	RETURN 1
+END
+IF @AUTH = 1
+BEGIN
+	CREATE TABLE #user (Data NVARCHAR(800))
+	CREATE TABLE #password (Data NVARCHAR(800))
+	INSERT INTO #user EXEC master..xp_sqlm_decrypt @USER, N'<smtp-encryption-key>'
+	INSERT INTO #password EXEC master..xp_sqlm_decrypt @PASSWORD, N'<smtp-encryption-key>'
+	SELECT TOP 1 @USER = Data FROM #user
+	SELECT TOP 1 @PASSWORD = Data FROM #password
+END
+ELSE
+	SELECT @USER = N'', @PASSWORD = N''
+DECLARE ALERT_RECIPIENTS CURSOR LOCAL FOR SELECT recipient_name, recipient_addr FROM sqlmanage..ET_SMTP_RECIPIENTS WHERE recipient_group = @RECIPIENT_GROUP
+OPEN ALERT_RECIPIENTS
+FETCH NEXT FROM ALERT_RECIPIENTS INTO @NAME, @TO
+WHILE @@FETCH_STATUS = 0
+BEGIN
+	EXEC master..xp_sqlm_send_mail N'AlneTro SQL', @FROM, @TO, @SUBJECT, @BODY, @PRIORITY, @SMTP, @USER, @PASSWORD
+	FETCH NEXT FROM ALERT_RECIPIENTS INTO @NAME, @TO
+END
+CLOSE ALERT_RECIPIENTS
+DEALLOCATE ALERT_RECIPIENTS
