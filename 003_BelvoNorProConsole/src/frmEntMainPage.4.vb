@@ -241,6 +241,85 @@ Partial Public Class frmEntMainPage
         End Try
     End Sub
 
+    Private Sub mnuSecuritySettings_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSecuritySettings.Click
+        Try
+            Dim dlg As New ezmsSecuritySettings
+            If dlg.ShowDialog(Me) = DialogResult.OK Then
+                ' The cached answers were given under the old profiles, so they are dropped
+                ' before the menus and the bar are gated again.
+                Servers.SqlManageServer.SQLManage.SecurityValidation.SecurityValidationCacheClear()
+                LoadSecurityRestrictions()
+            End If
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
+    Private Sub mnuADSettings_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuADSettings.Click
+        Try
+            Dim dlg As New ezmsADConnectionSettings
+            If dlg.ShowDialog(Me) = DialogResult.OK Then
+                ' The dialog saves nothing itself; with the current user its fields are empty.
+                ' EnterpriseModule.AD takes the new values on its next read.
+                My.Settings.ADRootPath = dlg.ADRootPath
+                My.Settings.ADUserName = dlg.ADUserName
+                My.Settings.ADPassword = dlg.ADPassword
+                My.Settings.Save()
+                Servers.SqlManageServer.SQLManage.SecurityValidation.SecurityValidationCacheClear()
+                LoadSecurityRestrictions()
+            End If
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
+    Private Sub mnuAlertDefinitionSettings_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuAlertDefinitionSettings.Click
+        Try
+            Dim dlg As New ezmsCustomAlertManager
+            dlg.ShowDialog(Me)
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
+    Private Sub mnuAutoCloseSuccessfullActions_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles mnuAutoCloseSuccessfullActions.CheckedChanged
+        Try
+            If Not m_bolInitializing Then
+                My.Settings.AutoCloseSuccessfullActions = Me.mnuAutoCloseSuccessfullActions.Checked
+                My.Settings.Save()
+            End If
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name)
+        End Try
+    End Sub
+
+    Private Sub mnuOptionsMultiServerScriptsReportQueryText_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuOptionsMultiServerScriptsReportQueryText.Click
+        Try
+            My.Settings.MultiServerScriptingReportQueryText = Me.mnuOptionsMultiServerScriptsReportQueryText.Checked
+            My.Settings.Save()
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name)
+        End Try
+    End Sub
+
+    Private Sub mnuRepositoryRemove_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuRepositoryRemove.Click
+        Try
+            If MsgBox("All servers will be unregistered from the BelvoNor Pro repository and their maintenance rules detached, then the console disconnects from it. Continue?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
+            Dim colServers As New TreeSelectionCollection
+            For Each objServer As SQLServer In Servers.Servers.Values
+                colServers.Add(TreeSelection.TreeSelectionTypeEnum.Server, objServer.ServerGroupName, objServer.Name, "", "", objServer)
+            Next
+            Dim frmAction As New frmActionRemoveServer(colServers, False, True)
+            frmAction.ShowDialog(Me)
+            ' The engine drops the repository database only when it holds no user tables.
+            Servers.SqlManageServer.SQLManage.RemoveDatabase()
+            DisconnectSQLManage(True)
+            SQLManageMainLogin(False)
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
 #End Region
 
 #Region "Console Menu"
@@ -272,6 +351,27 @@ Partial Public Class frmEntMainPage
         End Try
     End Sub
 
+    Private Sub mnuOpenHelpFile_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuOpenHelpFile.Click
+        Try
+            Dim strHelpFile As String = IO.Path.Combine(My.Application.Info.DirectoryPath, BELVONOR_HELP_FILE_NAME)
+            If System.IO.File.Exists(strHelpFile) Then
+                Help.ShowHelp(Me, strHelpFile)
+            Else
+                Throw New Exception("BelvoNor help file cannot be found" & vbCrLf & strHelpFile)
+            End If
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
+    Private Sub mnuDebugExecute_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuDebugExecute.Click
+        Try
+            Dim dlg As New ezmsTestDialog
+            dlg.ShowDialog(Me)
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
 
 #End Region
 
@@ -546,6 +646,22 @@ Partial Public Class frmEntMainPage
                 Case "Notification Settings"
                     SetSelectedMdi(GetOpenFormType(GetType(ezmsNotificationSettings)), e.Text)
             End Select
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The Main menu's page items select the bar's button of the same page; their texts differ from
+    ''' the buttons' by the access keys, and Notification Rules stands for Notification Settings.
+    ''' </summary>
+    Private Sub mnuSrc_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSrcDashboard.Click, mnuSrcManagementCenter.Click, mnuSrcScheduledOperations.Click, mnuDisasterRecovery.Click, mnuSrcMultiServerScripting.Click, mnuSrcMaintenanceRules.Click, mnuSrcNotificationRules.Click
+        Try
+            If sender Is mnuSrcNotificationRules Then
+                SetMainMenuSelection("Notification Settings")
+            Else
+                SetMainMenuSelection(Replace(DirectCast(sender, ToolStripMenuItem).Text, "&", ""))
+            End If
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
         End Try

@@ -391,6 +391,127 @@ Partial Public Class usrTreeServer
     End Sub
 #End Region
 
+#Region "ctxServerAdvancedOptions_Click"
+    ''' <summary>
+    ''' Shared by the server's and the group's SQL Server option items: one action per server that
+    ''' the selection stands for (a group stands for its servers), run in an action form.
+    ''' </summary>
+    Private Sub ctxServerAdvancedOptions_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ctxServerAdvEnableCmdshell.Click, ctxServerGroupAdvancedOptionsEnableCmdShell.Click, ctxServerAdvDisableCmdshell.Click, ctxServerGroupAdvancedOptionsDisableCmdShell.Click, ctxServerAdvClearCache.Click, ctxServerGroupAdvancedOptionsClearCache.Click, ctxServerAdvEnableOle.Click, ctxServerGroupAdvancedOptionsEnableOle.Click, ctxServerAdvRecreateSps.Click, ctxServerGroupAdvancedOptionsRecreateProc.Click
+        Try
+            Dim lstServers As List(Of String) = SelectedServers(Me.SelectedItems)
+            If lstServers.Count = 0 Then Throw New Exception("Invalid selection, please select SERVER or GROUP objects for this operation")
+
+            Dim strAction As String = DirectCast(sender, ToolStripMenuItem).Text
+            Dim objActions As New DynamicActionMethodCollection(strAction, strAction & " on the selected servers", Nothing)
+            For Each strServerName As String In lstServers
+                Dim objServer As SQLServer = EnterpriseModule.Servers(strServerName)
+                ' Each option changes the server's configuration, so every server is checked before
+                ' any action runs.
+                objServer.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
+                Dim strTitle As String = strAction & " on server '" & strServerName & "'"
+                If sender Is ctxServerAdvEnableCmdshell Or sender Is ctxServerGroupAdvancedOptionsEnableCmdShell Then
+                    objActions.AddAction(strTitle, AddressOf objServer.EnableCommandShell, False)
+                ElseIf sender Is ctxServerAdvDisableCmdshell Or sender Is ctxServerGroupAdvancedOptionsDisableCmdShell Then
+                    objActions.AddAction(strTitle, AddressOf DisableCommandShell, False, objServer)
+                ElseIf sender Is ctxServerAdvClearCache Or sender Is ctxServerGroupAdvancedOptionsClearCache Then
+                    objActions.AddAction(strTitle, AddressOf objServer.Query.ClearProcedureCache, False)
+                ElseIf sender Is ctxServerAdvEnableOle Or sender Is ctxServerGroupAdvancedOptionsEnableOle Then
+                    objActions.AddAction(strTitle, AddressOf objServer.EnableOleAutomation, False)
+                Else
+                    objActions.AddAction(strTitle, AddressOf objServer.RecreateSQLManageSPs, False)
+                End If
+            Next
+
+            Dim objForm As New DynamicActionForm(objActions)
+            objForm.ShowDialog(Me.ParentForm)
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The action form's form of SQLServerBASE.DisableCommandShell, which has no Object overload; it
+    ''' throws on failure, as EnableCommandShell's does.
+    ''' </summary>
+    Private Sub DisableCommandShell(ByVal objParam As Object)
+        DirectCast(objParam, SQLServer).DisableCommandShell(True)
+    End Sub
+#End Region
+
+#Region "ctxServerImmediateNotificationCheck_Click"
+    Private Sub ctxServerImmediateNotificationCheck_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ctxServerImmediateNotificationCheck.Click
+        Try
+            Dim lstServers As List(Of String) = SelectedServers(Me.SelectedItems)
+            If lstServers.Count = 0 Then Throw New Exception("Invalid selection, please select SERVER objects for this operation")
+
+            Dim objActions As New DynamicActionMethodCollection("Immediate Notification Check", "Check the notification settings of the selected servers now", Nothing)
+            For Each strServerName As String In lstServers
+                Dim objServer As SQLServer = EnterpriseModule.Servers(strServerName)
+                objActions.AddAction("Notification check on server '" & strServerName & "'", AddressOf objServer.ImmediateNotificationCheck, False)
+            Next
+
+            Dim objForm As New DynamicActionForm(objActions)
+            objForm.ShowDialog(Me.ParentForm)
+            RaiseEvent TreeNotificationChanged()
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+#End Region
+
+#Region "Server Group Name"
+    Private Sub ctxServerModifyServerGroup_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ctxServerModifyServerGroup.Click
+        Try
+            If Me.SelectedItems.Count = 0 Or Me.SelectionType <> TreeSelectionTypeEnum.Server Then
+                Throw New Exception("Please select only SERVER level objects")
+            End If
+
+            ' The dialog reads the tree's selection itself.
+            Dim dlg As New ezmsChangeServerGroup
+            If dlg.ShowDialog(Me.ParentForm) = DialogResult.OK Then
+                SetServersGroupName(SelectedServers(Me.SelectedItems), dlg.ServerGroupName, "Modify Server Group")
+            End If
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A group is only the group name of its servers, so renaming it gives each of its servers the
+    ''' new name.
+    ''' </summary>
+    Private Sub mnuRenameGroupToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRenameGroupToolStripMenuItem.Click
+        Try
+            If Me.SelectedItems.Count <> 1 Or Me.SelectionType <> TreeSelectionTypeEnum.Group Then
+                Throw New Exception("Please select a single GROUP object for this operation")
+            End If
+
+            Dim dlg As New ezmsRenameGroup(Me.SelectedItems(0).GroupName)
+            If dlg.ShowDialog(Me.ParentForm) = DialogResult.OK AndAlso Trim(dlg.GroupName) <> Me.SelectedItems(0).GroupName Then
+                SetServersGroupName(SelectedServers(Me.SelectedItems), Trim(dlg.GroupName), "Rename Group")
+            End If
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' One action per server sets its group name, then the tree is built again so that the server
+    ''' nodes move to their group.
+    ''' </summary>
+    Private Sub SetServersGroupName(ByVal lstServers As List(Of String), ByVal strGroupName As String, ByVal strTitle As String)
+        Dim objActions As New DynamicActionMethodCollection(strTitle, "Move the servers to group '" & strGroupName & "'", Nothing)
+        For Each strServerName As String In lstServers
+            Dim objServer As SQLServer = EnterpriseModule.Servers(strServerName)
+            objActions.AddAction("Move server '" & strServerName & "' to group '" & strGroupName & "'", AddressOf objServer.SetServerGroupName, False, strGroupName)
+        Next
+
+        Dim objForm As New DynamicActionForm(objActions)
+        objForm.ShowDialog(Me.ParentForm)
+        Me.ReloadTreeServerValues()
+    End Sub
+#End Region
+
 #Region "ctxManageServer_Click"
     Private Sub ctxManageServer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ctxManageServer.Click
         Try

@@ -440,6 +440,53 @@ Partial Public Class usrTreeServer
             ActivityLogger.Exception(ex, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, True)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Shared by Bring ONLINE, Take OFFLINE and Close Unfinished Restore: one action per selected
+    ''' database, then the tree refreshes their servers.
+    ''' </summary>
+    Private Sub ctxDatabaseStatus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ctxDatabaseStatusOnline.Click, ctxDatabaseStatusOffline.Click, ctxDatabaseCloseUnfinishedRestore.Click
+        Try
+            If SelectedItems.Count = 0 Then Throw New Exception("Invalid selection")
+            If SelectedItems(0).SelectionType <> TreeSelection.TreeSelectionTypeEnum.Database Then Throw New Exception("Invalid selection, please select only database objects")
+
+            Dim strAction As String = DirectCast(sender, ToolStripMenuItem).Text
+            ' A status change runs WITH ROLLBACK IMMEDIATE; recovery ends the restore sequence.
+            Dim strWarning As String = "Open transactions in them will be rolled back."
+            If sender Is ctxDatabaseCloseUnfinishedRestore Then strWarning = "No further backups can be restored onto them afterwards."
+            If MsgBox(strAction & ": the selected databases, now? " & strWarning, MsgBoxStyle.Question Or MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Return
+
+            Dim objActions As New DynamicActionMethodCollection(strAction, strAction & ": the selected databases", Nothing)
+            For Each objSelection As TreeSelection In SelectedItems
+                Dim objDatabase As Database = Servers(objSelection.ServerName).Databases(objSelection.DatabaseName)
+                Dim strTitle As String = strAction & ": database '" & objSelection.DatabaseName & "' ('" & objSelection.ServerName & "')"
+                If sender Is ctxDatabaseCloseUnfinishedRestore Then
+                    objActions.AddAction(strTitle, AddressOf objDatabase.CloseUnfinishedRestore, False)
+                ElseIf sender Is ctxDatabaseStatusOnline Then
+                    objActions.AddAction(strTitle, AddressOf SetDatabaseStatus, False, New KeyValuePair(Of Database, DatabasePropertiesBASE.StatusEnum)(objDatabase, DatabasePropertiesBASE.StatusEnum.ONLINE))
+                Else
+                    objActions.AddAction(strTitle, AddressOf SetDatabaseStatus, False, New KeyValuePair(Of Database, DatabasePropertiesBASE.StatusEnum)(objDatabase, DatabasePropertiesBASE.StatusEnum.OFFLINE))
+                End If
+            Next
+
+            Dim objForm As New DynamicActionForm(objActions)
+            objForm.ShowDialog(Me.ParentForm)
+            For Each objSelection As TreeSelection In SelectedItems
+                TreeServerRefreshSpecific(objSelection.ServerName)
+            Next
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The action form's form of setting Properties.Status: the parameter pairs the database with its
+    ''' new status.
+    ''' </summary>
+    Private Sub SetDatabaseStatus(ByVal objParam As Object)
+        Dim objPair As KeyValuePair(Of Database, DatabasePropertiesBASE.StatusEnum) = objParam
+        objPair.Key.Properties.Status = objPair.Value
+    End Sub
 #End Region
 
 
