@@ -16,7 +16,7 @@ Public Class MessageLog
         Text.Append(If(intClass > 10, "Msg " & intNumber & ", Sev " & intClass & ": ", "") & strText & " ")
     End Sub
 
-    Public Sub Done(ByVal lngCount As Long, ByVal bolCount As Boolean, ByVal bolInProc As Boolean, ByVal bolError As Boolean) Implements IResults.Done
+    Public Sub Done(ByVal lngCount As Long, ByVal bolCount As Boolean, ByVal bolInProc As Boolean, ByVal bolError As Boolean, Optional ByVal intCommand As Integer = &HC1) Implements IResults.Done
     End Sub
 
     Public Sub DatabaseChanged(ByVal strNew As String, ByVal strOld As String) Implements IResults.DatabaseChanged

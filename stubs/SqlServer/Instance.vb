@@ -149,12 +149,17 @@ Public Class Instance
 
     Public Sub DropDatabase(ByVal strName As String)
         Dim strFile = DatabaseFile(strName)
+        DetachDatabase(strName)
+        SqliteConnection.ClearAllPools()
+        If strFile IsNot Nothing AndAlso File.Exists(strFile) Then File.Delete(strFile)
+    End Sub
+
+    ''' <summary>The database leaves the instance; its file stays.</summary>
+    Public Sub DetachDatabase(ByVal strName As String)
         Using c = Open()
             Exec(c, "DELETE FROM sysdatabases WHERE name = @p0", strName)
             Exec(c, "DELETE FROM dboptions WHERE dbname = @p0", strName)
         End Using
-        SqliteConnection.ClearAllPools()
-        If strFile IsNot Nothing AndAlso File.Exists(strFile) Then File.Delete(strFile)
     End Sub
 
     ''' <summary>A DATABASEPROPERTYEX value, or Nothing for an unknown database or property.</summary>

@@ -31,7 +31,7 @@ Public Class CapturedResults
         m_out.Message(intNumber, intClass, strText, strProc, intLine)
     End Sub
 
-    Public Sub Done(ByVal lngCount As Long, ByVal bolCount As Boolean, ByVal bolInProc As Boolean, ByVal bolError As Boolean) Implements IResults.Done
+    Public Sub Done(ByVal lngCount As Long, ByVal bolCount As Boolean, ByVal bolInProc As Boolean, ByVal bolError As Boolean, Optional ByVal intCommand As Integer = &HC1) Implements IResults.Done
     End Sub
 
     Public Sub DatabaseChanged(ByVal strNew As String, ByVal strOld As String) Implements IResults.DatabaseChanged
@@ -148,11 +148,11 @@ Partial Public Class Session
         Return rs
     End Function
 
-    Private Function RunChange(ByVal strSql As String, ByVal t As Translator, ByVal f As Frame) As Integer
+    Private Function RunChange(ByVal strSql As String, ByVal t As Translator, ByVal f As Frame, ByVal intCommand As Integer) As Integer
         Dim n = Run(strSql, t.Params)
         CheckPending()
         RowCount = n
-        Out.Done(n, Not NoCount, f.InProc, False)
+        Out.Done(n, Not NoCount, f.InProc, False, intCommand)
         Return n
     End Function
 
@@ -402,10 +402,10 @@ Partial Public Class Session
                     Next
                 Next
                 RowCount = n
-                Out.Done(n, Not NoCount, f.InProc, False)
+                Out.Done(n, Not NoCount, f.InProc, False, &HC3)
                 Return
         End Select
-        If RunChange(strSql, t, f) > 0 Then Identity = Scalar("SELECT last_insert_rowid()")
+        If RunChange(strSql, t, f, &HC3) > 0 Then Identity = Scalar("SELECT last_insert_rowid()")
     End Sub
 
     ''' <summary>The target of UPDATE/DELETE ... FROM: its SQLite name and the alias it has in FROM.</summary>
@@ -462,7 +462,7 @@ Partial Public Class Session
         Else
             strSql = t.Statement(s) & "UPDATE " & strTable & " SET " & String.Join(", ", sets)
         End If
-        RunChange(strSql, t, f)
+        RunChange(strSql, t, f, &HC5)
     End Sub
 
     Private Sub RunDelete(ByVal s As DeleteStatement, ByVal f As Frame)
@@ -477,7 +477,7 @@ Partial Public Class Session
         ElseIf spec.WhereClause IsNot Nothing Then
             strSql &= " WHERE " & t.Bool(spec.WhereClause.SearchCondition)
         End If
-        RunChange(strSql, t, f)
+        RunChange(strSql, t, f, &HC4)
     End Sub
 #End Region
 

@@ -36,6 +36,8 @@ Partial Public Class Session
     Public Database As String
     Public Out As IResults
     Public Cancelled As Func(Of Boolean) = Function() False
+    ''' <summary>Ends the connection (KILL).</summary>
+    Public Kill As Action
     Public BatchFailed As Boolean
     Public NoCount As Boolean
     Public TranCount As Integer

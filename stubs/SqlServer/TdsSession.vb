@@ -171,6 +171,7 @@ Public Class TdsSession
         Dim intStart = CInt(BitConverter.ToUInt32(body, 0))   ' ALL_HEADERS length
         Dim strDbBefore = m_session.Database
         m_session.Out = Me
+        m_session.Kill = Sub() m_client.Close()
         m_session.Cancelled = Function() m_attention OrElse (m_client.Available > 0 AndAlso PeekAttention())
         Select Case bytType
             Case 1 : m_session.RunBatch(Encoding.Unicode.GetString(body, intStart, body.Length - intStart))
@@ -302,8 +303,8 @@ Public Class TdsSession
 #End Region
 
 #Region "Tokens"
-    Private Sub DoneToken(ByVal bytToken As Integer, ByVal intStatus As Integer, ByVal lngCount As Long)
-        m_w.Write(CByte(bytToken)) : m_w.Write(CUShort(intStatus)) : m_w.Write(CUShort(&HC1)) : m_w.Write(lngCount)
+    Private Sub DoneToken(ByVal bytToken As Integer, ByVal intStatus As Integer, ByVal lngCount As Long, Optional ByVal intCommand As Integer = &HC1)
+        m_w.Write(CByte(bytToken)) : m_w.Write(CUShort(intStatus)) : m_w.Write(CUShort(intCommand)) : m_w.Write(lngCount)
     End Sub
 
     Private Sub MessageToken(ByVal bytToken As Byte, ByVal intNumber As Integer, ByVal bytState As Byte, ByVal bytClass As Byte, ByVal strText As String, ByVal strProc As String, ByVal intLine As Integer)
@@ -323,8 +324,8 @@ Public Class TdsSession
         Send(False)   ' messages reach the client as they happen
     End Sub
 
-    Public Sub Done(ByVal lngCount As Long, ByVal bolCount As Boolean, ByVal bolInProc As Boolean, ByVal bolError As Boolean) Implements IResults.Done
-        DoneToken(If(bolInProc, &HFF, &HFD), 1 Or If(bolCount, &H10, 0) Or If(bolError, 2, 0), lngCount)
+    Public Sub Done(ByVal lngCount As Long, ByVal bolCount As Boolean, ByVal bolInProc As Boolean, ByVal bolError As Boolean, Optional ByVal intCommand As Integer = &HC1) Implements IResults.Done
+        DoneToken(If(bolInProc, &HFF, &HFD), 1 Or If(bolCount, &H10, 0) Or If(bolError, 2, 0), lngCount, intCommand)
         If m_out.Length > PacketSize * 4 Then Send(False)
     End Sub
 

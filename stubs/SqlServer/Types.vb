@@ -4,7 +4,8 @@
 Public Interface IResults
     Sub Rows(ByVal rs As ResultTable)
     Sub Message(ByVal intNumber As Integer, ByVal intClass As Integer, ByVal strText As String, ByVal strProc As String, ByVal intLine As Integer)
-    Sub Done(ByVal lngCount As Long, ByVal bolCount As Boolean, ByVal bolInProc As Boolean, ByVal bolError As Boolean)
+    ''' <summary>The end of a statement; intCommand is its token (SELECT C1, INSERT C3, DELETE C4, UPDATE C5).</summary>
+    Sub Done(ByVal lngCount As Long, ByVal bolCount As Boolean, ByVal bolInProc As Boolean, ByVal bolError As Boolean, Optional ByVal intCommand As Integer = &HC1)
     Sub DatabaseChanged(ByVal strNew As String, ByVal strOld As String)
 End Interface
 
