@@ -64,6 +64,7 @@ Public Module Catalog
                 For Each p In s.Query("SELECT name, id, crdate FROM " & q & ".__procs").Rows
                     rows.Add({p(0), p(1), "P", 1, 0, p(2), "P", 0, 0, 0, 0})
                 Next
+                rows.AddRange(Extension.SysObjects(s, strDbName))
             Case "syscolumns"
                 For Each t In tables
                     For Each c In s.Query("PRAGMA " & q & ".table_info(" & Session.Quote(CStr(t(0))) & ")").Rows

@@ -50,7 +50,7 @@ Partial Public Class Session
     End Function
 
     Public Sub RunBatch(ByVal strText As String)
-        BatchFailed = False : LastBatch = Now
+        BatchFailed = False : LastBatch = Now : InputBuffer = strText
         Try
             RunText(strText, New Frame With {.Text = strText})
         Catch ex As TSqlError
@@ -599,7 +599,7 @@ Partial Public Class Session
     Public Function CallProcedure(ByVal n As SchemaObjectName, ByVal args As List(Of ProcArgument), ByVal caller As Frame) As Integer
         Dim strName = n.BaseIdentifier.Value
         Dim builtin As Func(Of Session, List(Of ProcArgument), Frame, Integer) = Nothing
-        If Builtins.Procedures.TryGetValue(strName, builtin) Then Return builtin(Me, args, caller)
+        If Builtins.Procedures.TryGetValue(strName, builtin) Then Return CallBuiltin(builtin, n, args, caller)
         Dim strDb = Attach(If(n.DatabaseIdentifier?.Value, Database))
         Dim p As New Dictionary(Of String, Object) From {{"@n", strName}}
         Dim body = Scalar("SELECT body FROM " & Quote(strDb) & ".__procs WHERE name = @n", p)

@@ -15,6 +15,10 @@ Module Program
         Next
         s_logFile = Path.Combine(strBase, "SqlServer.log")
         Agent.Register()
+        XProcs.Register()
+        Configure.Register()
+        Extension.Register()
+        Dbcc.Register()
         Backup.Register()
         For Each i In instances
             i.Start()
