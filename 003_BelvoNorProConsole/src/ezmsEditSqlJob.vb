@@ -872,11 +872,11 @@ Public Class ezmsEditSqlJob
                 End If
 
 
-                Dim objNewJobStep As New ezmsJobStep(Me.ServerName, Me.JobName)
+                Dim objNewJobStep As New ezmsJobStep(Me.JobServerName, Me.JobName)
                 If objNewJobStep.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                     ' Reloads the job by the name just used, so m_objJob points at the job on the
-                    ' server.
-                    m_objJob = Servers(m_strServerName).Agent.SqlJobs.Job(Me.JobName)
+                    ' server it was created on.
+                    m_objJob = Servers(Me.JobServerName).Agent.SqlJobs.Job(Me.JobName)
                     Me.LoadJobSteps()
                 End If
 

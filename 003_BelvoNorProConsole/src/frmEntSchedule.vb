@@ -205,9 +205,9 @@ Public Class frmEntSchedule
 
                     If objJob.Enabled Then
                         Select Case objJob.CurrentExecutionStatus
-                            ' Idle is treated the same as inProgress and Executing, so these jobs
-                            ' are shown with the running icon and colour.
-                            Case BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Executing, BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Idle, BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Executing
+                            ' The states that SqlJob.CurrentlyRunning counts as running get the
+                            ' running icon and colour; an idle job shows its last outcome.
+                            Case BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Executing, BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.BetweenRetries, BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.PerformingCompletionAction
                                 If Not Me.m_bolFilterShowStatusRunning Then bolCondition = False
                                 lstItem.ImageKey = "running"
                                 lstItem.BackColor = Color.LightYellow
@@ -273,7 +273,7 @@ Public Class frmEntSchedule
 
                     If objJob.Enabled Then
                         Select Case objJob.CurrentExecutionStatus
-                            Case BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Executing, BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Idle, BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Executing
+                            Case BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.Executing, BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.BetweenRetries, BelvoNor.Engine.Base.SqlJob.SqlJobRunStatusEnum.PerformingCompletionAction
                                 If Not Me.m_bolFilterShowStatusRunning Then bolCondition = False
                                 If lstItem.ImageKey <> "running" Then lstItem.ImageKey = "running"
                                 If lstItem.BackColor <> Color.LightYellow Then lstItem.BackColor = Color.LightYellow
