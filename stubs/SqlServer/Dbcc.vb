@@ -158,9 +158,8 @@ Public Module Dbcc
         SyncLock s.Instance.Sessions : s.Instance.Sessions.TryGetValue(intSpid, target) : End SyncLock
         If target Is Nothing Then Throw New TSqlError(6106, 16, "Process ID " & intSpid & " is not an active process ID.")
         target.Cancelled = Function() True
-        ' a client's connection: its socket closes and its session ends with it
-        Dim client = If(TypeOf target.Out Is TdsSession, TryCast(GetType(TdsSession).GetField("m_client", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(target.Out), Net.Sockets.TcpClient), Nothing)
-        If client IsNot Nothing Then client.Close() Else target.Dispose()
+        ' a client's connection closes and its session ends with it
+        If target.Kill IsNot Nothing Then target.Kill() Else target.Dispose()
     End Sub
 
     Private Function DatabaseSize(ByVal s As Session, ByVal strName As String) As Long
@@ -227,10 +226,7 @@ Public Module Dbcc
             If s.Instance.Sessions.Values.Any(Function(x) x IsNot s AndAlso String.Equals(x.Database, strName, StringComparison.OrdinalIgnoreCase)) Then Throw New TSqlError(3703, 16, "Cannot detach the database '" & strName & "' because it is currently in use.")
         End SyncLock
         s.Detach(strName)
-        Using c = s.Instance.Open()
-            Instance.Exec(c, "DELETE FROM sysdatabases WHERE name = @p0", strName)
-            Instance.Exec(c, "DELETE FROM dboptions WHERE dbname = @p0", strName)
-        End Using
+        s.Instance.DetachDatabase(strName)
         Return 0
     End Function
 

@@ -1,0 +1,80 @@
+Imports System.IO
+Imports BelvoNor.Engine.Base
+
+''' <summary>
+''' What SQL Server and the product's server extension do for the program, through 001's own
+''' classes against the stand-in: xp_cmdshell as sp_configure allows it, the extension's file
+''' operations, the MAC address activation reads, and the drives.
+''' </summary>
+<Collection("StandIn")>
+Public Class StandInPart2Tests
+    Private ReadOnly m_objServer As SQLServerBASE
+
+    Public Sub New(ByVal objStandIn As StandInFixture)
+        m_objServer = New SQLServerBASE(objStandIn.ServerName(1), True, StandInFixture.Login, StandInFixture.Password, False, True, False, False, False, "")
+    End Sub
+
+    <Fact>
+    Public Sub CommandShellRunsOnlyWhileSpConfigureAllowsIt()
+        m_objServer.DisableCommandShell(True)
+        Dim colRefused = m_objServer.CommandShell("echo part2")
+        Assert.Equal(1, colRefused.Count)
+        Assert.Contains("xp_cmdshell", CStr(colRefused(1)))
+
+        ' turned on for the one command, and off again after it
+        Dim tblOutput = CType(m_objServer.ExecuteCommandShellWithEnable("echo part2"), DataTable)
+        Assert.Equal("part2", tblOutput.Rows(0)("output"))
+        Assert.Contains("xp_cmdshell", CStr(m_objServer.CommandShell("echo part2")(1)))
+
+        m_objServer.EnableCommandShell(True)
+        Try
+            ' each line is an item, an empty line and the closing NULL row are ""
+            Assert.Equal(New Object() {"a", "", "b", ""}, m_objServer.CommandShell("printf 'a\n\nb\n'").Cast(Of Object)().ToArray())
+        Finally
+            m_objServer.DisableCommandShell(True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ExtensionCopiesCompressesAndDecompressesFilesOnTheServer()
+        Dim strFolder = Path.Combine(Path.GetTempPath(), "part2-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(strFolder)
+        Try
+            Dim strSource = Path.Combine(strFolder, "db.bak")
+            File.WriteAllText(strSource, String.Concat(Enumerable.Repeat("backup page ", 500)))
+            ' the program writes Windows paths: a destination ending in \ is a folder
+            m_objServer.Extended.VerifyDirectory(strFolder & "\copies")
+            m_objServer.Extended.FileCopy(strSource, strFolder & "\copies\")
+            Dim strCopy = Path.Combine(strFolder, "copies", "db.bak")
+            Assert.True(m_objServer.FileExist(strCopy))
+
+            Dim strCompressed = m_objServer.Extended.FileCompress(strCopy)
+            Assert.Equal(strCopy & "c", strCompressed)
+            Assert.False(File.Exists(strCopy))
+            Assert.True(m_objServer.Extended.FileSize(strCompressed) < New FileInfo(strSource).Length)
+
+            Assert.Equal(strCopy, m_objServer.Extended.FileDecompress(strCompressed))
+            Assert.Equal(File.ReadAllText(strSource), File.ReadAllText(strCopy))
+            Assert.False(File.Exists(strCompressed))
+        Finally
+            Directory.Delete(strFolder, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MacAddressIsOneOfThisMachinesAddresses()
+        Dim strAddress = CStr(m_objServer.Extended.MacAddress(1))
+
+        Assert.Matches("^([0-9A-F]{2}-){5}[0-9A-F]{2}$", strAddress)
+        Assert.Contains(strAddress, Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces().Select(Function(n) BitConverter.ToString(n.GetPhysicalAddress().GetAddressBytes())))
+    End Sub
+
+    <Fact>
+    Public Sub LogicalDrivesListTheRootFileSystemAsC()
+        Dim colDrives = m_objServer.Extended.LogicalDrives()
+
+        Assert.Equal(1, colDrives.Count)
+        Assert.Equal("C", colDrives(0).Drive)
+        Assert.InRange(colDrives(0).FreeBytes, 1, colDrives(0).TotalBytes)
+    End Sub
+End Class
