@@ -68,4 +68,35 @@ Public Class Scripts002Tests
         Next
     End Sub
 
+    <Fact>
+    Public Sub BackupLeavesACompressedFileItsHistoryAndHeaderFind()
+        ' The repository server takes no activation (SQLServer.VerifyActivation), so the database's
+        ' own backup runs there once the procedure is installed in its sqlmanage.
+        Dim objServer As SQLServer = Repository()
+        Dim objProcedure As New StoredProcedure(objServer, "EP_VDI_BACKUP", "EP_VDI_BACKUP.sql", 3103)
+        If objProcedure.Exists Then objProcedure.Remove()
+        objProcedure.Create()
+        Dim objRestore As New StoredProcedure(objServer, "EP_VDI_RESTORE", "EP_VDI_RESTORE.sql", 3107)
+        If Not objRestore.Exists Then objRestore.Create()
+        Dim objList As New StoredProcedure(objServer, "EP_RESTORE_LIST", "EP_RESTORE_LIST.sql", 3011)
+        If Not objList.Exists Then objList.Create()
+        objServer.Query.ExecuteNonQuery("CREATE DATABASE [Scripts002Sales]")
+        Dim strFolder As String = Path.Combine(m_objStandIn.Folder, "Scripts002Backups")
+
+        CType(objServer.Databases.Item("Scripts002Sales"), Database).DoBackup(New DatabaseBASE.DatabaseBackupSettings With {
+            .Type = DatabaseBASE.BackupTypeEnum.D, .Destination = strFolder, .Expiration = 3, .CompressionLevel = 5,
+            .IncludeDateAndTimeValuesInName = False})
+
+        Dim strFile As String = Path.Combine(strFolder, "Scripts002Sales_D.bakc")
+        Assert.True(File.Exists(strFile))
+        Assert.False(File.Exists(Path.Combine(strFolder, "Scripts002Sales_D.bak")))
+        Dim intBackupSetId As Integer = CInt(objServer.Query.ExecuteScalar("SELECT MAX(backup_set_id) FROM msdb..backupset WHERE database_name = N'Scripts002Sales' AND expiration_date > GETDATE()"))
+        Dim colHistory As BackupHistoryForRestoreCollection = CType(objServer.Databases.Item("Scripts002Sales"), Database).RestoreFileList(intBackupSetId)
+        Assert.Equal(1, colHistory.Count)
+        Assert.Equal(strFile, colHistory(0).File.Name)
+        Dim colHeaders As New BackupFileHeaderCollection(objServer, strFile, True, "", 1)
+        Assert.Equal("Scripts002Sales", colHeaders(0).DatabaseName)
+        Assert.False(File.Exists(strFile & ".tmp"))
+    End Sub
+
 End Class

@@ -39,9 +39,9 @@ IF RIGHT(@LOCATION, 1) <> @SEP SET @LOCATION = @LOCATION + @SEP
 EXEC master..xp_sqlm_verify_directory @LOCATION
 IF ISNULL(@ENCRYPTION_KEY, N'') <> N''
 BEGIN
-	CREATE TABLE #key (Data NVARCHAR(1200))
-	INSERT INTO #key EXEC master..xp_sqlm_decrypt_key @ENCRYPTION_KEY
-	SELECT TOP 1 @KEY = Data FROM #key
+	CREATE TABLE #backup_key (Data NVARCHAR(1200))
+	INSERT INTO #backup_key EXEC master..xp_sqlm_decrypt_key @ENCRYPTION_KEY
+	SELECT TOP 1 @KEY = Data FROM #backup_key
 END
 IF ISNULL(@BACKUP_FILE, N'') = N''
 BEGIN
@@ -64,10 +64,10 @@ EXEC sp_executesql @SQL, N'@DB NVARCHAR(128), @FILE NVARCHAR(1200), @TTL INT, @D
 IF @@ERROR <> 0 RETURN 1
 IF @COMPRESS = 1
 BEGIN
-	CREATE TABLE #file (FileName NVARCHAR(1200))
-	INSERT INTO #file EXEC master..xp_sqlm_file_compress @BACKUP_FILE
-	UPDATE msdb..backupmediafamily SET physical_device_name = (SELECT TOP 1 FileName FROM #file) WHERE physical_device_name = @BACKUP_FILE
-	SELECT TOP 1 @BACKUP_FILE = FileName FROM #file
+	CREATE TABLE #backup_file (FileName NVARCHAR(1200))
+	INSERT INTO #backup_file EXEC master..xp_sqlm_file_compress @BACKUP_FILE
+	UPDATE msdb..backupmediafamily SET physical_device_name = (SELECT TOP 1 FileName FROM #backup_file) WHERE physical_device_name = @BACKUP_FILE
+	SELECT TOP 1 @BACKUP_FILE = FileName FROM #backup_file
 END
 IF ISNULL(@COPY_LOCATION, N'') <> N''
 BEGIN

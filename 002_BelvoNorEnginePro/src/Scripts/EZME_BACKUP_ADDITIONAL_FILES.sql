@@ -6,7 +6,7 @@ AS
 -- Copies the file @PATH, or the files of the folder @PATH, that belong with @DB_NAME into
 -- <@BACKUP_LOCATION><db>_files, beside the database's latest backup when no location is given.
 SET NOCOUNT ON
-DECLARE @SEP NCHAR(1), @TARGET NVARCHAR(1200), @NAME NVARCHAR(512), @SOURCE NVARCHAR(1200)
+DECLARE @SEP NCHAR(1), @TARGET NVARCHAR(1200), @NAME NVARCHAR(512), @SOURCE NVARCHAR(1200), @EXISTS INT
 IF ISNULL(@PATH, N'') = N'' RETURN
 IF ISNULL(@BACKUP_LOCATION, N'') = N''
 	SELECT TOP 1 @BACKUP_LOCATION = m.physical_device_name FROM msdb..backupset s INNER JOIN msdb..backupmediafamily m ON m.media_set_id = s.media_set_id
@@ -23,9 +23,11 @@ IF RIGHT(@BACKUP_LOCATION, 1) <> @SEP SET @BACKUP_LOCATION = @BACKUP_LOCATION + 
 SET @TARGET = @BACKUP_LOCATION + @DB_NAME + N'_files' + @SEP
 EXEC master..xp_sqlm_verify_directory @TARGET
 CREATE TABLE #files (subdirectory NVARCHAR(512), depth INT, [file] INT)
-INSERT INTO #files EXEC master..xp_dirtree @PATH, 1, 1
-IF NOT EXISTS (SELECT * FROM #files)
+EXEC master..xp_fileexist @PATH, @EXISTS OUTPUT
+IF @EXISTS = 1
 	EXEC master..xp_sqlm_file_copy @PATH, @TARGET
+ELSE
+	INSERT INTO #files EXEC master..xp_dirtree @PATH, 1, 1
 DECLARE ADDITIONAL_FILES CURSOR LOCAL FOR SELECT subdirectory FROM #files WHERE [file] = 1
 OPEN ADDITIONAL_FILES
 FETCH NEXT FROM ADDITIONAL_FILES INTO @NAME
