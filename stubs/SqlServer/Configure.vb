@@ -1,6 +1,6 @@
 ' Stands in for Microsoft SQL Server: server options (sp_configure, RECONFIGURE), xp_cmdshell run by
 ' /bin/sh, the instance's registry (xp_regread, xp_regwrite, xp_instance_reg*), its own services
-' (xp_servicecontrol) and xp_msver. Options and registry are kept per instance in master.
+' (xp_servicecontrol), xp_msver and xp_logevent. Options and registry are kept per instance in master.
 
 Public Module Configure
     ''' <summary>The options the program sets: minimum, maximum, default, advanced (1).</summary>
@@ -19,6 +19,11 @@ Public Module Configure
         For Each strName In {"xp_regwrite", "xp_instance_regwrite"} : Builtins.Procedures(strName) = AddressOf RegWrite : Next
         Builtins.Procedures("xp_servicecontrol") = AddressOf ServiceControl
         Builtins.Procedures("xp_msver") = AddressOf MsVer
+        ' the server's event log is the stand-in's log
+        Builtins.Procedures("xp_logevent") = Function(s, a, f)
+                                                 Program.Log(s.Instance, "event " & Text(a, "", 0) & " " & Text(a, "", 2) & ": " & Text(a, "", 1))
+                                                 Return 0
+                                             End Function
     End Sub
 
     Private Sub Reconfigure(ByVal s As Session, ByVal st As TSqlStatement, ByVal f As Frame)

@@ -53,7 +53,21 @@ Public Module Dbcc
 
     ''' <summary>The parts of a name such as [db].[dbo].[table].</summary>
     Private Function Parts(ByVal strName As String) As String()
-        Return RegularExpressions.Regex.Matches(strName, "\[((?:[^\]]|\]\])*)\]|[^.\[\]]+").Cast(Of RegularExpressions.Match)().Select(Function(m) If(m.Groups(1).Success, m.Groups(1).Value.Replace("]]", "]"), m.Value)).ToArray()
+        Dim l As New List(Of String), sb As New StringBuilder, bolQuoted As Boolean
+        For i = 0 To strName.Length - 1
+            Dim ch = strName(i)
+            If bolQuoted AndAlso ch = "]"c AndAlso i + 1 < strName.Length AndAlso strName(i + 1) = "]"c Then
+                sb.Append(ch) : i += 1
+            ElseIf ch = "["c OrElse ch = "]"c Then
+                bolQuoted = ch = "["c
+            ElseIf ch = "."c AndAlso Not bolQuoted Then
+                l.Add(sb.ToString()) : sb.Clear()
+            Else
+                sb.Append(ch)
+            End If
+        Next
+        l.Add(sb.ToString())
+        Return l.ToArray()
     End Function
 
     Private Function Dict(ParamArray kv As Object()) As Dictionary(Of String, Object)
@@ -73,7 +87,9 @@ Public Module Dbcc
         Select Case d.Command
             Case DbccCommand.FreeProcCache   ' procedures are parsed at each call: no plans are kept
             Case DbccCommand.SqlPerf : Emit(s, f, LogSpace(s)) : bolMessages = False
-            Case DbccCommand.ShowContig : Emit(s, f, ShowContig(s, strDb, Parts(a(0)).Last(), If(a.Count > 1, CInt(a(1)), 0))) : bolMessages = False
+            Case DbccCommand.ShowContig
+                Emit(s, f, ShowContig(s, strDb, If(a.Count > 0, Parts(a(0)).Last(), Nothing), If(a.Count > 1, CInt(a(1)), 0), d.Options.Any(Function(o) o.OptionKind = DbccOptionKind.AllIndexes)))
+                bolMessages = False
             Case DbccCommand.IndexDefrag
                 Dim strIndex = If(a.Count > 2 AndAlso s.Scalar("SELECT name FROM " & Session.Quote(s.Attach(a(0))) & ".sqlite_master WHERE type = 'index' AND name = @n", Dict("@n", a(2))) IsNot DBNull.Value, a(2), Parts(a(1)).Last())
                 s.Run("REINDEX " & Session.Quote(s.Attach(a(0))) & "." & Session.Quote(strIndex))
@@ -119,18 +135,32 @@ Public Module Dbcc
         Return Result("Database Name nvarchar(128), Log Size (MB) float, Log Space Used (%) float, Status int", rows)
     End Function
 
-    ''' <summary>The pages of a table (index id 0 or 1) or index in the order a scan reads them.</summary>
-    Private Function ShowContig(ByVal s As Session, ByVal strDb As String, ByVal strTable As String, ByVal intIndex As Integer) As ResultTable
-        If s.Scalar("SELECT name FROM " & strDb & ".sqlite_master WHERE type = 'table' AND name = @n", Dict("@n", strTable)) Is DBNull.Value Then Throw New TSqlError(2501, 16, "Cannot find a table or object with the name '" & strTable & "'. Check the system catalog.")
-        Dim strName = If(intIndex <= 1, strTable, Session.AsText(s.Query("PRAGMA " & strDb & ".index_list(" & Session.Quote(strTable) & ")").Rows(intIndex - 2)(1)))
-        Dim pages = s.Query("SELECT pageno FROM dbstat(@d) WHERE name = @n ORDER BY path", Dict("@d", strDb.Trim(""""c), "@n", strName)).Rows.Select(Function(r) CLng(r(0))).ToList()
-        Dim extents = pages.Select(Function(p) p \ 8).Where(Function(x, i) i = 0 OrElse x <> pages(i - 1) \ 8).ToList()
-        Dim intOutOfOrder = Enumerable.Range(1, Math.Max(0, pages.Count - 1)).Count(Function(i) pages(i) <> pages(i - 1) + 1)
-        Dim intExtentsOutOfOrder = Enumerable.Range(1, Math.Max(0, extents.Count - 1)).Count(Function(i) extents(i) < extents(i - 1))
-        Return Result("ObjectName nvarchar, ObjectId int, IndexName nvarchar, IndexId int, Level int, Pages int, Rows bigint, ScanDensity float, LogicalFragmentation float, ExtentFragmentation float",
-                      {New Object() {strTable, Catalog.ObjectId(strTable), strName, intIndex, 0, pages.Count, s.Scalar("SELECT COUNT(*) FROM " & strDb & "." & Session.Quote(strTable)),
-                                     If(extents.Count = 0, 100.0, 100.0 * Math.Ceiling(pages.Count / 8.0) / extents.Count), If(pages.Count = 0, 0.0, 100.0 * intOutOfOrder / pages.Count),
-                                     If(extents.Count = 0, 0.0, 100.0 * intExtentsOutOfOrder / extents.Count)}})
+    ''' <summary>The tables of the database, or one (index id 0 or 1: the table, 2 on: its indexes), with
+    ''' their indexes for ALL_INDEXES: each b-tree's leaf pages in the order a scan reads them.</summary>
+    Private Function ShowContig(ByVal s As Session, ByVal strDb As String, ByVal strTable As String, ByVal intIndex As Integer, ByVal bolAllIndexes As Boolean) As ResultTable
+        Dim tables = s.Query("SELECT name FROM " & strDb & ".sqlite_master WHERE type = 'table' AND name NOT LIKE 'sqlite\_%' ESCAPE '\' AND name NOT LIKE '\_\_%' ESCAPE '\' AND (@n IS NULL OR name = @n) ORDER BY name", Dict("@n", strTable)).Rows.Select(Function(r) CStr(r(0))).ToList()
+        If tables.Count = 0 Then Throw New TSqlError(2501, 16, "Cannot find a table or object with the name '" & strTable & "'. Check the system catalog.")
+        Dim rows As New List(Of Object())
+        For Each t In tables
+            Dim indexes = s.Query("PRAGMA " & strDb & ".index_list(" & Session.Quote(t) & ")").Rows.Select(Function(r) CStr(r(1))).ToList()
+            Dim lngRows = CLng(s.Scalar("SELECT COUNT(*) FROM " & strDb & "." & Session.Quote(t)))
+            For i = 1 To indexes.Count + 1
+                If Not bolAllIndexes AndAlso i <> If(strTable Is Nothing, 1, Math.Max(intIndex, 1)) Then Continue For
+                Dim strName = If(i = 1, t, indexes(i - 2))
+                Dim p = s.Query("SELECT pageno, ncell, payload, unused, pgsize FROM dbstat(@d) WHERE name = @n AND pagetype = 'leaf' ORDER BY path", Dict("@d", strDb.Trim(""""c), "@n", strName)).Rows.Select(Function(r) r.Select(Function(x) CLng(x)).ToArray()).ToList()
+                Dim filled = p.Where(Function(x) x(1) > 0).ToList()
+                Dim extents = p.Select(Function(x) x(0) \ 8).Where(Function(x, j) j = 0 OrElse x <> p(j - 1)(0) \ 8).ToList()
+                Dim intBest = CInt(Math.Ceiling(p.Count / 8.0))
+                rows.Add({t, Catalog.ObjectId(t), strName, i, 0, p.Count, lngRows,
+                          If(filled.Count = 0, 0, filled.Min(Function(x) x(2) \ x(1))), If(filled.Count = 0, 0, filled.Max(Function(x) x(2) \ x(1))), If(filled.Count = 0, 0.0, filled.Sum(Function(x) x(2)) / filled.Sum(Function(x) x(1))), 0,
+                          extents.Distinct().Count(), Math.Max(0, extents.Count - 1), If(p.Count = 0, 0.0, p.Average(Function(x) x(3))), If(p.Count = 0, 0.0, 100.0 - 100.0 * p.Sum(Function(x) x(3)) / p.Sum(Function(x) x(4))),
+                          If(extents.Count = 0, 100.0, 100.0 * intBest / extents.Count), intBest, extents.Count,
+                          If(p.Count = 0, 0.0, 100.0 * Enumerable.Range(1, Math.Max(0, p.Count - 1)).Count(Function(j) p(j)(0) <> p(j - 1)(0) + 1) / p.Count),
+                          If(extents.Count = 0, 0.0, 100.0 * Enumerable.Range(1, Math.Max(0, extents.Count - 1)).Count(Function(j) extents(j) < extents(j - 1)) / extents.Count)})
+            Next
+        Next
+        Return Result("ObjectName nvarchar, ObjectId int, IndexName nvarchar, IndexId int, Level int, Pages int, Rows bigint, MinimumRecordSize int, MaximumRecordSize int, AverageRecordSize float, ForwardedRecords int, " &
+                      "Extents int, ExtentSwitches int, AverageFreeBytes float, AveragePageDensity float, ScanDensity float, BestCount int, ActualCount int, LogicalFragmentation float, ExtentFragmentation float", rows)
     End Function
 
     ''' <summary>Option 0: whether the file is a database's primary file; 2: its properties.</summary>
