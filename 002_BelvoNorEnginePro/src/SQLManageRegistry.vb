@@ -86,7 +86,7 @@ Public Class SQLManageRegistryServer
 		Get
 			' AddServer names the subkey from the trimmed name. This path matches it only when
 			' Name has no surrounding spaces.
-			Return m_strRegistryBase & "\" & SQLManageEncrypt(Name, SQLManageModulePro.ServerEncryptionKey)
+			Return m_strRegistryBase & "\" & SQLManageRegistryServerCollection.KeyName(Name)
 		End Get
 	End Property
 	Public Property SqlAuthentication() As Boolean
@@ -161,7 +161,7 @@ Public Class SQLManageRegistryServer
 		Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(m_strRegistryBase, True)
 		' DeleteSubKeyTree throws if the subkey does not exist. The object stays in the
 		' collection.
-		rk_key.DeleteSubKeyTree(SQLManageEncrypt(Name, SQLManageModulePro.ServerEncryptionKey))
+		rk_key.DeleteSubKeyTree(SQLManageRegistryServerCollection.KeyName(Name))
 	End Sub
 
 	Public ReadOnly Property Name() As String
@@ -220,7 +220,7 @@ Public Class SQLManageRegistryServerCollection
 		If Item(strServerName) Is Nothing Then
 			' The subkey name is the encrypted trimmed name. CreateSubKey also opens an existing
 			' key.
-			Dim rk_key As RegistryKey = Registry.LocalMachine.CreateSubKey(RegKey & "\" & SQLManageEncrypt(Trim(strServerName), SQLManageModulePro.ServerEncryptionKey))
+			Dim rk_key As RegistryKey = Registry.LocalMachine.CreateSubKey(RegKey & "\" & KeyName(Trim(strServerName)))
 			rk_key.SetValue("SECURITY", SQLManageEncrypt(bolSqlAuthentication.ToString(), SQLManageModulePro.ServerEncryptionKey))
 			rk_key.SetValue("USERNAME", SQLManageEncrypt(Trim(strUsername), SQLManageModulePro.ServerEncryptionKey))
 			rk_key.SetValue("PASSWORD", SQLManageEncrypt(Trim(strPassword), SQLManageModulePro.ServerEncryptionKey))
@@ -242,11 +242,27 @@ Public Class SQLManageRegistryServerCollection
 		For Each strServerName In rk_key.GetSubKeyNames()
 			Try
 				' Subkey names that fail to decrypt are skipped without notice.
-				Add(SQLManageDecrypt(strServerName, SQLManageModulePro.ServerEncryptionKey))
+				Add(ServerName(strServerName))
 			Catch ex As Exception
 			End Try
 		Next
 	End Sub
+
+	''' <summary>
+	''' The subkey name is the encrypted server name written as hex digits: Mono keeps registry keys as
+	''' lower-cased folders, where the Base64 text (mixed case, "/") would not come back as written.
+	''' </summary>
+	Friend Shared Function KeyName(ByVal strServerName As String) As String
+		Return BitConverter.ToString(Convert.FromBase64String(SQLManageEncrypt(strServerName, SQLManageModulePro.ServerEncryptionKey))).Replace("-", "")
+	End Function
+
+	Private Shared Function ServerName(ByVal strKeyName As String) As String
+		Dim bytName(strKeyName.Length \ 2 - 1) As Byte
+		For intIndex As Integer = 0 To bytName.Length - 1
+			bytName(intIndex) = Convert.ToByte(strKeyName.Substring(intIndex * 2, 2), 16)
+		Next
+		Return SQLManageDecrypt(Convert.ToBase64String(bytName), SQLManageModulePro.ServerEncryptionKey)
+	End Function
 
 	Private Sub Add(ByVal strServerName As String)
 		List.Add(New SQLManageRegistryServer(strServerName, RegKey))
