@@ -376,6 +376,12 @@ Public Class ezmsActionBase
 
     Public Sub Start(ByVal strDescription As String)
         Try
+            ' The rows and labels belong to the dialog's thread: a call from the execution thread
+            ' is handed to it.
+            If Me.InvokeRequired Then
+                Me.Invoke(New Action(Of String)(AddressOf Start), strDescription)
+                Return
+            End If
             RaiseEvent CommandStart(strDescription)
             EnterpriseModule.ActivityLogger.Information(strDescription, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name)
         Catch ex As Exception
@@ -388,6 +394,10 @@ Public Class ezmsActionBase
     ''' </summary>
     Public Sub Finish(ByVal bolStatus As Boolean, Optional ByVal strDescription As String = "")
         Try
+            If Me.InvokeRequired Then
+                Me.Invoke(New Action(Of Boolean, String)(AddressOf Finish), bolStatus, strDescription)
+                Return
+            End If
             RaiseEvent CommandFinish(bolStatus, strDescription)
             If strDescription <> "" Then
                 If bolStatus Then
@@ -403,6 +413,10 @@ Public Class ezmsActionBase
 
     Protected Sub StartAll()
         Try
+            If Me.InvokeRequired Then
+                Me.Invoke(New MethodInvoker(AddressOf StartAll))
+                Return
+            End If
             RaiseEvent ExecutionStart()
         Catch ex As Exception
             EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name)
@@ -411,6 +425,10 @@ Public Class ezmsActionBase
 
     Protected Sub FinishAll()
         Try
+            If Me.InvokeRequired Then
+                Me.Invoke(New MethodInvoker(AddressOf FinishAll))
+                Return
+            End If
             RaiseEvent ExecutionFinish()
         Catch ex As Exception
             EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name)
@@ -429,6 +447,28 @@ Public Class ezmsActionBase
     Private Sub IndicateTimer()
 
         Try
+            Threading.Thread.Sleep(1000)
+
+            ' A failed hand-over (the dialog is gone) still waits the second above.
+            Me.Invoke(New MethodInvoker(AddressOf ShowIndication))
+
+        Catch ex As Exception
+
+        Finally
+            If m_bolActionExecuting Then
+                IndicateTimer()
+            End If
+
+        End Try
+
+
+    End Sub
+    ''' <summary>
+    ''' Runs on the dialog's thread, once a tick.
+    ''' </summary>
+    Private Sub ShowIndication()
+            ' A tick that comes after FinishAll leaves the finished labels as they are.
+            If Not m_bolActionExecuting Then Return
             ' The start time is taken on the first tick only and never reset.
             If Not m_bolStarted Then
                 m_dtmStart = Now()
@@ -446,20 +486,8 @@ Public Class ezmsActionBase
             Else
                 Me.lblExecutingIndication.Text = "Executing..."
             End If
-
-            Threading.Thread.Sleep(1000)
-
-        Catch ex As Exception
-
-        Finally
-            If m_bolActionExecuting Then
-                IndicateTimer()
-            End If
-
-        End Try
-
-
     End Sub
+
     ''' <summary>
     ''' The execution thread is aborted first so it posts no further Start or Finish.
     ''' ExecutionFinish is then raised from the calling thread, which clears m_bolActionExecuting.

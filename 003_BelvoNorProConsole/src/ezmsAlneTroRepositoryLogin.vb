@@ -144,6 +144,10 @@ Public Class ezmsAlneTroRepositoryLogin
 
                 Me.cmbServers.Items.Add(strServerNameInstance)
             Next
+        Catch ex As NotImplementedException
+            ' Mono has no network browse: it finds nothing, and no message box from this thread
+            ' holds up the dialog.
+            ActivityLogger.Exception(ex, Me.GetType.Name, MethodBase.GetCurrentMethod.Name)
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, MethodBase.GetCurrentMethod.Name, True)
         End Try
