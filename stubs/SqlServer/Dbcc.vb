@@ -1,7 +1,8 @@
 ' Stands in for Microsoft SQL Server: DBCC on the SQLite files (SHOWCONTIG from their pages,
 ' INDEXDEFRAG/DBREINDEX reindex, SHRINK* vacuum, CHECKDB checks integrity, SQLPERF reads the
 ' write-ahead logs), KILL, and the database procedures sp_helpdb, sp_spaceused, sp_updatestats,
-' sp_attach_db, sp_attach_single_file_db, sp_detach_db, sp_changedbowner, sp_change_users_login.
+' sp_attach_db, sp_attach_single_file_db, sp_detach_db, sp_changedbowner, sp_change_users_login,
+' sp_dbcmptlevel.
 Imports Mono.Data.Sqlite
 
 Partial Public Class Session
@@ -38,6 +39,7 @@ Public Module Dbcc
         Builtins.Procedures("sp_attach_single_file_db") = Function(s, a, f) AttachDb(s, Text(a, "@dbname", 0), Text(a, "@physname", 1))
         Builtins.Procedures("sp_detach_db") = AddressOf DetachDb
         Builtins.Procedures("sp_changedbowner") = AddressOf ChangeOwner
+        Builtins.Procedures("sp_dbcmptlevel") = AddressOf CompatibilityLevel
         ' the stand-in's databases have no users but dbo and guest: none to link to a login
         Builtins.Procedures("sp_change_users_login") = Function(s, a, f)
                                                            Throw New TSqlError(15291, 16, "Terminating this procedure. The User name '" & Text(a, "@UserNamePattern", 1) & "' is absent or invalid.")
@@ -202,11 +204,11 @@ Public Module Dbcc
         If strName <> "" AndAlso Not s.Instance.HasDatabase(strName) Then Throw New TSqlError(15010, 16, "The database '" & strName & "' does not exist. Supply a valid database name. To see available databases, use sys.databases.")
         Dim rows As New List(Of Object())
         s.Attach("master")
-        For Each db In s.Query("SELECT name, dbid, crdate FROM master.sysdatabases WHERE @n = '' OR name = @n ORDER BY dbid", Dict("@n", strName)).Rows
+        For Each db In s.Query("SELECT name, dbid, crdate, cmptlevel FROM master.sysdatabases WHERE @n = '' OR name = @n ORDER BY dbid", Dict("@n", strName)).Rows
             Dim n = CStr(db(0)), p = Function(x As String) Session.AsText(s.Instance.DatabaseProperty(n, x))
             rows.Add({n, (DatabaseSize(s, n) / 1048576.0).ToString("0.00", Globalization.CultureInfo.InvariantCulture).PadLeft(10) & " MB", If(p("Owner"), s.Instance.Login), db(1),
                       Session.AsDate(db(2)).ToString("MMM d yyyy", Globalization.CultureInfo.InvariantCulture),
-                      "Status=" & p("Status") & ", Updateability=" & p("Updateability") & ", UserAccess=" & p("UserAccess") & ", Recovery=" & p("Recovery") & ", Version=611, Collation=" & p("Collation"), 90})
+                      "Status=" & p("Status") & ", Updateability=" & p("Updateability") & ", UserAccess=" & p("UserAccess") & ", Recovery=" & p("Recovery") & ", Version=611, Collation=" & p("Collation"), db(3)})
         Next
         Emit(s, f, Result("name nvarchar(128), db_size nvarchar(13), owner nvarchar(128), dbid smallint, created nvarchar(11), status nvarchar(600), compatibility_level tinyint", rows))
         Return 0
@@ -257,6 +259,21 @@ Public Module Dbcc
         End SyncLock
         s.Detach(strName)
         s.Instance.DetachDatabase(strName)
+        Return 0
+    End Function
+
+    ''' <summary>Sets a database's compatibility level (60 to 90), or tells it.</summary>
+    Private Function CompatibilityLevel(ByVal s As Session, ByVal args As List(Of ProcArgument), ByVal f As Frame) As Integer
+        Dim strName = s.Instance.DatabaseName(Text(args, "@dbname", 0)), value = Arg(args, "@new_cmptlevel", 1)
+        If strName Is Nothing Then Throw New TSqlError(15010, 16, "The database '" & Text(args, "@dbname", 0) & "' does not exist. Supply a valid database name. To see available databases, use sys.databases.")
+        If IsDBNull(value) Then
+            s.Attach("master")
+            s.Out.Message(15054, 0, "The current compatibility level is " & Session.AsText(s.Scalar("SELECT cmptlevel FROM master.sysdatabases WHERE name = @n", Dict("@n", strName))) & ".", f.ProcName, 1)
+        ElseIf Not {60, 65, 70, 80, 90}.Contains(CInt(value)) Then
+            Throw New TSqlError(15416, 16, "Valid values of the database compatibility level are 60, 65, 70, 80, or 90.")
+        Else
+            Using c = s.Instance.Open() : Instance.Exec(c, "UPDATE sysdatabases SET cmptlevel = @p0 WHERE name = @p1", CInt(value), strName) : End Using
+        End If
         Return 0
     End Function
 

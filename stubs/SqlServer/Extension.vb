@@ -143,12 +143,15 @@ Public Module Extension
     Private Function ProcessList() As ResultTable
         Dim rows As New List(Of Object())
         For Each p In Diagnostics.Process.GetProcesses().OrderBy(Function(x) x.Id)
-            Dim strPath = ""
             Try
-                strPath = p.MainModule.FileName
-            Catch ex As Exception
+                Dim strPath = ""
+                Try
+                    strPath = p.MainModule.FileName
+                Catch ex As Exception
+                End Try
+                rows.Add({p.Id, If(strPath = "", p.ProcessName, Path.GetFileName(strPath)), strPath, p.WorkingSet64})
+            Catch ex As InvalidOperationException   ' it ended meanwhile
             End Try
-            rows.Add({p.Id, If(strPath = "", p.ProcessName, Path.GetFileName(strPath)), strPath, p.WorkingSet64})
         Next
         Return Result("ProcessID int, FileName nvarchar, FullPath nvarchar, MemoryUsage bigint", rows)
     End Function
