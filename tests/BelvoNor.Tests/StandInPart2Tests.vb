@@ -4,7 +4,7 @@ Imports BelvoNor.Engine.Base
 ''' <summary>
 ''' What SQL Server and the product's server extension do for the program, through 001's own
 ''' classes against the stand-in: xp_cmdshell as sp_configure allows it, the extension's file
-''' operations, the MAC address activation reads, and the drives.
+''' operations, detach and attach, the MAC address activation reads, and the drives.
 ''' </summary>
 <Collection("StandIn")>
 Public Class StandInPart2Tests
@@ -59,6 +59,24 @@ Public Class StandInPart2Tests
         Finally
             Directory.Delete(strFolder, True)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub DetachedDatabaseLeavesAPrimaryFileThatAttachesAgain()
+        m_objServer.Query.ExecuteNonQuery("IF DB_ID(N'p2_again') IS NOT NULL DROP DATABASE [p2_again] IF DB_ID(N'p2_detach') IS NOT NULL DROP DATABASE [p2_detach] CREATE DATABASE [p2_detach]")
+        m_objServer.Query.ExecuteNonQuery("CREATE TABLE t (id int) INSERT INTO t VALUES (7)", 60, "p2_detach")
+        Dim strFile = CStr(m_objServer.Query.ExecuteScalar("SELECT filename FROM master..sysdatabases WHERE name = N'p2_detach'"))
+        Assert.Equal("p2_detach", m_objServer.MdfFileDatabase(strFile))
+
+        Call New DatabaseBASE(m_objServer, "p2_detach").Detach()
+        Assert.Equal(0, m_objServer.Query.ExecuteScalar("SELECT COUNT(*) FROM master..sysdatabases WHERE name = N'p2_detach'"))
+        Assert.True(m_objServer.IsMdfFile(strFile))
+        Assert.Equal("", m_objServer.MdfFileDatabase(strFile))
+
+        ' as 002's SQLServer.AttachDatabase sends it
+        m_objServer.Query.ExecuteNonQuery("EXEC master..sp_attach_single_file_db @dbname = N'p2_again', @physname = N'" & strFile & "'")
+        Assert.Equal(7, m_objServer.Query.ExecuteScalar("SELECT id FROM p2_again..t"))
+        m_objServer.Query.ExecuteNonQuery("DROP DATABASE [p2_again]")
     End Sub
 
     <Fact>
