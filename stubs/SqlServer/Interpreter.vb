@@ -482,8 +482,9 @@ Partial Public Class Session
 #End Region
 
 #Region "Tables"
+    ''' <summary>Text and uniqueidentifier columns compare without case, as in the default collation.</summary>
     Private Shared Function IsText(ByVal strType As String) As Boolean
-        Return TypeColumn(strType)?.Type = TdsType.NVarChar
+        Return TypeColumn(strType)?.Type = TdsType.NVarChar OrElse TypeColumn(strType)?.Type = TdsType.Guid
     End Function
 
     Private Function ColumnSql(ByVal c As ColumnDefinition, ByVal t As Translator, ByVal bolHasIdentity As Boolean) As String

@@ -131,7 +131,7 @@ Partial Public Class Session
     End Function
 
     Private Shared Function ToSqlite(ByVal v As Object) As Object
-        If TypeOf v Is DateTime Then Return AsText(v)
+        If TypeOf v Is DateTime OrElse TypeOf v Is Guid Then Return AsText(v)
         If TypeOf v Is Boolean Then Return If(CBool(v), 1L, 0L)
         If v Is Nothing Then Return DBNull.Value
         Return v
@@ -255,6 +255,7 @@ Partial Public Class Session
         If TypeOf v Is DateTime Then Return CDate(v).ToString("yyyy-MM-dd HH:mm:ss.fff", Globalization.CultureInfo.InvariantCulture)
         If TypeOf v Is Double Then Return CDbl(v).ToString("R", Globalization.CultureInfo.InvariantCulture)
         If TypeOf v Is Boolean Then Return If(CBool(v), "1", "0")
+        If TypeOf v Is Guid Then Return v.ToString().ToUpperInvariant()
         If TypeOf v Is Byte() Then Return "0x" & BitConverter.ToString(CType(v, Byte())).Replace("-", "")
         Return Convert.ToString(v, Globalization.CultureInfo.InvariantCulture)
     End Function
