@@ -53,7 +53,10 @@ Public Module Agent
 
     Private Function EnumJobs(ByVal s As Session, ByVal args As List(Of ProcArgument), ByVal f As Frame) As Integer
         s.Attach("msdb")
-        Dim rs = s.Query("SELECT j.job_id, IFNULL(v.last_run_date, 0), IFNULL(v.last_run_time, 0), 0, 0, 0, 0, 0, NULL, 0, 0, 0, 4 " &
+        ' the next run is the earliest of the job's schedules
+        Dim strNext = "(SELECT {0} FROM msdb.sysjobschedules c WHERE c.job_id = j.job_id AND c.enabled = 1 AND c.next_run_date > 0 ORDER BY c.next_run_date, c.next_run_time LIMIT 1)"
+        Dim rs = s.Query("SELECT j.job_id, IFNULL(v.last_run_date, 0), IFNULL(v.last_run_time, 0), IFNULL(" & String.Format(strNext, "next_run_date") & ", 0), IFNULL(" & String.Format(strNext, "next_run_time") & ", 0), IFNULL(" &
+                         String.Format(strNext, "schedule_id") & ", 0), 0, 0, NULL, 0, 0, 0, 4 " &
                          "FROM msdb.sysjobs j LEFT JOIN msdb.sysjobservers v ON j.job_id = v.job_id")
         Dim names = {"job_id", "last_run_date", "last_run_time", "next_run_date", "next_run_time", "next_run_schedule_id", "requested_to_run", "request_source", "request_source_id", "running", "current_step", "current_retry_attempt", "job_state"}
         For i = 0 To names.Length - 1 : rs.Columns(i).Name = names(i) : Next
@@ -86,17 +89,106 @@ Public Module Agent
     Private Function StartJob(ByVal s As Session, ByVal args As List(Of ProcArgument), ByVal f As Frame) As Integer
         s.Attach("msdb")
         Dim job = FindJob(s, args)
-        Dim strKey = Key(s, CStr(job(0)))
-        Dim runner As New Session(s.Instance, s.Instance.NextSpid(), s.Login, "msdb", s.Instance.Name, "SQLAgent - TSQL JobStep")
-        SyncLock s_running
-            If s_running.ContainsKey(strKey) Then Throw New TSqlError(22022, 16, "SQLServerAgent Error: Request to run job " & CStr(job(1)) & " refused because the job is already running.")
-            s_running(strKey) = runner
-        End SyncLock
-        Dim strStep = Session.AsText(Arg(args, "@step_name", 3))
-        Dim t As New Threading.Thread(Sub() RunJob(runner, CStr(job(0)), CStr(job(1)), CInt(job(2)), strStep, s.Login, strKey)) With {.IsBackground = True}
-        t.Start()
+        If Configure.ServiceState(s.Instance, "SQLSERVERAGENT") <> 4 Then Throw New TSqlError(22022, 16, "SQLServerAgent is not currently running so it cannot be notified of this action.")
+        If Not Launch(s.Instance, s.Login, CStr(job(0)), CStr(job(1)), CInt(job(2)), Session.AsText(Arg(args, "@step_name", 3)), "User " & s.Login) Then
+            Throw New TSqlError(22022, 16, "SQLServerAgent Error: Request to run job " & CStr(job(1)) & " refused because the job is already running.")
+        End If
         s.Out.Message(0, 0, "Job '" & CStr(job(1)) & "' started successfully.", f.ProcName, 1)
         Return 0
+    End Function
+
+    ''' <summary>Runs a job in the background on a session of its own; False when it is running already.</summary>
+    Private Function Launch(ByVal objInstance As Instance, ByVal strLogin As String, ByVal strJobId As String, ByVal strJobName As String, ByVal intStep As Integer, ByVal strStep As String, ByVal strInvokedBy As String) As Boolean
+        Dim strKey = objInstance.Name & "|" & strJobId
+        SyncLock s_running
+            If s_running.ContainsKey(strKey) Then Return False
+            s_running(strKey) = New Session(objInstance, objInstance.NextSpid(), strLogin, "msdb", objInstance.Name, "SQLAgent - TSQL JobStep")
+        End SyncLock
+        Dim t As New Threading.Thread(Sub() RunJob(s_running(strKey), strJobId, strJobName, intStep, If(strStep, ""), strLogin, strInvokedBy, strKey)) With {.IsBackground = True}
+        t.Start()
+        Return True
+    End Function
+
+    ''' <summary>SQL Server Agent's scheduler: runs each enabled job whose enabled schedule comes due.</summary>
+    Public Sub StartScheduler(ByVal objInstance As Instance)
+        Dim s As New Session(objInstance, objInstance.NextSpid(), objInstance.Login, "msdb", objInstance.Name, "SQLAgent - Job invocation engine") With {.Out = New MessageLog}
+        Dim t As New Threading.Thread(Sub()
+                                          Do
+                                              Threading.Thread.Sleep(1000)
+                                              Try
+                                                  If Configure.ServiceState(objInstance, "SQLSERVERAGENT") = 4 Then Tick(s)
+                                              Catch ex As Exception
+                                                  Program.Log(objInstance, "scheduler: " & ex.Message)
+                                              End Try
+                                          Loop
+                                      End Sub) With {.IsBackground = True}
+        t.Start()
+    End Sub
+
+    Private Sub Tick(ByVal s As Session)
+        s.Attach("msdb")
+        Dim rs = s.Query("SELECT c.schedule_id, c.name, c.job_id, j.name, j.start_step_id, j.owner_login_name, j.enabled * c.enabled, c.next_run_date, c.next_run_time, c.freq_type, c.freq_interval, " &
+                         "c.freq_subday_type, c.freq_subday_interval, c.freq_relative_interval, c.freq_recurrence_factor, c.active_start_date, c.active_end_date, c.active_start_time, c.active_end_time " &
+                         "FROM msdb.sysjobschedules c JOIN msdb.sysjobs j ON c.job_id = j.job_id")
+        For Each r In rs.Rows
+            Dim due = If(CLng(r(7)) = 0, Nothing, CType(ToDate(CLng(r(7)), CLng(r(8))), DateTime?))
+            Dim dtmNext As DateTime? = due
+            If due Is Nothing Then
+                dtmNext = NextRun(r.Skip(9).Select(Function(v) CLng(If(IsDBNull(v), 0L, v))).ToArray(), Now)
+            ElseIf Now >= due.Value Then
+                If CLng(r(6)) = 1 Then Launch(s.Instance, Session.AsText(r(5)), CStr(r(2)), CStr(r(3)), CInt(r(4)), "", "Schedule " & CLng(r(0)) & " (" & CStr(r(1)) & ")")
+                dtmNext = NextRun(r.Skip(9).Select(Function(v) CLng(If(IsDBNull(v), 0L, v))).ToArray(), Now)
+            End If
+            If Not Nullable.Equals(dtmNext, due) Then
+                s.Run("UPDATE msdb.sysjobschedules SET next_run_date = @d, next_run_time = @t WHERE schedule_id = @i", New Dictionary(Of String, Object) From {
+                      {"@d", If(dtmNext Is Nothing, -1L, DateInt(dtmNext.Value))}, {"@t", If(dtmNext Is Nothing, 0L, TimeInt(dtmNext.Value))}, {"@i", r(0)}})
+            End If
+        Next
+    End Sub
+
+    Private Function ToDate(ByVal lngDate As Long, ByVal lngTime As Long) As DateTime
+        If lngDate < 19000101 Then Return DateTime.MaxValue
+        Return New DateTime(CInt(lngDate \ 10000), CInt(lngDate \ 100 Mod 100), CInt(lngDate Mod 100), CInt(lngTime \ 10000), CInt(lngTime \ 100 Mod 100), CInt(lngTime Mod 100))
+    End Function
+
+    ''' <summary>The first run after a moment: f holds freq_type, freq_interval, freq_subday_type, freq_subday_interval,
+    ''' freq_relative_interval, freq_recurrence_factor, active_start_date, active_end_date, active_start_time, active_end_time.</summary>
+    Private Function NextRun(ByVal f As Long(), ByVal after As DateTime) As DateTime?
+        Dim startDay = ToDate(f(6), 0), endDay = ToDate(Math.Min(f(7), 99991231), 0)
+        Dim intEvery = CInt(Math.Max(1, f(5)))
+        For d = 0 To 800
+            Dim day = If(after.Date > startDay, after.Date, startDay).AddDays(d)
+            If day > endDay Then Return Nothing
+            Dim bolRuns As Boolean
+            Select Case f(0)
+                Case 1 : bolRuns = day = startDay
+                Case 4 : bolRuns = (day - startDay).Days Mod Math.Max(1, f(1)) = 0
+                Case 8 : bolRuns = ((f(1) >> day.DayOfWeek) And 1) = 1 AndAlso ((day.AddDays(-day.DayOfWeek) - startDay.AddDays(-startDay.DayOfWeek)).Days \ 7) Mod intEvery = 0
+                Case 16, 32
+                    Dim intMonths = (day.Year - startDay.Year) * 12 + day.Month - startDay.Month
+                    bolRuns = intMonths Mod intEvery = 0 AndAlso If(f(0) = 16, day.Day = f(1), RelativeDay(day, f(1), f(4)))
+                Case Else : Return Nothing   ' 64 when the agent starts, 128 when idle
+            End Select
+            If Not bolRuns Then Continue For
+            Dim first = ToDate(DateInt(day), f(8)), last = ToDate(DateInt(day), If(f(9) = 0, 235959, f(9)))
+            Dim stepSeconds = If(f(2) = 2, 1, If(f(2) = 4, 60, If(f(2) = 8, 3600, 0))) * Math.Max(1, f(3))
+            Dim at = first
+            Do While at <= last
+                If at > after Then Return at
+                If stepSeconds = 0 Then Exit Do
+                at = at.AddSeconds(stepSeconds)
+            Loop
+            If f(0) = 1 AndAlso day >= startDay Then Return Nothing
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Monthly relative schedules: the first..fourth or last Sunday..Saturday, day, weekday or weekend day.</summary>
+    Private Function RelativeDay(ByVal day As DateTime, ByVal lngKind As Long, ByVal lngWhich As Long) As Boolean
+        Dim matches = Enumerable.Range(1, DateTime.DaysInMonth(day.Year, day.Month)).Select(Function(n) New DateTime(day.Year, day.Month, n)).Where(
+            Function(x) If(lngKind <= 7, CInt(x.DayOfWeek) = lngKind - 1, If(lngKind = 8, True, If(lngKind = 9, x.DayOfWeek <> DayOfWeek.Saturday AndAlso x.DayOfWeek <> DayOfWeek.Sunday, x.DayOfWeek = DayOfWeek.Saturday OrElse x.DayOfWeek = DayOfWeek.Sunday)))).ToList()
+        Dim i = If(lngWhich = 16, matches.Count - 1, CInt(Math.Log(Math.Max(1, lngWhich), 2)))
+        Return i < matches.Count AndAlso matches(i) = day
     End Function
 
     Private Function DateInt(ByVal d As DateTime) As Long
@@ -111,7 +203,7 @@ Public Module Agent
         Return CLng(Math.Floor(t.TotalHours)) * 10000L + t.Minutes * 100 + t.Seconds
     End Function
 
-    Private Sub RunJob(ByVal s As Session, ByVal strJobId As String, ByVal strJobName As String, ByVal intStep As Integer, ByVal strStartStep As String, ByVal strInvoker As String, ByVal strKey As String)
+    Private Sub RunJob(ByVal s As Session, ByVal strJobId As String, ByVal strJobName As String, ByVal intStep As Integer, ByVal strStartStep As String, ByVal strInvoker As String, ByVal strInvokedBy As String, ByVal strKey As String)
         Dim started = Now, bolSucceeded As Boolean, intLast As Integer, strLastName As String = ""
         Try
             s.Attach("msdb")
@@ -140,7 +232,7 @@ Public Module Agent
                 End Select
             Loop
             Dim strOutcome = If(s.Cancelled(), "The job was stopped prior to completion by User " & strInvoker & ".", "The job " & If(bolSucceeded, "succeeded", "failed") & ".") &
-                             "  The Job was invoked by User " & strInvoker & ".  The last step to run was step " & intLast & " (" & strLastName & ")."
+                             "  The Job was invoked by " & strInvokedBy & ".  The last step to run was step " & intLast & " (" & strLastName & ")."
             Dim intStatus = If(s.Cancelled(), 3, If(bolSucceeded, 1, 0))
             History(s, strJobId, 0, "(Job outcome)", strOutcome, intStatus, started)
             Dim p As New Dictionary(Of String, Object) From {{"@o", intStatus}, {"@m", strOutcome}, {"@rd", DateInt(started)}, {"@rt", TimeInt(started)}, {"@d", DurationInt(Now - started)}, {"@j", strJobId}}

@@ -22,6 +22,7 @@ Module Program
         Backup.Register()
         For Each i In instances
             i.Start()
+            Agent.StartScheduler(i)
             Console.WriteLine(i.Name & " 127.0.0.1," & i.Port & " login " & i.Login & " state " & i.Folder)
         Next
         Console.Out.Flush()

@@ -176,7 +176,7 @@ UPDATE sysjobschedules SET name = ISNULL(@new_name, name), enabled = ISNULL(@ena
   freq_subday_type = ISNULL(@freq_subday_type, freq_subday_type), freq_subday_interval = ISNULL(@freq_subday_interval, freq_subday_interval),
   freq_relative_interval = ISNULL(@freq_relative_interval, freq_relative_interval), freq_recurrence_factor = ISNULL(@freq_recurrence_factor, freq_recurrence_factor),
   active_start_date = ISNULL(@active_start_date, active_start_date), active_end_date = ISNULL(@active_end_date, active_end_date),
-  active_start_time = ISNULL(@active_start_time, active_start_time), active_end_time = ISNULL(@active_end_time, active_end_time)
+  active_start_time = ISNULL(@active_start_time, active_start_time), active_end_time = ISNULL(@active_end_time, active_end_time), next_run_date = 0, next_run_time = 0
   WHERE job_id = @job_id AND name = @name
 RETURN 0
 GO
@@ -200,7 +200,7 @@ GO
 CREATE PROCEDURE sp_help_jobschedule @job_id uniqueidentifier = NULL, @job_name nvarchar(128) = NULL, @schedule_name nvarchar(128) = NULL AS
 IF @job_id IS NULL SELECT @job_id = job_id FROM sysjobs WHERE name = @job_name
 SELECT schedule_id, name AS schedule_name, enabled, freq_type, freq_interval, freq_subday_type, freq_subday_interval, freq_relative_interval, freq_recurrence_factor, active_start_date,
-  active_end_date, active_start_time, active_end_time, date_created, next_run_date, next_run_time
+  active_end_date, active_start_time, active_end_time, date_created, CASE WHEN next_run_date < 0 THEN 0 ELSE next_run_date END AS next_run_date, next_run_time
   FROM sysjobschedules WHERE job_id = @job_id AND (@schedule_name IS NULL OR name = @schedule_name) ORDER BY schedule_id
 RETURN 0
 GO
