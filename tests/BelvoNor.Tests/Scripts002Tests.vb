@@ -47,6 +47,7 @@ Public Class Scripts002Tests
         Assert.Equal(7, objRule2.ActionBackup.TTL)
         Assert.Equal(210000, objRule2.Schedule.ActiveStartTime)
 
+        objRepository.Query.ExecuteNonQuery("DELETE sqlmanage..ET_RULES_SUITE WHERE suite_name = N'SAP Business One Maintenance Suite'")
         Assert.False(objRepository.SQLManage.Settings.IsSb1SuiteExists)
         objRepository.SQLManage.Settings.VerifySb1Suite()
         objRepository.SQLManage.Settings.VerifySb1Suite()
@@ -54,18 +55,47 @@ Public Class Scripts002Tests
         Assert.Equal(7, CInt(objRepository.Query.ExecuteScalar("SELECT COUNT(*) FROM sqlmanage..ET_RULES_SUITE WHERE suite_name = N'SAP Business One Maintenance Suite'")))
     End Sub
 
-    <Fact>
-    Public Sub ProceduresInstallOnAManagedServer()
+    ''' <summary>A managed server (SERVER1) with sqlmanage, its tables and every procedure, as the login installs them.</summary>
+    Private Function ManagedServer() As SQLServer
         Dim colServers As New SQLServerCollection(m_objStandIn.ServerName(0), True, StandInFixture.Login, StandInFixture.Password, False, Nothing)
         PrepareSqlManage(colServers.SqlManageServer)
         Dim objServer As New SQLServer(colServers, m_objStandIn.ServerName(1), True, StandInFixture.Login, StandInFixture.Password, False, True, False, True, False, "", Nothing)
         PrepareSqlManage(objServer)
-        Assert.Equal(29, objServer.SQLManage.Settings.SP.Count)
         For Each objProcedure As StoredProcedure In objServer.SQLManage.Settings.SP
             If objProcedure.Exists Then objProcedure.Remove()
             objProcedure.Create()
+        Next
+        Return objServer
+    End Function
+
+    <Fact>
+    Public Sub ProceduresInstallOnAManagedServer()
+        Dim objServer As SQLServer = ManagedServer()
+        Assert.Equal(29, objServer.SQLManage.Settings.SP.Count)
+        For Each objProcedure As StoredProcedure In objServer.SQLManage.Settings.SP
             Assert.True(objProcedure.Exists, objProcedure.Name)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub ImmediateNotificationCheckRaisesAnAlertAndEndsIt()
+        Dim objServer As SQLServer = ManagedServer()
+        objServer.Query.ExecuteNonQuery("CREATE DATABASE [Scripts002Alerts]")
+        objServer.Query.ExecuteNonQuery("INSERT INTO sqlmanage..EZMPS_ALERT_DEF (alert_name, alert_category, applies_to, alert_line_text, monitor_type, base_query, monitor_execution_context, active) " &
+            "VALUES (N'Scripts002NoFullBackup', N'Backup & Restore', 1, N'The database has no full backup', 0, N'SELECT d.name FROM master..sysdatabases d WHERE d.name = @DATABASE_NAME " &
+            "AND NOT EXISTS (SELECT * FROM msdb..backupset b WHERE b.database_name = d.name AND b.type = ''D'' AND b.backup_finish_date > DATEADD(hh, -@PARAM1, GETDATE()))', N'master', 1)")
+        objServer.Query.ExecuteNonQuery("INSERT INTO sqlmanage..ET_ALERTS_CFG (alert_name, alert_category, applies_to, applies_to_name, severity, popup, email, event_log, snmp, param1) " &
+            "VALUES (N'Scripts002NoFullBackup', N'Backup & Restore', 1, N'Scripts002Alerts', 2, 1, 0, 0, 0, N'24')")
+        Dim objDatabase As Database = CType(objServer.Databases.Item("Scripts002Alerts"), Database)
+
+        ' A second check while the condition holds keeps the one alert.
+        objServer.ImmediateNotificationCheck()
+        objServer.ImmediateNotificationCheck()
+        Assert.Equal(1, objDatabase.ActiveAlerts.Count)
+
+        objServer.Query.ExecuteNonQuery("BACKUP DATABASE [Scripts002Alerts] TO DISK = N'" & Path.Combine(m_objStandIn.Folder, "Scripts002Alerts.bak") & "'")
+        objServer.ImmediateNotificationCheck()
+        Assert.Equal(0, objDatabase.ActiveAlerts.Count)
     End Sub
 
     <Fact>
