@@ -21,21 +21,29 @@ CREATE PROCEDURE EP_VDI_BACKUP
 AS
 -- Backs up @DATABASE_NAME (D full, I differential, L log) to <@LOCATION><db>_<type>[_<timestamp>].bak,
 -- or to @LOCATION + @BACKUP_FILE when a file name is given. An empty @LOCATION is the server's
--- default backup folder. The key comes encrypted by xp_sqlm_encrypt_key and becomes the backup's
--- password (file extension .bake). The file is then compressed, copied and sent by FTP on request.
+-- default backup folder (ET_SERVER_SETTINGS, with its server, database, type and date subfolders).
+-- The key comes encrypted by xp_sqlm_encrypt_key and becomes the backup's password (file extension
+-- .bake). The file is then compressed, copied and sent by FTP on request.
 SET NOCOUNT ON
-DECLARE @KEY NVARCHAR(1200), @SQL NVARCHAR(4000), @SEP NCHAR(1), @FTP_SERVER NVARCHAR(400), @FTP_FOLDER NVARCHAR(400), @FTP_USER NVARCHAR(800), @FTP_PASSWORD NVARCHAR(800)
+DECLARE @KEY NVARCHAR(1200), @SQL NVARCHAR(4000), @SEP NCHAR(1), @FTP_SERVER NVARCHAR(400), @FTP_FOLDER NVARCHAR(400), @FTP_USER NVARCHAR(800), @FTP_PASSWORD NVARCHAR(800),
+	@BY_SERVER BIT, @BY_DATABASE BIT, @BY_TYPE BIT, @BY_DATE BIT
 IF @BACKUP_TO >= 2
 BEGIN
 	RAISERROR(N'TSM backup is not available: no TSM server can be reached from this server.', 16, 1)
 	RETURN 1
 END
 IF ISNULL(@LOCATION, N'') = N''
-	SELECT TOP 1 @LOCATION = default_backup_folder FROM sqlmanage..ET_SERVER_SETTINGS
-IF ISNULL(@LOCATION, N'') = N''
-	EXEC master..xp_instance_regread N'HKEY_LOCAL_MACHINE', N'Software\Microsoft\MSSQLServer\MSSQLServer', N'BackupDirectory', @LOCATION OUTPUT
+BEGIN
+	SELECT TOP 1 @LOCATION = default_backup_folder, @BY_SERVER = backup_folder_server, @BY_DATABASE = backup_folder_database,
+		@BY_TYPE = backup_folder_type, @BY_DATE = backup_folder_date FROM sqlmanage..ET_SERVER_SETTINGS
+	IF ISNULL(@LOCATION, N'') = N''
+		EXEC master..xp_instance_regread N'HKEY_LOCAL_MACHINE', N'Software\Microsoft\MSSQLServer\MSSQLServer', N'BackupDirectory', @LOCATION OUTPUT
+END
 SET @SEP = CASE WHEN CHARINDEX(N'/', @LOCATION) > 0 THEN N'/' ELSE N'\' END
 IF RIGHT(@LOCATION, 1) <> @SEP SET @LOCATION = @LOCATION + @SEP
+SET @LOCATION = @LOCATION + CASE WHEN @BY_SERVER = 1 THEN REPLACE(CAST(SERVERPROPERTY(N'ServerName') AS NVARCHAR(128)), N'\', N'$') + @SEP ELSE N'' END
+	+ CASE WHEN @BY_DATABASE = 1 THEN @DATABASE_NAME + @SEP ELSE N'' END + CASE WHEN @BY_TYPE = 1 THEN @BACKUP_TYPE + @SEP ELSE N'' END
+	+ CASE WHEN @BY_DATE = 1 THEN CONVERT(NVARCHAR(8), GETDATE(), 112) + @SEP ELSE N'' END
 EXEC master..xp_sqlm_verify_directory @LOCATION
 IF ISNULL(@ENCRYPTION_KEY, N'') <> N''
 BEGIN
