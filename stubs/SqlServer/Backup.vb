@@ -42,6 +42,13 @@ Public Module Backup
         Return Session.AsText(s.Evaluate(devices(0).PhysicalDevice, f))
     End Function
 
+    ''' <summary>A backup set's password is kept as its hash; RESTORE must give the same.</summary>
+    Private Function PasswordHash(ByVal password As Object) As String
+        Using sha = Security.Cryptography.SHA256.Create()
+            Return Convert.ToBase64String(sha.ComputeHash(Encoding.UTF8.GetBytes(If(Session.AsText(password), ""))))
+        End Using
+    End Function
+
     Private Sub Progress(ByVal s As Session, ByVal intStats As Integer, ByVal intFrom As Integer, ByVal intTo As Integer, ByVal f As Frame)
         If intStats <= 0 Then Return
         For p = (intFrom \ intStats + 1) * intStats To intTo Step intStats
@@ -74,6 +81,7 @@ Public Module Backup
             {"BackupName", If(opts.ContainsKey(BackupOptionKind.Name), opts(BackupOptionKind.Name), "")}, {"BackupDescription", If(opts.ContainsKey(BackupOptionKind.Description), opts(BackupOptionKind.Description), "")},
             {"BackupType", If(strType = "D", 1, If(strType = "L", 2, 5))}, {"Position", intPosition}, {"DatabaseName", strDb}, {"ServerName", s.Instance.Name}, {"UserName", s.Login},
             {"BackupStartDate", Session.AsText(started)}, {"BackupFinishDate", Session.AsText(Now)}, {"BackupSize", data.Length}, {"BackupSetGUID", strUuid}, {"RecoveryModel", s.Instance.DatabaseProperty(strDb, "Recovery")},
+            {"PasswordHash", If(opts.ContainsKey(BackupOptionKind.Password), PasswordHash(opts(BackupOptionKind.Password)), "")},
             {"ExpirationDate", If(opts.ContainsKey(BackupOptionKind.ExpireDate), Session.AsText(opts(BackupOptionKind.ExpireDate)), If(opts.ContainsKey(BackupOptionKind.RetainDays), Session.AsText(Now.AddDays(CDbl(opts(BackupOptionKind.RetainDays)))), ""))}}
         Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(strFile)))
         Using fs As New FileStream(strFile, If(bolInit, FileMode.Create, FileMode.Append)), w As New BinaryWriter(fs, Encoding.UTF8)
@@ -121,12 +129,14 @@ Public Module Backup
         End If
         Dim strFile = Device(s, r.Devices, f)
         Dim sets = ReadSets(strFile)
-        Dim intFile = 1, intStats = 0, bolReplace = False
+        Dim intFile = 1, intStats = 0, bolReplace = False, strPassword = ""
+
         For Each o In r.Options
             Select Case o.OptionKind
                 Case RestoreOptionKind.File : intFile = CInt(s.Evaluate(CType(o, ScalarExpressionRestoreOption).Value, f))
                 Case RestoreOptionKind.Stats : intStats = If(TypeOf o Is ScalarExpressionRestoreOption, CInt(s.Evaluate(CType(o, ScalarExpressionRestoreOption).Value, f)), 10)
                 Case RestoreOptionKind.Replace : bolReplace = True
+                Case RestoreOptionKind.Password : strPassword = PasswordHash(s.Evaluate(CType(o, ScalarExpressionRestoreOption).Value, f))
             End Select
         Next
         Select Case r.Kind
@@ -147,6 +157,9 @@ Public Module Backup
         End Select
         If intFile < 1 OrElse intFile > sets.Count Then Throw New TSqlError(3206, 16, "No entry in sysdevices for backup device file " & intFile & " on '" & strFile & "'.")
         Dim bset = sets(intFile - 1)
+        If If(bset.Header.ContainsKey("PasswordHash"), bset.Header("PasswordHash"), "") <> "" AndAlso bset.Header("PasswordHash") <> strPassword Then
+            Throw New TSqlError(3279, 16, "Access is denied due to a password failure")
+        End If
         Dim data(CInt(bset.DataLength) - 1) As Byte
         Using fs = File.OpenRead(strFile)
             fs.Seek(bset.DataOffset, SeekOrigin.Begin)
@@ -160,10 +173,16 @@ Public Module Backup
         End If
         If r.Kind = RestoreStatementKind.FileListOnly Then
             Dim rs As New ResultTable
-            For Each c In {"LogicalName", "PhysicalName", "Type", "FileGroupName", "Size", "MaxSize"}
-                rs.Columns.Add(New ResultColumn With {.Name = c, .Type = If(c.EndsWith("Size"), TdsType.Int, TdsType.NVarChar), .Size = 8})
+            ' the one data file of a database here: its SQLite file
+            Dim row = {({"LogicalName", bset.Header("DatabaseName")}), ({"PhysicalName", bset.Header("DatabaseName") & ".sqlite"}), ({"Type", "D"}), ({"FileGroupName", "PRIMARY"}),
+                       ({"Size", CLng(data.Length)}), ({"MaxSize", 35184372080640L}), ({"FileId", 1L}), ({"CreateLSN", 0L}), ({"DropLSN", 0L}), ({"UniqueId", bset.Header("BackupSetGUID")}),
+                       ({"ReadOnlyLSN", 0L}), ({"ReadWriteLSN", 0L}), ({"BackupSizeInBytes", CLng(data.Length)}), ({"SourceBlockSize", 512L}), ({"FileGroupId", 1L}),
+                       ({"LogGroupGUID", DBNull.Value}), ({"DifferentialBaseLSN", 0L}), ({"DifferentialBaseGUID", DBNull.Value}), ({"IsReadOnly", False}), ({"IsPresent", True})}
+            For Each c In row
+                rs.Columns.Add(New ResultColumn With {.Name = CStr(c(0)), .Type = If(TypeOf c(1) Is Long, TdsType.Int, If(TypeOf c(1) Is Boolean, TdsType.Bit, If(CStr(c(0)).EndsWith("GUID") OrElse CStr(c(0)) = "UniqueId", TdsType.Guid, TdsType.NVarChar))),
+                                                           .Size = If(TypeOf c(1) Is Long, 8, If(TypeOf c(1) Is Boolean, 1, 16))})
             Next
-            rs.Rows.Add({bset.Header("DatabaseName"), bset.Header("DatabaseName") & ".sqlite", "D", "PRIMARY", CLng(data.Length), 35184372080640L})
+            rs.Rows.Add(row.Select(Function(c) c(1)).ToArray())
             s.Out.Rows(rs)
             Return
         End If

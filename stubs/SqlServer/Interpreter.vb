@@ -45,6 +45,12 @@ Partial Public Class Session
     Private Shared Function Parse(ByVal strText As String) As TSqlScript
         Dim errs As IList(Of ParseError) = Nothing
         Dim script = CType(New TSql160Parser(True).Parse(New StringReader(strText), errs), TSqlScript)
+        ' the grammar of the version the stand-in reports knows what later ones dropped (BACKUP ... WITH PASSWORD)
+        If errs.Count > 0 Then
+            Dim errs90 As IList(Of ParseError) = Nothing
+            Dim script90 = CType(New TSql90Parser(True).Parse(New StringReader(strText), errs90), TSqlScript)
+            If errs90.Count = 0 Then Return script90
+        End If
         If errs.Count > 0 Then Throw New TSqlError(102, 15, "Incorrect syntax near line " & errs(0).Line & ": " & errs(0).Message, True)
         Return script
     End Function
@@ -230,7 +236,7 @@ Partial Public Class Session
             Case TypeOf s Is CreateTableStatement
                 Dim c = CType(s, CreateTableStatement)
                 Dim t As New Translator(Me, f)
-                Run("CREATE TABLE " & t.TableName(c.SchemaObjectName) & TableBody(c.Definition, t))
+                Run("CREATE TABLE " & t.TableName(c.SchemaObjectName, True) & TableBody(c.Definition, t))
             Case TypeOf s Is AlterTableAddTableElementStatement
                 Dim a = CType(s, AlterTableAddTableElementStatement)
                 Dim t As New Translator(Me, f)
@@ -285,6 +291,7 @@ Partial Public Class Session
                 End If
             Case TypeOf s Is CloseCursorStatement : GetCursor(CType(s, CursorStatement)).Rows = Nothing
             Case TypeOf s Is DeallocateCursorStatement : Cursors.Remove(CType(s, CursorStatement).Cursor.Name.Value)
+            Case TypeOf s Is BulkInsertStatement : BulkInsert(CType(s, BulkInsertStatement), f)
             Case TypeOf s Is WaitForStatement
                 Dim w = CType(s, WaitForStatement)
                 If w.WaitForOption <> WaitForOption.Delay Then Unsupported("WAITFOR TIME")
@@ -297,6 +304,29 @@ Partial Public Class Session
                 If Not Builtins.Statements.TryGetValue(s.GetType(), h) Then Unsupported(s.GetType().Name.Replace("Statement", "") & " statement")
                 h(Me, s, f)
         End Select
+    End Sub
+
+    ''' <summary>BULK INSERT: each line of the file a row, its fields split by the field terminator.</summary>
+    Private Sub BulkInsert(ByVal b As BulkInsertStatement, ByVal f As Frame)
+        Dim t As New Translator(Me, f)
+        Dim strTable = t.TableName(b.To)
+        Dim strFile = AsText(If(b.From.Identifier?.Value, Eval(b.From.ValueExpression, f)))
+        If Not File.Exists(strFile) Then Throw New TSqlError(4860, 16, "Cannot bulk load. The file """ & strFile & """ does not exist.")
+        If b.Options.Any(Function(o) Not TypeOf o Is LiteralBulkInsertOption) Then Unsupported("this BULK INSERT option")
+        Dim opts = b.Options.OfType(Of LiteralBulkInsertOption).ToDictionary(Function(o) o.OptionKind, Function(o) o.Value.Value)
+        Dim strField = If(opts.ContainsKey(BulkInsertOptionKind.FieldTerminator), opts(BulkInsertOptionKind.FieldTerminator), "\t").Replace("\t", vbTab).Replace("\n", vbLf)
+        Dim strRow = If(opts.ContainsKey(BulkInsertOptionKind.RowTerminator), opts(BulkInsertOptionKind.RowTerminator), "\n").Replace("\t", vbTab).Replace("\n", vbLf)
+        Dim lines = File.ReadAllText(strFile).Replace(vbCrLf, vbLf).Split({strRow}, StringSplitOptions.None).ToList()
+        If lines.Count > 0 AndAlso lines.Last() = "" Then lines.RemoveAt(lines.Count - 1)
+        Dim intFirst = If(opts.ContainsKey(BulkInsertOptionKind.FirstRow), CInt(opts(BulkInsertOptionKind.FirstRow)), 1)
+        Dim n As Integer
+        For Each strLine In lines.Skip(intFirst - 1)
+            Dim p As New Dictionary(Of String, Object)
+            For Each v In strLine.Split({strField}, StringSplitOptions.None) : p("@c" & p.Count) = v : Next
+            n += Run("INSERT INTO " & strTable & " VALUES (" & String.Join(", ", p.Keys) & ")", p)
+        Next
+        RowCount = n
+        Out.Done(n, Not NoCount, f.InProc, False, &HC3)
     End Sub
 
     Private Function GetCursor(ByVal s As CursorStatement) As Cursor
@@ -340,7 +370,7 @@ Partial Public Class Session
         Dim hints As New List(Of ResultColumn)
         Dim strSql = t.Statement(s) & t.Query(s.QueryExpression, hints)
         If s.Into IsNot Nothing Then
-            Dim strTable = t.TableName(s.Into)
+            Dim strTable = t.TableName(s.Into, True)
             Run("CREATE TABLE " & strTable & " AS " & strSql, t.Params)
             CheckPending()
             RowCount = CLng(Scalar("SELECT COUNT(*) FROM " & strTable))
@@ -544,6 +574,33 @@ Partial Public Class Session
 #End Region
 
 #Region "Procedures"
+    ''' <summary>#tables made in a procedure or EXEC, by name, each scope's own: SQL Server drops them when it ends.</summary>
+    Public ReadOnly TempScopes As New List(Of Dictionary(Of String, String))
+
+    ''' <summary>The #table a name means here: the innermost scope's that has it, else the session's.</summary>
+    Public Function TempTable(ByVal strName As String) As String
+        For i = TempScopes.Count - 1 To 0 Step -1
+            If TempScopes(i).ContainsKey(strName) Then Return TempScopes(i)(strName)
+        Next
+        Return strName
+    End Function
+
+    ''' <summary>A new #table: in a procedure it may share its name with one of a caller, so it gets its own.</summary>
+    Public Function NewTempTable(ByVal strName As String) As String
+        If TempScopes.Count = 0 Then Return strName
+        Dim strActual = strName
+        If CLng(Scalar("SELECT COUNT(*) FROM temp.sqlite_master WHERE name = @n", New Dictionary(Of String, Object) From {{"@n", strName}})) > 0 Then strActual = strName & "~" & TempScopes.Count
+        TempScopes.Last()(strName) = strActual
+        Return strActual
+    End Function
+
+    Private Sub EndTempScope()
+        For Each strTable In TempScopes.Last().Values
+            Run("DROP TABLE IF EXISTS temp." & Quote(strTable))
+        Next
+        TempScopes.RemoveAt(TempScopes.Count - 1)
+    End Sub
+
     Private Shared Function ParseName(ByVal strName As String) As SchemaObjectName
         Dim parts = strName.Split("."c).Select(Function(x) x.Trim("["c, "]"c)).ToArray()
         Dim n As New SchemaObjectName
@@ -568,8 +625,10 @@ Partial Public Class Session
             Dim strText = String.Concat(CType(spec.ExecutableEntity, ExecutableStringList).Strings.Select(Function(x) AsText(Eval(x, f))))
             Dim strDb = Database
             Try
+                TempScopes.Add(New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase))
                 RunText(strText, New Frame With {.Text = strText, .InProc = True, .ProcName = f.ProcName})
             Finally
+                EndTempScope()
                 Database = strDb
             End Try
             Return
@@ -625,11 +684,13 @@ Partial Public Class Session
         Next
         Dim strOld = Database, intStatus As Integer
         Database = strDb
+        TempScopes.Add(New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase))
         Try
             RunList(proc.StatementList.Statements, f)
         Catch ex As ReturnSignal
             intStatus = ex.Value
         Finally
+            EndTempScope()
             Database = strOld
         End Try
         For i = 0 To proc.Parameters.Count - 1
@@ -658,9 +719,11 @@ Partial Public Class Session
             f.Vars(strName) = v
         Next
         Dim strDb = Database
+        TempScopes.Add(New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase))
         Try
             RunText(strText, f)
         Finally
+            EndTempScope()
             Database = strDb
         End Try
         For Each a In args.Skip(2).Where(Function(x) x.IsOutput)

@@ -33,9 +33,9 @@ Public Class Translator
 
 #Region "Names"
     ''' <summary>The SQLite name of a table: an attached database's table, a temp table, or a catalogue snapshot.</summary>
-    Public Function TableName(ByVal n As SchemaObjectName) As String
+    Public Function TableName(ByVal n As SchemaObjectName, Optional ByVal bolNew As Boolean = False) As String
         Dim strBase = n.BaseIdentifier.Value
-        If strBase.StartsWith("#") Then Return "temp." & Quote(strBase)
+        If strBase.StartsWith("#") Then Return "temp." & Quote(If(bolNew, m_session.NewTempTable(strBase), m_session.TempTable(strBase)))
         If n.DatabaseIdentifier Is Nothing AndAlso m_ctes.Contains(strBase) Then Return Quote(strBase)
         Dim strDb = If(n.DatabaseIdentifier Is Nothing, m_session.Database, n.DatabaseIdentifier.Value)
         If CatalogTables.Contains(strBase) AndAlso (Not strBase.Equals("TABLES", StringComparison.OrdinalIgnoreCase) OrElse
