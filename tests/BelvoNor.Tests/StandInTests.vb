@@ -58,6 +58,13 @@ Public Class StandInTests
     End Sub
 
     <Fact>
+    Public Sub TempTableOfAProcedureEndsWithItAndHidesNoCallersTable()
+        m_objServer.Query.ExecuteNonQuery("IF OBJECT_ID(N'tempdb..P_SI_INNER') IS NULL EXEC (N'CREATE PROCEDURE P_SI_INNER AS CREATE TABLE #si_scope (a int) INSERT #si_scope VALUES (2) INSERT #si_scope VALUES (3)')", 60, "tempdb")
+
+        Assert.Equal(1, m_objServer.Query.ExecuteScalar("CREATE TABLE #si_scope (a int) INSERT #si_scope VALUES (1) EXEC tempdb..P_SI_INNER EXEC tempdb..P_SI_INNER SELECT COUNT(*) FROM #si_scope", 60, True, "", False))
+    End Sub
+
+    <Fact>
     Public Sub RaisedErrorReachesTheClientWhileTheBatchGoesOn()
         Using objConnection = Open()
             Dim objError = Assert.Throws(Of SqlException)(Function() New SqlCommand("RAISERROR(N'bad %s', 16, 1, N'thing') CREATE TABLE #si_after (id int)", objConnection).ExecuteNonQuery())
