@@ -4,7 +4,8 @@ Imports BelvoNor.Engine.Base
 ''' <summary>
 ''' What SQL Server and the product's server extension do for the program, through 001's own
 ''' classes against the stand-in: xp_cmdshell as sp_configure allows it, the extension's file
-''' operations, detach and attach, the MAC address activation reads, and the drives.
+''' operations, index fragmentation and its repair, detach and attach, the MAC address activation
+''' reads, and the drives.
 ''' </summary>
 <Collection("StandIn")>
 Public Class StandInPart2Tests
@@ -77,6 +78,23 @@ Public Class StandInPart2Tests
         m_objServer.Query.ExecuteNonQuery("EXEC master..sp_attach_single_file_db @dbname = N'p2_again', @physname = N'" & strFile & "'")
         Assert.Equal(7, m_objServer.Query.ExecuteScalar("SELECT id FROM p2_again..t"))
         m_objServer.Query.ExecuteNonQuery("DROP DATABASE [p2_again]")
+    End Sub
+
+    <Fact>
+    Public Sub IndexFragmentationIsReadAndTheIndexDefragsAndRebuilds()
+        m_objServer.Query.ExecuteNonQuery("IF DB_ID(N'p2_index') IS NOT NULL DROP DATABASE [p2_index] CREATE DATABASE [p2_index]")
+        m_objServer.Query.ExecuteNonQuery("CREATE TABLE t (id int, v nvarchar(60)) CREATE INDEX ix_v ON t (v) DECLARE @i int SET @i = 0 " &
+                                          "WHILE @i < 300 BEGIN INSERT INTO t VALUES (@i, REPLICATE(N'v', 50)) SET @i = @i + 1 END", 60, "p2_index")
+        Dim colIndexes As New IndexCollection(m_objServer, "p2_index", 0)
+        Dim objIndex = colIndexes("t", "ix_v")
+
+        Assert.True(objIndex.Pages > 1)
+        Assert.InRange(objIndex.ScanDensity, 1, 100)
+        Assert.InRange(objIndex.LogicalFragmentation, 0, 100)
+        objIndex.Defrag()
+        objIndex.Rebuild(0)
+        Assert.Equal(300, m_objServer.Query.ExecuteScalar("SELECT COUNT(*) FROM t WHERE v > N'u'", 60, True, "p2_index"))
+        m_objServer.Query.ExecuteNonQuery("DROP DATABASE [p2_index]")
     End Sub
 
     <Fact>
