@@ -16,7 +16,7 @@ Public Module Extension
         Builtins.Procedures("sp_dropextendedproc") = AddressOf DropExtendedProc
         Dim procs As New Dictionary(Of String, Func(Of Session, List(Of ProcArgument), Object)) From {
             {"version", Function(s, a) "2, 0, 4, 4"},
-            {"file_version", Function(s, a) If(FileVersionInfo(a), "")},
+            {"file_version", Function(s, a) If(FileVersion(a), "")},
             {"cpu_usage", Function(s, a) CpuUsage(CInt(Arg(a, "@process_id", 0)))},
             {"file_delete", Function(s, a) Done(Sub() File.Delete(Local(a, 0)))},
             {"file_copy", Function(s, a) Done(Sub() File.Copy(Local(a, 0), Destination(a), True))},
@@ -93,7 +93,7 @@ Public Module Extension
         File.Move(strFrom, strTo)
     End Sub
 
-    Private Function FileVersionInfo(ByVal args As List(Of ProcArgument)) As String
+    Private Function FileVersion(ByVal args As List(Of ProcArgument)) As String
         Dim strFile = Local(args, 0)
         If Not File.Exists(strFile) Then Throw New FileNotFoundException("Could not find file '" & strFile & "'.")
         Return Diagnostics.FileVersionInfo.GetVersionInfo(strFile).FileVersion
