@@ -11,5 +11,6 @@ stubs/SqlServer/start.sh
 if [ -z "${DISPLAY:-}" ]; then
   Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
   export DISPLAY=:99
+  for _ in $(seq 1 50); do [ -e /tmp/.X11-unix/X99 ] && break; sleep 0.1; done
 fi
 MONO_IOMAP=all exec mono "$exe"
