@@ -13,7 +13,6 @@ Public Class TdsSession
     Private m_out As New MemoryStream
     Private m_w As New BinaryWriter(m_out, Encoding.Unicode)
     Private m_spid As Integer
-    Private m_rpcOutput As List(Of KeyValuePair(Of String, Object))
 
     Public Sub New(ByVal objInstance As Instance, ByVal objClient As TcpClient)
         m_instance = objInstance
@@ -169,7 +168,6 @@ Public Class TdsSession
 #Region "Requests"
     Private Sub Request(ByVal bytType As Byte, ByVal body As Byte())
         Dim intStart = CInt(BitConverter.ToUInt32(body, 0))   ' ALL_HEADERS length
-        Dim strDbBefore = m_session.Database
         m_session.Out = Me
         m_session.Kill = Sub() m_client.Close()
         m_session.Cancelled = Function() m_attention OrElse (m_client.Available > 0 AndAlso PeekAttention())
@@ -227,7 +225,6 @@ Public Class TdsSession
             Dim bolOutput = (r.ReadByte() And 1) <> 0
             args.Add(New ProcArgument With {.Name = strName, .Value = ReadTypedValue(r), .IsOutput = bolOutput})
         End While
-        m_rpcOutput = New List(Of KeyValuePair(Of String, Object))
         Dim intStatus = m_session.RunRpc(strProc, args)
         m_w.Write(CByte(&H79)) : m_w.Write(intStatus)
         For Each a In args.Where(Function(x) x.IsOutput)
