@@ -245,7 +245,7 @@ Partial Public Class Session
         Dim strLen = strType.Split("("c).Skip(1).FirstOrDefault()
         If TypeOf r Is String AndAlso strLen IsNot Nothing AndAlso IsNumeric(strLen.TrimEnd(")"c)) Then
             Dim n = CInt(strLen.TrimEnd(")"c))
-            If CStr(r).Length > n Then r = CStr(r).Substring(0, n)
+            If n > 0 AndAlso CStr(r).Length > n Then r = CStr(r).Substring(0, n)
         End If
         Return r
     End Function

@@ -186,7 +186,8 @@ Public Class Translator
     Public Shared Function TypeName(ByVal t As DataTypeReference) As String
         Dim strName = t.Name.BaseIdentifier.Value.ToLowerInvariant()
         Dim p = TryCast(t, ParameterizedDataTypeReference)
-        If p IsNot Nothing AndAlso p.Parameters.Count > 0 Then strName &= "(" & String.Join(",", p.Parameters.Select(Function(x) x.Value)) & ")"
+        ' (max) is kept as (-1), the length the catalogue gives it, since SQLite takes only numbers there
+        If p IsNot Nothing AndAlso p.Parameters.Count > 0 Then strName &= "(" & String.Join(",", p.Parameters.Select(Function(x) If(TypeOf x Is MaxLiteral, "-1", x.Value))) & ")"
         Return strName
     End Function
 #End Region
