@@ -129,4 +129,29 @@ Public Class Scripts002Tests
         Assert.False(File.Exists(strFile & ".tmp"))
     End Sub
 
+    <Fact>
+    Public Sub RestoreListIsTheChainUpToTheChosenBackup()
+        Dim objServer As SQLServer = Repository()
+        For Each strProcedure As String In {"EP_VDI_BACKUP", "EP_RESTORE_LIST"}
+            Dim objProcedure As New StoredProcedure(objServer, strProcedure, strProcedure & ".sql", 3011)
+            If Not objProcedure.Exists Then objProcedure.Create()
+        Next
+        objServer.Query.ExecuteNonQuery("CREATE DATABASE [Scripts002Chain]")
+        Dim objDatabase As Database = CType(objServer.Databases.Item("Scripts002Chain"), Database)
+        Dim strFolder As String = Path.Combine(m_objStandIn.Folder, "Scripts002Chain")
+        For Each enuType As DatabaseBASE.BackupTypeEnum In {DatabaseBASE.BackupTypeEnum.D, DatabaseBASE.BackupTypeEnum.L, DatabaseBASE.BackupTypeEnum.I, DatabaseBASE.BackupTypeEnum.L, DatabaseBASE.BackupTypeEnum.L}
+            objDatabase.DoBackup(New DatabaseBASE.DatabaseBackupSettings With {.Type = enuType, .Destination = strFolder, .IncludeDateAndTimeValuesInName = False})
+            Threading.Thread.Sleep(1100)
+        Next
+        Dim dtaSets As DataTable = objServer.Query.ExecuteDataSelect("SELECT backup_set_id FROM msdb..backupset WHERE database_name = N'Scripts002Chain' ORDER BY backup_set_id")
+
+        ' The last log: the full backup, the differential, then the logs after it (the log files' second and third sets).
+        Dim colChain As BackupHistoryForRestoreCollection = objDatabase.RestoreFileList(CInt(dtaSets.Rows(4)(0)))
+        Assert.Equal({"DATA", "DIFFERENTIAL", "LOG", "LOG"}, colChain.Cast(Of BackupHistory).Select(Function(h) h.Type).ToArray())
+        Assert.Equal({1, 1, 2, 3}, colChain.Cast(Of BackupHistory).Select(Function(h) h.Position).ToArray())
+        Assert.Equal(Path.Combine(strFolder, "Scripts002Chain_L.bak"), colChain(3).File.Name)
+        ' The first log: the full backup and that log only.
+        Assert.Equal({"DATA", "LOG"}, objDatabase.RestoreFileList(CInt(dtaSets.Rows(1)(0))).Cast(Of BackupHistory).Select(Function(h) h.Type).ToArray())
+    End Sub
+
 End Class
