@@ -55,11 +55,11 @@ Public Class Scripts002Tests
         Assert.Equal(7, CInt(objRepository.Query.ExecuteScalar("SELECT COUNT(*) FROM sqlmanage..ET_RULES_SUITE WHERE suite_name = N'SAP Business One Maintenance Suite'")))
     End Sub
 
-    ''' <summary>A managed server (SERVER1) with sqlmanage, its tables and every procedure, as the login installs them.</summary>
-    Private Function ManagedServer() As SQLServer
+    ''' <summary>A managed server (SERVER1, or SERVER2) with sqlmanage, its tables and every procedure, as the login installs them.</summary>
+    Private Function ManagedServer(Optional ByVal intInstance As Integer = 1) As SQLServer
         Dim colServers As New SQLServerCollection(m_objStandIn.ServerName(0), True, StandInFixture.Login, StandInFixture.Password, False, Nothing)
         PrepareSqlManage(colServers.SqlManageServer)
-        Dim objServer As New SQLServer(colServers, m_objStandIn.ServerName(1), True, StandInFixture.Login, StandInFixture.Password, False, True, False, True, False, "", Nothing)
+        Dim objServer As New SQLServer(colServers, m_objStandIn.ServerName(intInstance), True, StandInFixture.Login, StandInFixture.Password, False, True, False, True, False, "", Nothing)
         PrepareSqlManage(objServer)
         For Each objProcedure As StoredProcedure In objServer.SQLManage.Settings.SP
             If objProcedure.Exists Then objProcedure.Remove()
