@@ -37,12 +37,6 @@ Public Module Agent
         Return s.Instance.Name & "|" & strJobId
     End Function
 
-    Private Function Arg(ByVal args As List(Of ProcArgument), ByVal strName As String, ByVal intPosition As Integer) As Object
-        Dim a = args.FirstOrDefault(Function(x) String.Equals(x.Name, strName, StringComparison.OrdinalIgnoreCase))
-        If a Is Nothing AndAlso intPosition < args.Count AndAlso String.IsNullOrEmpty(args(intPosition).Name) Then a = args(intPosition)
-        Return If(a?.Value, DBNull.Value)
-    End Function
-
     ''' <summary>The job's id and name from @job_name or @job_id, or error 14262.</summary>
     Private Function FindJob(ByVal s As Session, ByVal args As List(Of ProcArgument)) As Object()
         Dim p As New Dictionary(Of String, Object) From {{"@n", Arg(args, "@job_name", 0)}, {"@i", Arg(args, "@job_id", 1)}}

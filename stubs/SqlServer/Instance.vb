@@ -62,18 +62,22 @@ Public Class Instance
         Return c
     End Function
 
+    ''' <summary>A command whose values are @p0, @p1, ...</summary>
+    Private Shared Function Command(ByVal c As SqliteConnection, ByVal strSql As String, ByVal values As Object()) As SqliteCommand
+        Dim cmd = c.CreateCommand()
+        cmd.CommandText = strSql
+        For i = 0 To values.Length - 1 : cmd.Parameters.AddWithValue("@p" & i, values(i)) : Next
+        Return cmd
+    End Function
+
     Public Shared Function Exec(ByVal c As SqliteConnection, ByVal strSql As String, ParamArray values As Object()) As Integer
-        Using cmd = c.CreateCommand()
-            cmd.CommandText = strSql
-            For i = 0 To values.Length - 1 : cmd.Parameters.AddWithValue("@p" & i, values(i)) : Next
+        Using cmd = Command(c, strSql, values)
             Return cmd.ExecuteNonQuery()
         End Using
     End Function
 
     Public Shared Function Scalar(ByVal c As SqliteConnection, ByVal strSql As String, ParamArray values As Object()) As Object
-        Using cmd = c.CreateCommand()
-            cmd.CommandText = strSql
-            For i = 0 To values.Length - 1 : cmd.Parameters.AddWithValue("@p" & i, values(i)) : Next
+        Using cmd = Command(c, strSql, values)
             Return cmd.ExecuteScalar()
         End Using
     End Function

@@ -27,6 +27,15 @@ CREATE TABLE restorehistory (restore_history_id int IDENTITY(1, 1), restore_date
 CREATE TABLE restorefile (restore_history_id int, file_number int, destination_phys_drive nvarchar(260), destination_phys_name nvarchar(260))
 CREATE TABLE restorefilegroup (restore_history_id int, filegroup_name nvarchar(128))
 GO
+CREATE PROCEDURE sp_verify_job_identifiers @job_name nvarchar(128), @job_id uniqueidentifier OUTPUT AS
+IF @job_id IS NULL SELECT @job_id = job_id FROM sysjobs WHERE name = @job_name
+IF @job_id IS NULL
+BEGIN
+  RAISERROR(N'The specified @job_name (''%s'') does not exist.', 16, 1, @job_name)
+  RETURN 1
+END
+RETURN 0
+GO
 CREATE PROCEDURE sp_add_category @class nvarchar(8) = N'JOB', @type nvarchar(12) = N'LOCAL', @name nvarchar(128) AS
 IF EXISTS (SELECT * FROM syscategories WHERE name = @name AND category_class = CASE @class WHEN N'JOB' THEN 1 WHEN N'ALERT' THEN 2 ELSE 3 END)
 BEGIN
@@ -55,24 +64,18 @@ INSERT sysjobs (job_id, originating_server_id, name, enabled, description, start
 RETURN 0
 GO
 CREATE PROCEDURE sp_add_jobserver @job_id uniqueidentifier = NULL, @job_name nvarchar(128) = NULL, @server_name nvarchar(128) = N'(LOCAL)' AS
-IF @job_id IS NULL SELECT @job_id = job_id FROM sysjobs WHERE name = @job_name
-IF @job_id IS NULL
-BEGIN
-  RAISERROR(N'The specified @job_name (''%s'') does not exist.', 16, 1, @job_name)
-  RETURN 1
-END
+DECLARE @rc int
+EXEC @rc = sp_verify_job_identifiers @job_name, @job_id OUTPUT
+IF @rc <> 0 RETURN 1
 IF NOT EXISTS (SELECT * FROM sysjobservers WHERE job_id = @job_id)
   INSERT sysjobservers (job_id, server_id, last_run_outcome, last_outcome_message, last_run_date, last_run_time, last_run_duration) VALUES (@job_id, 0, 5, NULL, 0, 0, 0)
 RETURN 0
 GO
 CREATE PROCEDURE sp_update_job @job_id uniqueidentifier = NULL, @job_name nvarchar(128) = NULL, @new_name nvarchar(128) = NULL, @enabled tinyint = NULL, @description nvarchar(512) = NULL,
   @start_step_id int = NULL, @category_name nvarchar(128) = NULL, @owner_login_name nvarchar(128) = NULL, @notify_level_eventlog int = NULL, @delete_level int = NULL AS
-IF @job_id IS NULL SELECT @job_id = job_id FROM sysjobs WHERE name = @job_name
-IF @job_id IS NULL
-BEGIN
-  RAISERROR(N'The specified @job_name (''%s'') does not exist.', 16, 1, @job_name)
-  RETURN 1
-END
+DECLARE @rc int
+EXEC @rc = sp_verify_job_identifiers @job_name, @job_id OUTPUT
+IF @rc <> 0 RETURN 1
 UPDATE sysjobs SET name = ISNULL(@new_name, name), enabled = ISNULL(@enabled, enabled), description = ISNULL(@description, description), start_step_id = ISNULL(@start_step_id, start_step_id),
   category_id = ISNULL((SELECT category_id FROM syscategories WHERE name = @category_name AND category_class = 1), category_id), owner_login_name = ISNULL(@owner_login_name, owner_login_name),
   notify_level_eventlog = ISNULL(@notify_level_eventlog, notify_level_eventlog), delete_level = ISNULL(@delete_level, delete_level), date_modified = GETDATE(), version_number = version_number + 1
@@ -80,12 +83,9 @@ UPDATE sysjobs SET name = ISNULL(@new_name, name), enabled = ISNULL(@enabled, en
 RETURN 0
 GO
 CREATE PROCEDURE sp_delete_job @job_id uniqueidentifier = NULL, @job_name nvarchar(128) = NULL, @delete_history bit = 1, @delete_unused_schedule bit = 1 AS
-IF @job_id IS NULL SELECT @job_id = job_id FROM sysjobs WHERE name = @job_name
-IF @job_id IS NULL
-BEGIN
-  RAISERROR(N'The specified @job_name (''%s'') does not exist.', 16, 1, @job_name)
-  RETURN 1
-END
+DECLARE @rc int
+EXEC @rc = sp_verify_job_identifiers @job_name, @job_id OUTPUT
+IF @rc <> 0 RETURN 1
 DELETE sysjobsteps WHERE job_id = @job_id
 DELETE sysjobschedules WHERE job_id = @job_id
 DELETE sysjobservers WHERE job_id = @job_id
@@ -97,12 +97,9 @@ CREATE PROCEDURE sp_add_jobstep @job_id uniqueidentifier = NULL, @job_name nvarc
   @command nvarchar(4000) = NULL, @cmdexec_success_code int = 0, @on_success_action tinyint = 1, @on_success_step_id int = 0, @on_fail_action tinyint = 2, @on_fail_step_id int = 0,
   @server nvarchar(128) = NULL, @database_name nvarchar(128) = NULL, @database_user_name nvarchar(128) = NULL, @retry_attempts int = 0, @retry_interval int = 0,
   @os_run_priority int = 0, @output_file_name nvarchar(200) = NULL, @flags int = 0 AS
-IF @job_id IS NULL SELECT @job_id = job_id FROM sysjobs WHERE name = @job_name
-IF @job_id IS NULL
-BEGIN
-  RAISERROR(N'The specified @job_name (''%s'') does not exist.', 16, 1, @job_name)
-  RETURN 1
-END
+DECLARE @rc int
+EXEC @rc = sp_verify_job_identifiers @job_name, @job_id OUTPUT
+IF @rc <> 0 RETURN 1
 IF @step_id IS NULL SELECT @step_id = ISNULL(MAX(step_id), 0) + 1 FROM sysjobsteps WHERE job_id = @job_id
 UPDATE sysjobsteps SET step_id = step_id + 1 WHERE job_id = @job_id AND step_id >= @step_id
 INSERT sysjobsteps (job_id, step_id, step_name, subsystem, command, flags, cmdexec_success_code, on_success_action, on_success_step_id, on_fail_action, on_fail_step_id, server, database_name,
@@ -116,7 +113,9 @@ CREATE PROCEDURE sp_update_jobstep @job_id uniqueidentifier = NULL, @job_name nv
   @command nvarchar(4000) = NULL, @cmdexec_success_code int = NULL, @on_success_action tinyint = NULL, @on_success_step_id int = NULL, @on_fail_action tinyint = NULL,
   @on_fail_step_id int = NULL, @server nvarchar(128) = NULL, @database_name nvarchar(128) = NULL, @database_user_name nvarchar(128) = NULL, @retry_attempts int = NULL,
   @retry_interval int = NULL, @os_run_priority int = NULL, @output_file_name nvarchar(200) = NULL, @flags int = NULL AS
-IF @job_id IS NULL SELECT @job_id = job_id FROM sysjobs WHERE name = @job_name
+DECLARE @rc int
+EXEC @rc = sp_verify_job_identifiers @job_name, @job_id OUTPUT
+IF @rc <> 0 RETURN 1
 IF NOT EXISTS (SELECT * FROM sysjobsteps WHERE job_id = @job_id AND step_id = @step_id)
 BEGIN
   RAISERROR(N'The specified @step_id (''%d'') does not exist.', 16, 1, @step_id)
@@ -133,7 +132,9 @@ UPDATE sysjobs SET date_modified = GETDATE(), version_number = version_number + 
 RETURN 0
 GO
 CREATE PROCEDURE sp_delete_jobstep @job_id uniqueidentifier = NULL, @job_name nvarchar(128) = NULL, @step_id int AS
-IF @job_id IS NULL SELECT @job_id = job_id FROM sysjobs WHERE name = @job_name
+DECLARE @rc int
+EXEC @rc = sp_verify_job_identifiers @job_name, @job_id OUTPUT
+IF @rc <> 0 RETURN 1
 IF @step_id = 0 DELETE sysjobsteps WHERE job_id = @job_id
 ELSE
 BEGIN
@@ -150,12 +151,9 @@ GO
 CREATE PROCEDURE sp_add_jobschedule @job_id uniqueidentifier = NULL, @job_name nvarchar(128) = NULL, @name nvarchar(128), @enabled tinyint = 1, @freq_type int = 1, @freq_interval int = 0,
   @freq_subday_type int = 0, @freq_subday_interval int = 0, @freq_relative_interval int = 0, @freq_recurrence_factor int = 0, @active_start_date int = NULL,
   @active_end_date int = 99991231, @active_start_time int = 0, @active_end_time int = 235959, @schedule_id int = NULL OUTPUT AS
-IF @job_id IS NULL SELECT @job_id = job_id FROM sysjobs WHERE name = @job_name
-IF @job_id IS NULL
-BEGIN
-  RAISERROR(N'The specified @job_name (''%s'') does not exist.', 16, 1, @job_name)
-  RETURN 1
-END
+DECLARE @rc int
+EXEC @rc = sp_verify_job_identifiers @job_name, @job_id OUTPUT
+IF @rc <> 0 RETURN 1
 INSERT sysjobschedules (job_id, name, enabled, freq_type, freq_interval, freq_subday_type, freq_subday_interval, freq_relative_interval, freq_recurrence_factor, active_start_date,
   active_end_date, active_start_time, active_end_time, next_run_date, next_run_time, date_created)
   VALUES (@job_id, @name, @enabled, @freq_type, @freq_interval, @freq_subday_type, @freq_subday_interval, @freq_relative_interval, @freq_recurrence_factor,
@@ -166,7 +164,9 @@ GO
 CREATE PROCEDURE sp_update_jobschedule @job_id uniqueidentifier = NULL, @job_name nvarchar(128) = NULL, @name nvarchar(128), @new_name nvarchar(128) = NULL, @enabled tinyint = NULL,
   @freq_type int = NULL, @freq_interval int = NULL, @freq_subday_type int = NULL, @freq_subday_interval int = NULL, @freq_relative_interval int = NULL,
   @freq_recurrence_factor int = NULL, @active_start_date int = NULL, @active_end_date int = NULL, @active_start_time int = NULL, @active_end_time int = NULL AS
-IF @job_id IS NULL SELECT @job_id = job_id FROM sysjobs WHERE name = @job_name
+DECLARE @rc int
+EXEC @rc = sp_verify_job_identifiers @job_name, @job_id OUTPUT
+IF @rc <> 0 RETURN 1
 IF NOT EXISTS (SELECT * FROM sysjobschedules WHERE job_id = @job_id AND name = @name)
 BEGIN
   RAISERROR(N'The specified @name (''%s'') does not exist.', 16, 1, @name)
@@ -181,7 +181,9 @@ UPDATE sysjobschedules SET name = ISNULL(@new_name, name), enabled = ISNULL(@ena
 RETURN 0
 GO
 CREATE PROCEDURE sp_delete_jobschedule @job_id uniqueidentifier = NULL, @job_name nvarchar(128) = NULL, @name nvarchar(128) AS
-IF @job_id IS NULL SELECT @job_id = job_id FROM sysjobs WHERE name = @job_name
+DECLARE @rc int
+EXEC @rc = sp_verify_job_identifiers @job_name, @job_id OUTPUT
+IF @rc <> 0 RETURN 1
 DELETE sysjobschedules WHERE job_id = @job_id AND name = @name
 IF @@ROWCOUNT = 0
 BEGIN
@@ -191,14 +193,18 @@ END
 RETURN 0
 GO
 CREATE PROCEDURE sp_help_jobstep @job_id uniqueidentifier = NULL, @job_name nvarchar(128) = NULL, @step_id int = NULL AS
-IF @job_id IS NULL SELECT @job_id = job_id FROM sysjobs WHERE name = @job_name
+DECLARE @rc int
+EXEC @rc = sp_verify_job_identifiers @job_name, @job_id OUTPUT
+IF @rc <> 0 RETURN 1
 SELECT step_id, step_name, subsystem, command, flags, cmdexec_success_code, on_success_action, on_success_step_id, on_fail_action, on_fail_step_id, server, database_name,
   database_user_name, retry_attempts, retry_interval, os_run_priority, output_file_name, last_run_outcome, last_run_duration, last_run_retries, last_run_date, last_run_time
   FROM sysjobsteps WHERE job_id = @job_id AND (@step_id IS NULL OR step_id = @step_id) ORDER BY step_id
 RETURN 0
 GO
 CREATE PROCEDURE sp_help_jobschedule @job_id uniqueidentifier = NULL, @job_name nvarchar(128) = NULL, @schedule_name nvarchar(128) = NULL AS
-IF @job_id IS NULL SELECT @job_id = job_id FROM sysjobs WHERE name = @job_name
+DECLARE @rc int
+EXEC @rc = sp_verify_job_identifiers @job_name, @job_id OUTPUT
+IF @rc <> 0 RETURN 1
 SELECT schedule_id, name AS schedule_name, enabled, freq_type, freq_interval, freq_subday_type, freq_subday_interval, freq_relative_interval, freq_recurrence_factor, active_start_date,
   active_end_date, active_start_time, active_end_time, date_created, CASE WHEN next_run_date < 0 THEN 0 ELSE next_run_date END AS next_run_date, next_run_time
   FROM sysjobschedules WHERE job_id = @job_id AND (@schedule_name IS NULL OR name = @schedule_name) ORDER BY schedule_id

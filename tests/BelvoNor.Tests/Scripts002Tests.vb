@@ -130,6 +130,31 @@ Public Class Scripts002Tests
     End Sub
 
     <Fact>
+    Public Sub EncryptedBackupVerifiesOnlyWithItsKey()
+        Dim objServer As SQLServer = Repository()
+        For Each strProcedure As String In {"EP_VDI_BACKUP", "EP_VDI_RESTORE"}
+            Dim objProcedure As New StoredProcedure(objServer, strProcedure, strProcedure & ".sql", 3107)
+            If Not objProcedure.Exists Then objProcedure.Create()
+        Next
+        objServer.Query.ExecuteNonQuery("CREATE DATABASE [Scripts002Secret]")
+        Dim strFolder As String = Path.Combine(m_objStandIn.Folder, "Scripts002Secret")
+        ' The wizard hands the key on encrypted by the extension (ezmsBackupDatabaseWizard.Settings).
+        Dim strKey As String = objServer.Extended.EncryptKey("secret")
+
+        CType(objServer.Databases.Item("Scripts002Secret"), Database).DoBackup(New DatabaseBASE.DatabaseBackupSettings With {
+            .Type = DatabaseBASE.BackupTypeEnum.D, .Destination = strFolder, .CompressionLevel = 3, .EncryptionKey = strKey,
+            .IncludeDateAndTimeValuesInName = False})
+
+        Dim strFile As String = Path.Combine(strFolder, "Scripts002Secret_D.bakec")
+        Assert.True(New BackupFile(objServer, strFile).IsEncrypted)
+        objServer.VerifyBackupFile(strFile, True, strKey)
+        Assert.ThrowsAny(Of Exception)(Sub() objServer.VerifyBackupFile(strFile, True, objServer.Extended.EncryptKey("wrong")))
+        Assert.ThrowsAny(Of Exception)(Sub() objServer.VerifyBackupFile(strFile, True))
+        ' Each verification worked on a copy that is gone again.
+        Assert.Equal({strFile}, Directory.GetFiles(strFolder))
+    End Sub
+
+    <Fact>
     Public Sub RestoreListIsTheChainUpToTheChosenBackup()
         Dim objServer As SQLServer = Repository()
         For Each strProcedure As String In {"EP_VDI_BACKUP", "EP_RESTORE_LIST"}
