@@ -13,4 +13,4 @@ FROM sqlmanage..ET_ALERTS WHERE id = @ALERT_ID
 IF @EMAIL = 1 AND ISNULL(@GROUP, N'') <> N''
 	EXEC sqlmanage..EZME_ALERT_SENDMAIL @GROUP, @SUBJECT, @BODY
 IF @EVENT_LOG = 1
-	EXEC master..xp_logevent 60000, @SUBJECT, WARNING
+	EXEC master..xp_logevent 60000, @SUBJECT, N'WARNING'
