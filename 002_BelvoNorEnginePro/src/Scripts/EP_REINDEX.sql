@@ -10,6 +10,7 @@ AS
 -- every index of @DB_NAME whose scan density is below @SCAN_DENSITY_MARGIN percent. The rebuild
 -- may run under the simple recovery model; the database may be shrunk at the end.
 SET NOCOUNT ON
+SET @REBUILD_FILLFACTOR = ISNULL(@REBUILD_FILLFACTOR, 0)
 DECLARE @SQL NVARCHAR(1000), @RECOVERY NVARCHAR(128), @OBJECT NVARCHAR(128), @TABLE NVARCHAR(300), @INDEX NVARCHAR(128)
 CREATE TABLE #contig (ObjectName NVARCHAR(128), ObjectId INT, IndexName NVARCHAR(128), IndexId INT, [Level] INT, Pages INT,
 	[Rows] INT, MinimumRecordSize INT, MaximumRecordSize INT, AverageRecordSize FLOAT, ForwardedRecords INT, Extents INT,
