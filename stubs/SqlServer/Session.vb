@@ -88,21 +88,27 @@ Partial Public Class Session
         End Select
         ' a database dropped and made again under the same name has a new file
         If m_attached.TryGetValue(strName, strFile) AndAlso strFile = Instance.DatabaseFile(strName) Then Return strName
-        If strFile IsNot Nothing Then Detach(strName)
-        If TranCount > 0 Then Throw New TSqlError(50000, 16, "Database '" & strName & "' was not open when the transaction began (not supported by the stand-in).")
-        If m_attached.Count >= 9 Then
-            For Each k In m_attached.Keys.ToList()
-                Run("DETACH DATABASE " & Quote(k)) : m_attached.Remove(k)
-            Next
-        End If
-        Run("ATTACH DATABASE @f AS " & Quote(strName), New Dictionary(Of String, Object) From {{"@f", Instance.DatabaseFile(strName)}})
-        m_attached(strName) = Instance.DatabaseFile(strName)
+        ' SQLite attaches only outside a transaction: an open one keeps what it did so far and goes on after
+        If TranCount > 0 Then Run("COMMIT")
+        Try
+            If strFile IsNot Nothing Then Detach(strName)
+            If m_attached.Count >= MaxAttached Then
+                For Each k In m_attached.Keys.ToList() : Detach(k) : Next
+            End If
+            Run("ATTACH DATABASE @f AS " & Quote(strName), New Dictionary(Of String, Object) From {{"@f", Instance.DatabaseFile(strName)}})
+            m_attached(strName) = Instance.DatabaseFile(strName)
+        Finally
+            If TranCount > 0 Then Run("BEGIN")
+        End Try
         Return strName
     End Function
 
-    ''' <summary>SQLite cannot attach inside a transaction: BEGIN TRAN opens the databases first.</summary>
+    ''' <summary>The databases SQLite attaches to one connection at most (its build's limit).</summary>
+    Private Const MaxAttached As Integer = 10
+
+    ''' <summary>SQLite cannot attach inside a transaction: BEGIN TRAN opens the databases first, the one in use first.</summary>
     Public Sub BeginTransaction()
-        Dim names = Instance.DatabaseNames().OrderBy(Function(n) If(n.Equals(Database, StringComparison.OrdinalIgnoreCase), 0, If(m_attached.ContainsKey(n), 1, 2))).Take(9).ToList()
+        Dim names = Instance.DatabaseNames().OrderBy(Function(n) If(n.Equals(Database, StringComparison.OrdinalIgnoreCase), 0, If(m_attached.ContainsKey(n), 1, 2))).Take(MaxAttached).ToList()
         For Each k In m_attached.Keys.ToList()
             If Not names.Contains(k, StringComparer.OrdinalIgnoreCase) Then Detach(k)
         Next
