@@ -46,6 +46,9 @@ Partial Public Class Session
     Private ReadOnly m_loginDatabase As String
     Private m_db As SqliteConnection
     Private ReadOnly m_attached As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+    ''' <summary>When each attached database was last used: the longest unused one makes room.</summary>
+    Private ReadOnly m_used As New Dictionary(Of String, Long)(StringComparer.OrdinalIgnoreCase)
+    Private m_tick As Long
     Public ReadOnly Cursors As New Dictionary(Of String, Cursor)(StringComparer.OrdinalIgnoreCase)
 
     Shared Sub New()
@@ -87,14 +90,13 @@ Partial Public Class Session
             Case "RESTORING" : Throw New TSqlError(927, 14, "Database '" & strName & "' cannot be opened. It is in the middle of a restore.")
         End Select
         ' a database dropped and made again under the same name has a new file
+        m_tick += 1 : m_used(strName) = m_tick
         If m_attached.TryGetValue(strName, strFile) AndAlso strFile = Instance.DatabaseFile(strName) Then Return strName
         ' SQLite attaches only outside a transaction: an open one keeps what it did so far and goes on after
         If TranCount > 0 Then Run("COMMIT")
         Try
             If strFile IsNot Nothing Then Detach(strName)
-            If m_attached.Count >= MaxAttached Then
-                For Each k In m_attached.Keys.ToList() : Detach(k) : Next
-            End If
+            If m_attached.Count >= MaxAttached Then Detach(m_attached.Keys.OrderBy(Function(k) m_used(k)).First())
             Run("ATTACH DATABASE @f AS " & Quote(strName), New Dictionary(Of String, Object) From {{"@f", Instance.DatabaseFile(strName)}})
             m_attached(strName) = Instance.DatabaseFile(strName)
         Finally
