@@ -400,12 +400,12 @@ Partial Public Class Session
         Dim t As New Translator(Me, f)
         Dim strTarget = t.Target(spec.Target)
         Dim cols = spec.Columns.Select(Function(c) c.MultiPartIdentifier.Identifiers.Last().Value).ToList()
-        If cols.Count = 0 Then
-            ' without a column list T-SQL fills every column but the IDENTITY one
-            Dim strSchema = strTarget.Substring(0, strTarget.IndexOf("."c))
-            Dim info = Query("PRAGMA " & strSchema & ".table_info(" & strTarget.Substring(strSchema.Length + 1) & ")").Rows
-            If info.Any(Function(r) AsText(r(2)) = "INTEGER" AndAlso CLng(r(5)) = 1) Then cols = info.Where(Function(r) AsText(r(2)) <> "INTEGER" OrElse CLng(r(5)) <> 1).Select(Function(r) AsText(r(1))).ToList()
-        End If
+        Dim strSchema = strTarget.Substring(0, strTarget.IndexOf("."c))
+        Dim info = Query("PRAGMA " & strSchema & ".table_info(" & strTarget.Substring(strSchema.Length + 1) & ")").Rows
+        ' an IDENTITY column is SQLite's INTEGER PRIMARY KEY; only such a table changes @@IDENTITY
+        Dim bolIdentity = info.Any(Function(r) AsText(r(2)) = "INTEGER" AndAlso CLng(r(5)) = 1)
+        ' without a column list T-SQL fills every column but the IDENTITY one
+        If cols.Count = 0 AndAlso bolIdentity Then cols = info.Where(Function(r) AsText(r(2)) <> "INTEGER" OrElse CLng(r(5)) <> 1).Select(Function(r) AsText(r(1))).ToList()
         Dim strCols = If(cols.Count = 0, "", " (" & String.Join(", ", cols.Select(Function(c) Quote(c))) & ")")
         Dim strSql = t.Statement(s) & "INSERT INTO " & strTarget & strCols & " "
         Select Case True
@@ -432,10 +432,11 @@ Partial Public Class Session
                     Next
                 Next
                 RowCount = n
+                If n > 0 AndAlso bolIdentity Then Identity = Scalar("SELECT last_insert_rowid()")
                 Out.Done(n, Not NoCount, f.InProc, False, &HC3)
                 Return
         End Select
-        If RunChange(strSql, t, f, &HC3) > 0 Then Identity = Scalar("SELECT last_insert_rowid()")
+        If RunChange(strSql, t, f, &HC3) > 0 AndAlso bolIdentity Then Identity = Scalar("SELECT last_insert_rowid()")
     End Sub
 
     ''' <summary>The target of UPDATE/DELETE ... FROM: its SQLite name and the alias it has in FROM.</summary>
