@@ -605,6 +605,87 @@ Public Class DrpRule
 	End Sub
 
 	''' <summary>
+	''' create or update the rule's sql agent job: for PULL on each destination server, one step per
+	''' source database restoring its backups; for PUSH on the source server, one step per source
+	''' database and destination server. Steps the rule no longer has are removed.
+	''' </summary>
+	Public Sub AttachJob()
+		Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DisasterRecoveryManager, True)
+
+		Dim objSourceServer As SQLServer = Me.Server.ServerCollection.Servers(Me.SourceServer)
+		Dim colSteps As Dictionary(Of String, String)
+		If Me.Type = DrpTypeEnum.PUSH Then
+			colSteps = New Dictionary(Of String, String)
+			For Each objDatabase As DrpRuleSourceDatabase In Me.SourceDatabases.Values
+				For Each objDestination As DrpRuleDestinationServer In Me.DestinationServers.Values
+					Dim objDestinationServer As SQLServer = Me.Server.ServerCollection.Servers(objDestination.Name)
+					If objDestinationServer.SqlAuthentication Then
+						colSteps.Add(Me.StepName(objDatabase.Name, objDestination.Name), Me.StepCommand(objDatabase.Name, objDestination.Name, False, objDestinationServer.UserNameEncrypted, objDestinationServer.UserPasswordEncrypted))
+					Else
+						colSteps.Add(Me.StepName(objDatabase.Name, objDestination.Name), Me.StepCommand(objDatabase.Name, objDestination.Name, True))
+					End If
+				Next
+			Next
+			AttachJob(objSourceServer, colSteps)
+		Else
+			For Each objDestination As DrpRuleDestinationServer In Me.DestinationServers.Values
+				colSteps = New Dictionary(Of String, String)
+				For Each objDatabase As DrpRuleSourceDatabase In Me.SourceDatabases.Values
+					colSteps.Add(Me.StepName(objDatabase.Name, objDestination.Name), Me.StepCommand(objDatabase.Name, objSourceServer.Databases.Item(objDatabase.Name).CompatibilityLevel, objDatabase.BackupFolderData, objDatabase.BackupFolderLog, objDatabase.BackupFolderDiff))
+				Next
+				AttachJob(Me.Server.ServerCollection.Servers(objDestination.Name), colSteps)
+			Next
+		End If
+	End Sub
+
+	''' <summary>
+	''' the job with the given steps (name, command), its description and its schedule on one server
+	''' </summary>
+	Private Sub AttachJob(ByVal objServer As SQLServer, ByVal colSteps As Dictionary(Of String, String))
+		objServer.VerifyActivation()
+
+		If Not objServer.Agent.IsJobExists(Me.JobName) Then
+			objServer.Agent.SqlJobs.AddJobSecure(Me.JobName, Me.Enabled, Me.JobDescription, Me.JobCategory, "", 1)
+		End If
+		Dim objJob As SqlJob = objServer.Agent.SqlJobs.Job(Me.JobName)
+
+		' each step goes on to the next one, so one database's failure leaves the others copied
+		For Each strStepName As String In colSteps.Keys
+			Dim objStep As SqlJobStep = objJob.Steps.Step(strStepName)
+			If objStep Is Nothing Then
+				objJob.Steps.AddStepSecure(strStepName, SqlJobStep.StepSubSystemEnum.TSQL, colSteps(strStepName), SqlJobStep.OnStepActionEnum.GoToNextStep, 0, SqlJobStep.OnStepActionEnum.GoToNextStep, 0, "master", "", 0, 0, 0)
+			Else
+				objStep.UpdateJobStepSecure(strStepName, SqlJobStep.StepSubSystemEnum.TSQL, "master", colSteps(strStepName), 0, SqlJobStep.OnStepActionEnum.GoToNextStep, 0, SqlJobStep.OnStepActionEnum.GoToNextStep, 0, 0)
+			End If
+		Next
+		For Each objStep As SqlJobStep In objJob.Steps
+			If Not Me.IsStepNameValid(objStep.Name) Then objStep.DeleteSecure()
+		Next
+		objJob.UpdateJobSecure(Me.JobName, Me.Enabled, Me.JobDescription, 1, Me.JobCategory)
+
+		For Each objSchedule As SqlJobSchedule In objJob.Schedules
+			objSchedule.DeleteSecure()
+		Next
+		objJob.Schedules.AddScheduleSecure(Me.ScheduleName, True, Me.FreqType, Me.FreqInterval, Me.FreqSubdayType, Me.FreqSubdayInterval, Me.FreqRelativeInterval, Me.FreqRecurrenceFactor, Me.ActiveStartDate, Me.ActiveEndDate, Me.ActiveStartTime, Me.ActiveEndTime)
+	End Sub
+
+	''' <summary>
+	''' remove the rule's job from the source and destination servers
+	''' </summary>
+	Public Sub DetachJob()
+		Me.Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.DisasterRecoveryManager, True)
+
+		Dim colServerNames As New List(Of String)(Me.DestinationServers.Keys)
+		colServerNames.Add(Me.SourceServer)
+		For Each strServerName As String In colServerNames
+			If Me.Server.ServerCollection.Servers.ContainsKey(strServerName) Then
+				Dim objServer As SQLServer = Me.Server.ServerCollection.Servers(strServerName)
+				If objServer.Agent.IsJobExists(Me.JobName) Then objServer.Agent.SqlJobs.Job(Me.JobName).DeleteSecure()
+			End If
+		Next
+	End Sub
+
+	''' <summary>
 	''' job name for drp rule
 	''' </summary>
 	Public ReadOnly Property JobName() As String

@@ -1,0 +1,112 @@
+Imports System.IO
+Imports BelvoNor.Engine.Base
+Imports BelvoNor.Engine.Pro
+Imports BelvoNor.Pro.Console
+
+''' <summary>
+''' Backup, restore and DRP rules on stand-in servers logged in the way the console does it. These
+''' jobs are activation-gated and no key is made: each test sees the check refuse, then sends what
+''' the program sends once the check lets it through.
+''' </summary>
+<Collection("StandIn")>
+Public Class BackupRestoreTests
+    Private Shared s_objLoggedIn As StandInFixture, s_colServers As SQLServerCollection
+    Private ReadOnly m_objStandIn As StandInFixture
+    Private ReadOnly m_objSource As SQLServer, m_objDestination As SQLServer
+
+    Public Sub New(ByVal objStandIn As StandInFixture)
+        SyncLock GetType(BackupRestoreTests)
+            If s_objLoggedIn IsNot objStandIn Then
+                Dim objAD As New ADirectory("", "", "")
+                s_colServers = New SQLServerCollection(objStandIn.ServerName(0), True, StandInFixture.Login, StandInFixture.Password, False, objAD)
+                Assert.True(New clsActionLogin(s_colServers.SqlManageServer).Login(Nothing))
+                For Each intInstance In {1, 2}
+                    s_colServers.Add(objStandIn.ServerName(intInstance), True, StandInFixture.Login, StandInFixture.Password, False, "", objAD)
+                    Assert.True(New clsActionLogin(s_colServers(objStandIn.ServerName(intInstance))).Login(Nothing))
+                Next
+                s_objLoggedIn = objStandIn
+            End If
+            m_objStandIn = objStandIn
+            m_objSource = s_colServers(objStandIn.ServerName(1))
+            m_objDestination = s_colServers(objStandIn.ServerName(2))
+        End SyncLock
+    End Sub
+
+    ''' <summary>A database on the source server with three rows in one table.</summary>
+    Private Function SourceDatabase(ByVal strName As String) As Database
+        m_objSource.Query.ExecuteNonQuery("CREATE DATABASE [" & strName & "]")
+        m_objSource.Query.ExecuteNonQuery("CREATE TABLE [" & strName & "]..orders (id int, item nvarchar(20))")
+        m_objSource.Query.ExecuteNonQuery("INSERT INTO [" & strName & "]..orders VALUES (1, N'one') INSERT INTO [" & strName & "]..orders VALUES (2, N'two') INSERT INTO [" & strName & "]..orders VALUES (3, N'three')")
+        Return CType(m_objSource.Databases.Item(strName), Database)
+    End Function
+
+    Private Shared Function Rows(ByVal objServer As SQLServer, ByVal strDatabase As String) As String
+        Return String.Join(";", objServer.Query.ExecuteDataSelect("SELECT id, item FROM [" & strDatabase & "]..orders ORDER BY id").Rows.Cast(Of DataRow).Select(Function(r) r(0) & "=" & r(1)))
+    End Function
+
+    ''' <summary>
+    ''' frmActionDbBackup's DoBackup and frmActionRestore's RestoreCommand refuse without a key; behind
+    ''' the check, the backup they send lands in the folder chosen and in the copy target, and the
+    ''' restore under a new name holds the same rows.
+    ''' </summary>
+    <Fact>
+    Public Sub BackupRestoredUnderANewNameHoldsTheSameRows()
+        Dim objDatabase As Database = SourceDatabase("br_sales")
+        Dim strFolder = Path.Combine(m_objStandIn.Folder, "br_backups"), strCopy = Path.Combine(m_objStandIn.Folder, "br_copies") & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(strCopy)
+
+        Assert.StartsWith("Activation error", Assert.ThrowsAny(Of Exception)(Sub() objDatabase.DoBackup(DatabaseBASE.BackupTypeEnum.D, strFolder, 0, "", "", strCopy, True, 0, 0, 0, 0, Nothing, "", 1, DatabaseBASE.BackupToEnum.VirtualDeviceDisk, "", False)).Message)
+        Assert.StartsWith("Activation error", Assert.ThrowsAny(Of Exception)(Function() m_objSource.RestoreCommand("", DatabaseBASE.RestoreTypeEnum.DATABASE, "x.bak", False, False, "", 1, "br_sales_copy", "", "", Date.MinValue, True)).Message)
+        Assert.False(Directory.Exists(strFolder))
+
+        ' What DoBackup sends after its check.
+        m_objSource.Query.ExecuteNonQuery(objDatabase.BackupCommand(DatabaseBASE.BackupTypeEnum.D, strFolder, 0, "", "", strCopy, True, 0, 0, 0, 0, "", 1, DatabaseBASE.BackupToEnum.VirtualDeviceDisk, "", False), 600, "", Nothing)
+        Dim strFile = Path.Combine(strFolder, "br_sales_D.bak")
+        Assert.True(File.Exists(strFile))
+        Assert.True(File.Exists(Path.Combine(strCopy, "br_sales_D.bak")))
+
+        ' What RestoreCommand builds after its check, as frmActionRestore runs it for a new database.
+        m_objSource.Query.ExecuteNonQuery("EXEC sqlmanage..EP_VDI_RESTORE @DATABASE_NAME = N'', @BACKUP_TYPE = N'D', @FILENAME = N'" & strFile & "', @KEEPOPEN = 0, @COMPRESSED = 0, @ENCRYPTION_KEY = NULL, @FILE = 1, " &
+                                          "@NEW_DATABASE_NAME = N'br_sales_copy', @NEW_DATABASE_DATA_LOC = NULL, @NEW_DATABASE_LOG_LOC = NULL, @STOPAT = NULL, @SHOW_PROGRESS = 1", 600, "", Nothing)
+
+        Assert.Equal("1=one;2=two;3=three", Rows(m_objSource, "br_sales_copy"))
+        Assert.Equal(DatabasePropertiesBASE.StatusEnum.ONLINE, CType(m_objSource.Databases.Item("br_sales_copy"), Database).Properties.Status)
+    End Sub
+
+    ''' <summary>
+    ''' A PULL rule made as the DRP wizard's values are saved: DrpRule.AttachJob refuses on an
+    ''' unactivated destination; behind the check, the job it makes there restores the source's
+    ''' backup under the rule's suffix.
+    ''' </summary>
+    <Fact>
+    Public Sub DrpPullJobCopiesTheBackupToTheDestinationServer()
+        Dim objDatabase As Database = SourceDatabase("br_drp")
+        Dim strFolder = Path.Combine(m_objStandIn.Folder, "br_drp_backups")
+        m_objSource.Query.ExecuteNonQuery(objDatabase.BackupCommand(DatabaseBASE.BackupTypeEnum.D, strFolder, 0, "", "", "", False, 0, 0, 0, 0, "", 1, DatabaseBASE.BackupToEnum.VirtualDeviceDisk, "", True), 600, "", Nothing)
+
+        Dim colRules As DrpRuleCollection = s_colServers.SqlManageServer.SQLManage.DrpRules
+        colRules.AddNew("br nightly", True, m_objSource.Name, "_dr", DrpRule.DrpTypeEnum.PULL, DrpRule.DrpBackupTypeEnum.DATA, DrpRule.DrpPushBackupTypeEnum.ExistingOnly, "", 1, False, 4, 1, 1, 0, 0, 0, 20260101, 99991231, 10000, 235959)
+        Dim objRule As DrpRule = s_colServers.SqlManageServer.SQLManage.DrpRules.ByName("br nightly")
+        objRule.SourceDatabases.AddNew("br_drp", strFolder, strFolder, strFolder)
+        objRule.DestinationServers.AddNew(m_objDestination.Name)
+
+        Assert.StartsWith("Activation error", Assert.ThrowsAny(Of Exception)(Sub() objRule.AttachJob()).Message)
+        Assert.False(m_objDestination.Agent.IsJobExists(objRule.JobName))
+
+        ' The job AttachJob makes on the destination once the check lets it through, started as
+        ' StartJobSecure starts it.
+        m_objDestination.Agent.SqlJobs.AddJobSecure(objRule.JobName, True, objRule.JobDescription, objRule.JobCategory, "", 1)
+        m_objDestination.Agent.SqlJobs.Job(objRule.JobName).Steps.AddStepSecure(objRule.StepName("br_drp", m_objDestination.Name), SqlJobStep.StepSubSystemEnum.TSQL,
+            objRule.StepCommand("br_drp", objDatabase.CompatibilityLevel, strFolder, strFolder, strFolder), SqlJobStep.OnStepActionEnum.GoToNextStep, 0, SqlJobStep.OnStepActionEnum.GoToNextStep, 0, "master", "", 0, 0, 0)
+        m_objDestination.Query.ExecuteNonQuery("EXEC msdb..sp_start_job @job_name = N'" & objRule.JobName & "'", 60, "", Nothing)
+        Dim started = Now
+        Do
+            Threading.Thread.Sleep(200)
+        Loop Until m_objDestination.Agent.SqlJobs.Job(objRule.JobName).LastRunOutcome <> SqlJob.SqlJobLastRunOutcomeEnum.Unknown OrElse (Now - started).TotalSeconds > 30
+
+        Assert.Equal(SqlJob.SqlJobLastRunOutcomeEnum.Succeeded, m_objDestination.Agent.SqlJobs.Job(objRule.JobName).LastRunOutcome)
+        Assert.Equal("1=one;2=two;3=three", Rows(m_objDestination, "br_drp_dr"))
+        Assert.Equal("BelvoNor DRP job for copy database br_drp from server " & m_objSource.Name & " to server " & m_objDestination.Name, objRule.JobDescription)
+    End Sub
+
+End Class
