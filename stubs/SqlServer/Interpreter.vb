@@ -94,7 +94,8 @@ Partial Public Class Session
 
     Private Shared Function FromSqlite(ByVal ex As SqliteException) As TSqlError
         Dim strMsg = ex.Message.Split(New Char() {ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).Last()
-        If strMsg.StartsWith("no such table: ") Then Return New TSqlError(208, 16, "Invalid object name '" & strMsg.Substring(15) & "'.")
+        ' a table as T-SQL names it: #t, db..t
+        If strMsg.StartsWith("no such table: ") Then Return New TSqlError(208, 16, "Invalid object name '" & strMsg.Substring(15).Replace("temp.", "").Replace(".", "..") & "'.")
         If strMsg.StartsWith("no such column: ") Then Return New TSqlError(207, 16, "Invalid column name '" & strMsg.Substring(16) & "'.")
         If strMsg.StartsWith("UNIQUE constraint failed") Then Return New TSqlError(2627, 14, "Violation of UNIQUE KEY constraint. Cannot insert duplicate key (" & strMsg & ").")
         If strMsg.StartsWith("NOT NULL constraint failed: ") Then Return New TSqlError(515, 16, "Cannot insert the value NULL into column '" & strMsg.Substring(28) & "'; column does not allow nulls.")
