@@ -629,6 +629,8 @@ Partial Public Class Session
             Try
                 TempScopes.Add(New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase))
                 RunText(strText, New Frame With {.Text = strText, .InProc = True, .ProcName = f.ProcName})
+            Catch ex As ReturnSignal
+                ' RETURN ends the dynamic batch only
             Finally
                 EndTempScope()
                 Database = strDb
@@ -722,8 +724,11 @@ Partial Public Class Session
         Next
         Dim strDb = Database
         TempScopes.Add(New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase))
+        Dim intStatus As Integer
         Try
             RunText(strText, f)
+        Catch ex As ReturnSignal
+            intStatus = ex.Value
         Finally
             EndTempScope()
             Database = strDb
@@ -731,7 +736,7 @@ Partial Public Class Session
         For Each a In args.Skip(2).Where(Function(x) x.IsOutput)
             a.Value = f.Vars(a.Name).Value
         Next
-        Return 0
+        Return intStatus
     End Function
 #End Region
 

@@ -72,7 +72,7 @@ Partial Public Class Session
     Public Sub Reset()
         m_db.Dispose()
         Open()
-        Cursors.Clear()
+        Cursors.Clear() : TempScopes.Clear()
         Database = m_loginDatabase : TranCount = 0 : NoCount = False
     End Sub
 
