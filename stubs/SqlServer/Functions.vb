@@ -103,6 +103,8 @@ Public Class Functions
     Private Shared Function Add(ByVal x As Object, ByVal y As Object) As Object
         If IsDBNull(x) OrElse IsDBNull(y) Then Return DBNull.Value
         If TypeOf x Is String AndAlso TypeOf y Is String Then Return CStr(x) & CStr(y)
+        ' a datetime plus a number of days
+        If TypeOf x Is String AndAlso Not IsNumeric(x) AndAlso IsDate(x) AndAlso Not TypeOf y Is String Then Return Session.AsDate(x).AddDays(CDbl(y))
         If TypeOf x Is String Then x = If(IsNumeric(x), CObj(Val(x)), x)
         If TypeOf y Is String Then y = If(IsNumeric(y), CObj(Val(y)), y)
         If TypeOf x Is String OrElse TypeOf y Is String Then Throw New TSqlError(245, 16, "Conversion failed when converting the varchar value to data type int.")
