@@ -454,9 +454,9 @@ Partial Public Class usrTreeServer
             ' A status change runs WITH ROLLBACK IMMEDIATE; recovery ends the restore sequence.
             Dim strWarning As String = "Open transactions in them will be rolled back."
             If sender Is ctxDatabaseCloseUnfinishedRestore Then strWarning = "No further backups can be restored onto them afterwards."
-            If MsgBox(strAction & ": the selected databases, now? " & strWarning, MsgBoxStyle.Question Or MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Return
+            If MsgBox(strAction & " (selected databases): " & strWarning & " Continue?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Return
 
-            Dim objActions As New DynamicActionMethodCollection(strAction, strAction & ": the selected databases", Nothing)
+            Dim objActions As New DynamicActionMethodCollection(strAction, strAction & " (selected databases)", Nothing)
             For Each objSelection As TreeSelection In SelectedItems
                 Dim objDatabase As Database = Servers(objSelection.ServerName).Databases(objSelection.DatabaseName)
                 Dim strTitle As String = strAction & ": database '" & objSelection.DatabaseName & "' ('" & objSelection.ServerName & "')"
