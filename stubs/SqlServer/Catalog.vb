@@ -52,6 +52,13 @@ Public Module Catalog
         If {"sysprocesses", "syslogins", "syslockinfo"}.Contains(strName.ToLowerInvariant()) Then strDb = "master"
         Dim strDbName = s.Attach(strDb), q = Session.Quote(strDbName)
         Dim strTable = "temp." & Session.Quote("sys:" & strDbName & ":" & strName.ToLowerInvariant())
+        ' the tables that follow only the schema and the procedures are built again only when those change
+        Dim strKey As String = Nothing
+        If {"sysobjects", "syscolumns", "tables", "sysusers", "sysfilegroups", "fn_helpcollations"}.Contains(strName.ToLowerInvariant()) Then
+            strKey = Session.AsText(s.Scalar("PRAGMA " & q & ".schema_version")) & ":" & Session.AsText(s.Scalar("SELECT COUNT(*) || ':' || IFNULL(MAX(rowid), 0) FROM " & q & ".__procs"))
+            Dim strHave As String = Nothing
+            If s.Snapshots.TryGetValue(strTable, strHave) AndAlso strHave = strKey Then Return strTable
+        End If
         Dim rows As New List(Of Object())
         Dim tables = s.Query("SELECT name, type FROM " & q & ".sqlite_master WHERE type IN ('table', 'view') AND name NOT LIKE 'sqlite_%' AND name NOT LIKE '\_\_%' ESCAPE '\' ORDER BY name").Rows
         Dim strFile = s.Instance.DatabaseFile(strDbName)
@@ -133,11 +140,8 @@ Public Module Catalog
         End Select
         s.Run("DROP TABLE IF EXISTS " & strTable)
         s.Run("CREATE TABLE " & strTable & " (" & s_columns(strName) & ")")
-        For Each r In rows
-            Dim p As New Dictionary(Of String, Object)
-            For i = 0 To r.Length - 1 : p("@v" & i) = If(r(i), DBNull.Value) : Next
-            s.Run("INSERT INTO " & strTable & " VALUES (" & String.Join(", ", p.Keys) & ")", p)
-        Next
+        s.InsertRows(strTable, rows)
+        If strKey IsNot Nothing Then s.Snapshots(strTable) = strKey
         Return strTable
     End Function
 End Module

@@ -226,6 +226,7 @@ Partial Public Class Session
                 If TranCount = 0 Then Throw New TSqlError(3903, 16, "The ROLLBACK TRANSACTION request has no corresponding BEGIN TRANSACTION.")
                 TranCount = 0
                 Run("ROLLBACK")
+                Snapshots.Clear()
             Case TypeOf s Is ProcedureStatementBody : StoreProcedure(CType(s, ProcedureStatementBody), f)
             Case TypeOf s Is DropProcedureStatement
                 For Each n In CType(s, DropProcedureStatement).Objects

@@ -50,6 +50,8 @@ Partial Public Class Session
     Private ReadOnly m_used As New Dictionary(Of String, Long)(StringComparer.OrdinalIgnoreCase)
     Private m_tick As Long
     Public ReadOnly Cursors As New Dictionary(Of String, Cursor)(StringComparer.OrdinalIgnoreCase)
+    ''' <summary>The catalogue snapshots this connection holds, with the state they were made from.</summary>
+    Public ReadOnly Snapshots As New Dictionary(Of String, String)
 
     Shared Sub New()
         SqliteFunction.RegisterFunction(GetType(Functions))
@@ -65,7 +67,8 @@ Partial Public Class Session
     Private Sub Open()
         m_db = New SqliteConnection("Data Source=:memory:;Default Timeout=30")
         m_db.Open()
-        m_attached.Clear()
+        Run("PRAGMA temp_store = MEMORY")
+        m_attached.Clear() : Snapshots.Clear()
     End Sub
 
     ''' <summary>RESETCONNECTION from a pooled connection: a fresh session on the same login.</summary>
@@ -199,6 +202,21 @@ Partial Public Class Session
         Next
         Return rs
     End Function
+
+    ''' <summary>Rows into a table through one command.</summary>
+    Public Sub InsertRows(ByVal strTable As String, ByVal rows As IEnumerable(Of Object()))
+        Current = Me
+        Using cmd = m_db.CreateCommand()
+            For Each r In rows
+                If cmd.Parameters.Count = 0 Then
+                    For i = 0 To r.Length - 1 : cmd.Parameters.Add(New SqliteParameter("@v" & i)) : Next
+                    cmd.CommandText = "INSERT INTO " & strTable & " VALUES (" & String.Join(", ", Enumerable.Range(0, r.Length).Select(Function(i) "@v" & i)) & ")"
+                End If
+                For i = 0 To r.Length - 1 : cmd.Parameters(i).Value = ToSqlite(If(r(i), DBNull.Value)) : Next
+                cmd.ExecuteNonQuery()
+            Next
+        End Using
+    End Sub
 
     Public Function Scalar(ByVal strSql As String, Optional ByVal params As Dictionary(Of String, Object) = Nothing) As Object
         Dim rs = Query(strSql, params)
