@@ -96,7 +96,16 @@ Public Module Backup
             {"@size", data.Length}, {"@user", s.Login}, {"@server", s.Instance.Name}, {"@rec", s.Instance.DatabaseProperty(strDb, "Recovery")}, {"@name", If(opts.ContainsKey(BackupOptionKind.Name), opts(BackupOptionKind.Name), DBNull.Value)},
             {"@desc", If(opts.ContainsKey(BackupOptionKind.Description), opts(BackupOptionKind.Description), DBNull.Value)}, {"@exp", If(header("ExpirationDate").ToString() = "", CObj(DBNull.Value), header("ExpirationDate"))},
             {"@lsn", CDbl(Now.Ticks)}, {"@file", s.Instance.DatabaseFile(strDb)}}
-        Dim media = If(intPosition > 1, s.Scalar("SELECT MAX(media_set_id) FROM msdb.backupmediafamily WHERE physical_device_name = @dev", p), DBNull.Value)
+        RecordSet(s, p)
+        Dim intPages = (data.Length + 8191) \ 8192, secs = Math.Max(0.001, (Now - started).TotalSeconds)
+        s.Out.Message(4035, 0, "Processed " & intPages & " pages for database '" & strDb & "', file '" & strDb & "' on file " & intPosition & ".", f.ProcName, 1)
+        s.Out.Message(3014, 0, If(strType = "L", "BACKUP LOG", "BACKUP DATABASE") & " successfully processed " & intPages & " pages in " & secs.ToString("0.000", Globalization.CultureInfo.InvariantCulture) & " seconds (" &
+                      (data.Length / 1048576.0 / secs).ToString("0.000", Globalization.CultureInfo.InvariantCulture) & " MB/sec).", f.ProcName, 1)
+    End Sub
+
+    ''' <summary>A backup set's msdb rows (media set, family, set, file); returns its backup_set_id.</summary>
+    Private Function RecordSet(ByVal s As Session, ByVal p As Dictionary(Of String, Object)) As Object
+        Dim media = If(CLng(p("@pos")) > 1, s.Scalar("SELECT MAX(media_set_id) FROM msdb.backupmediafamily WHERE physical_device_name = @dev", p), DBNull.Value)
         If IsDBNull(media) Then
             s.Run("INSERT INTO msdb.backupmediaset (media_uuid, media_family_count, software_name) VALUES (@uuid, 1, 'Microsoft SQL Server')", p)
             media = s.Scalar("SELECT last_insert_rowid()")
@@ -109,11 +118,8 @@ Public Module Backup
               "VALUES (@uuid, @media, 1, 1, @pos, @exp, @name, @desc, @user, @start, @finish, @type, (SELECT crdate FROM master.sysdatabases WHERE name = @db), @size, @db, @server, @server, @rec, @lsn, @lsn, @lsn, @lsn, 0)", p)
         p("@set") = s.Scalar("SELECT last_insert_rowid()")
         s.Run("INSERT INTO msdb.backupfile VALUES (@set, 1, 'D', @db, @file, @size, @size, 'PRIMARY')", p)
-        Dim intPages = (data.Length + 8191) \ 8192, secs = Math.Max(0.001, (Now - started).TotalSeconds)
-        s.Out.Message(4035, 0, "Processed " & intPages & " pages for database '" & strDb & "', file '" & strDb & "' on file " & intPosition & ".", f.ProcName, 1)
-        s.Out.Message(3014, 0, If(strType = "L", "BACKUP LOG", "BACKUP DATABASE") & " successfully processed " & intPages & " pages in " & secs.ToString("0.000", Globalization.CultureInfo.InvariantCulture) & " seconds (" &
-                      (data.Length / 1048576.0 / secs).ToString("0.000", Globalization.CultureInfo.InvariantCulture) & " MB/sec).", f.ProcName, 1)
-    End Sub
+        Return p("@set")
+    End Function
 
     Private Sub Restore(ByVal s As Session, ByVal st As TSqlStatement, ByVal f As Frame)
         Dim r = CType(st, RestoreStatement)
@@ -211,11 +217,21 @@ Public Module Backup
         s.Instance.RestoreDatabase(strName, data)
         s.Instance.SetDatabaseProperty(strName, "Status", If(bolRecovery, "ONLINE", "RESTORING"))
         Progress(s, intStats, 50, 100, f)
-        s.Attach("msdb")
-        Dim p As New Dictionary(Of String, Object) From {{"@db", strName}, {"@user", s.Login}, {"@uuid", bset.Header("BackupSetGUID")}, {"@type", If(r.Kind = RestoreStatementKind.TransactionLog, "L", "D")},
+        s.Attach("msdb") : s.Attach("master")
+        Dim h = bset.Header, strSetType = If(h("BackupType") = "2", "L", If(h("BackupType") = "5", "I", "D"))
+        Dim p As New Dictionary(Of String, Object) From {{"@db", strName}, {"@user", s.Login}, {"@uuid", h("BackupSetGUID")}, {"@type", strSetType},
             {"@replace", If(bolReplace, 1, 0)}, {"@recovery", If(bolRecovery, 1, 0)}, {"@file", s.Instance.DatabaseFile(strName)}}
+        p("@set") = s.Scalar("SELECT MAX(backup_set_id) FROM msdb.backupset WHERE backup_set_uuid = @uuid", p)
+        If IsDBNull(p("@set")) Then
+            ' a set this server has no history of (made elsewhere): the restore records it, as SQL Server does
+            Dim Text = Function(strKey As String) If(h.ContainsKey(strKey) AndAlso h(strKey) <> "", CObj(h(strKey)), DBNull.Value)
+            p("@set") = RecordSet(s, New Dictionary(Of String, Object) From {{"@dev", strFile}, {"@uuid", h("BackupSetGUID")}, {"@pos", CLng(h("Position"))}, {"@db", h("DatabaseName")},
+                {"@type", strSetType}, {"@start", h("BackupStartDate")}, {"@finish", h("BackupFinishDate")}, {"@size", CLng(h("BackupSize"))}, {"@user", h("UserName")}, {"@server", h("ServerName")},
+                {"@rec", Text("RecoveryModel")}, {"@name", Text("BackupName")}, {"@desc", Text("BackupDescription")}, {"@exp", Text("ExpirationDate")},
+                {"@lsn", CDbl(Session.AsDate(h("BackupFinishDate")).Ticks)}, {"@file", h("DatabaseName") & ".sqlite"}})
+        End If
         s.Run("INSERT INTO msdb.restorehistory (restore_date, destination_database_name, user_name, backup_set_id, restore_type, replace, recovery, restart, device_count) " &
-              "VALUES (tsql('GETDATE'), @db, @user, (SELECT MAX(backup_set_id) FROM msdb.backupset WHERE backup_set_uuid = @uuid), @type, @replace, @recovery, 0, 1)", p)
+              "VALUES (tsql('GETDATE'), @db, @user, @set, @type, @replace, @recovery, 0, 1)", p)
         p("@id") = s.Scalar("SELECT last_insert_rowid()")
         s.Run("INSERT INTO msdb.restorefile VALUES (@id, 1, NULL, @file)", p)
         s.Run("INSERT INTO msdb.restorefilegroup VALUES (@id, 'PRIMARY')", p)
