@@ -65,9 +65,12 @@ Partial Public Class Session
         End Try
     End Sub
 
+    ''' <summary>Each batch between GO separators has its own variables.</summary>
     Private Sub RunText(ByVal strText As String, ByVal f As Frame)
+        Dim bolFirst = True
         For Each b In Parse(strText).Batches
-            RunList(b.Statements, f)
+            RunList(b.Statements, If(bolFirst, f, New Frame With {.Text = f.Text, .InProc = f.InProc, .ProcName = f.ProcName}))
+            bolFirst = False
         Next
     End Sub
 
