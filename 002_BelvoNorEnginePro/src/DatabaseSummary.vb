@@ -8,6 +8,7 @@ Public Class DatabaseSummary
 
 	Public Sub New(ByRef objServer As SQLServerBASE, ByRef objDatabase As DatabaseBASE)
 		MyBase.New(objServer, objDatabase)
+		GetInfo()
 	End Sub
 
 	'overriden SQL Server object to cast to correct type

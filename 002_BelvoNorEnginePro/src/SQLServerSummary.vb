@@ -11,6 +11,7 @@ Public Class SQLServerSummary : Inherits SQLServerSummaryBASE
 
     Public Sub New(ByRef objServer As SQLServerBASE)
         MyBase.New(objServer)
+        GetInfo()
     End Sub
 
     Protected Overloads ReadOnly Property Server() As SQLServer

@@ -23,7 +23,7 @@ Partial Class frmMgmCenterConnections
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmMgmCenterConnections))
-        Me.lstConnections = New System.Windows.Forms.ListView()
+        Me.lstConnections = New ListView()
         Me.clmStatus = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.clmSpid = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.clmHostName = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
@@ -210,7 +210,7 @@ Partial Class frmMgmCenterConnections
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents lstConnections As System.Windows.Forms.ListView
+    Friend WithEvents lstConnections As ListView
     Friend WithEvents clmStatus As System.Windows.Forms.ColumnHeader
     Friend WithEvents clmSpid As System.Windows.Forms.ColumnHeader
     Friend WithEvents clmHostName As System.Windows.Forms.ColumnHeader

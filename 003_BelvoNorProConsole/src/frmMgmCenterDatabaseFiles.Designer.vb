@@ -21,7 +21,7 @@ Partial Class frmMgmCenterDatabaseFiles
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmMgmCenterDatabaseFiles))
-        Me.lstFiles = New System.Windows.Forms.ListView
+        Me.lstFiles = New ListView
         Me.clmStatus = New System.Windows.Forms.ColumnHeader
         Me.clmType = New System.Windows.Forms.ColumnHeader
         Me.clmLogicalName = New System.Windows.Forms.ColumnHeader
@@ -230,7 +230,7 @@ Partial Class frmMgmCenterDatabaseFiles
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents lstFiles As System.Windows.Forms.ListView
+    Friend WithEvents lstFiles As ListView
     Friend WithEvents clmStatus As System.Windows.Forms.ColumnHeader
     Friend WithEvents clmType As System.Windows.Forms.ColumnHeader
     Friend WithEvents clmLogicalName As System.Windows.Forms.ColumnHeader

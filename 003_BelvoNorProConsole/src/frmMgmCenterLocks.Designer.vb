@@ -21,7 +21,7 @@ Partial Class frmMgmCenterLocks
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmMgmCenterLocks))
-        Me.lstLocks = New System.Windows.Forms.ListView()
+        Me.lstLocks = New ListView()
         Me.clmStatus = New System.Windows.Forms.ColumnHeader()
         Me.clmDatabaseName = New System.Windows.Forms.ColumnHeader()
         Me.clmObjectName = New System.Windows.Forms.ColumnHeader()
@@ -458,7 +458,7 @@ Partial Class frmMgmCenterLocks
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents lstLocks As System.Windows.Forms.ListView
+    Friend WithEvents lstLocks As ListView
     Friend WithEvents clmStatus As System.Windows.Forms.ColumnHeader
     Friend WithEvents clmDatabaseName As System.Windows.Forms.ColumnHeader
     Friend WithEvents clmObjectName As System.Windows.Forms.ColumnHeader
