@@ -96,6 +96,7 @@ Public Class Scripts002Tests
         objServer.Query.ExecuteNonQuery("BACKUP DATABASE [Scripts002Alerts] TO DISK = N'" & Path.Combine(m_objStandIn.Folder, "Scripts002Alerts.bak") & "'")
         objServer.ImmediateNotificationCheck()
         Assert.Equal(0, objDatabase.ActiveAlerts.Count)
+        objServer.Query.ExecuteNonQuery("DROP DATABASE [Scripts002Alerts]")
     End Sub
 
     <Fact>
@@ -127,6 +128,7 @@ Public Class Scripts002Tests
         Dim colHeaders As New BackupFileHeaderCollection(objServer, strFile, True, "", 1)
         Assert.Equal("Scripts002Sales", colHeaders(0).DatabaseName)
         Assert.False(File.Exists(strFile & ".tmp"))
+        objServer.Query.ExecuteNonQuery("DROP DATABASE [Scripts002Sales]")
     End Sub
 
     <Fact>
@@ -152,6 +154,7 @@ Public Class Scripts002Tests
         Assert.ThrowsAny(Of Exception)(Sub() objServer.VerifyBackupFile(strFile, True))
         ' Each verification worked on a copy that is gone again.
         Assert.Equal({strFile}, Directory.GetFiles(strFolder))
+        objServer.Query.ExecuteNonQuery("DROP DATABASE [Scripts002Secret]")
     End Sub
 
     <Fact>
@@ -177,6 +180,7 @@ Public Class Scripts002Tests
         Assert.Equal(Path.Combine(strFolder, "Scripts002Chain_L.bak"), colChain(3).File.Name)
         ' The first log: the full backup and that log only.
         Assert.Equal({"DATA", "LOG"}, objDatabase.RestoreFileList(CInt(dtaSets.Rows(1)(0))).Cast(Of BackupHistory).Select(Function(h) h.Type).ToArray())
+        objServer.Query.ExecuteNonQuery("DROP DATABASE [Scripts002Chain]")
     End Sub
 
 End Class
