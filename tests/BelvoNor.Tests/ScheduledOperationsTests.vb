@@ -55,29 +55,48 @@ Public Class ScheduledOperationsTests
     End Sub
 
     <Fact>
-    Public Sub JobMadeInThePageRunsItsStepAndShowsItsOutcomeAndHistory()
+    Public Sub JobMadeInThePageRunsOnItsScheduleAndShowsItsOutcomeAndHistory()
         m_objServer.Query.ExecuteNonQuery("IF OBJECT_ID(N'so_db..so_ran') IS NULL CREATE TABLE so_db..so_ran (v int)")
         MakeJob("so_made", "INSERT so_ran VALUES (7) PRINT N'row written'")
-        Listed("so_made").Schedules.AddSchedule("nightly", True, 4, 1, 1, 0, 0, 0, 20260101, 99991231, 10000, 235959)
+        ' ezmsJobSchedule: daily, once a day, at a time a few seconds ahead.
+        Dim due = Now.AddSeconds(5)
+        Listed("so_made").Schedules.AddSchedule("soon", True, 4, 1, 1, 0, 0, 0, CInt(TranslateDateToInteger(due)), 99991231, CInt(TranslateTimeToInteger(due)), 235959)
 
         Dim objJob = Listed("so_made")
         Assert.Equal("so_db", objJob.StepDatabasesName)
         Assert.True(objJob.HasSchedule)
         Assert.Equal(SqlJob.SqlJobLastRunOutcomeEnum.Unknown, objJob.LastRunOutcome)
-        Assert.Contains("Activation error", Assert.ThrowsAny(Of Exception)(Sub() objJob.StartJob(Nothing)).Message)
-        Assert.Contains("Activation error", Assert.ThrowsAny(Of Exception)(Sub() objJob.StopJob(Nothing)).Message)
-
-        objJob = RunBehindActivation("so_made")
+        Dim started = Now
+        Do
+            Threading.Thread.Sleep(300)
+            objJob = Listed("so_made")
+        Loop Until objJob.History.Cast(Of SqlJobHistory).Any(Function(h) h.StepId = 0) OrElse (Now - started).TotalSeconds > 20
 
         Assert.Equal(7, m_objServer.Query.ExecuteScalar("SELECT SUM(v) FROM so_db..so_ran"))
         Assert.Equal(SqlJob.SqlJobLastRunOutcomeEnum.Succeeded, objJob.LastRunOutcome)
         Assert.False(objJob.CurrentlyRunning)
-        Assert.Contains("The job succeeded", objJob.LastJobOutcome)
+        Assert.Contains("invoked by Schedule", objJob.LastJobOutcome)
         Assert.Contains("row written", objJob.LastJobOutcome)
+        Assert.NotEqual("", objJob.LastRun)
+        Assert.True(objJob.NextRunDate > CInt(TranslateDateToInteger(due)))
         Dim history = objJob.History.Cast(Of SqlJobHistory).OrderBy(Function(h) h.StepId).ToList()
         Assert.Equal({0, 1}, history.Select(Function(h) h.StepId).ToArray())
         Assert.All(history, Sub(h) Assert.Equal(SqlJob.SqlJobLastRunOutcomeEnum.Succeeded, h.RunStatus))
         Assert.NotEqual("", history(1).HistoryRunDate)
+    End Sub
+
+    <Fact>
+    Public Sub StartAndStopAreRefusedWithoutAKeyAndTheStartBehindTheCheckRunsTheJob()
+        MakeJob("so_started", "PRINT N'started by hand'")
+        Dim objJob = Listed("so_started")
+
+        Assert.Contains("Activation error", Assert.ThrowsAny(Of Exception)(Sub() objJob.StartJob(Nothing)).Message)
+        Assert.Contains("Activation error", Assert.ThrowsAny(Of Exception)(Sub() objJob.StopJob(Nothing)).Message)
+        Assert.Equal(SqlJob.SqlJobLastRunOutcomeEnum.Unknown, Listed("so_started").LastRunOutcome)
+
+        objJob = RunBehindActivation("so_started")
+        Assert.Equal(SqlJob.SqlJobLastRunOutcomeEnum.Succeeded, objJob.LastRunOutcome)
+        Assert.Contains("invoked by User", objJob.LastJobOutcome)
     End Sub
 
     <Fact>
