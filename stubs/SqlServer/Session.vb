@@ -95,18 +95,28 @@ Partial Public Class Session
         ' a database dropped and made again under the same name has a new file
         m_tick += 1 : m_used(strName) = m_tick
         If m_attached.TryGetValue(strName, strFile) AndAlso strFile = Instance.DatabaseFile(strName) Then Return strName
-        ' SQLite attaches only outside a transaction: an open one keeps what it did so far and goes on after
-        If TranCount > 0 Then Run("COMMIT")
+        If strFile IsNot Nothing Then Detach(strName)
+        If m_attached.Count >= MaxAttached Then Detach(m_attached.Keys.OrderBy(Function(k) m_used(k)).First())
+        OutsideTransaction(Sub() Run("ATTACH DATABASE @f AS " & Quote(strName), New Dictionary(Of String, Object) From {{"@f", Instance.DatabaseFile(strName)}}))
+        m_attached(strName) = Instance.DatabaseFile(strName)
+        Return strName
+    End Function
+
+    ''' <summary>SQLite attaches and detaches only outside a transaction: an open one keeps what it did so far and goes on after.</summary>
+    Private Sub OutsideTransaction(ByVal a As Action)
+        If TranCount > 0 Then
+            Try
+                Run("COMMIT")
+            Catch ex As SqliteException
+                ' no SQLite transaction was open
+            End Try
+        End If
         Try
-            If strFile IsNot Nothing Then Detach(strName)
-            If m_attached.Count >= MaxAttached Then Detach(m_attached.Keys.OrderBy(Function(k) m_used(k)).First())
-            Run("ATTACH DATABASE @f AS " & Quote(strName), New Dictionary(Of String, Object) From {{"@f", Instance.DatabaseFile(strName)}})
-            m_attached(strName) = Instance.DatabaseFile(strName)
+            a()
         Finally
             If TranCount > 0 Then Run("BEGIN")
         End Try
-        Return strName
-    End Function
+    End Sub
 
     ''' <summary>The databases SQLite attaches to one connection at most (its build's limit).</summary>
     Private Const MaxAttached As Integer = 10
@@ -124,7 +134,9 @@ Partial Public Class Session
     End Sub
 
     Public Sub Detach(ByVal strDb As String)
-        If m_attached.Remove(strDb) Then Run("DETACH DATABASE " & Quote(strDb))
+        If Not m_attached.ContainsKey(strDb) Then Return
+        OutsideTransaction(Sub() Run("DETACH DATABASE " & Quote(strDb)))
+        m_attached.Remove(strDb)
     End Sub
 
     Public Shared Function Quote(ByVal strName As String) As String
