@@ -30,7 +30,7 @@ Public Module Catalog
     Public Function ObjectIdOf(ByVal s As Session, ByVal strName As String) As Object
         Dim parts = strName.Split("."c).Select(Function(x) x.Trim("["c, "]"c)).ToArray()
         Dim strBase = parts.Last()
-        Dim p As New Dictionary(Of String, Object) From {{"@n", strBase}}
+        Dim p As New Dictionary(Of String, Object) From {{"@n", If(strBase.StartsWith("#"), s.TempTable(strBase), strBase)}}
         If strBase.StartsWith("#") Then
             Return If(CLng(s.Scalar("SELECT COUNT(*) FROM temp.sqlite_master WHERE name = @n", p)) > 0, CObj(ObjectId(strBase)), DBNull.Value)
         End If

@@ -262,6 +262,8 @@ Public Class Translator
                 If f.CallTarget IsNot Nothing Then Throw NotSupported(e)
                 Dim strName = f.FunctionName.Value.ToUpperInvariant()
                 If strName = "COUNT" AndAlso f.UniqueRowFilter = UniqueRowFilter.Distinct Then Return "COUNT(DISTINCT " & Expr(f.Parameters(0)) & ")"
+                ' OBJECT_ID of a name written out is looked up now, before the statement runs
+                If strName = "OBJECT_ID" AndAlso f.Parameters.Count > 0 AndAlso TypeOf f.Parameters(0) Is StringLiteral Then Return Param(Catalog.ObjectIdOf(m_session, CType(f.Parameters(0), StringLiteral).Value))
                 Select Case strName
                     Case "ISNULL" : Return "IFNULL(" & Expr(f.Parameters(0)) & ", " & Expr(f.Parameters(1)) & ")"
                     Case "SUBSTRING" : Return "substr(" & String.Join(", ", f.Parameters.Select(Function(x) Expr(x))) & ")"
