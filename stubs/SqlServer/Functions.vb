@@ -29,7 +29,8 @@ Public Class Functions
             Return If(r, DBNull.Value)
         Catch ex As TSqlError
             s.PendingError = ex
-        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is FormatException OrElse TypeOf ex Is OverflowException OrElse TypeOf ex Is ArgumentException
+        Catch ex As Exception
+            ' nothing may leave a SQLite callback: the statement reports it when it ends
             s.PendingError = New TSqlError(241, 16, "Conversion failed in " & CStr(args(0)) & ": " & ex.Message)
         End Try
         Return DBNull.Value
