@@ -26,7 +26,7 @@ Public Class StandInFixture
             If strDir Is Nothing Then Throw New InvalidOperationException("stubs/SqlServer not found above " & AppDomain.CurrentDomain.BaseDirectory)
         Loop
         Dim strExe = Path.Combine(strDir, "stubs", "SqlServer", "bin", "Debug", "net48", "SqlServer.exe")
-        m_process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("mono", """" & strExe & """ """ & strSettings & """") With {.UseShellExecute = False})
+        m_process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("mono", """" & strExe & """ """ & strSettings & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         For Each intPort In Ports
             Dim started = Now
             Do
