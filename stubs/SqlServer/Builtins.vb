@@ -14,7 +14,14 @@ Public Module Builtins
         Dim c = CType(st, CreateDatabaseStatement)
         If c.AttachMode <> AttachMode.None OrElse c.DatabaseSnapshot IsNot Nothing Then s.Unsupported("CREATE DATABASE FOR ATTACH / AS SNAPSHOT")
         If s.Instance.HasDatabase(c.DatabaseName.Value) Then Throw New TSqlError(1801, 16, "Database '" & c.DatabaseName.Value & "' already exists. Choose a different database name.")
-        s.Instance.CreateDatabase(c.DatabaseName.Value)
+        ' the primary data file where the statement puts it (a database has no separate log file here)
+        Dim strFile = c.FileGroups.SelectMany(Function(g) g.FileDeclarations).SelectMany(Function(d) d.Options).OfType(Of FileNameFileDeclarationOption).FirstOrDefault()?.OSFileName.Value
+        If strFile IsNot Nothing Then
+            strFile = XProcs.LocalPath(strFile)
+            If File.Exists(strFile) Then Throw New TSqlError(5170, 16, "Cannot create file '" & strFile & "' because it already exists. Change the file path or the file name, and retry the operation.")
+            If Not Directory.Exists(Path.GetDirectoryName(strFile)) Then Throw New TSqlError(5133, 16, "Directory lookup for the file """ & strFile & """ failed with the operating system error 3(The system cannot find the path specified.).")
+        End If
+        s.Instance.CreateDatabase(c.DatabaseName.Value, strFile)
         If c.Collation IsNot Nothing Then s.Instance.SetDatabaseProperty(c.DatabaseName.Value, "Collation", c.Collation.Value)
     End Sub
 
