@@ -62,9 +62,22 @@ Module EnterpriseModule
     Public Const NOTIFICATION_NOTIFY_EMAIL_GROUP_SELECTION As String = "--Notify Group--"
 
     ''' <summary>
-    ''' Win32 LockWindowUpdate; passing IntPtr.Zero releases the lock.
+    ''' LockWindowUpdate as in Win32 (user32 is not here): one window at a time has its layout
+    ''' suspended; passing IntPtr.Zero releases the lock.
     ''' </summary>
-    Public Declare Function LockWindowUpdate Lib "user32" (ByVal hWndLock As IntPtr) As Integer
+    Private m_ctlLockedWindow As Control
+    Public Function LockWindowUpdate(ByVal hWndLock As IntPtr) As Integer
+        If hWndLock = IntPtr.Zero Then
+            If m_ctlLockedWindow IsNot Nothing Then m_ctlLockedWindow.ResumeLayout()
+            m_ctlLockedWindow = Nothing
+        ElseIf m_ctlLockedWindow Is Nothing Then
+            m_ctlLockedWindow = Control.FromHandle(hWndLock)
+            If m_ctlLockedWindow IsNot Nothing Then m_ctlLockedWindow.SuspendLayout()
+        Else
+            Return 0
+        End If
+        Return 1
+    End Function
 
     Partial Public Class ConsoleActivityLogger
         ''' <summary>
