@@ -943,9 +943,9 @@ Public Class ezmsDrpRuleWizard
             objStringBuilder.AppendLine("</span></b> ")
             Select Case DrpRuleType
                 Case BelvoNor.Engine.Pro.DrpRule.DrpTypeEnum.PULL
-                    objStringBuilder.AppendLine("(DRP job will be created on the source server)")
-                Case BelvoNor.Engine.Pro.DrpRule.DrpTypeEnum.PUSH
                     objStringBuilder.AppendLine("(DRP job will be created on each of the destination servers)")
+                Case BelvoNor.Engine.Pro.DrpRule.DrpTypeEnum.PUSH
+                    objStringBuilder.AppendLine("(DRP job will be created on the source server)")
             End Select
             objStringBuilder.AppendLine("<br><br>")
 

@@ -269,6 +269,9 @@ Public Class frmBackupRestoreCenterTasks
 
             sbTxt.Append(My.Resources.Resource_Reports.box_foot)
             'end of backups
+            sbTxt.Append("<br></br>" & vbNewLine)
+            sbTxt.Append(DrpRulesHtml())
+
 
             sbTxt.Append("</body></html>")
 
@@ -286,7 +289,8 @@ Public Class frmBackupRestoreCenterTasks
     ''' Wired with AddHandler in the constructor. Runs the task of the clicked link by its id:
     ''' restores (database selection) or new databases from backups (server selection) through the
     ''' main page, a new backup rule through the rule wizard, the Maintenance Rules page, and the
-    ''' immediate backups through the tree's backup commands. Disabled links raise nothing.
+    ''' immediate backups through the tree's backup commands, and the disaster recovery rules (new,
+    ''' edit and remove by the rule id in the href, display options). Disabled links raise nothing.
     ''' </summary>
     Private Sub HtmlWindow1_LinkClicked(ByVal sender As Object, ByVal args As HTMLayout.LinkClickedEventArgs)
         If Not args.Sinking Then
@@ -311,9 +315,88 @@ Public Class frmBackupRestoreCenterTasks
                     GlobalTreeServer.mnuLogBackup_Click(Me, EventArgs.Empty)
                 Case "lnkImmediateBackupDiff"
                     GlobalTreeServer.mnuDifferentialBackup_Click(Me, EventArgs.Empty)
+                Case "lnkNewDrpRule"
+                    EditDrpRule(Nothing)
+                Case "lnkDrpRuleEdit"
+                    EditDrpRule(EnterpriseModule.Servers.SqlManageServer.SQLManage.DrpRules.ById(CInt(args.Url)))
+                Case "lnkDrpRuleRemove"
+                    Dim objRule As DrpRule = EnterpriseModule.Servers.SqlManageServer.SQLManage.DrpRules.ById(CInt(args.Url))
+                    If MsgBox("Remove the disaster recovery rule '" & objRule.Name & "' and its job?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                        objRule.DetachJob()
+                        objRule.Remove()
+                        DrawBackupRestoreTasks()
+                    End If
+                Case "lnkDrpOptions"
+                    Dim objOptions As New ezmsDrpManagementOptions
+                    objOptions.ShowDialog(Me)
             End Select
         Catch ex As Exception
             EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The disaster recovery rules of the repository, each with its edit and remove links, and the
+    ''' links for a new rule and for the display options.
+    ''' </summary>
+    Private Function DrpRulesHtml() As String
+        Dim sbTxt As New StringBuilder
+        sbTxt.Append(My.Resources.Resource_Reports.box_head)
+        sbTxt.Append("<table><tr><td><img src='res:data_disk'/></td><td><span style='font-size:10pt'><b>DISASTER RECOVERY RULES.</b></span><br>" & vbNewLine)
+        sbTxt.Append("<span style='color: gray; font-size:8pt;'>Copy databases to standby servers on a schedule, from the backups of their source server.</span></td></tr></table>" & vbNewLine)
+        sbTxt.Append("<HR><table style='font-size:8pt' width='100%' border='0'>" & vbNewLine)
+        Try
+            For Each objRule As DrpRule In EnterpriseModule.Servers.SqlManageServer.SQLManage.DrpRules.ById.Values
+                sbTxt.Append("<tr valign='middle'><td width='5'>&nbsp;</td><td width='26' align='center'><img src='res:data_connection_mid'/></td><td>")
+                sbTxt.Append("<B>" & Net.WebUtility.HtmlEncode(objRule.Name) & "</B>" & If(objRule.Enabled, "", " (disabled)") & ": " & objRule.Type.ToString & " " & objRule.BackupType.ToString & " backups of ")
+                sbTxt.Append(Net.WebUtility.HtmlEncode(String.Join(", ", objRule.SourceDatabases.Keys) & " (" & objRule.SourceServer & ") to " & String.Join(", ", objRule.DestinationServers.Keys) & ", " & objRule.ScheduleDescription))
+                sbTxt.Append(" <a id='lnkDrpRuleEdit' href='" & objRule.Id & "'>Edit</a> <a id='lnkDrpRuleRemove' href='" & objRule.Id & "'>Remove</a></td></tr>" & vbNewLine)
+            Next
+        Catch ex As Exception
+            sbTxt.Append("<tr><td colspan='3'><font style='color: Red;'>" & Net.WebUtility.HtmlEncode(ex.Message) & "</font></td></tr>" & vbNewLine)
+        End Try
+        sbTxt.Append("<tr valign='middle'><td width='5'>&nbsp;</td><td width='26' align='center'><img src='res:wrench_mid'/></td><td><a id='lnkNewDrpRule' href='#'>Create a <B>NEW</B> disaster recovery rule</a></td></tr>" & vbNewLine)
+        sbTxt.Append("<tr valign='middle'><td width='5'>&nbsp;</td><td width='26' align='center'><img src='res:date_time'/></td><td><a id='lnkDrpOptions' href='#'>Disaster recovery display options</a></td></tr>" & vbNewLine)
+        sbTxt.Append("</table>" & vbNewLine)
+        sbTxt.Append(My.Resources.Resource_Reports.box_foot)
+        Return sbTxt.ToString
+    End Function
+
+    ''' <summary>
+    ''' Opens the DRP rule wizard on a new (Nothing) or existing rule and saves what it returns: the
+    ''' rule, its source databases and destination servers, then the rule's SQL Agent job, which
+    ''' needs the servers' activation.
+    ''' </summary>
+    Private Sub EditDrpRule(ByVal objRule As DrpRule)
+        Dim objWizard As New ezmsDrpRuleWizard(objRule)
+        If objWizard.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+        Try
+            If objRule Is Nothing Then
+                EnterpriseModule.Servers.SqlManageServer.SQLManage.DrpRules.AddNew(objWizard.DrpRuleName, objWizard.DrpRuleEnabled, objWizard.DrpSourceServerName, objWizard.DrpDestinationDatabaseNameSuffix, objWizard.DrpRuleType, objWizard.DrpBackupType, objWizard.DrpPushBackupType, objWizard.DrpForceBackupLocation, objWizard.DrpForceBackupExpirationDays, objWizard.DrpInitiateFullBackupIfNeeded,
+                    objWizard.FreqType, objWizard.FreqInterval, objWizard.FreqSubdayType, objWizard.FreqSubdayInterval, objWizard.FreqRelativeInterval, objWizard.FreqRecurrenceFactor, objWizard.ActiveStartDate, objWizard.ActiveEndDate, objWizard.ActiveStartTime, objWizard.ActiveEndTime)
+                objRule = EnterpriseModule.Servers.SqlManageServer.SQLManage.DrpRules.ByName(objWizard.DrpRuleName)
+            Else
+                ' The job follows the rule's name and servers, so the old one goes first.
+                objRule.DetachJob()
+                objRule.Save(objWizard.DrpRuleName, objWizard.DrpRuleEnabled, objWizard.DrpSourceServerName, objWizard.DrpDestinationDatabaseNameSuffix, objWizard.DrpRuleType, objWizard.DrpBackupType, objWizard.DrpPushBackupType, objWizard.DrpForceBackupLocation, objWizard.DrpForceBackupExpirationDays, objWizard.DrpInitiateFullBackupIfNeeded,
+                    objWizard.FreqType, objWizard.FreqInterval, objWizard.FreqSubdayType, objWizard.FreqSubdayInterval, objWizard.FreqRelativeInterval, objWizard.FreqRecurrenceFactor, objWizard.ActiveStartDate, objWizard.ActiveEndDate, objWizard.ActiveStartTime, objWizard.ActiveEndTime)
+            End If
+            For Each objDatabase As DrpRuleSourceDatabase In objRule.SourceDatabases.Values.ToList
+                If Not objWizard.SourceDatabases.ContainsKey(objDatabase.Name) Then objDatabase.Remove()
+            Next
+            For Each objFolders As ezmsDrpRuleWizard.SourceDatabaseFoldersStructure In objWizard.SourceDatabases.Values
+                objRule.SourceDatabases.AddNew(objFolders.DatabaseName, objFolders.FolderData, objFolders.FolderLog, objFolders.FolderDiff)
+            Next
+            For Each objDestination As DrpRuleDestinationServer In objRule.DestinationServers.Values.ToList
+                If Not objWizard.DestinationServers.Contains(objDestination.Name) Then objDestination.Remove()
+            Next
+            For Each strDestination As String In objWizard.DestinationServers
+                objRule.DestinationServers.AddNew(strDestination)
+            Next
+            ' Read again, so the job is made from the rows as saved.
+            EnterpriseModule.Servers.SqlManageServer.SQLManage.DrpRules.ById(objRule.Id).AttachJob()
+        Finally
+            DrawBackupRestoreTasks()
         End Try
     End Sub
 
