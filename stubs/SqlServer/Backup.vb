@@ -81,7 +81,7 @@ Public Module Backup
             {"BackupName", If(opts.ContainsKey(BackupOptionKind.Name), opts(BackupOptionKind.Name), "")}, {"BackupDescription", If(opts.ContainsKey(BackupOptionKind.Description), opts(BackupOptionKind.Description), "")},
             {"BackupType", If(strType = "D", 1, If(strType = "L", 2, 5))}, {"Position", intPosition}, {"DatabaseName", strDb}, {"ServerName", s.Instance.Name}, {"UserName", s.Login},
             {"BackupStartDate", Session.AsText(started)}, {"BackupFinishDate", Session.AsText(Now)}, {"BackupSize", data.Length}, {"BackupSetGUID", strUuid}, {"RecoveryModel", s.Instance.DatabaseProperty(strDb, "Recovery")},
-            {"PasswordHash", If(opts.ContainsKey(BackupOptionKind.Password), PasswordHash(opts(BackupOptionKind.Password)), "")},
+            {"PasswordHash", If(opts.ContainsKey(BackupOptionKind.Password), PasswordHash(opts(BackupOptionKind.Password)), "")}, {"PhysicalName", s.Instance.DatabaseFile(strDb)},
             {"ExpirationDate", If(opts.ContainsKey(BackupOptionKind.ExpireDate), Session.AsText(opts(BackupOptionKind.ExpireDate)), If(opts.ContainsKey(BackupOptionKind.RetainDays), Session.AsText(Now.AddDays(CDbl(opts(BackupOptionKind.RetainDays)))), ""))}}
         Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(strFile)))
         Using fs As New FileStream(strFile, If(bolInit, FileMode.Create, FileMode.Append)), w As New BinaryWriter(fs, Encoding.UTF8)
@@ -180,7 +180,8 @@ Public Module Backup
         If r.Kind = RestoreStatementKind.FileListOnly Then
             Dim rs As New ResultTable
             ' the one data file of a database here: its SQLite file
-            Dim row = {({"LogicalName", bset.Header("DatabaseName")}), ({"PhysicalName", bset.Header("DatabaseName") & ".sqlite"}), ({"Type", "D"}), ({"FileGroupName", "PRIMARY"}),
+            Dim strPhysical = If(bset.Header.ContainsKey("PhysicalName"), bset.Header("PhysicalName"), Path.Combine(s.Instance.Folder, bset.Header("DatabaseName") & ".sqlite"))
+            Dim row = {({"LogicalName", bset.Header("DatabaseName")}), ({"PhysicalName", strPhysical}), ({"Type", "D"}), ({"FileGroupName", "PRIMARY"}),
                        ({"Size", CLng(data.Length)}), ({"MaxSize", 35184372080640L}), ({"FileId", 1L}), ({"CreateLSN", 0L}), ({"DropLSN", 0L}), ({"UniqueId", bset.Header("BackupSetGUID")}),
                        ({"ReadOnlyLSN", 0L}), ({"ReadWriteLSN", 0L}), ({"BackupSizeInBytes", CLng(data.Length)}), ({"SourceBlockSize", 512L}), ({"FileGroupId", 1L}),
                        ({"LogGroupGUID", DBNull.Value}), ({"DifferentialBaseLSN", 0L}), ({"DifferentialBaseGUID", DBNull.Value}), ({"IsReadOnly", False}), ({"IsPresent", True})}
@@ -214,7 +215,16 @@ Public Module Backup
         Dim started = Now
         Progress(s, intStats, 0, 50, f)
         s.Detach(If(strExisting, strName))
-        s.Instance.RestoreDatabase(strName, data)
+        ' MOVE of the data file (its logical name is the database's) puts the restored file there
+        Dim strMoveTo = r.Options.OfType(Of MoveRestoreOption).Where(Function(m) String.Equals(Session.AsText(s.Evaluate(m.LogicalFileName, f)), bset.Header("DatabaseName"), StringComparison.OrdinalIgnoreCase)).
+            Select(Function(m) XProcs.LocalPath(Session.AsText(s.Evaluate(m.OSFileName, f)))).FirstOrDefault()
+        If strMoveTo IsNot Nothing AndAlso Not Directory.Exists(Path.GetDirectoryName(Path.GetFullPath(strMoveTo))) Then
+            Throw New TSqlError(5133, 16, "Directory lookup for the file '" & strMoveTo & "' failed with the operating system error 3(The system cannot find the path specified.).")
+        End If
+        If strMoveTo IsNot Nothing AndAlso File.Exists(strMoveTo) AndAlso Not bolReplace AndAlso strMoveTo <> s.Instance.DatabaseFile(strName) Then
+            Throw New TSqlError(1834, 16, "The file '" & strMoveTo & "' cannot be overwritten. It is being used by database '" & strName & "'.")
+        End If
+        s.Instance.RestoreDatabase(strName, data, strMoveTo)
         s.Instance.SetDatabaseProperty(strName, "Status", If(bolRecovery, "ONLINE", "RESTORING"))
         Progress(s, intStats, 50, 100, f)
         s.Attach("msdb") : s.Attach("master")

@@ -131,9 +131,13 @@ Public Class Instance
     End Sub
 
     ''' <summary>A restored database: its data in a new file, under the name given.</summary>
-    Public Sub RestoreDatabase(ByVal strName As String, ByVal data As Byte())
+    Public Sub RestoreDatabase(ByVal strName As String, ByVal data As Byte(), Optional ByVal strMoveTo As String = Nothing)
         Dim strOld = DatabaseFile(strName)
-        Dim strFile = Path.Combine(Folder, "db" & Guid.NewGuid().ToString("N").Substring(0, 12) & ".sqlite")
+        ' a new file each time, so that sessions holding the old one open it again
+        Dim strFile = If(strMoveTo IsNot Nothing AndAlso strMoveTo <> strOld, strMoveTo, Path.Combine(Folder, "db" & Guid.NewGuid().ToString("N").Substring(0, 12) & ".sqlite"))
+        For Each strSuffix In {"-wal", "-shm"}
+            If File.Exists(strFile & strSuffix) Then File.Delete(strFile & strSuffix)
+        Next
         File.WriteAllBytes(strFile, data)
         Using f As New SqliteConnection("Data Source=" & strFile)
             f.Open()
