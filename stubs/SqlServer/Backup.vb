@@ -135,7 +135,7 @@ Public Module Backup
         End If
         Dim strFile = Device(s, r.Devices, f)
         Dim sets = ReadSets(strFile)
-        Dim intFile = 1, intStats = 0, bolReplace = False, strPassword = ""
+        Dim intFile = 1, intStats = 0, bolReplace = False, strPassword = "", stopAt As Object = Nothing
 
         For Each o In r.Options
             Select Case o.OptionKind
@@ -143,6 +143,7 @@ Public Module Backup
                 Case RestoreOptionKind.Stats : intStats = If(TypeOf o Is ScalarExpressionRestoreOption, CInt(s.Evaluate(CType(o, ScalarExpressionRestoreOption).Value, f)), 10)
                 Case RestoreOptionKind.Replace : bolReplace = True
                 Case RestoreOptionKind.Password : strPassword = PasswordHash(s.Evaluate(CType(o, ScalarExpressionRestoreOption).Value, f))
+                Case RestoreOptionKind.StopAt : If TypeOf o Is ScalarExpressionRestoreOption Then stopAt = s.Evaluate(CType(o, ScalarExpressionRestoreOption).Value, f)
             End Select
         Next
         Select Case r.Kind
@@ -196,6 +197,10 @@ Public Module Backup
         If Not bolValid Then Throw New TSqlError(3183, 16, "RESTORE detected an error on page (0:0) in database """ & strName & """ as read from the backup set.")
         If (r.Kind = RestoreStatementKind.TransactionLog) <> (bset.Header("BackupType") = "2") Then
             Throw New TSqlError(3136, 16, "This differential or log backup cannot be restored because the backup set on file " & intFile & " does not match the RESTORE statement.")
+        End If
+        ' a log backup here is the database as it was when the backup ended: it cannot stop inside
+        If r.Kind = RestoreStatementKind.TransactionLog AndAlso Not String.IsNullOrEmpty(Session.AsText(stopAt)) AndAlso Session.AsDate(stopAt) < Session.AsDate(bset.Header("BackupFinishDate")) Then
+            s.Unsupported("RESTORE LOG ... STOPAT before the end of the log backup (" & bset.Header("BackupFinishDate") & ")")
         End If
         Dim strExisting = s.Instance.DatabaseName(strName)
         If strExisting IsNot Nothing Then
