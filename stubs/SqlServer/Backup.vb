@@ -97,6 +97,8 @@ Public Module Backup
             {"@desc", If(opts.ContainsKey(BackupOptionKind.Description), opts(BackupOptionKind.Description), DBNull.Value)}, {"@exp", If(header("ExpirationDate").ToString() = "", CObj(DBNull.Value), header("ExpirationDate"))},
             {"@lsn", CDbl(Now.Ticks)}, {"@file", s.Instance.DatabaseFile(strDb)}}
         RecordSet(s, p)
+        ' a tail-log backup WITH NORECOVERY leaves the database restoring
+        If strType = "L" AndAlso opts.ContainsKey(BackupOptionKind.NoRecovery) Then s.Instance.SetDatabaseProperty(strDb, "Status", "RESTORING")
         Dim intPages = (data.Length + 8191) \ 8192, secs = Math.Max(0.001, (Now - started).TotalSeconds)
         s.Out.Message(4035, 0, "Processed " & intPages & " pages for database '" & strDb & "', file '" & strDb & "' on file " & intPosition & ".", f.ProcName, 1)
         s.Out.Message(3014, 0, If(strType = "L", "BACKUP LOG", "BACKUP DATABASE") & " successfully processed " & intPages & " pages in " & secs.ToString("0.000", Globalization.CultureInfo.InvariantCulture) & " seconds (" &
