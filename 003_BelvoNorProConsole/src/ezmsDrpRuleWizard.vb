@@ -604,6 +604,12 @@ Public Class ezmsDrpRuleWizard
                 'Validate everything...
                 ValidateAll(Nothing, Nothing)
             End If
+
+            ' Mono's ListView raises no ItemChecked for the items added checked (an existing rule's
+            ' databases), so their folder rows are added here.
+            For Each lviChecked As ListViewItem In lstoListItems.FindAll(Function(lvi) lvi.Checked)
+                Me.Invoke(New MethodInvoker(Sub() lstSourceDatabase_ItemChecked(Me, New ItemCheckedEventArgs(lviChecked))))
+            Next
         Catch ex As Exception
             'Don't do anything on error, both gui operations are not critical
         Finally
