@@ -184,7 +184,7 @@ Public Module Backup
             Dim rs As New ResultTable
             ' the one data file of a database here: its SQLite file
             Dim strPhysical = If(bset.Header.ContainsKey("PhysicalName"), bset.Header("PhysicalName"), Path.Combine(s.Instance.Folder, bset.Header("DatabaseName") & ".sqlite"))
-            Dim row = {({"LogicalName", bset.Header("DatabaseName")}), ({"PhysicalName", strPhysical}), ({"Type", "D"}), ({"FileGroupName", "PRIMARY"}),
+            Dim row = {({"LogicalName", bset.Header("DatabaseName")}), ({"PhysicalName", Instance.WindowsPath(strPhysical)}), ({"Type", "D"}), ({"FileGroupName", "PRIMARY"}),
                        ({"Size", CLng(data.Length)}), ({"MaxSize", 35184372080640L}), ({"FileId", 1L}), ({"CreateLSN", 0L}), ({"DropLSN", 0L}), ({"UniqueId", bset.Header("BackupSetGUID")}),
                        ({"ReadOnlyLSN", 0L}), ({"ReadWriteLSN", 0L}), ({"BackupSizeInBytes", CLng(data.Length)}), ({"SourceBlockSize", 512L}), ({"FileGroupId", 1L}),
                        ({"LogGroupGUID", DBNull.Value}), ({"DifferentialBaseLSN", 0L}), ({"DifferentialBaseGUID", DBNull.Value}), ({"IsReadOnly", False}), ({"IsPresent", True})}

@@ -108,8 +108,8 @@ Public Module Catalog
             Case "sysfiles"
                 Dim lngSize = If(File.Exists(strFile), New FileInfo(strFile).Length, 0)
                 Dim lngLog = If(File.Exists(strFile & "-wal"), New FileInfo(strFile & "-wal").Length, 0)
-                rows.Add({1, 1, (lngSize + 8191) \ 8192, -1, 10, 1048578, 0, strDbName, strFile})
-                rows.Add({2, 0, (lngLog + 8191) \ 8192, -1, 10, 1048642, 0, strDbName & "_log", strFile & "-wal"})
+                rows.Add({1, 1, (lngSize + 8191) \ 8192, -1, 10, 1048578, 0, strDbName, Instance.WindowsPath(strFile)})
+                rows.Add({2, 0, (lngLog + 8191) \ 8192, -1, 10, 1048642, 0, strDbName & "_log", Instance.WindowsPath(strFile & "-wal")})
             Case "sysfilegroups"
                 rows.Add({1, 0, 16, "PRIMARY"})
             Case "sysusers"

@@ -82,11 +82,17 @@ Public Class Instance
         End Using
     End Function
 
+    ''' <summary>A file of this machine as the program reads paths: C: and backslashes (XProcs.LocalPath reads it back).</summary>
+    Public Shared Function WindowsPath(ByVal strPath As String) As String
+        If Path.DirectorySeparatorChar = "\"c OrElse strPath Is Nothing Then Return strPath
+        Return "C:" & strPath.Replace("/"c, "\"c)
+    End Function
+
     ''' <summary>The file of a database, or Nothing when the instance has no such database.</summary>
     Public Function DatabaseFile(ByVal strName As String) As String
         Using c = Open()
             Dim v = Scalar(c, "SELECT filename FROM sysdatabases WHERE name = @p0", strName)
-            Return If(v Is Nothing OrElse IsDBNull(v), Nothing, CStr(v))
+            Return If(v Is Nothing OrElse IsDBNull(v), Nothing, XProcs.LocalPath(CStr(v)))
         End Using
     End Function
 
@@ -117,7 +123,7 @@ Public Class Instance
         Using c = Open()
             Dim intId = CInt(Scalar(c, "SELECT IFNULL(MAX(dbid), 0) + 1 FROM sysdatabases"))
             Dim strFile = If(strRestoredFile, If(strName.ToLowerInvariant() = "master", Path.Combine(Folder, "master.sqlite"), Path.Combine(Folder, "db" & intId & "_" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".sqlite")))
-            Exec(c, "INSERT INTO sysdatabases (name, dbid, mode, status, status2, crdate, category, cmptlevel, filename, version) VALUES (@p0, @p1, 0, 16, 1090519040, @p2, 0, 90, @p3, 611)", strName, intId, Session.AsText(Now), strFile)
+            Exec(c, "INSERT INTO sysdatabases (name, dbid, mode, status, status2, crdate, category, cmptlevel, filename, version) VALUES (@p0, @p1, 0, 16, 1090519040, @p2, 0, 90, @p3, 611)", strName, intId, Session.AsText(Now), WindowsPath(strFile))
             For Each kv In {({"Status", "ONLINE"}), ({"Updateability", "READ_WRITE"}), ({"UserAccess", "MULTI_USER"}), ({"Recovery", If(strName.ToLowerInvariant() = "tempdb", "SIMPLE", "FULL")}),
                             ({"Collation", "SQL_Latin1_General_CP1_CI_AS"}), ({"IsAutoCreateStatistics", "1"}), ({"IsAutoUpdateStatistics", "1"})}
                 Exec(c, "INSERT OR REPLACE INTO dboptions VALUES (@p0, @p1, @p2)", strName, kv(0), kv(1))
@@ -147,7 +153,7 @@ Public Class Instance
             CreateDatabase(strName, strFile)
         Else
             Using c = Open()
-                Exec(c, "UPDATE sysdatabases SET filename = @p1 WHERE name = @p0", strName, strFile)
+                Exec(c, "UPDATE sysdatabases SET filename = @p1 WHERE name = @p0", strName, WindowsPath(strFile))
             End Using
             For Each strSuffix In {"", "-wal", "-shm"}
                 If File.Exists(strOld & strSuffix) Then File.Delete(strOld & strSuffix)
