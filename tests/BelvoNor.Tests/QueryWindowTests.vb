@@ -1,0 +1,150 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports BelvoNor.Engine.Base
+Imports BelvoNor.Engine.Pro
+Imports BelvoNor.Pro.Console
+
+''' <summary>
+''' The query window (frmQuery) on two managed stand-in servers, and the scripts library's update
+''' (frmActionUpdate, clsFileDownload) from an HTTP server on loopback. The forms run under Xvfb;
+''' their parts are reached as the program's own handlers reach them.
+''' </summary>
+<Collection("StandIn")>
+Public Class QueryWindowTests
+    Private Shared s_objLoggedIn As StandInFixture, s_colServers As SQLServerCollection
+    Private ReadOnly m_objStandIn As StandInFixture
+    Private Const Flags As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
+
+    Public Sub New(ByVal objStandIn As StandInFixture)
+        m_objStandIn = objStandIn
+        SyncLock GetType(QueryWindowTests)
+            If s_objLoggedIn IsNot objStandIn Then
+                Dim objAD As New ADirectory("", "", "")
+                s_colServers = New SQLServerCollection(objStandIn.ServerName(0), True, StandInFixture.Login, StandInFixture.Password, False, objAD)
+                Assert.True(New clsActionLogin(s_colServers.SqlManageServer).Login(Nothing))
+                For i = 1 To 2
+                    s_colServers.Add(objStandIn.ServerName(i), True, StandInFixture.Login, StandInFixture.Password, False, "", objAD)
+                    Assert.True(New clsActionLogin(s_colServers(objStandIn.ServerName(i))).Login(Nothing))
+                Next
+                s_objLoggedIn = objStandIn
+            End If
+        End SyncLock
+        ' The console's global server collection, which the query window reads.
+        GetType(frmQuery).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule").GetProperty("Servers", Flags).SetValue(Nothing, s_colServers)
+    End Sub
+
+    Private Shared Function Part(ByVal obj As Object, ByVal strName As String) As Object
+        Dim t = If(TypeOf obj Is Type, DirectCast(obj, Type), obj.GetType())
+        Do
+            Dim p = t.GetProperty(strName, Flags Or BindingFlags.DeclaredOnly)
+            If p IsNot Nothing Then Return p.GetValue(If(TypeOf obj Is Type, Nothing, obj))
+            Dim f = t.GetField(strName, Flags Or BindingFlags.DeclaredOnly)
+            If f IsNot Nothing Then Return f.GetValue(If(TypeOf obj Is Type, Nothing, obj))
+            t = t.BaseType
+        Loop
+    End Function
+
+    Private Shared Sub WaitFor(ByVal fnDone As Func(Of Boolean))
+        Dim started = Now
+        Do Until fnDone() OrElse (Now - started).TotalSeconds > 60
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Assert.True(fnDone(), "timed out")
+    End Sub
+
+    ''' <summary>
+    ''' The query typed in the editor and run by the Execute button on the servers given as the
+    ''' tree's selection; returns the Messages text.
+    ''' </summary>
+    Private Function Run(ByVal frm As frmQuery, ByVal strQuery As String, ByVal ParamArray intServers() As Integer) As String
+        Dim colSelection As New TreeSelectionCollection
+        For Each i In intServers
+            colSelection.Add(TreeSelection.TreeSelectionTypeEnum.Server, "", m_objStandIn.ServerName(i), "", "", s_colServers(m_objStandIn.ServerName(i)))
+        Next
+        GetType(frmMdiBaseForm).GetMethod("SetSelectedItems", Flags).Invoke(frm, {colSelection})
+        DirectCast(Part(frm, "txtQuery"), RichTextBox).Text = strQuery
+        DirectCast(Part(frm, "mnuExecuteQuery"), ToolStripSplitButton).PerformButtonClick()
+        WaitFor(Function() Part(frm, "m_trdExecuteQuery") IsNot Nothing AndAlso Not DirectCast(Part(frm, "m_trdExecuteQuery"), Threading.Thread).IsAlive)
+        Return DirectCast(Part(frm, "txtResults"), TextBox).Text
+    End Function
+
+    <Fact>
+    Public Sub QueryOnEachServerShowsItsRowsAndMessagesAndTwoServersStayBehindActivation()
+        Using frm As New frmQuery()
+            frm.Show()
+            Dim strQuery = "PRINT N'hello from ' + @@SERVERNAME" & vbCrLf & "DECLARE @s nvarchar(128) SET @s = @@SERVERNAME SELECT @s AS server, 7 AS n"
+            For i = 1 To 2
+                Dim strMessages = Run(frm, strQuery, i)
+                Assert.Contains("[" & m_objStandIn.ServerName(i) & "]: hello from SERVER" & i, strMessages)
+                Dim dsQuery = DirectCast(Part(GetType(frmQuery), "m_dsQuery"), DataSet)
+                Assert.Equal("SERVER" & i, dsQuery.Tables(0).Rows.Cast(Of DataRow).Single()("server"))
+                Dim dgResults = DirectCast(DirectCast(Part(frm, "pnlContent"), Panel).Controls.OfType(Of DataGridView).Single(), DataGridView)
+                Assert.Equal(1, dgResults.Rows.Count)
+            Next
+
+            ' Without an activation key a run on several servers refuses each of them, by name.
+            Dim strRefused = Run(frm, strQuery, 1, 2)
+            For i = 1 To 2
+                Assert.Contains("[" & m_objStandIn.ServerName(i) & "]: Activation error", strRefused)
+            Next
+            Assert.DoesNotContain("hello from", strRefused)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ScriptsUpdateFromTheConfiguredLocationLandsInScripts()
+        Dim strServed = Path.Combine(Path.GetTempPath(), "h18-scripts-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(strServed)
+        Dim strExeDir = Path.GetDirectoryName(GetType(frmQuery).Assembly.Location)
+        Dim strScripts = Path.Combine(strExeDir, "Scripts")
+        Directory.CreateDirectory(strScripts)
+        Dim strKept = If(File.Exists(Path.Combine(strScripts, "ScriptFile.xml")), File.ReadAllText(Path.Combine(strScripts, "ScriptFile.xml")), Nothing)
+        Dim objHttp As Diagnostics.Process = Nothing
+        Try
+            Dim objLibrary As New Script_Multiple({New Script("h18served.sql", "Served", "99", "from the update server", "Tests", "2026-12-15", "1.0", "Download")})
+            Using w As New StreamWriter(Path.Combine(strServed, "ScriptFile.xml"))
+                Call New Xml.Serialization.XmlSerializer(GetType(Script_Multiple)).Serialize(w, objLibrary)
+            End Using
+            File.WriteAllText(Path.Combine(strServed, "h18served.sql"), "SELECT 18 AS served")
+            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            l.Start()
+            Dim intPort = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+            l.Stop()
+            objHttp = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("python3", "-m http.server " & intPort & " --bind 127.0.0.1 --directory """ & strServed & """") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+            WaitFor(Function()
+                        Try
+                            Using c As New Net.Sockets.TcpClient("127.0.0.1", intPort) : End Using
+                            Return True
+                        Catch ex As Net.Sockets.SocketException
+                            Return False
+                        End Try
+                    End Function)
+
+            ' The location as the configuration dialog saves it, read back as the library reads it.
+            Using w As New StreamWriter(Path.Combine(strExeDir, "ScriptConenction.xml"))
+                Call New Xml.Serialization.XmlSerializer(GetType(clsScriptDefinition)).Serialize(w, New clsScriptDefinition(New ScriptDef("http://127.0.0.1:" & intPort, "ScriptFile.xml", False)))
+            End Using
+            Dim objConfig As New ezmsScriptConfig
+            objConfig.LoadValues()
+
+            Using frm As New frmActionUpdate(objConfig.HostName, strExeDir & "\Scripts\", objConfig.ScriptDefName)
+                Dim bolDone As Boolean = False
+                AddHandler frm.ActionCompleted, Sub(b) bolDone = True
+                frm.Show()
+                WaitFor(Function() bolDone)
+                Assert.True(frm.ExecutionStatus)
+            End Using
+            Assert.Equal("SELECT 18 AS served", File.ReadAllText(Path.Combine(strScripts, "h18served.sql")))
+            Assert.Contains("h18served.sql", File.ReadAllText(Path.Combine(strScripts, "ScriptFile.xml")))
+        Finally
+            If objHttp IsNot Nothing AndAlso Not objHttp.HasExited Then objHttp.Kill()
+            If strKept IsNot Nothing Then File.WriteAllText(Path.Combine(strScripts, "ScriptFile.xml"), strKept)
+            File.Delete(Path.Combine(strScripts, "h18served.sql"))
+            File.Delete(Path.Combine(strExeDir, "ScriptConenction.xml"))
+            Directory.Delete(strServed, True)
+        End Try
+    End Sub
+
+End Class
