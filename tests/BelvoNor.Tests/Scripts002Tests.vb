@@ -100,6 +100,32 @@ Public Class Scripts002Tests
     End Sub
 
     <Fact>
+    Public Sub DrpRulePushesBackupsThatItsPullRestoresOnTheDestination()
+        Dim objSource As SQLServer = ManagedServer(1)
+        Dim objDestination As SQLServer = ManagedServer(2)
+        objSource.Query.ExecuteNonQuery("CREATE DATABASE [Scripts002Drp]")
+        Dim strFolder As String = Path.Combine(m_objStandIn.Folder, "Scripts002Drp")
+        Dim objRule As New DrpRule(objDestination, 0, "Scripts002 DRP", True, objSource.Name, "_DRP", DrpRule.DrpTypeEnum.PULL, DrpRule.DrpBackupTypeEnum.LOG,
+                                   DrpRule.DrpPushBackupTypeEnum.ForceAlways, strFolder, 3, True, 4, 1, 1, 0, 0, 0, 20000101, 99991231, 0, 235959)
+
+        ' The push job: the first run takes the full backup the log needs, then each run a log backup.
+        For intRun As Integer = 1 To 2
+            objSource.Query.ExecuteNonQuery(objRule.StepCommand("Scripts002Drp", objDestination.Name, False, "", ""))
+            Threading.Thread.Sleep(1100)
+        Next
+        Assert.Equal(3, Directory.GetFiles(strFolder, "Scripts002Drp_*.bak").Length)
+
+        ' The pull job restores the full backup and both logs, and on its next run nothing more.
+        Dim strPull As String = objRule.StepCommand("Scripts002Drp", 90, strFolder, strFolder, strFolder)
+        objDestination.Query.ExecuteNonQuery(strPull)
+        objDestination.Query.ExecuteNonQuery(strPull)
+        Assert.Equal(3, CInt(objDestination.Query.ExecuteScalar("SELECT COUNT(*) FROM msdb..restorehistory WHERE destination_database_name = N'Scripts002Drp_DRP'")))
+        Assert.Equal("RESTORING", CStr(objDestination.Query.ExecuteScalar("SELECT CAST(DATABASEPROPERTYEX(N'Scripts002Drp_DRP', 'Status') AS NVARCHAR(60))")))
+        objSource.Query.ExecuteNonQuery("DROP DATABASE [Scripts002Drp]")
+        objDestination.Query.ExecuteNonQuery("DROP DATABASE [Scripts002Drp_DRP]")
+    End Sub
+
+    <Fact>
     Public Sub BackupLeavesACompressedFileItsHistoryAndHeaderFind()
         ' The repository server takes no activation (SQLServer.VerifyActivation), so the database's
         ' own backup runs there once the procedure is installed in its sqlmanage.
