@@ -6,9 +6,17 @@ Public Module Builtins
         {"sp_executesql", Function(s, a, f) s.ExecuteSql(a, f)}}
 
     Public ReadOnly Statements As New Dictionary(Of Type, Action(Of Session, TSqlStatement, Frame)) From {
-        {GetType(CreateDatabaseStatement), AddressOf CreateDatabase},
-        {GetType(DropDatabaseStatement), AddressOf DropDatabase},
-        {GetType(AlterDatabaseSetStatement), AddressOf AlterDatabase}}
+        {GetType(CreateDatabaseStatement), OutsideTransaction(AddressOf CreateDatabase, "CREATE DATABASE")},
+        {GetType(DropDatabaseStatement), OutsideTransaction(AddressOf DropDatabase, "DROP DATABASE")},
+        {GetType(AlterDatabaseSetStatement), OutsideTransaction(AddressOf AlterDatabase, "ALTER DATABASE")}}
+
+    ''' <summary>A statement SQL Server refuses inside a user transaction.</summary>
+    Private Function OutsideTransaction(ByVal a As Action(Of Session, TSqlStatement, Frame), ByVal strWhat As String) As Action(Of Session, TSqlStatement, Frame)
+        Return Sub(s, st, f)
+                   If s.TranCount > 0 Then Throw New TSqlError(226, 16, strWhat & " statement not allowed within multi-statement transaction.")
+                   a(s, st, f)
+               End Sub
+    End Function
 
     Private Sub CreateDatabase(ByVal s As Session, ByVal st As TSqlStatement, ByVal f As Frame)
         Dim c = CType(st, CreateDatabaseStatement)
