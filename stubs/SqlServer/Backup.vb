@@ -56,7 +56,12 @@ Public Module Backup
         Next
     End Sub
 
+    Private Sub NotInTransaction(ByVal s As Session)
+        If s.TranCount > 0 Then Throw New TSqlError(3021, 16, "Cannot perform a backup or restore operation within a transaction.")
+    End Sub
+
     Private Sub BackupDatabase(ByVal s As Session, ByVal st As TSqlStatement, ByVal f As Frame)
+        NotInTransaction(s)
         Dim b = CType(st, BackupStatement)
         Dim strDb = s.Attach(Session.AsText(If(b.DatabaseName.Identifier?.Value, s.Evaluate(b.DatabaseName.ValueExpression, f))))
         Dim strFile = Device(s, b.Devices, f)
@@ -125,6 +130,7 @@ Public Module Backup
 
     Private Sub Restore(ByVal s As Session, ByVal st As TSqlStatement, ByVal f As Frame)
         Dim r = CType(st, RestoreStatement)
+        NotInTransaction(s)
         Dim bolRecovery = Not r.Options.Any(Function(o) o.OptionKind = RestoreOptionKind.NoRecovery OrElse o.OptionKind = RestoreOptionKind.Standby)
         Dim strName = If(r.DatabaseName Is Nothing, Nothing, Session.AsText(If(r.DatabaseName.Identifier?.Value, s.Evaluate(r.DatabaseName.ValueExpression, f))))
         If r.Devices.Count = 0 Then
