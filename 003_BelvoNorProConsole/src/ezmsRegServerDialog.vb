@@ -175,6 +175,11 @@ Public Class ezmsRegServerDialog
     End Sub
 
     Private Sub RefreshServerList()
+        ' The list belongs to the dialog's thread: the refresh thread hands the refresh to it.
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf RefreshServerList))
+            Return
+        End If
         Try
             Try
                 ' Add Server stays disabled during the refresh; the outer Finally always

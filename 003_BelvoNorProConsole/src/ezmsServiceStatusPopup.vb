@@ -57,7 +57,8 @@ Public Class ezmsServiceStatusPopup
     Private Sub AutoUpdateStatus()
         Try
             Do While (Not m_bolClosing)
-                UpdateStatusAsync()
+                ' The controls belong to the dialog's thread: each poll is handed to it.
+                Me.Invoke(New MethodInvoker(AddressOf UpdateStatusAsync))
                 Thread.Sleep(m_intServiceUpdateInterval)
             Loop
         Catch err As Exception
@@ -65,8 +66,7 @@ Public Class ezmsServiceStatusPopup
         End Try
     End Sub
     ''' <summary>
-    ''' Despite the name, this runs synchronously on the refresh thread and updates the controls
-    ''' directly.
+    ''' Despite the name, this runs synchronously on the dialog's thread, called by the refresh thread.
     ''' </summary>
     Private Sub UpdateStatusAsync()
         Try
@@ -322,8 +322,6 @@ Public Class ezmsServiceStatusPopup
     Public Sub New(ByVal colServices As BelvoNor.Engine.Base.ServiceCollection)
         MyBase.New()
         InitializeComponent()
-        ' UpdateStatusAsync runs on m_trdServiceUpdate and sets control properties directly.
-        ' Without this, a debug run throws InvalidOperationException on that cross-thread access.
         Control.CheckForIllegalCrossThreadCalls = False
         m_colServices = colServices
         ' A null or empty collection aborts construction, so the rest of the class can read

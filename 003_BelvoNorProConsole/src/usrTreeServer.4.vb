@@ -138,6 +138,11 @@ Partial Public Class usrTreeServer
     End Sub
 
     Private Sub LoadPanelValues()
+        ' The panel belongs to the tree's thread: the loader thread hands the load to it.
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf LoadPanelValues))
+            Return
+        End If
         Try
             ' The placeholder stays until one of the loaders clears and rewrites the text.
             txtSummary.Text = "Loading values..."
