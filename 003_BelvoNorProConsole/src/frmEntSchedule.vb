@@ -140,13 +140,15 @@ Public Class frmEntSchedule
 
                 If Not objSqlJobCollection Is Nothing Then
                     'modify and remove items
-                    For Each item As ListViewItem In Me.lstJobs.Items
+                    ' Over a copy: Mono's ListView enumerates the live list, and removing an item there
+                    ' skips the one after it.
+                    For Each item As ListViewItem In Me.lstJobs.Items.Cast(Of ListViewItem).ToArray()
                         ' Removes rows whose server and job name pair is no longer in the fresh
                         ' collection, such as deleted jobs or jobs from deselected servers.
                         If objSqlJobCollection.Job(item.SubItems(Me.lstJobs.Columns.IndexOfKey("clmServerName")).Text, item.SubItems(Me.lstJobs.Columns.IndexOfKey("clmJobName")).Text) Is Nothing Then
                             Try
                                 Me.lstJobs.SuspendLayout()
-                                Me.lstJobs.Items.Remove(item)
+                                Me.Invoke(New Action(Of ListViewItem)(AddressOf Me.lstJobs.Items.Remove), item)
 
                             Catch ex As Exception
                                 ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
@@ -185,6 +187,12 @@ Public Class frmEntSchedule
 
     Private m_objVerifyJobLock As New Object
     Private Sub VerifyJob(ByVal objJob As BelvoNor.Engine.Base.SqlJob)
+        ' The list belongs to the page's thread: a call from a refresh thread is handed to it
+        ' (Mono's ListView leaves rows added from another thread undrawn).
+        If Me.InvokeRequired Then
+            Me.Invoke(New Action(Of BelvoNor.Engine.Base.SqlJob)(AddressOf VerifyJob), objJob)
+            Return
+        End If
         SyncLock m_objVerifyJobLock
             Try
                 ' The list item key is server and job name joined by an underscore, for example
