@@ -94,6 +94,23 @@ Public Class QueryWindowTests
     End Sub
 
     <Fact>
+    Public Sub EditorColoursKeywordsFromTheListsAndCommentsToTheLineEnd()
+        Using frm As New frmQuery()
+            frm.Show()
+            Dim txtQuery = DirectCast(Part(frm, "txtQuery"), RichTextBox)
+            txtQuery.Text = "select name" & vbLf & "from t -- select"
+            Dim fnColour = Function(intAt As Integer)
+                               txtQuery.Select(intAt, 1)
+                               Return txtQuery.SelectionColor
+                           End Function
+            Assert.Equal(Drawing.Color.Blue, fnColour(0))
+            Assert.Equal(Drawing.Color.Black, fnColour(7))
+            Assert.Equal(Drawing.Color.Blue, fnColour(12))
+            Assert.Equal(Drawing.Color.LightSlateGray, fnColour(22))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ScriptsUpdateFromTheConfiguredLocationLandsInScripts()
         Dim strServed = Path.Combine(Path.GetTempPath(), "h18-scripts-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(strServed)
@@ -144,6 +161,51 @@ Public Class QueryWindowTests
             File.Delete(Path.Combine(strScripts, "h18served.sql"))
             File.Delete(Path.Combine(strExeDir, "ScriptConenction.xml"))
             Directory.Delete(strServed, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ScriptsBesideTheProgramRunOnEveryServerOnceOrAlways()
+        Dim strExeDir = Path.GetDirectoryName(GetType(frmQuery).Assembly.Location)
+        Dim strOnce = Path.Combine(strExeDir, "DistributeOnce"), strAlways = Path.Combine(strExeDir, "DistributeAlways")
+        Directory.CreateDirectory(strOnce)
+        Directory.CreateDirectory(strAlways)
+        Try
+            For Each objServer As SQLServer In s_colServers.Servers.Values
+                objServer.Query.ExecuteNonQuery("IF OBJECT_ID(N'master..h18_distributed') IS NOT NULL DROP TABLE master..h18_distributed CREATE TABLE master..h18_distributed (folder nvarchar(10))")
+            Next
+            File.WriteAllText(Path.Combine(strOnce, "once.sql"), "INSERT master..h18_distributed VALUES (N'once')")
+            File.WriteAllText(Path.Combine(strAlways, "always.sql"), "INSERT master..h18_distributed VALUES (N'always')")
+
+            ' The main page's start queues both on the thread pool; here they run one after the other.
+            Using frmMain As New frmEntMainPage()
+                For Each strStart As String In {"StartDistributeScriptsOnce", "StartDistributeScriptsAlways", "StartDistributeScriptsOnce"}
+                    Dim objForm As DynamicActionForm = Nothing
+                    Dim bolDone As Boolean = False
+                    GetType(frmEntMainPage).GetMethod(strStart, Flags).Invoke(frmMain, {Nothing})
+                    objForm = Application.OpenForms.OfType(Of DynamicActionForm)().LastOrDefault()
+                    ' Once the run-once file is gone, its second start finds nothing and opens no form.
+                    If strStart.EndsWith("Once") AndAlso Not File.Exists(Path.Combine(strOnce, "once.sql")) Then Assert.Null(objForm) : Continue For
+                    AddHandler objForm.ActionCompleted, Sub(b) bolDone = True
+                    WaitFor(Function() bolDone OrElse Not DirectCast(Part(objForm, "m_trdExecution"), Threading.Thread).IsAlive)
+                    Assert.True(objForm.ExecutionStatus)
+                    objForm.Dispose()
+                Next
+            End Using
+            For Each strGlobal In {"GlobalMainPage", "GlobalTreeServer"}
+                GetType(frmQuery).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule").GetProperty(strGlobal, Flags).SetValue(Nothing, Nothing)
+            Next
+
+            Assert.False(File.Exists(Path.Combine(strOnce, "once.sql")))
+            Assert.True(File.Exists(Path.Combine(strAlways, "always.sql")))
+            For Each objServer As SQLServer In s_colServers.Servers.Values
+                Dim dtRan = objServer.Query.GetDataSet("SELECT folder FROM master..h18_distributed ORDER BY folder").Tables(0)
+                Assert.Equal({"always", "once"}, dtRan.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
+                objServer.Query.ExecuteNonQuery("DROP TABLE master..h18_distributed")
+            Next
+        Finally
+            Directory.Delete(strOnce, True)
+            Directory.Delete(strAlways, True)
         End Try
     End Sub
 
