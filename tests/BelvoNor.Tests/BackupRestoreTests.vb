@@ -109,4 +109,67 @@ Public Class BackupRestoreTests
         Assert.Equal("BelvoNor DRP job for copy database br_drp from server " & m_objSource.Name & " to server " & m_objDestination.Name, objRule.JobDescription)
     End Sub
 
+    ''' <summary>
+    ''' The FTP location is refused on an unactivated server; behind the check, the backup that
+    ''' frmActionDbBackup runs reports its progress to the dialog's handler and reaches the location
+    ''' (vsftpd on loopback, port 21 as EP_VDI_BACKUP sends it).
+    ''' </summary>
+    <Fact>
+    Public Sub BackupShowsItsProgressAndReachesTheFtpLocation()
+        Dim objDatabase As Database = SourceDatabase("br_ftp")
+        Assert.StartsWith("Activation error", Assert.ThrowsAny(Of Exception)(Sub() m_objSource.FtpSettings.SetFtp("br uploads", "127.0.0.1", "up", "anonymous", "backup@example.org")).Message)
+        ' What SetFtpSecure writes after its check.
+        m_objSource.Query.ExecuteNonQuery("INSERT INTO sqlmanage..ET_FTP (location_name, ftp_server, upload_folder, ftp_username, ftp_password) VALUES (N'br uploads', N'127.0.0.1', N'up', N'" &
+                                          m_objSource.Extended.Encrypt("anonymous", FtpEncryptionKey) & "', N'" & m_objSource.Extended.Encrypt("backup@example.org", FtpEncryptionKey) & "')")
+        Dim objFtp As Diagnostics.Process = StartFtpServer(Path.Combine(m_objStandIn.Folder, "br_ftp"))
+        Try
+            Dim colMessages As New List(Of String), strFolder = Path.Combine(m_objStandIn.Folder, "br_ftp_backups")
+            m_objSource.Query.ExecuteNonQuery(objDatabase.BackupCommand(DatabaseBASE.BackupTypeEnum.D, strFolder, 0, "", "br uploads", "", True, 0, 0, 0, 0, "", 1, DatabaseBASE.BackupToEnum.VirtualDeviceDisk, "", False), 600, "",
+                                              New QueryHandler(Sub(sender, e) colMessages.Add(e.Message), Nothing))
+
+            Assert.Contains("100 percent processed.", colMessages)
+            Dim objRequest = CType(Net.WebRequest.Create("ftp://127.0.0.1/up/br_ftp_D.bak"), Net.FtpWebRequest)
+            objRequest.Method = Net.WebRequestMethods.Ftp.GetFileSize
+            objRequest.Credentials = New Net.NetworkCredential("anonymous", "test@example.org")
+            Using objResponse = objRequest.GetResponse()
+                Assert.Equal(New FileInfo(Path.Combine(strFolder, "br_ftp_D.bak")).Length, objResponse.ContentLength)
+            End Using
+        Finally
+            If objFtp IsNot Nothing Then objFtp.Kill() : objFtp.WaitForExit()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Debian's vsftpd on 127.0.0.1:21 taking anonymous uploads into &lt;folder&gt;/up, installed when
+    ''' missing; Nothing when one already listens there.
+    ''' </summary>
+    Private Shared Function StartFtpServer(ByVal strFolder As String) As Diagnostics.Process
+        Try
+            Using c As New Net.Sockets.TcpClient("127.0.0.1", 21) : End Using
+            Return Nothing
+        Catch ex As Net.Sockets.SocketException
+        End Try
+        If Not File.Exists("/usr/sbin/vsftpd") Then
+            Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("sh", "-c ""apt-get update -qq; DEBIAN_FRONTEND=noninteractive apt-get install -y -qq vsftpd""") With {.UseShellExecute = False}).WaitForExit()
+        End If
+        Directory.CreateDirectory(Path.Combine(strFolder, "up"))
+        Diagnostics.Process.Start("chown", "ftp """ & Path.Combine(strFolder, "up") & """").WaitForExit()
+        Diagnostics.Process.Start("chmod", "555 """ & strFolder & """").WaitForExit()
+        Directory.CreateDirectory("/var/run/vsftpd/empty")
+        File.WriteAllLines(strFolder & ".conf", {"listen=YES", "listen_address=127.0.0.1", "listen_port=21", "background=NO", "anonymous_enable=YES", "no_anon_password=YES",
+                                                 "anon_root=" & strFolder, "write_enable=YES", "anon_upload_enable=YES", "anon_umask=022", "local_enable=NO", "seccomp_sandbox=NO",
+                                                 "secure_chroot_dir=/var/run/vsftpd/empty"})
+        Dim objProcess = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("/usr/sbin/vsftpd", """" & strFolder & ".conf""") With {.UseShellExecute = False})
+        Dim started = Now
+        Do
+            Try
+                Using c As New Net.Sockets.TcpClient("127.0.0.1", 21) : End Using
+                Return objProcess
+            Catch ex As Net.Sockets.SocketException
+                If (Now - started).TotalSeconds > 10 OrElse objProcess.HasExited Then Throw New InvalidOperationException("vsftpd did not start")
+                Threading.Thread.Sleep(100)
+            End Try
+        Loop
+    End Function
+
 End Class
