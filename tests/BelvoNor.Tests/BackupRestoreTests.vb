@@ -10,6 +10,7 @@ Imports BelvoNor.Pro.Console
 ''' </summary>
 <Collection("StandIn")>
 Public Class BackupRestoreTests
+    Implements IDisposable
     Private Shared s_objLoggedIn As StandInFixture, s_colServers As SQLServerCollection
     Private ReadOnly m_objStandIn As StandInFixture
     Private ReadOnly m_objSource As SQLServer, m_objDestination As SQLServer
@@ -30,6 +31,15 @@ Public Class BackupRestoreTests
             m_objSource = s_colServers(objStandIn.ServerName(1))
             m_objDestination = s_colServers(objStandIn.ServerName(2))
         End SyncLock
+    End Sub
+
+    ''' <summary>Each test's databases go again, so the shared stand-in keeps few of them open.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each objServer In {m_objSource, m_objDestination}
+            For Each objRow As DataRow In objServer.Query.ExecuteDataSelect("SELECT name FROM master..sysdatabases WHERE name LIKE N'br_%'").Rows
+                objServer.Query.ExecuteNonQuery("DROP DATABASE [" & CStr(objRow(0)) & "]")
+            Next
+        Next
     End Sub
 
     ''' <summary>A database on the source server with three rows in one table.</summary>
@@ -71,6 +81,28 @@ Public Class BackupRestoreTests
 
         Assert.Equal("1=one;2=two;3=three", Rows(m_objSource, "br_sales_copy"))
         Assert.Equal(DatabasePropertiesBASE.StatusEnum.ONLINE, CType(m_objSource.Databases.Item("br_sales_copy"), Database).Properties.Status)
+    End Sub
+
+    ''' <summary>
+    ''' An encrypted backup (.bake) is verified (frmActionBackupVerify, the restore wizard's Verify)
+    ''' and restored only with the key typed in dlgRestoreDecrypt, which goes to the server through
+    ''' the extension's EncryptKey.
+    ''' </summary>
+    <Fact>
+    Public Sub EncryptedBackupVerifiesAndRestoresOnlyWithItsKey()
+        Dim objDatabase As Database = SourceDatabase("br_secret")
+        Dim strFolder = Path.Combine(m_objStandIn.Folder, "br_secret_backups"), strFile = Path.Combine(strFolder, "br_secret_D.bake")
+        m_objSource.Query.ExecuteNonQuery(objDatabase.BackupCommand(DatabaseBASE.BackupTypeEnum.D, strFolder, 0, m_objSource.Extended.EncryptKey("s3cret"), "", "", False, 0, 0, 0, 0, "", 1, DatabaseBASE.BackupToEnum.VirtualDeviceDisk, "", False), 600, "", Nothing)
+        Assert.True(New BackupFile(m_objSource, strFile).IsEncrypted)
+
+        Assert.ThrowsAny(Of Exception)(Sub() m_objSource.VerifyBackupFile(strFile, False, m_objSource.Extended.EncryptKey("guess"), 1))
+        m_objSource.VerifyBackupFile(strFile, False, m_objSource.Extended.EncryptKey("s3cret"), 1)
+        Assert.Equal("br_secret", m_objSource.BackupFileHeader(strFile, False, m_objSource.Extended.EncryptKey("s3cret"), 1)(0).DatabaseName)
+
+        ' What RestoreCommand builds after its check, with the key frmActionRestore encrypts.
+        m_objSource.Query.ExecuteNonQuery("EXEC sqlmanage..EP_VDI_RESTORE @DATABASE_NAME = N'', @BACKUP_TYPE = N'D', @FILENAME = N'" & strFile & "', @KEEPOPEN = 0, @COMPRESSED = 0, @ENCRYPTION_KEY = N'" & m_objSource.Extended.EncryptKey("s3cret") & "', " &
+                                          "@FILE = 1, @NEW_DATABASE_NAME = N'br_secret_copy', @NEW_DATABASE_DATA_LOC = NULL, @NEW_DATABASE_LOG_LOC = NULL, @STOPAT = NULL, @SHOW_PROGRESS = 1", 600, "", Nothing)
+        Assert.Equal("1=one;2=two;3=three", Rows(m_objSource, "br_secret_copy"))
     End Sub
 
     ''' <summary>
