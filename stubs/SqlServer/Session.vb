@@ -114,7 +114,7 @@ Partial Public Class Session
         Try
             a()
         Finally
-            If TranCount > 0 Then Run("BEGIN")
+            If TranCount > 0 Then Run("BEGIN IMMEDIATE")
         End Try
     End Sub
 
@@ -130,7 +130,7 @@ Partial Public Class Session
         For Each n In names
             If AsText(Instance.DatabaseProperty(n, "Status")) = "ONLINE" Then Attach(n)
         Next
-        Run("BEGIN")
+        Run("BEGIN IMMEDIATE")
     End Sub
 
     Public Sub Detach(ByVal strDb As String)
