@@ -356,6 +356,7 @@ Public Class frmQuery
             Try
                 ' The setting chooses whether the executed query text and company name head the
                 ' report.
+                m_strReportHtml = If(My.Settings.MultiServerScriptingReportQueryText, strTextData, strHTMLData)
                 If My.Settings.MultiServerScriptingReportQueryText Then
                     webReport.DocumentText = strTextData
                 Else
@@ -1310,6 +1311,42 @@ Public Class frmQuery
 #End Region
 
 #Region " Print handlers "
+    Private m_strReportHtml As String = ""
+    Private WithEvents m_pdReport As New Printing.PrintDocument
+    Private m_intReportPrinted As Integer
+
+    ''' <summary>
+    ''' The browser's own dialog; where the browser has none (Mono's WebBrowser), the same dialog
+    ''' over a document printing the report's text.
+    ''' </summary>
+    Private Sub ShowReportDialog(ByVal delBrowserDialog As Action)
+        Try
+            delBrowserDialog()
+        Catch ex As NotImplementedException
+            If delBrowserDialog.Method.Name = "ShowPageSetupDialog" Then
+                Call New PageSetupDialog With {.Document = m_pdReport}.ShowDialog(Me)
+            ElseIf delBrowserDialog.Method.Name = "ShowPrintPreviewDialog" Then
+                Call New PrintPreviewDialog With {.Document = m_pdReport}.ShowDialog(Me)
+            ElseIf New PrintDialog With {.Document = m_pdReport}.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                m_pdReport.Print()
+            End If
+        End Try
+    End Sub
+
+    Private Sub m_pdReport_PrintPage(ByVal sender As Object, ByVal e As Printing.PrintPageEventArgs) Handles m_pdReport.PrintPage
+        ' Rows on lines, cells apart by tabs, tags dropped; each page goes on where the last ended.
+        Dim strText As String = System.Text.RegularExpressions.Regex.Replace(m_strReportHtml.Replace("</tr>", vbLf).Replace("</td>", vbTab).Replace("<br>", vbLf), "<[^>]*>|\r", "")
+        strText = strText.Substring(Math.Min(m_intReportPrinted, strText.Length))
+        Dim intChars, intLines As Integer
+        Using fntReport As New Font("Verdana", 8)
+            e.Graphics.MeasureString(strText, fntReport, e.MarginBounds.Size, StringFormat.GenericTypographic, intChars, intLines)
+            e.Graphics.DrawString(strText, fntReport, Brushes.Black, e.MarginBounds, StringFormat.GenericTypographic)
+        End Using
+        m_intReportPrinted += intChars
+        e.HasMorePages = intChars < strText.Length
+        If Not e.HasMorePages Then m_intReportPrinted = 0
+    End Sub
+
     Private Sub mnuPrintPageSetup_Click(ByVal sender As Object, ByVal e As EventArgs)
         Try
             webReport.ShowPageSetupDialog()
@@ -1421,7 +1458,7 @@ Public Class frmQuery
             GenerateReport()
             SetQueryTextFocus()
 
-            webReport.ShowPageSetupDialog()
+            ShowReportDialog(AddressOf webReport.ShowPageSetupDialog)
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
         End Try
@@ -1433,7 +1470,7 @@ Public Class frmQuery
             GenerateReport()
             SetQueryTextFocus()
 
-            webReport.ShowPrintPreviewDialog()
+            ShowReportDialog(AddressOf webReport.ShowPrintPreviewDialog)
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
         End Try
@@ -1445,7 +1482,7 @@ Public Class frmQuery
             GenerateReport()
             SetQueryTextFocus()
 
-            webReport.ShowPrintDialog()
+            ShowReportDialog(AddressOf webReport.ShowPrintDialog)
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
         End Try
