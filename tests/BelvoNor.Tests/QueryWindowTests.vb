@@ -55,17 +55,22 @@ Public Class QueryWindowTests
     End Sub
 
     ''' <summary>
-    ''' The query typed in the editor and run by the Execute button on the servers given as the
-    ''' tree's selection; returns the Messages text.
+    ''' The query typed in the editor and run by the Execute button (or the menu item named) on the
+    ''' servers given as the tree's selection; returns the Messages text.
     ''' </summary>
     Private Function Run(ByVal frm As frmQuery, ByVal strQuery As String, ByVal ParamArray intServers() As Integer) As String
+        Return Run(frm, strQuery, "mnuExecuteQuery", intServers)
+    End Function
+
+    Private Function Run(ByVal frm As frmQuery, ByVal strQuery As String, ByVal strButton As String, ByVal ParamArray intServers() As Integer) As String
         Dim colSelection As New TreeSelectionCollection
         For Each i In intServers
             colSelection.Add(TreeSelection.TreeSelectionTypeEnum.Server, "", m_objStandIn.ServerName(i), "", "", s_colServers(m_objStandIn.ServerName(i)))
         Next
         GetType(frmMdiBaseForm).GetMethod("SetSelectedItems", Flags).Invoke(frm, {colSelection})
         DirectCast(Part(frm, "txtQuery"), RichTextBox).Text = strQuery
-        DirectCast(Part(frm, "mnuExecuteQuery"), ToolStripSplitButton).PerformButtonClick()
+        Dim objButton = DirectCast(Part(frm, strButton), ToolStripItem)
+        If TypeOf objButton Is ToolStripSplitButton Then DirectCast(objButton, ToolStripSplitButton).PerformButtonClick() Else objButton.PerformClick()
         WaitFor(Function() Part(frm, "m_trdExecuteQuery") IsNot Nothing AndAlso Not DirectCast(Part(frm, "m_trdExecuteQuery"), Threading.Thread).IsAlive)
         Return DirectCast(Part(frm, "txtResults"), TextBox).Text
     End Function
@@ -90,6 +95,26 @@ Public Class QueryWindowTests
                 Assert.Contains("[" & m_objStandIn.ServerName(i) & "]: Activation error", strRefused)
             Next
             Assert.DoesNotContain("hello from", strRefused)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RepositoryQueryRunsThereInMasterAndStopEndsARunningQuery()
+        Using frm As New frmQuery()
+            frm.Show()
+            Dim strMessages = Run(frm, "PRINT N'hello from ' + @@SERVERNAME SELECT DB_NAME() AS db", "mnuExecuteQueryRepository", 1)
+            Assert.Contains("[" & m_objStandIn.ServerName(0) & "]: hello from REPOSITORY", strMessages)
+            Assert.Equal("master", DirectCast(Part(GetType(frmQuery), "m_dsQuery"), DataSet).Tables(0).Rows(0)("db"))
+
+            Dim started = Now
+            DirectCast(Part(frm, "txtQuery"), RichTextBox).Text = "WAITFOR DELAY '00:01:00'"
+            DirectCast(Part(frm, "mnuExecuteQuery"), ToolStripSplitButton).PerformButtonClick()
+            WaitFor(Function() CBool(Part(frm, "m_bolExecuting")))
+            Dim trdQuery = DirectCast(Part(frm, "m_trdExecuteQuery"), Threading.Thread)
+            DirectCast(Part(frm, "mnuStopExecution"), ToolStripItem).PerformClick()
+            WaitFor(Function() Not trdQuery.IsAlive)
+            Assert.True((Now - started).TotalSeconds < 30)
+            Assert.True(DirectCast(Part(frm, "mnuExecuteQuery"), ToolStripItem).Enabled)
         End Using
     End Sub
 
