@@ -310,7 +310,8 @@ Partial Class ezmsActionBase
         '
         'toolActions
         '
-        Me.toolActions.BackColor = System.Drawing.Color.Transparent
+        Me.toolActions.BackColor = System.Drawing.SystemColors.Control
+        Me.toolActions.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.toolActions.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
         Me.toolActions.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.toolActionsLabel, Me.toolActionSucceeded, Me.ToolStripSeparator1, Me.toolActionFailed})
         Me.toolActions.Location = New System.Drawing.Point(3, 16)

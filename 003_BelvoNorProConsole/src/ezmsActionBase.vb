@@ -267,13 +267,13 @@ Public Class ezmsActionBase
 
             'Scroll
             If Not Me.lstActionAll Is Nothing AndAlso Me.lstActionAll.Visible AndAlso Me.WindowState <> FormWindowState.Minimized Then
-                Me.lstActionAll.TopItem = m_lstItemAll
+                m_lstItemAll.EnsureVisible()
             End If
             If Not Me.lstActionSucceeded Is Nothing AndAlso Me.lstActionSucceeded.Visible AndAlso Me.WindowState <> FormWindowState.Minimized Then
-                Me.lstActionSucceeded.TopItem = m_lstItemSucceeded
+                m_lstItemSucceeded.EnsureVisible()
             End If
             If Not Me.lstActionFailed Is Nothing AndAlso Me.lstActionFailed.Visible AndAlso Me.WindowState <> FormWindowState.Minimized Then
-                Me.lstActionFailed.TopItem = m_lstItemFailed
+                m_lstItemFailed.EnsureVisible()
             End If
         Catch ex As Exception
             EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name)
@@ -346,13 +346,13 @@ Public Class ezmsActionBase
             If Not bolStatus AndAlso Not Me.lstActionFailed Is Nothing AndAlso Not Me.lstActionFailed.Columns Is Nothing AndAlso Not Me.lstActionFailed.Columns.Item(2) Is Nothing Then Me.lstActionFailed.Columns(2).Width = -1
 
             If Not Me.lstActionAll Is Nothing AndAlso Me.lstActionAll.Visible AndAlso Me.WindowState <> FormWindowState.Minimized AndAlso Not m_lstItemAll Is Nothing Then
-                Me.lstActionAll.TopItem = m_lstItemAll
+                m_lstItemAll.EnsureVisible()
             End If
             If bolStatus AndAlso Not Me.lstActionSucceeded Is Nothing AndAlso Me.lstActionSucceeded.Visible AndAlso Me.WindowState <> FormWindowState.Minimized AndAlso Not m_lstItemSucceeded Is Nothing Then
-                Me.lstActionSucceeded.TopItem = m_lstItemSucceeded
+                m_lstItemSucceeded.EnsureVisible()
             End If
             If Not bolStatus AndAlso Not Me.lstActionFailed Is Nothing AndAlso Me.lstActionFailed.Visible AndAlso Me.WindowState <> FormWindowState.Minimized AndAlso Not m_lstItemFailed Is Nothing Then
-                Me.lstActionFailed.TopItem = m_lstItemFailed
+                m_lstItemFailed.EnsureVisible()
             End If
 
         Catch ex As Exception
@@ -447,14 +447,14 @@ Public Class ezmsActionBase
     Private Sub IndicateTimer()
 
         Try
-            Threading.Thread.Sleep(1000)
-
-            ' A failed hand-over (the dialog is gone) still waits the second above.
+            ' The first tick shows at once, as the start time is taken there.
             Me.Invoke(New MethodInvoker(AddressOf ShowIndication))
 
         Catch ex As Exception
 
         Finally
+            ' A failed hand-over (the dialog is gone) still waits the second.
+            Threading.Thread.Sleep(1000)
             If m_bolActionExecuting Then
                 IndicateTimer()
             End If
