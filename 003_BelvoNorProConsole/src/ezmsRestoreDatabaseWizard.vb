@@ -45,6 +45,9 @@ Public Class ezmsRestoreDatabaseWizard
         InitializeComponent()
         ' Add any initialization  after the InitializeComponent() call.
         Control.CheckForIllegalCrossThreadCalls = False
+        ' Under Mono an AutoSize group grows past its docked children and pushes the new
+        ' database's details off the page; its designer size already holds them.
+        Me.grpServerName.AutoSize = False
         ' The wizard type is fixed here. Everything else reads it through Settings, and InitPages
         ' depends on it.
         Me.m_objSettings.Type = Type
