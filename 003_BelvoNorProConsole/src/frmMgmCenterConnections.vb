@@ -82,12 +82,10 @@ Partial Public Class frmMgmCenterConnections
                             Case TreeSelection.TreeSelectionTypeEnum.Server
                                 If CType(EnterpriseModule.Servers.Item(objSelectedItem.ServerName), BelvoNor.Engine.Pro.SQLServer).IsConnected = False Then Throw New Exception("Unable to establish connection to the server")
                                 userConnCollection = CType(EnterpriseModule.Servers.Item(objSelectedItem.ServerName), BelvoNor.Engine.Pro.SQLServer).Connections
-                                Me.lnkKillAll.Enabled = False
 
                             Case TreeSelection.TreeSelectionTypeEnum.Database
                                 If CType(EnterpriseModule.Servers.Item(objSelectedItem.ServerName), BelvoNor.Engine.Pro.SQLServer).IsConnected = False Then Throw New Exception("Unable to establish connection to the server")
                                 userConnCollection = CType(EnterpriseModule.Servers.Item(objSelectedItem.ServerName), BelvoNor.Engine.Pro.SQLServer).Databases(objSelectedItem.DatabaseName).Connections
-                                Me.lnkKillAll.Enabled = True
 
                             Case Else
                                 Throw New Exception("Invalid object selection")

@@ -100,7 +100,6 @@ Public Class frmMgmCenterDatabaseFiles
                 Case Else
                     lnkShrink.Enabled = True
             End Select
-            lblDescription.Text = usrDbSize.DataLabel & vbCrLf & usrDbSize.LogLabel
             lstItem = Nothing
             ' Column 0 of each item is its own empty Text, so the added subitems land at 1 type, 2
             ' logical name, 3 physical path, 4 size and 5 file group. ReAttachDatabase reads index
@@ -132,6 +131,7 @@ Public Class frmMgmCenterDatabaseFiles
             Next
             If uidSync <> m_uidSync Then Exit Sub
             Me.Invoke(New LoadUserControlValuesDelegate(AddressOf LoadUserControlValues), New Object() {objDatabase.DataSize, objDatabase.LogSize})
+            lblDescription.Text = usrDbSize.DataLabel & vbCrLf & usrDbSize.LogLabel
             If uidSync <> m_uidSync Then Exit Sub
             Me.Invoke(New EnterpriseModule.AddListItemsDelegate(AddressOf EnterpriseModule.AddListItems), New Object() {lstFiles, lstItems})
             If uidSync <> m_uidSync Then Exit Sub
