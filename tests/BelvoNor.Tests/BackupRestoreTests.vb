@@ -84,6 +84,35 @@ Public Class BackupRestoreTests
     End Sub
 
     ''' <summary>
+    ''' The point-in-time chain as frmActionRestore runs it behind the check: the full backup and the
+    ''' log restored open (NORECOVERY) under a new name, the last log up to the chosen time; the
+    ''' unfinished restore is closed by the database's CloseUnfinishedRestore, which refuses without a
+    ''' key, and the database then holds the rows of the log.
+    ''' </summary>
+    <Fact>
+    Public Sub PointInTimeChainClosedByCloseUnfinishedRestoreHoldsTheLogsRows()
+        Dim objDatabase As Database = SourceDatabase("br_chain")
+        Dim strFolder = Path.Combine(m_objStandIn.Folder, "br_chain_backups")
+        m_objSource.Query.ExecuteNonQuery(objDatabase.BackupCommand(DatabaseBASE.BackupTypeEnum.D, strFolder, 0, "", "", "", False, 0, 0, 0, 0, "", 1, DatabaseBASE.BackupToEnum.VirtualDeviceDisk, "", False), 600, "", Nothing)
+        m_objSource.Query.ExecuteNonQuery("INSERT INTO br_chain..orders VALUES (4, N'four')")
+        m_objSource.Query.ExecuteNonQuery(objDatabase.BackupCommand(DatabaseBASE.BackupTypeEnum.L, strFolder, 0, "", "", "", False, 0, 0, 0, 0, "", 1, DatabaseBASE.BackupToEnum.VirtualDeviceDisk, "", False), 600, "", Nothing)
+        Dim dtmLogEnd As Date = CDate(m_objSource.Query.ExecuteScalar("SELECT MAX(backup_finish_date) FROM msdb..backupset WHERE database_name = N'br_chain' AND type = 'L'"))
+
+        For Each strStep In {"@DATABASE_NAME = N'', @BACKUP_TYPE = N'D', @FILENAME = N'" & Path.Combine(strFolder, "br_chain_D.bak") & "', @NEW_DATABASE_NAME = N'br_chain_copy', @STOPAT = NULL",
+                             "@DATABASE_NAME = N'br_chain_copy', @BACKUP_TYPE = N'L', @FILENAME = N'" & Path.Combine(strFolder, "br_chain_L.bak") & "', @NEW_DATABASE_NAME = NULL, @STOPAT = N'" & DateTimeToDbDate(dtmLogEnd.AddSeconds(1)) & "'"}
+            m_objSource.Query.ExecuteNonQuery("EXEC sqlmanage..EP_VDI_RESTORE " & strStep & ", @KEEPOPEN = 1, @COMPRESSED = 0, @ENCRYPTION_KEY = NULL, @FILE = 1, @NEW_DATABASE_DATA_LOC = NULL, @NEW_DATABASE_LOG_LOC = NULL, @SHOW_PROGRESS = 1", 600, "", Nothing)
+        Next
+        Assert.Equal("RESTORING", m_objSource.Query.ExecuteScalar("SELECT DATABASEPROPERTYEX(N'br_chain_copy', 'Status')"))
+
+        Dim objCopy As Database = CType(m_objSource.Databases.Item("br_chain_copy"), Database)
+        Assert.StartsWith("Activation key is invalid", Assert.ThrowsAny(Of Exception)(Sub() objCopy.CloseUnfinishedRestore()).Message)
+        ' What DatabaseBASE.CloseUnfinishedRestore sends after the check.
+        m_objSource.Query.ExecuteNonQuery("RESTORE DATABASE [br_chain_copy] WITH RECOVERY", 240, "", Nothing)
+
+        Assert.Equal("1=one;2=two;3=three;4=four", Rows(m_objSource, "br_chain_copy"))
+    End Sub
+
+    ''' <summary>
     ''' An encrypted backup (.bake) is verified (frmActionBackupVerify, the restore wizard's Verify)
     ''' and restored only with the key typed in dlgRestoreDecrypt, which goes to the server through
     ''' the extension's EncryptKey.
