@@ -98,7 +98,7 @@ Module EnterpriseModule
                 ' WriteToLogFile, VerifyLogFileRowCount and GetLogFileRowCount build this same
                 ' path by hand. Renaming the file must go through CONSOLE_ACTIVITY_LOG_FILENAME so
                 ' all of them stay in agreement.
-                Return My.Application.Info.DirectoryPath & "\" & CONSOLE_ACTIVITY_LOG_FILENAME
+                Return IO.Path.Combine(My.Application.Info.DirectoryPath, CONSOLE_ACTIVITY_LOG_FILENAME)
             End Get
         End Property
 

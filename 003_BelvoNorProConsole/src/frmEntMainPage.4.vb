@@ -327,7 +327,12 @@ Partial Public Class frmEntMainPage
     Private Sub mnuConsoleLogFile_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuConsoleLogFile.Click
         Try
             If System.IO.File.Exists(ActivityLogger.FileName) Then
-                Process.Start("notepad.exe", ActivityLogger.FileName)
+                ' Opened by the program this system sets for the file (notepad is Windows' only).
+                Try
+                    Process.Start(ActivityLogger.FileName)
+                Catch exOpen As System.ComponentModel.Win32Exception
+                    Throw New Exception("No program on this system is set to open the AlneTro SQL Console log file (" & exOpen.Message & ")" & vbCrLf & ActivityLogger.FileName)
+                End Try
             Else
                 ' A missing log file is reported through the logger instead of opening an empty
                 ' editor.
