@@ -11,15 +11,17 @@ if [ ${#need[@]} -gt 0 ]; then
 fi
 dotnet build BelvoNor.sln -nologo -v q
 if [ -z "${DISPLAY:-}" ]; then
-  Xvfb :97 -screen 0 1280x1024x24 >/dev/null 2>&1 &
+  n=97; while [ -e /tmp/.X$n-lock ] || [ -e /tmp/.X11-unix/X$n ]; do n=$((n + 1)); done
+  Xvfb :$n -screen 0 1280x1024x24 >/dev/null 2>&1 &
   XVFB_PID=$!
   trap 'kill $XVFB_PID 2>/dev/null || true' EXIT
-  export DISPLAY=:97
+  export DISPLAY=:$n
+  for _ in $(seq 1 50); do [ -e /tmp/.X11-unix/X$n ] && break; sleep 0.1; done
 fi
 export MONO_IOMAP=all
-rc=0
+rc=0; out=$(mktemp)
 mono "$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
-  tests/BelvoNor.Tests/bin/Debug/net48/BelvoNor.Tests.dll | tee /tmp/belvonor-tests.out || rc=$?
+  tests/BelvoNor.Tests/bin/Debug/net48/BelvoNor.Tests.dll -parallel none | tee "$out" || rc=$?
 # the plain closing line: "N passed, N failed"
 sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' /tmp/belvonor-tests.out |
   awk '{ printf "%d passed, %d failed, %d skipped\n", $1-$2-$3-$4, $2+$3, $4 }'
