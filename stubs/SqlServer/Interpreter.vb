@@ -224,12 +224,11 @@ Partial Public Class Session
             Case TypeOf s Is CommitTransactionStatement
                 If TranCount = 0 Then Throw New TSqlError(3902, 16, "The COMMIT TRANSACTION request has no corresponding BEGIN TRANSACTION.")
                 TranCount -= 1
-                If TranCount = 0 Then Run("COMMIT")
+                If TranCount = 0 Then CommitTransaction()
             Case TypeOf s Is RollbackTransactionStatement
                 If TranCount = 0 Then Throw New TSqlError(3903, 16, "The ROLLBACK TRANSACTION request has no corresponding BEGIN TRANSACTION.")
                 TranCount = 0
-                Run("ROLLBACK")
-                Snapshots.Clear()
+                RollbackTransaction()
             Case TypeOf s Is ProcedureStatementBody : StoreProcedure(CType(s, ProcedureStatementBody), f)
             Case TypeOf s Is DropProcedureStatement
                 For Each n In CType(s, DropProcedureStatement).Objects

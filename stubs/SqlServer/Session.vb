@@ -67,7 +67,8 @@ Partial Public Class Session
     Private Sub Open()
         m_db = New SqliteConnection("Data Source=:memory:;Default Timeout=30")
         m_db.Open()
-        Run("PRAGMA temp_store = MEMORY")
+        m_sqliteTx = False
+        Exec("PRAGMA temp_store = MEMORY")
         m_attached.Clear() : Snapshots.Clear()
     End Sub
 
@@ -97,25 +98,36 @@ Partial Public Class Session
         If m_attached.TryGetValue(strName, strFile) AndAlso strFile = Instance.DatabaseFile(strName) Then Return strName
         If strFile IsNot Nothing Then Detach(strName)
         If m_attached.Count >= MaxAttached Then Detach(m_attached.Keys.OrderBy(Function(k) m_used(k)).First())
-        OutsideTransaction(Sub() Run("ATTACH DATABASE @f AS " & Quote(strName), New Dictionary(Of String, Object) From {{"@f", Instance.DatabaseFile(strName)}}))
+        OutsideTransaction(Sub() Exec("ATTACH DATABASE @f AS " & Quote(strName), New Dictionary(Of String, Object) From {{"@f", Instance.DatabaseFile(strName)}}))
         m_attached(strName) = Instance.DatabaseFile(strName)
         Return strName
     End Function
 
-    ''' <summary>SQLite attaches and detaches only outside a transaction: an open one keeps what it did so far and goes on after.</summary>
+    ''' <summary>SQLite attaches and detaches only outside a transaction: an open one keeps what it did so far and goes on
+    ''' at its next statement.</summary>
     Private Sub OutsideTransaction(ByVal a As Action)
-        If TranCount > 0 Then
-            Try
-                Run("COMMIT")
-            Catch ex As SqliteException
-                ' no SQLite transaction was open
-            End Try
+        CommitTransaction()
+        a()
+    End Sub
+
+    ''' <summary>Whether SQLite holds the T-SQL transaction open: it begins at the transaction's first statement, taking
+    ''' the write lock then (BEGIN IMMEDIATE), so an open transaction that has run nothing blocks no one.</summary>
+    Private m_sqliteTx As Boolean
+
+    Private Sub EnsureBegun()
+        If TranCount > 0 AndAlso Not m_sqliteTx Then
+            m_sqliteTx = True
+            Exec("BEGIN IMMEDIATE")
         End If
-        Try
-            a()
-        Finally
-            If TranCount > 0 Then Run("BEGIN IMMEDIATE")
-        End Try
+    End Sub
+
+    Public Sub CommitTransaction()
+        If m_sqliteTx Then m_sqliteTx = False : Exec("COMMIT")
+    End Sub
+
+    Public Sub RollbackTransaction()
+        If m_sqliteTx Then m_sqliteTx = False : Exec("ROLLBACK")
+        Snapshots.Clear()
     End Sub
 
     ''' <summary>The databases SQLite attaches to one connection at most (its build's limit).</summary>
@@ -130,12 +142,11 @@ Partial Public Class Session
         For Each n In names
             If AsText(Instance.DatabaseProperty(n, "Status")) = "ONLINE" Then Attach(n)
         Next
-        Run("BEGIN IMMEDIATE")
     End Sub
 
     Public Sub Detach(ByVal strDb As String)
         If Not m_attached.ContainsKey(strDb) Then Return
-        OutsideTransaction(Sub() Run("DETACH DATABASE " & Quote(strDb)))
+        OutsideTransaction(Sub() Exec("DETACH DATABASE " & Quote(strDb)))
         m_attached.Remove(strDb)
     End Sub
 
@@ -161,6 +172,11 @@ Partial Public Class Session
     End Function
 
     Public Function Run(ByVal strSql As String, Optional ByVal params As Dictionary(Of String, Object) = Nothing) As Integer
+        EnsureBegun()
+        Return Exec(strSql, params)
+    End Function
+
+    Private Function Exec(ByVal strSql As String, Optional ByVal params As Dictionary(Of String, Object) = Nothing) As Integer
         Current = Me
         Using cmd = Command(strSql, params)
             Return cmd.ExecuteNonQuery()
@@ -169,6 +185,7 @@ Partial Public Class Session
 
     ''' <summary>Runs a query and types its columns: the hint, else the declared type, else the values.</summary>
     Public Function Query(ByVal strSql As String, Optional ByVal params As Dictionary(Of String, Object) = Nothing, Optional ByVal hints As List(Of ResultColumn) = Nothing) As ResultTable
+        EnsureBegun()
         Current = Me
         Dim rs As New ResultTable
         Using cmd = Command(strSql, params), r = cmd.ExecuteReader()
@@ -217,6 +234,7 @@ Partial Public Class Session
 
     ''' <summary>Rows into a table through one command.</summary>
     Public Sub InsertRows(ByVal strTable As String, ByVal rows As IEnumerable(Of Object()))
+        EnsureBegun()
         Current = Me
         Using cmd = m_db.CreateCommand()
             For Each r In rows
