@@ -80,7 +80,9 @@ Public Module Backup
         File.Delete(strCopy)
         Progress(s, intStats, 0, 50, f)
         Dim bolInit = opts.ContainsKey(BackupOptionKind.Init) OrElse opts.ContainsKey(BackupOptionKind.Format)
-        Dim intPosition = If(bolInit OrElse Not File.Exists(strFile), 1, ReadSets(strFile).Count + 1)
+        ' the device as this machine reads the path; msdb keeps it as given
+        Dim strLocal = XProcs.LocalPath(strFile)
+        Dim intPosition = If(bolInit OrElse Not File.Exists(strLocal), 1, ReadSets(strLocal).Count + 1)
         Dim strUuid = Guid.NewGuid().ToString().ToUpperInvariant()
         Dim header As New Dictionary(Of String, Object) From {
             {"BackupName", If(opts.ContainsKey(BackupOptionKind.Name), opts(BackupOptionKind.Name), "")}, {"BackupDescription", If(opts.ContainsKey(BackupOptionKind.Description), opts(BackupOptionKind.Description), "")},
@@ -88,8 +90,8 @@ Public Module Backup
             {"BackupStartDate", Session.AsText(started)}, {"BackupFinishDate", Session.AsText(Now)}, {"BackupSize", data.Length}, {"BackupSetGUID", strUuid}, {"RecoveryModel", s.Instance.DatabaseProperty(strDb, "Recovery")},
             {"PasswordHash", If(opts.ContainsKey(BackupOptionKind.Password), PasswordHash(opts(BackupOptionKind.Password)), "")}, {"PhysicalName", s.Instance.DatabaseFile(strDb)},
             {"ExpirationDate", If(opts.ContainsKey(BackupOptionKind.ExpireDate), Session.AsText(opts(BackupOptionKind.ExpireDate)), If(opts.ContainsKey(BackupOptionKind.RetainDays), Session.AsText(Now.AddDays(CDbl(opts(BackupOptionKind.RetainDays)))), ""))}}
-        Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(strFile)))
-        Using fs As New FileStream(strFile, If(bolInit, FileMode.Create, FileMode.Append)), w As New BinaryWriter(fs, Encoding.UTF8)
+        Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(strLocal)))
+        Using fs As New FileStream(strLocal, If(bolInit, FileMode.Create, FileMode.Append)), w As New BinaryWriter(fs, Encoding.UTF8)
             w.Write(Magic & ControlChars.Lf & String.Join(ControlChars.Lf, header.Select(Function(kv) kv.Key & "=" & Session.AsText(kv.Value))))
             w.Write(CLng(data.Length))
             w.Write(data)
@@ -142,7 +144,7 @@ Public Module Backup
             Return
         End If
         Dim strFile = Device(s, r.Devices, f)
-        Dim sets = ReadSets(strFile)
+        Dim sets = ReadSets(XProcs.LocalPath(strFile))
         Dim intFile = 1, intStats = 0, bolReplace = False, strPassword = "", stopAt As Object = Nothing
 
         For Each o In r.Options
@@ -176,7 +178,7 @@ Public Module Backup
             Throw New TSqlError(3279, 16, "Access is denied due to a password failure")
         End If
         Dim data(CInt(bset.DataLength) - 1) As Byte
-        Using fs = File.OpenRead(strFile)
+        Using fs = File.OpenRead(XProcs.LocalPath(strFile))
             fs.Seek(bset.DataOffset, SeekOrigin.Begin)
             fs.Read(data, 0, data.Length)
         End Using
@@ -207,7 +209,7 @@ Public Module Backup
             Throw New TSqlError(3136, 16, "This differential or log backup cannot be restored because the backup set on file " & intFile & " does not match the RESTORE statement.")
         End If
         ' a log backup here is the database as it was when the backup ended: it cannot stop inside
-        If r.Kind = RestoreStatementKind.TransactionLog AndAlso Not String.IsNullOrEmpty(Session.AsText(stopAt)) AndAlso Session.AsDate(stopAt) < Session.AsDate(bset.Header("BackupFinishDate")) Then
+        If r.Kind = RestoreStatementKind.TransactionLog AndAlso Not String.IsNullOrEmpty(Session.AsText(stopAt)) AndAlso Session.AsDate(stopAt) < Session.AsDate(bset.Header("BackupFinishDate")).AddSeconds(-1) Then
             s.Unsupported("RESTORE LOG ... STOPAT before the end of the log backup (" & bset.Header("BackupFinishDate") & ")")
         End If
         Dim strExisting = s.Instance.DatabaseName(strName)
