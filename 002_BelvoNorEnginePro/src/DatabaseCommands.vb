@@ -20,7 +20,7 @@ Public Class DatabaseCommands
         Return BackupCommandNEW(stuBackupCommandParams.DatabaseName, stuBackupCommandParams.BackupType, stuBackupCommandParams.BackupTo, stuBackupCommandParams.BackupDescription, stuBackupCommandParams.EncryptionKey, stuBackupCommandParams.CompressionLevel, stuBackupCommandParams.BackupThreads, stuBackupCommandParams.BackupExpirationDays, stuBackupCommandParams.BlockSize, stuBackupCommandParams.BufferCount, stuBackupCommandParams.MaxTransferSize, stuBackupCommandParams.BackupFileNameBase, stuBackupCommandParams.BackupFileNamePrefixServerName, stuBackupCommandParams.BackupFileNamePrefixDatabaseName, stuBackupCommandParams.BackupFileNamePrefixDate, stuBackupCommandParams.BackupFileNamePrefixTime, stuBackupCommandParams.BackupFileNamePrefixType, stuBackupCommandParams.BackupDestinationFolder, stuBackupCommandParams.BackupDestinationFolderServer, stuBackupCommandParams.BackupDestinationFolderDatabase, stuBackupCommandParams.BackupDestinationFolderType, stuBackupCommandParams.BackupDestinationFolderDate, stuBackupCommandParams.CopyBackup, stuBackupCommandParams.CopyBackupFolder, stuBackupCommandParams.CopyBackupFolderServer, stuBackupCommandParams.CopyBackupFolderDatabase, stuBackupCommandParams.CopyBackupFolderType, stuBackupCommandParams.CopyBackupFolderDate, stuBackupCommandParams.BackupFtp, stuBackupCommandParams.BackupFtpServer, stuBackupCommandParams.BackupFtpUploadFolder, stuBackupCommandParams.BackupFtpEncryptedUserName, stuBackupCommandParams.BackupFtpEncryptedPassword, stuBackupCommandParams.BackupTsmNode, stuBackupCommandParams.BackupTsmOptionFile, stuBackupCommandParams.BackupTsmEncryptedPassword, stuBackupCommandParams.BackupTsmManagementClass, stuBackupCommandParams.ShowProgress, stuBackupCommandParams.ShowResults)
     End Function
     ''' <summary>
-    ''' This only returns EXEC text for EZME_BACKUP and runs nothing itself. Strings and the block,
+    ''' This only returns EXEC text for EZMP_BACKUP and runs nothing itself. Strings and the block,
     ''' buffer and transfer sizes go through EmptyToNull, and every Boolean goes through
     ''' BooleanToBit.
     ''' </summary>
@@ -73,7 +73,7 @@ Public Class DatabaseCommands
         ' expiration days are always sent as numbers, even when zero. Each argument is followed by
         ' vbCrLf only so the text reads one parameter per line. The last argument has no trailing
         ' comma.
-        strSQL = "EXEC sqlmanage..EZME_BACKUP " & vbCrLf & _
+        strSQL = "EXEC sqlmanage..EZMP_BACKUP " & vbCrLf & _
             " @DATABASE_NAME = " & EmptyToNull(strDatabaseName) & ", " & vbCrLf & _
             " @BACKUP_TYPE = N'" & enuBackupType.ToString & "', " & vbCrLf & _
             " @BACKUP_TO = " & enuBackupTo & ", " & vbCrLf & _
