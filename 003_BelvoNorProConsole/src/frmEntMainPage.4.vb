@@ -304,14 +304,20 @@ Partial Public Class frmEntMainPage
 
     Private Sub mnuRepositoryRemove_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuRepositoryRemove.Click
         Try
-            If MsgBox("All servers will be unregistered from the BelvoNor Pro repository and their maintenance rules detached, then the console disconnects from it. Continue?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
+            If MsgBox("All servers will be unregistered from the BelvoNor Pro repository and their maintenance rules detached, then the repository is removed and the console disconnects from it. Continue?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
             Dim colServers As New TreeSelectionCollection
             For Each objServer As SQLServer In Servers.Servers.Values
                 colServers.Add(TreeSelection.TreeSelectionTypeEnum.Server, objServer.ServerGroupName, objServer.Name, "", "", objServer)
             Next
             Dim frmAction As New frmActionRemoveServer(colServers, False, True)
             frmAction.ShowDialog(Me)
-            ' The engine drops the repository database only when it holds no user tables.
+            ' The repository's own tables go first; the engine then drops its database when no
+            ' table is left in it, so a repository that is also a managed server keeps that
+            ' server's tables and the database.
+            Dim bolManaged As Boolean = Servers.SqlManageServer.SQLManage.HasServerDetails
+            For Each objTable As Table In Servers.SqlManageServer.SQLManage.Settings.Tables
+                If objTable.IsServerTable AndAlso Not (bolManaged AndAlso objTable.IsUserTable) AndAlso objTable.Exists Then objTable.Delete()
+            Next
             Servers.SqlManageServer.SQLManage.RemoveDatabase()
             DisconnectSQLManage(True)
             SQLManageMainLogin(False)
