@@ -32,7 +32,8 @@ Public Class MainWindowTests
     End Sub
 
     Private Shared Function Part(ByVal obj As Object, ByVal strName As String) As Object
-        Return obj.GetType().GetProperty(strName, Flags).GetValue(obj)
+        Dim p = obj.GetType().GetProperty(strName, Flags)
+        Return If(p IsNot Nothing, p.GetValue(obj), obj.GetType().GetField(strName, Flags).GetValue(obj))
     End Function
 
     Private Shared Sub WaitFor(ByVal fnDone As Func(Of Boolean))
@@ -106,6 +107,25 @@ Public Class MainWindowTests
             End Using
         Next
         s_objSettings.AutoCloseSuccessfullActions = True
+    End Sub
+
+    <Fact>
+    Public Sub MultiServerReportHeadsWithTheQueryTextOnlyWhileTheOptionIsOn()
+        Using frm As New frmQuery()
+            frm.Show()
+            ' A run on the repository, whose grids the report prints.
+            DirectCast(Part(frm, "txtQuery"), RichTextBox).Text = "SELECT N'h17 report' AS h17"
+            DirectCast(Part(frm, "mnuExecuteQueryRepository"), ToolStripItem).PerformClick()
+            WaitFor(Function() TypeOf Part(frm, "m_trdExecuteQuery") Is Threading.Thread AndAlso Not DirectCast(Part(frm, "m_trdExecuteQuery"), Threading.Thread).IsAlive)
+            For Each bolQueryText In {True, False}
+                s_objSettings.MultiServerScriptingReportQueryText = bolQueryText
+                GetType(frmQuery).GetField("m_bolReportReady", Flags).SetValue(frm, False)
+                GetType(frmQuery).GetMethod("GenerateReport", Flags).Invoke(frm, Nothing)
+                Dim strReport = CStr(Part(frm, "m_strReportHtml"))
+                Assert.Contains("<td style='padding-left: 3px; padding-right: 3px;'>h17 report</td>", strReport)
+                Assert.Equal(bolQueryText, strReport.Contains("<B>Executed query:</B> <I>SELECT N'h17 report' AS h17</I>"))
+            Next
+        End Using
     End Sub
 
     <Fact>
