@@ -53,8 +53,8 @@ Public Class ezmsWizardDialog
 
     Private Sub ezsmWizardDialog_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' All three must hold. The changed flag is only set by handlers that are attached during
-        ' Load.
-        If m_bCheckClose AndAlso m_bolControlsChanged AndAlso WarnBeforeCancel Then
+        ' Load. Mono closes the form as Finish's DialogResult is set, before its Click handler runs.
+        If m_bCheckClose AndAlso Me.DialogResult <> Windows.Forms.DialogResult.OK AndAlso m_bolControlsChanged AndAlso WarnBeforeCancel Then
             If MessageBox.Show("Are you sure you would like to cancel " & Me.Title & "?", "Cancel " & Me.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                 e.Cancel = True
             End If
