@@ -56,6 +56,10 @@ Public Module Catalog
         Dim strKey As String = Nothing
         If {"sysobjects", "syscolumns", "tables", "sysusers", "sysfilegroups", "fn_helpcollations"}.Contains(strName.ToLowerInvariant()) Then
             strKey = Session.AsText(s.Scalar("PRAGMA " & q & ".schema_version")) & ":" & Session.AsText(s.Scalar("SELECT COUNT(*) || ':' || IFNULL(MAX(rowid), 0) FROM " & q & ".__procs"))
+            ' master's sysobjects also lists the registered extended procedures
+            If strDbName.Equals("master", StringComparison.OrdinalIgnoreCase) AndAlso CLng(s.Scalar("SELECT COUNT(*) FROM master.sqlite_master WHERE name = '__xprocs'")) > 0 Then
+                strKey &= ":" & Session.AsText(s.Scalar("SELECT COUNT(*) || ':' || IFNULL(MAX(rowid), 0) FROM master.__xprocs"))
+            End If
             Dim strHave As String = Nothing
             If s.Snapshots.TryGetValue(strTable, strHave) AndAlso strHave = strKey Then Return strTable
         End If

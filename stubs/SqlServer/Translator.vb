@@ -178,7 +178,12 @@ Public Class Translator
                     Case "NEWID" : Return Session.TypeColumn("uniqueidentifier")
                 End Select
             Case TypeOf e Is GlobalVariableExpression
-                Return Session.TypeColumn(If(CType(e, GlobalVariableExpression).Name.ToUpperInvariant() = "@@IDENTITY", "numeric", "int"))
+                Select Case CType(e, GlobalVariableExpression).Name.ToUpperInvariant()
+                    Case "@@IDENTITY" : Return Session.TypeColumn("numeric")
+                    Case "@@SERVERNAME", "@@VERSION", "@@SERVICENAME", "@@LANGUAGE" : Return Session.TypeColumn("nvarchar")
+                    Case "@@DBTS" : Return Session.TypeColumn("varbinary")
+                    Case Else : Return Session.TypeColumn("int")
+                End Select
         End Select
         Return Nothing
     End Function
