@@ -447,8 +447,9 @@ Public Class ezmsActionBase
     Private Sub IndicateTimer()
 
         Try
-            ' The first tick shows at once, as the start time is taken there.
-            Me.Invoke(New MethodInvoker(AddressOf ShowIndication))
+            ' The first tick shows at once, as the start time is taken there. Posted, not waited
+            ' for: FinishAll's Abort of this thread may wait while it runs its Finally.
+            Me.BeginInvoke(New MethodInvoker(AddressOf ShowIndication))
 
         Catch ex As Exception
 
