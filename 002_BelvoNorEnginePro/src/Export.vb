@@ -284,7 +284,7 @@ Public Class [Export]
         v_objRootElement.AppendChild(v_objTSMElement)
 
         'Obtaining the TSM settings from the SQL Manage database
-        v_strCommand2 = "SELECT * FROM sqlmanage..ET_TSM"
+        v_strCommand2 = "SELECT * FROM sqlmanage..ET_TSM_DEFAULT"
 
         For Each obj_row4 As DataRow In Server.ServerCollection.SqlManageServer.Query.ExecuteDataSelect(v_strCommand2, 60, "", True, Nothing).Rows
 

@@ -161,8 +161,8 @@ Public Class Import
         strSQL = "DECLARE @strServername NVARCHAR(256), @strPassword NVARCHAR(256), @strTsmFile NVARCHAR(256), @strInheritDefaults NVARCHAR(10)" & vbCrLf & _
                      "SET @strServername = '" & tsm_node.Replace("'", "''") & "' " & vbCrLf & _
                      "SET @strPassword = '" & tsm_password.Replace("'", "''") & "'" & vbCrLf & _
-                     "Delete from sqlmanage..ET_TSM where tsm_node ='" & tsm_node.Replace("'", "''") & "'" & vbCrLf & _
-                     "INSERT INTO sqlmanage..ET_TSM (tsm_node, tsm_password, tsm_file,inherit_defaults)" & vbCr & _
+                     "Delete from sqlmanage..ET_TSM_DEFAULT where tsm_node ='" & tsm_node.Replace("'", "''") & "'" & vbCrLf & _
+                     "INSERT INTO sqlmanage..ET_TSM_DEFAULT (tsm_node, tsm_password, tsm_file,inherit_defaults)" & vbCr & _
                      "VALUES ('" & tsm_node.Replace("'", "''") & "', " & "N'" & Trim$(tsm_password).Replace("'", "''") & "', N'" & Trim$(tsm_file).Replace("'", "''") & "'," & CStr(sqlManageModule.BooleanToBit(inherit_defaults)) & ")"
 
 

@@ -143,6 +143,13 @@ Partial Public Class clsActionLogin
                 End Try
             End If
             ImportDefaultAlertsDefinition(objAction)
+            ActionStart("Verify BelvoNor Pro security profiles", objAction)
+            Try
+                Server.SQLManage.SecurityProfiles.VerifyDefaultProfiles()
+                ActionFinish(True, , objAction)
+            Catch ex As Exception
+                ActionFinish(False, ex.Message, objAction)
+            End Try
         Else
             ActionStart("Verify BelvoNor Pro server details on server '" & Server.Name & "'", objAction)
             Try

@@ -1,0 +1,185 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports BelvoNor.Engine.Base
+Imports BelvoNor.Engine.Pro
+Imports BelvoNor.Pro.Console
+
+''' <summary>
+''' Global settings (the SMTP test mail), security profiles, activation keys and the export and
+''' import of repository information, on stand-in servers logged in the way the console does it.
+''' </summary>
+<Collection("StandIn")>
+Public Class SettingsSecurityTests
+    Private Shared s_objLoggedIn As StandInFixture, s_colServers As SQLServerCollection
+    Private Const Flags As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
+    Private Shared ReadOnly s_typModule As Type = GetType(frmEntMainPage).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule")
+    Private ReadOnly m_objStandIn As StandInFixture
+    Private ReadOnly m_objManaged As SQLServer, m_objRepository As SQLServer
+
+    Public Sub New(ByVal objStandIn As StandInFixture)
+        m_objStandIn = objStandIn
+        SyncLock GetType(SettingsSecurityTests)
+            If s_objLoggedIn IsNot objStandIn Then
+                s_colServers = LoggedInRepository(objStandIn)
+                s_colServers.Add(objStandIn.ServerName(1), True, StandInFixture.Login, StandInFixture.Password, False, "", New ADirectory("", "", ""))
+                Assert.True(New clsActionLogin(s_colServers(objStandIn.ServerName(1))).Login(Nothing))
+                s_objLoggedIn = objStandIn
+            End If
+            m_objManaged = s_colServers(objStandIn.ServerName(1))
+            m_objRepository = s_colServers.SqlManageServer
+        End SyncLock
+        s_typModule.GetProperty("Servers", Flags).SetValue(Nothing, s_colServers)
+    End Sub
+
+    Private Shared Function LoggedInRepository(ByVal objStandIn As StandInFixture) As SQLServerCollection
+        Dim colServers As New SQLServerCollection(objStandIn.ServerName(0), True, StandInFixture.Login, StandInFixture.Password, False, New ADirectory("", "", ""))
+        Assert.True(New clsActionLogin(colServers.SqlManageServer).Login(Nothing))
+        Return colServers
+    End Function
+
+    Private Shared Sub WaitFor(ByVal fnDone As Func(Of Boolean))
+        Dim started = Now
+        Do Until fnDone() OrElse (Now - started).TotalSeconds > 60
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Assert.True(fnDone(), "timed out")
+    End Sub
+
+    Private Shared Sub RunAction(ByVal frm As ezmsActionBase)
+        Dim bolDone As Boolean = False
+        AddHandler frm.ActionCompleted, Sub(b) bolDone = True
+        frm.Show()
+        WaitFor(Function() bolDone)
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function Part(ByVal obj As Object, ByVal strName As String) As Object
+        Dim objField = obj.GetType().GetField(strName, Flags)
+        If objField IsNot Nothing Then Return objField.GetValue(obj)
+        Return obj.GetType().GetProperty(strName, Flags).GetValue(obj)
+    End Function
+
+    Private Shared Function Rows(ByVal objServer As SQLServer, ByVal strSelect As String) As String()
+        Return objServer.Query.GetDataSet(strSelect).Tables(0).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray.Select(Function(v) Convert.ToString(v)))).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Debian's aiosmtpd on a free loopback port, keeping each message as a file in &lt;folder&gt;/box/new
+    ''' (see notes-dev/smtp-sink.md); installed when missing.
+    ''' </summary>
+    Friend Shared Function StartSmtpSink(ByVal strFolder As String, ByRef intPort As Integer) As Diagnostics.Process
+        If Not File.Exists("/usr/lib/python3/dist-packages/aiosmtpd/__init__.py") Then
+            Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("sh", "-c ""apt-get update -qq; DEBIAN_FRONTEND=noninteractive apt-get install -y -qq python3-aiosmtpd""") With {.UseShellExecute = False}).WaitForExit()
+        End If
+        Directory.CreateDirectory(strFolder)
+        Dim objListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        objListener.Start()
+        intPort = CType(objListener.LocalEndpoint, Net.IPEndPoint).Port
+        objListener.Stop()
+        Dim objProcess = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -l 127.0.0.1:" & intPort & " -c aiosmtpd.handlers.Mailbox """ & Path.Combine(strFolder, "box") & """") With {.UseShellExecute = False})
+        Dim started = Now
+        Do
+            Try
+                Using c As New Net.Sockets.TcpClient("127.0.0.1", intPort) : End Using
+                Return objProcess
+            Catch ex As Net.Sockets.SocketException
+                If (Now - started).TotalSeconds > 10 OrElse objProcess.HasExited Then Throw New InvalidOperationException("aiosmtpd did not start")
+                Threading.Thread.Sleep(100)
+            End Try
+        Loop
+    End Function
+
+    <Fact>
+    Public Sub SmtpTestMailFromAServerReachesTheSink()
+        Dim strFolder = Path.Combine(m_objStandIn.Folder, "h21_mail"), intPort As Integer
+        Dim objSink = StartSmtpSink(strFolder, intPort)
+        Try
+            Dim colServers As New Collection
+            colServers.Add(m_objManaged.Name)
+            Using frm As New frmActionEmailTest(colServers, "dba@example.org", "127.0.0.1:" & intPort, "", "", "console@example.org")
+                RunAction(frm)
+                Assert.True(frm.ExecutionStatus)
+            End Using
+            Dim strNew = Path.Combine(strFolder, "box", "new")
+            WaitFor(Function() Directory.Exists(strNew) AndAlso Directory.GetFiles(strNew).Length = 1)
+            Dim strMail = File.ReadAllText(Directory.GetFiles(strNew)(0))
+            Assert.Contains("Subject: " & m_objManaged.Name & "; BelvoNor Pro - SMTP Test", strMail)
+            Assert.Contains("dba@example.org", strMail)
+            Assert.Contains("(SMTP TEST MESSAGE)", strMail)
+        Finally
+            objSink.Kill()
+            objSink.WaitForExit(5000)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ActivationWindowShowsAnUnreadableKeyAsDemo()
+        Dim strKept As String = m_objManaged.SQLManage.ServerDetails.ActivationKey
+        ' Help > Activation asks for the contact information first when the company is not known.
+        If m_objRepository.SQLManage.RepositoryDetails.CompanyName = "" Then m_objRepository.SQLManage.RepositoryDetails.CompanyName = "H21 Ltd"
+        Try
+            Using frm As New ezmsActivation(Nothing)
+                frm.Show()
+                Dim dgActivation = DirectCast(Part(frm, "dgActivation"), DataGridView)
+                WaitFor(Function() dgActivation.Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(0).Value) = m_objManaged.Name))
+                Dim objRow = dgActivation.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = m_objManaged.Name)
+                Assert.StartsWith("DEMO VERSION", CStr(objRow.Cells(1).Value))
+
+                objRow.Cells(3).Value = "not-a-key"
+                Assert.Equal("DEMO VERSION (Failed to read activation key)", CStr(objRow.Cells(1).Value))
+                Assert.False(m_objManaged.SQLManage.Activation.Valid)
+                Assert.Equal({"not-a-key"}, Rows(m_objManaged, "SELECT activation_key FROM sqlmanage..ET_SERVER_DETAILS"))
+            End Using
+        Finally
+            m_objManaged.SQLManage.ServerDetails.ActivationKey = strKept
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RepositoryExportImportedIntoASecondRepositoryGivesTheSameRulesAndSuites()
+        Dim strRules = Path.Combine(m_objStandIn.Folder, "h21_rules.xml"), strNotifications = Path.Combine(m_objStandIn.Folder, "h21_notifications.xml")
+        Using frm As New ezmsExportRepository()
+            frm.MaintenanceLocation = strRules
+            frm.NotifactionLocation = strNotifications
+            frm.ExportMaintenance(Nothing)
+            frm.SaveMaintenanceFile(Nothing)
+            frm.ExportNotifaction(Nothing)
+            frm.SaveNoticationFile(Nothing)
+        End Using
+        Const c_strRules As String = "SELECT r.rule_category, r.rule_name, r.rule_desc, r.rule_suffix, a.param_int_1, a.param_nvarchar_1, p.Recovery, p.AutoShrink, s.freq_type, s.freq_interval FROM sqlmanage..ET_RULES r LEFT JOIN sqlmanage..ET_ACTION a ON a.id = r.action_id AND r.rule_category <> 0 LEFT JOIN sqlmanage..ET_ACTION_PROP p ON p.id = r.action_id AND r.rule_category = 0 LEFT JOIN sqlmanage..ET_SCHEDULE s ON s.id = r.schedule_id ORDER BY r.rule_category, r.rule_name"
+        Const c_strSuites As String = "SELECT suite_name, rule_category, rule_name FROM sqlmanage..ET_RULES_SUITE ORDER BY suite_name, rule_category, rule_name"
+        Const c_strAlerts As String = "SELECT alert_name, rule_name, severity FROM sqlmanage..ET_ALERTS_RULES ORDER BY alert_name"
+        Dim strExpected = {Rows(m_objRepository, c_strRules), Rows(m_objRepository, c_strSuites), Rows(m_objRepository, c_strAlerts)}
+        Assert.NotEmpty(strExpected(0))
+        Assert.NotEmpty(strExpected(1))
+
+        Using objSecond As New StandInFixture()
+            Dim colSecond = LoggedInRepository(objSecond)
+            Dim objSecondRepository = colSecond.SqlManageServer
+            objSecondRepository.Query.ExecuteNonQuery("DELETE sqlmanage..ET_RULES DELETE sqlmanage..ET_RULES_SUITE DELETE sqlmanage..ET_ALERTS_RULES")
+            s_typModule.GetProperty("Servers", Flags).SetValue(Nothing, colSecond)
+            Try
+                ' What OK runs after its warning is answered Yes: the notifications are written at once,
+                ' the rules and suites queued for the action window.
+                Using frm As New ezmsImportRepository()
+                    frm.XmlDocRules.Load(strRules)
+                    frm.XmlDocNotification.Load(strNotifications)
+                    GetType(ezmsImportRepository).GetMethod("ImportMaintanceRule", Flags).Invoke(frm, Nothing)
+                    GetType(ezmsImportRepository).GetMethod("ImportNotification", Flags).Invoke(frm, Nothing)
+                    Using frmAction As New DynamicActionForm(DirectCast(Part(frm, "m_colActions"), DynamicActionMethodCollection))
+                        RunAction(frmAction)
+                        Assert.True(frmAction.ExecutionStatus)
+                    End Using
+                End Using
+            Finally
+                s_typModule.GetProperty("Servers", Flags).SetValue(Nothing, s_colServers)
+            End Try
+            Assert.Equal(strExpected(0), Rows(objSecondRepository, c_strRules))
+            Assert.Equal(strExpected(1), Rows(objSecondRepository, c_strSuites))
+            Assert.Equal(strExpected(2), Rows(objSecondRepository, c_strAlerts))
+        End Using
+    End Sub
+
+End Class
