@@ -177,7 +177,11 @@ Public Class ezmsRegServerDialog
     Private Sub RefreshServerList()
         ' The list belongs to the dialog's thread: the refresh thread hands the refresh to it.
         If Me.InvokeRequired Then
-            Me.Invoke(New MethodInvoker(AddressOf RefreshServerList))
+            Try
+                Me.Invoke(New MethodInvoker(AddressOf RefreshServerList))
+            Catch ex As Exception
+                ' The dialog closed before the refresh reached it.
+            End Try
             Return
         End If
         Try

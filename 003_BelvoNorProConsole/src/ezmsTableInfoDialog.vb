@@ -100,6 +100,15 @@ Public Class ezmsTableInfoDialog
     End Sub
 
     Private Sub LoadValuesAsync()
+        ' The list belongs to the dialog's thread: the loader thread hands the load to it.
+        If Me.InvokeRequired Then
+            Try
+                Me.Invoke(New MethodInvoker(AddressOf LoadValuesAsync))
+            Catch ex As Exception
+                ' The dialog closed before the load reached it.
+            End Try
+            Return
+        End If
         Try
             ' Cleared first so a reload after toggling system tables replaces the rows rather than
             ' appending to them.

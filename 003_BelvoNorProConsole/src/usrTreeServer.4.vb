@@ -140,7 +140,11 @@ Partial Public Class usrTreeServer
     Private Sub LoadPanelValues()
         ' The panel belongs to the tree's thread: the loader thread hands the load to it.
         If Me.InvokeRequired Then
-            Me.Invoke(New MethodInvoker(AddressOf LoadPanelValues))
+            Try
+                Me.Invoke(New MethodInvoker(AddressOf LoadPanelValues))
+            Catch ex As Exception
+                ' The tree is gone (the program is closing).
+            End Try
             Return
         End If
         Try
