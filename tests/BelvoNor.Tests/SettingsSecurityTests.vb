@@ -138,6 +138,33 @@ Public Class SettingsSecurityTests
     End Sub
 
     <Fact>
+    Public Sub SecurityProfileOfTheUsersGroupHidesThePagesItDoesNotAllow()
+        ' The repository login verified the default roles, which the security dialog requires.
+        Assert.True(m_objRepository.SQLManage.SecurityProfiles.Profiles.ContainsKey(SecurityProfile.DefaultRoleEnum.Administrator.ToString))
+        Dim objOperator = m_objRepository.SQLManage.SecurityProfiles.Profiles(SecurityProfile.DefaultRoleEnum.Operator.ToString)
+        objOperator.ADGroupName = "h21 operators"
+        ' The group the directory reports for the current user.
+        m_objRepository.AD.CurrentUser.GroupsMembership("h21 operators") = "h21 operators"
+        m_objRepository.SQLManage.RepositoryDetails.AppSecurity = True
+        Try
+            Using frmMain As New frmEntMainPage()
+                frmMain.LoadSecurityRestrictions()
+                Assert.True(DirectCast(Part(frmMain, "mnuSrcManagementCenter"), ToolStripItem).Available)
+                Assert.False(DirectCast(Part(frmMain, "mnuDisasterRecovery"), ToolStripItem).Available)
+                Assert.Equal("SECURITY ENABLED", DirectCast(Part(frmMain, "stripSecurityEnabled"), ToolStripItem).Text)
+            End Using
+        Finally
+            m_objRepository.SQLManage.RepositoryDetails.AppSecurity = False
+            objOperator.ADGroupName = ""
+            m_objRepository.AD.CurrentUser.GroupsMembership.Remove("h21 operators")
+            m_objRepository.SQLManage.SecurityValidation.SecurityValidationCacheClear()
+            For Each strGlobal In {"GlobalMainPage", "GlobalTreeServer"}
+                s_typModule.GetProperty(strGlobal, Flags).SetValue(Nothing, Nothing)
+            Next
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RepositoryExportImportedIntoASecondRepositoryGivesTheSameRulesAndSuites()
         Dim strRules = Path.Combine(m_objStandIn.Folder, "h21_rules.xml"), strNotifications = Path.Combine(m_objStandIn.Folder, "h21_notifications.xml")
         Using frm As New ezmsExportRepository()
