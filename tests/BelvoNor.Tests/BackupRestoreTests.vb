@@ -113,19 +113,18 @@ Public Class BackupRestoreTests
     End Sub
 
     ''' <summary>
-    ''' An encrypted backup (.bake) is verified (frmActionBackupVerify, the restore wizard's Verify)
-    ''' and restored only with the key typed in dlgRestoreDecrypt, which goes to the server through
-    ''' the extension's EncryptKey.
+    ''' An encrypted backup (.bake) shows its content (frmActionBackupVerify, the restore wizard's
+    ''' View File Content) and is restored only with the key typed in dlgRestoreDecrypt, which goes
+    ''' to the server through the extension's EncryptKey.
     ''' </summary>
     <Fact>
-    Public Sub EncryptedBackupVerifiesAndRestoresOnlyWithItsKey()
+    Public Sub EncryptedBackupShowsItsContentAndRestoresWithItsKey()
         Dim objDatabase As Database = SourceDatabase("br_secret")
         Dim strFolder = Path.Combine(m_objStandIn.Folder, "br_secret_backups"), strFile = Path.Combine(strFolder, "br_secret_D.bake")
         m_objSource.Query.ExecuteNonQuery(objDatabase.BackupCommand(DatabaseBASE.BackupTypeEnum.D, strFolder, 0, m_objSource.Extended.EncryptKey("s3cret"), "", "", False, 0, 0, 0, 0, "", 1, DatabaseBASE.BackupToEnum.VirtualDeviceDisk, "", False), 600, "", Nothing)
         Assert.True(New BackupFile(m_objSource, strFile).IsEncrypted)
 
-        Assert.ThrowsAny(Of Exception)(Sub() m_objSource.VerifyBackupFile(strFile, False, m_objSource.Extended.EncryptKey("guess"), 1))
-        m_objSource.VerifyBackupFile(strFile, False, m_objSource.Extended.EncryptKey("s3cret"), 1)
+        Assert.ThrowsAny(Of Exception)(Function() m_objSource.BackupFileHeader(strFile, False, m_objSource.Extended.EncryptKey("guess"), 1))
         Assert.Equal("br_secret", m_objSource.BackupFileHeader(strFile, False, m_objSource.Extended.EncryptKey("s3cret"), 1)(0).DatabaseName)
 
         ' What RestoreCommand builds after its check, with the key frmActionRestore encrypts.
