@@ -126,12 +126,23 @@ Public Module Catalog
                 Dim sessions As List(Of Session)
                 SyncLock s.Instance.Sessions : sessions = s.Instance.Sessions.Values.ToList() : End SyncLock
                 For Each x In sessions
+                    ' a session waiting for a lock is blocked by the one whose transaction holds it
+                    Dim w = x.WaitingFor, dtmWait = x.WaitStart
+                    Dim blocker = If(dtmWait Is Nothing, Nothing, If(sessions.FirstOrDefault(Function(y) y IsNot x AndAlso y.InTransaction AndAlso w IsNot Nothing AndAlso y.Written.Contains(w(0) & "|" & w(1))),
+                                                                   sessions.FirstOrDefault(Function(y) y IsNot x AndAlso y.InTransaction)))
                     If strName.ToLowerInvariant() = "sysprocesses" Then
-                        rows.Add({x.Spid, 0, 0, 0, "", "", s.DatabaseId(x.Database), 1, 0, 0, 0, x.LoginTime, x.LastBatch, 0, x.TranCount, If(x Is s, "runnable", "sleeping"),
-                                  x.HostName, x.AppName, "", If(x Is s, "SELECT", "AWAITING COMMAND"), "", "", "", "TCP/IP", x.Login})
+                        rows.Add({x.Spid, 0, If(blocker Is Nothing, 0, blocker.Spid), If(dtmWait Is Nothing, 0L, CLng((Now - dtmWait.Value).TotalMilliseconds)), If(blocker Is Nothing, "", "LCK_M_X"), "",
+                                  s.DatabaseId(x.Database), 1, 0, 0, 0, x.LoginTime, x.LastBatch, 0, x.TranCount, If(blocker IsNot Nothing, "suspended", If(x Is s, "runnable", "sleeping")),
+                                  x.HostName, x.AppName, "", If(x Is s, "SELECT", x.CurrentCommand), "", "", "", "TCP/IP", x.Login})
                     Else
-                        ' each session holds a shared lock on the database it uses
+                        ' each session holds a shared lock on the database it uses, an exclusive one on each table its
+                        ' transaction wrote, and waits for the table it is about to write
                         rows.Add({"", s.DatabaseId(x.Database), 0, 0, 2, 0, 3, 1, 1, 0, x.Spid, 0, 4, 0})
+                        For Each strLocked In x.Written.ToList()
+                            Dim p = strLocked.Split("|"c)
+                            rows.Add({"", s.DatabaseId(p(0)), 0, ObjectId(p(1)), 5, 0, 5, 1, 1, 0, x.Spid, 0, 1, 0})
+                        Next
+                        If blocker IsNot Nothing AndAlso w IsNot Nothing Then rows.Add({"", s.DatabaseId(w(0)), 0, ObjectId(w(1)), 5, 0, 5, 3, 1, 0, x.Spid, 0, 1, 0})
                     End If
                 Next
             Case "fn_helpcollations"

@@ -63,6 +63,7 @@ Partial Public Class Session
             Report(ex, Nothing, Nothing)
         Catch ex As ReturnSignal
         End Try
+        CurrentCommand = "AWAITING COMMAND"
     End Sub
 
     ''' <summary>Each batch between GO separators has its own variables.</summary>
@@ -112,6 +113,7 @@ Partial Public Class Session
 
     Private Sub RunStatement(ByVal s As TSqlStatement, ByVal f As Frame)
         If Cancelled() Then Throw New ReturnSignal
+        CurrentCommand = s.GetType().Name.Replace("Statement", "").ToUpperInvariant()
         Try
             Execute(s, f)
             If Not (TypeOf s Is IfStatement OrElse TypeOf s Is WhileStatement OrElse TypeOf s Is BeginEndBlockStatement) Then LastError = 0
@@ -158,8 +160,18 @@ Partial Public Class Session
         Return rs
     End Function
 
-    Private Function RunChange(ByVal strSql As String, ByVal t As Translator, ByVal f As Frame, ByVal intCommand As Integer) As Integer
-        Dim n = Run(strSql, t.Params)
+    ''' <summary>An INSERT, UPDATE or DELETE on strTarget ("db"."table"): while it waits for another transaction's lock it
+    ''' shows as blocked; inside a transaction the table stays locked by this session until it ends.</summary>
+    Private Function RunChange(ByVal strSql As String, ByVal t As Translator, ByVal f As Frame, ByVal intCommand As Integer, ByVal strTarget As String) As Integer
+        Dim target = If(strTarget.StartsWith("temp."), Nothing, strTarget.Replace(ChrW(34), "").Split("."c))
+        Dim n As Integer
+        WaitingFor = target : WaitStart = Now
+        Try
+            n = Run(strSql, t.Params)
+        Finally
+            WaitingFor = Nothing : WaitStart = Nothing
+        End Try
+        If target IsNot Nothing AndAlso TranCount > 0 Then Written.Add(target(0) & "|" & target(1))
         CheckPending()
         RowCount = n
         Out.Done(n, Not NoCount, f.InProc, False, intCommand)
@@ -440,7 +452,7 @@ Partial Public Class Session
                 Out.Done(n, Not NoCount, f.InProc, False, &HC3)
                 Return
         End Select
-        If RunChange(strSql, t, f, &HC3) > 0 AndAlso bolIdentity Then Identity = Scalar("SELECT last_insert_rowid()")
+        If RunChange(strSql, t, f, &HC3, strTarget) > 0 AndAlso bolIdentity Then Identity = Scalar("SELECT last_insert_rowid()")
     End Sub
 
     ''' <summary>The target of UPDATE/DELETE ... FROM: its SQLite name and the alias it has in FROM.</summary>
@@ -497,7 +509,7 @@ Partial Public Class Session
         Else
             strSql = t.Statement(s) & "UPDATE " & strTable & " SET " & String.Join(", ", sets)
         End If
-        RunChange(strSql, t, f, &HC5)
+        RunChange(strSql, t, f, &HC5, strTable)
     End Sub
 
     Private Sub RunDelete(ByVal s As DeleteStatement, ByVal f As Frame)
@@ -512,7 +524,7 @@ Partial Public Class Session
         ElseIf spec.WhereClause IsNot Nothing Then
             strSql &= " WHERE " & t.Bool(spec.WhereClause.SearchCondition)
         End If
-        RunChange(strSql, t, f, &HC4)
+        RunChange(strSql, t, f, &HC4, strTable)
     End Sub
 #End Region
 

@@ -65,9 +65,10 @@ Partial Public Class Session
     End Sub
 
     Private Sub Open()
-        m_db = New SqliteConnection("Data Source=:memory:;Default Timeout=30")
+        ' a statement waits for another transaction's lock as long as SQL Server would let it (the client gives up first)
+        m_db = New SqliteConnection("Data Source=:memory:;Default Timeout=600")
         m_db.Open()
-        m_sqliteTx = False
+        m_sqliteTx = False : Written.Clear()
         Exec("PRAGMA temp_store = MEMORY")
         m_attached.Clear() : Snapshots.Clear()
     End Sub
@@ -116,19 +117,38 @@ Partial Public Class Session
 
     Private Sub EnsureBegun()
         If TranCount > 0 AndAlso Not m_sqliteTx Then
-            m_sqliteTx = True
-            Exec("BEGIN IMMEDIATE")
+            Dim bolWait = WaitStart Is Nothing
+            If bolWait Then WaitStart = Now
+            Try
+                Exec("BEGIN IMMEDIATE")
+                m_sqliteTx = True
+            Finally
+                If bolWait Then WaitStart = Nothing
+            End Try
         End If
     End Sub
 
     Public Sub CommitTransaction()
-        If m_sqliteTx Then m_sqliteTx = False : Exec("COMMIT")
+        If m_sqliteTx Then m_sqliteTx = False : Written.Clear() : Exec("COMMIT")
     End Sub
 
     Public Sub RollbackTransaction()
-        If m_sqliteTx Then m_sqliteTx = False : Exec("ROLLBACK")
+        If m_sqliteTx Then m_sqliteTx = False : Written.Clear() : Exec("ROLLBACK")
         Snapshots.Clear()
     End Sub
+
+    ''' <summary>What sysprocesses and syslockinfo show: the statement running, since when it waits for a lock and on which
+    ''' table ({db, table}), the tables written in the open transaction ("db|table").</summary>
+    Public CurrentCommand As String = "AWAITING COMMAND"
+    Public WaitStart As DateTime?
+    Public WaitingFor As String()
+    Public ReadOnly Written As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+
+    Public ReadOnly Property InTransaction As Boolean
+        Get
+            Return m_sqliteTx
+        End Get
+    End Property
 
     ''' <summary>The databases SQLite attaches to one connection at most (its build's limit).</summary>
     Private Const MaxAttached As Integer = 10

@@ -1,0 +1,195 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports BelvoNor.Engine.Base
+Imports BelvoNor.Engine.Pro
+Imports BelvoNor.Pro.Console
+
+''' <summary>
+''' Notifications and alerts (003 ezmsNotificationSettings, the tree's notification items,
+''' ezmsAlertsDialog, the Dashboard frmEntStatus and ezmsCustomAlertManager) on a stand-in managed
+''' server logged in as the console does it, with mail delivered by the server to an SMTP sink on
+''' loopback (Debian's python3-aiosmtpd, installed when missing). The forms run under Xvfb.
+''' </summary>
+<Collection("StandIn")>
+Public Class NotificationsTests
+    Private Shared s_objLoggedIn As StandInFixture, s_colServers As SQLServerCollection
+    Private ReadOnly m_objStandIn As StandInFixture
+    Private ReadOnly m_objServer As SQLServer
+    Private Const Flags As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
+    Private Const NoFullBackup As String = "DB_BR_03_BackupMonitorNoData#Backup & Restore"
+
+    Public Sub New(ByVal objStandIn As StandInFixture)
+        m_objStandIn = objStandIn
+        SyncLock GetType(NotificationsTests)
+            If s_objLoggedIn IsNot objStandIn Then
+                ' The notification packages the login imports ship beside the program (the runner runs a shadow copy of it).
+                Dim strPackages = Path.Combine(Path.GetDirectoryName(GetType(frmEntStatus).Assembly.Location), "NotificationPackages")
+                If Not Directory.Exists(strPackages) Then
+                    Directory.CreateDirectory(strPackages)
+                    For Each strFile In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "NotificationPackages"))
+                        File.Copy(strFile, Path.Combine(strPackages, Path.GetFileName(strFile)))
+                    Next
+                End If
+                Dim objAD As New ADirectory("", "", "")
+                s_colServers = New SQLServerCollection(objStandIn.ServerName(0), True, StandInFixture.Login, StandInFixture.Password, False, objAD)
+                GetType(frmEntStatus).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule").GetProperty("Servers", Flags).SetValue(Nothing, s_colServers)
+                Assert.True(New clsActionLogin(s_colServers.SqlManageServer).Login(Nothing))
+                s_colServers.Add(objStandIn.ServerName(1), True, StandInFixture.Login, StandInFixture.Password, False, "", objAD)
+                Assert.True(New clsActionLogin(s_colServers(objStandIn.ServerName(1))).Login(Nothing))
+                s_objLoggedIn = objStandIn
+            End If
+        End SyncLock
+        GetType(frmEntStatus).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule").GetProperty("Servers", Flags).SetValue(Nothing, s_colServers)
+        m_objServer = s_colServers(objStandIn.ServerName(1))
+    End Sub
+
+    Private Shared Function Part(ByVal obj As Object, ByVal strName As String) As Object
+        Dim objProperty = obj.GetType().GetProperty(strName, Flags)
+        If objProperty IsNot Nothing Then Return objProperty.GetValue(obj)
+        Return obj.GetType().GetField(strName, Flags).GetValue(obj)
+    End Function
+
+    Private Shared Function Method(ByVal obj As Object, ByVal strName As String, ByVal ParamArray arrArgs As Object()) As Object
+        Return obj.GetType().GetMethods(Flags).First(Function(m) m.Name = strName AndAlso m.GetParameters().Length = arrArgs.Length).Invoke(obj, arrArgs)
+    End Function
+
+    Private Shared Sub WaitFor(ByVal fnDone As Func(Of Boolean), ByVal strWhat As String)
+        Dim started = Now
+        Do Until fnDone() OrElse (Now - started).TotalSeconds > 60
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Assert.True(fnDone(), "timed out: " & strWhat)
+    End Sub
+
+    ''' <summary>Shows an action form as the tree does and waits for its steps; True when all succeeded.</summary>
+    Private Shared Function Run(ByVal frm As ezmsActionBase) As Boolean
+        Using frm
+            frm.Show()
+            Dim trdExecution = DirectCast(GetType(ezmsActionBase).GetField("m_trdExecution", Flags).GetValue(frm), Threading.Thread)
+            Dim started = Now
+            Do While trdExecution.IsAlive AndAlso (Now - started).TotalSeconds < 120
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop
+            Application.DoEvents()
+            Return frm.ExecutionStatus
+        End Using
+    End Function
+
+    ''' <summary>An SMTP sink (aiosmtpd) on a free loopback port that keeps each message in a maildir.</summary>
+    Private Function StartSmtpSink(ByRef intPort As Integer, ByVal strMailDir As String) As Diagnostics.Process
+        If Not File.Exists("/usr/lib/python3/dist-packages/aiosmtpd/__init__.py") Then
+            Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("sh", "-c ""(apt-get install -y -qq python3-aiosmtpd || (apt-get update -qq && apt-get install -y -qq python3-aiosmtpd)) >/dev/null 2>&1""") With {.UseShellExecute = False}).WaitForExit()
+        End If
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        intPort = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        Dim p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -l 127.0.0.1:" & intPort & " -c aiosmtpd.handlers.Mailbox """ & strMailDir & """") With {.UseShellExecute = False})
+        Dim started = Now
+        Do
+            Try
+                Using c As New Net.Sockets.TcpClient("127.0.0.1", intPort) : End Using
+                Return p
+            Catch ex As Net.Sockets.SocketException
+                If (Now - started).TotalSeconds > 30 OrElse p.HasExited Then Throw New InvalidOperationException("The SMTP sink did not start")
+                Threading.Thread.Sleep(100)
+            End Try
+        Loop
+    End Function
+
+    ''' <summary>
+    ''' The database's "no full backup" alert set on the Notification Settings page (error, mail to a
+    ''' group) is raised by the tree's immediate notification check, listed in the active alerts
+    ''' dialog and on the Dashboard, mailed by the server to the sink, and dismissed from the tree.
+    ''' </summary>
+    <Fact>
+    Public Sub AlertMadeTrueIsListedOnTheDashboardMailedAndDismissed()
+        Dim strMailDir = Path.Combine(m_objStandIn.Folder, "nt_mail"), intPort As Integer
+        Using objSink = StartSmtpSink(intPort, strMailDir)
+            Try
+                m_objServer.Query.ExecuteNonQuery("CREATE DATABASE [nt_sales]")
+                ' Global Settings' SMTP server refuses without a key; what SetValuesSecure sends behind the check.
+                Assert.StartsWith("Activation error", Assert.ThrowsAny(Of Exception)(Sub() m_objServer.SmtpSettings.SetValues("127.0.0.1:" & intPort, "", "", "alerts@nt.example", False)).Message)
+                m_objServer.Query.ExecuteNonQuery("DELETE sqlmanage..[ET_SMTP_SERVER] " & vbCrLf & "INSERT INTO sqlmanage..[ET_SMTP_SERVER] (smtp_server_name, smtp_username, smtp_password, smtp_from_addr, inherit_defaults) " & vbCrLf &
+                                                  " VALUES (N'127.0.0.1:" & intPort & "', N'', N'', N'alerts@nt.example', 0)")
+                m_objServer.SmtpRecipients.SetRecipient("Ops", "ops@nt.example", "nt_ops")
+
+                ' The page drawn for the database, the alert set to error with mail to nt_ops, then saved.
+                Dim objDatabase As Database = CType(m_objServer.Databases.Item("nt_sales"), Database)
+                Dim colSelection As New TreeSelectionCollection(New TreeSelection(TreeSelection.TreeSelectionTypeEnum.Database, "", m_objServer.Name, "nt_sales", "", objDatabase))
+                Using frm As New ezmsNotificationSettings()
+                    frm.Show()
+                    Method(frm, "DrawAlertDefinitions", CustomAlertDefinition.AlertAppliesToEnum.DATABASE, colSelection, "")
+                    Dim objHtml = DirectCast(Part(frm, "HtmlWindow1"), HTMLayout.HtmlWindow)
+                    objHtml.GetElementById("disabled|" & NoFullBackup).States.Checked = False
+                    objHtml.GetElementById("error|" & NoFullBackup).States.Checked = True
+                    objHtml.GetElementById("emailgroup|" & NoFullBackup).Children(0).InnerText = "nt_ops"
+                    Method(frm, "SaveOnScreenSettings", CustomAlertDefinition.AlertAppliesToEnum.DATABASE, m_objServer.Name, "nt_sales", "")
+                End Using
+
+                ' Tree: Initiate An Immediate Notification Check, as its action runs it.
+                Dim objActions As New DynamicActionMethodCollection("Immediate Notification Check", "Check the notification settings of the selected servers now", Nothing)
+                objActions.AddAction("Notification check on server '" & m_objServer.Name & "'", AddressOf m_objServer.ImmediateNotificationCheck, False)
+                Assert.True(Run(New DynamicActionForm(objActions)))
+                Assert.Equal(1, m_objServer.ActiveAlerts(False, "nt_sales", "", -1, -1).Count)
+
+                ' The tree's active alerts dialog for the database lists it as an error.
+                Using dlg As New ezmsAlertsDialog With {.SelectedItems = colSelection}
+                    dlg.Show()
+                    Dim lstAlerts = DirectCast(Part(Part(dlg, "usrAlerts"), "lstAlerts"), Windows.Forms.ListView)
+                    WaitFor(Function() lstAlerts.Items.Count > 0, "alerts dialog")
+                    Assert.Equal({"nt_sales", "Backup & Restore"}, {lstAlerts.Items(0).SubItems(3).Text, lstAlerts.Items(0).SubItems(5).Text})
+                    Assert.Equal(3, lstAlerts.Items(0).StateImageIndex)
+                End Using
+
+                ' The Dashboard's view of the databases of the server selected in the tree counts it.
+                Dim typModule = GetType(frmEntStatus).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule")
+                Using frmTree As New Form(), objTree As New usrTreeServer()
+                    frmTree.Controls.Add(objTree)
+                    frmTree.Show()
+                    typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, objTree)
+                    Try
+                        objTree.ReloadTreeServerValues()
+                        WaitFor(Function()
+                                    Try
+                                        Return objTree.NodesDatabases(m_objServer.ServerGroupName, m_objServer.Name).Cast(Of TreeNode).Any(Function(n) n.Text = "nt_sales")
+                                    Catch ex As NullReferenceException
+                                        Return False
+                                    End Try
+                                End Function, "tree")
+                        objTree.SetSelection(m_objServer.ServerGroupName, m_objServer.Name)
+                        Using frm As New frmEntStatus()
+                            frm.Show()
+                            Method(frm, "mnuViewDatabasesOnServer_Click", Nothing, EventArgs.Empty)
+                            frm.ForceRefresh()
+                            Dim objHtml = DirectCast(Part(frm, "HtmlWindow1"), HTMLayout.HtmlWindow)
+                            WaitFor(Function() If(objHtml.GetElementById(m_objServer.Name & "#nt_sales")?.InnerText, "").Contains("1 Error"), "Dashboard")
+                        End Using
+                    Finally
+                        objTree.TreeServerRefreshStop()
+                        typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, Nothing)
+                    End Try
+                End Using
+
+                ' The server mailed it to the group's recipient through the sink.
+                WaitFor(Function() Directory.Exists(Path.Combine(strMailDir, "new")) AndAlso Directory.GetFiles(Path.Combine(strMailDir, "new")).Length > 0, "mail")
+                Dim strMail = File.ReadAllText(Directory.GetFiles(Path.Combine(strMailDir, "new"))(0))
+                Assert.Contains("ops@nt.example", strMail)
+                Assert.Contains("[nt_sales]", strMail)
+
+                ' Tree: dismiss all active alerts of the database, in its action form.
+                Using objTree As New usrTreeServer()
+                    Dim fnPrepare = DirectCast([Delegate].CreateDelegate(GetType(DynamicActionForm.ActionPreperationMethod), objTree, "RemoveDatabaseActiveAlertsPrepare"), DynamicActionForm.ActionPreperationMethod)
+                    Assert.True(Run(New DynamicActionForm("Dismiss Database Alerts", "Dismiss all active alerts from databases", Nothing, fnPrepare, colSelection)))
+                End Using
+                Assert.Equal(0, m_objServer.ActiveAlerts(False, "nt_sales", "", -1, -1).Count)
+            Finally
+                objSink.Kill()
+                m_objServer.Query.ExecuteNonQuery("DROP DATABASE [nt_sales]")
+            End Try
+        End Using
+    End Sub
+End Class
