@@ -9,7 +9,7 @@ Imports BelvoNor.Pro.Console
 ''' Notifications and alerts (003 ezmsNotificationSettings, the tree's notification items,
 ''' ezmsAlertsDialog, the Dashboard frmEntStatus and ezmsCustomAlertManager) on a stand-in managed
 ''' server logged in as the console does it, with mail delivered by the server to an SMTP sink on
-''' loopback (Debian's python3-aiosmtpd, installed when missing). The forms run under Xvfb.
+''' loopback (SettingsSecurityTests' aiosmtpd sink). The forms run under Xvfb.
 ''' </summary>
 <Collection("StandIn")>
 Public Class NotificationsTests
@@ -78,28 +78,6 @@ Public Class NotificationsTests
         End Using
     End Function
 
-    ''' <summary>An SMTP sink (aiosmtpd) on a free loopback port that keeps each message in a maildir.</summary>
-    Private Function StartSmtpSink(ByRef intPort As Integer, ByVal strMailDir As String) As Diagnostics.Process
-        If Not File.Exists("/usr/lib/python3/dist-packages/aiosmtpd/__init__.py") Then
-            Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("sh", "-c ""(apt-get install -y -qq python3-aiosmtpd || (apt-get update -qq && apt-get install -y -qq python3-aiosmtpd)) >/dev/null 2>&1""") With {.UseShellExecute = False}).WaitForExit()
-        End If
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        intPort = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
-        Dim p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -l 127.0.0.1:" & intPort & " -c aiosmtpd.handlers.Mailbox """ & strMailDir & """") With {.UseShellExecute = False})
-        Dim started = Now
-        Do
-            Try
-                Using c As New Net.Sockets.TcpClient("127.0.0.1", intPort) : End Using
-                Return p
-            Catch ex As Net.Sockets.SocketException
-                If (Now - started).TotalSeconds > 30 OrElse p.HasExited Then Throw New InvalidOperationException("The SMTP sink did not start")
-                Threading.Thread.Sleep(100)
-            End Try
-        Loop
-    End Function
-
     ''' <summary>
     ''' The database's "no full backup" alert set on the Notification Settings page (error, mail to a
     ''' group) is raised by the tree's immediate notification check, listed in the active alerts
@@ -107,8 +85,8 @@ Public Class NotificationsTests
     ''' </summary>
     <Fact>
     Public Sub AlertMadeTrueIsListedOnTheDashboardMailedAndDismissed()
-        Dim strMailDir = Path.Combine(m_objStandIn.Folder, "nt_mail"), intPort As Integer
-        Using objSink = StartSmtpSink(intPort, strMailDir)
+        Dim strMailDir = Path.Combine(m_objStandIn.Folder, "nt_mail", "box"), intPort As Integer
+        Using objSink = SettingsSecurityTests.StartSmtpSink(Path.GetDirectoryName(strMailDir), intPort)
             Try
                 m_objServer.Query.ExecuteNonQuery("CREATE DATABASE [nt_sales]")
                 ' Global Settings' SMTP server refuses without a key; what SetValuesSecure sends behind the check.
