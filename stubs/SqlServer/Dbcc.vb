@@ -141,7 +141,7 @@ Public Module Dbcc
     ''' their indexes for ALL_INDEXES: each b-tree's leaf pages in the order a scan reads them.</summary>
     Private Function ShowContig(ByVal s As Session, ByVal strDb As String, ByVal strTable As String, ByVal intIndex As Integer, ByVal bolAllIndexes As Boolean) As ResultTable
         Dim tables = s.Query("SELECT name FROM " & strDb & ".sqlite_master WHERE type = 'table' AND name NOT LIKE 'sqlite\_%' ESCAPE '\' AND name NOT LIKE '\_\_%' ESCAPE '\' AND (@n IS NULL OR name = @n) ORDER BY name", Dict("@n", strTable)).Rows.Select(Function(r) CStr(r(0))).ToList()
-        If tables.Count = 0 Then Throw New TSqlError(2501, 16, "Cannot find a table or object with the name '" & strTable & "'. Check the system catalog.")
+        If tables.Count = 0 AndAlso strTable IsNot Nothing Then Throw New TSqlError(2501, 16, "Cannot find a table or object with the name '" & strTable & "'. Check the system catalog.")
         Dim rows As New List(Of Object())
         For Each t In tables
             Dim indexes = s.Query("PRAGMA " & strDb & ".index_list(" & Session.Quote(t) & ")").Rows.Select(Function(r) CStr(r(1))).ToList()
