@@ -65,6 +65,30 @@ Public Class StandInTests
     End Sub
 
     <Fact>
+    Public Sub WriterWaitsOnlyForATransactionThatWroteAndShowsAsBlocked()
+        Using objA = Open(), objB = Open(), objC = Open()
+            Call New SqlCommand("CREATE TABLE tempdb..si_lock (v int) INSERT tempdb..si_lock VALUES (0)", objA).ExecuteNonQuery()
+            Dim objTran = objA.BeginTransaction()
+            ' an open transaction that has run nothing holds no lock
+            Call New SqlCommand("UPDATE tempdb..si_lock SET v = 1", objB) With {.CommandTimeout = 5}.ExecuteNonQuery()
+            Call New SqlCommand("UPDATE tempdb..si_lock SET v = 2", objA, objTran).ExecuteNonQuery()
+            Dim intA = CInt(New SqlCommand("SELECT @@SPID", objA, objTran).ExecuteScalar())
+            Dim objWriter = Threading.Tasks.Task.Run(Sub() Call New SqlCommand("UPDATE tempdb..si_lock SET v = 3", objB) With {.CommandTimeout = 60}.ExecuteNonQuery())
+            Dim started = Now, intBlocked As Integer
+            Do Until intBlocked = intA OrElse (Now - started).TotalSeconds > 20
+                Threading.Thread.Sleep(100)
+                intBlocked = CInt(New SqlCommand("SELECT ISNULL(MAX(blocked), 0) FROM master..sysprocesses WHERE status = N'suspended'", objC).ExecuteScalar())
+            Loop
+            Assert.Equal(intA, intBlocked)
+
+            objTran.Rollback()
+
+            Assert.True(objWriter.Wait(20000))
+            Assert.Equal(3, New SqlCommand("SELECT v FROM tempdb..si_lock", objC).ExecuteScalar())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RaisedErrorReachesTheClientWhileTheBatchGoesOn()
         Using objConnection = Open()
             Dim objError = Assert.Throws(Of SqlException)(Function() New SqlCommand("RAISERROR(N'bad %s', 16, 1, N'thing') CREATE TABLE #si_after (id int)", objConnection).ExecuteNonQuery())
