@@ -466,8 +466,6 @@ Public Class ezsmMaintenaceRule
 
     Public Property RuleSuffix() As String
         Get
-            ' The suffix box is read-only: a new rule takes its name's, as txtSuffix_Enter fills it.
-            If Trim(txtSuffix.Text) = "" Then txtSuffix_Enter(Me, Nothing)
             Return Trim(Me.txtSuffix.Text)
         End Get
         Set(ByVal value As String)

@@ -667,8 +667,6 @@ Public Class ezsmOptimizationWizard
 
     Public Property RuleSuffix() As String
         Get
-            ' The suffix box is read-only: a new rule takes its name's, as txtSuffix_Enter fills it.
-            If Trim(txtSuffix.Text) = "" Then txtSuffix_Enter(Me, Nothing)
             Return Trim(txtSuffix.Text)
         End Get
         Set(ByVal value As String)
@@ -1177,9 +1175,9 @@ Public Class ezsmOptimizationWizard
             'LOCAL VARIABLES FOR ONLY SUMMARY PAGE
             m_objOtherRule = Nothing
 
-            ' An empty base name marks a new rule. A non-empty one is looked up among the stored
-            ' optimization rules by that name, even when the constructor got no rule object.
-            If m_strBaseName = "" Then
+            ' A wizard built without a rule object makes a new rule (ezsmWizard passes the next
+            ' free name as its base); an edited rule is looked up among the stored ones by name.
+            If Not HasRuleObject Then
                 'THIS IS A NEW RULE CREATION
                 strName = "MyRule"
                 p = 1
