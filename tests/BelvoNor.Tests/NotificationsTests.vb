@@ -79,6 +79,39 @@ Public Class NotificationsTests
     End Function
 
     ''' <summary>
+    ''' Runs a handler that opens modal windows, answering each new one in turn (a message box, a file
+    ''' dialog, a dialog of the program) from a timer of the modal loop.
+    ''' </summary>
+    Private Shared Sub Answering(ByVal arrAnswers As Action(Of Form)(), ByVal actHandler As Action)
+        Dim qAnswers As New Queue(Of Action(Of Form))(arrAnswers)
+        Dim setSeen As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
+        Using tmr As New Timer With {.Interval = 300}
+            AddHandler tmr.Tick, Sub()
+                                     Dim frm = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not setSeen.Contains(f))
+                                     If frm Is Nothing OrElse qAnswers.Count = 0 Then Exit Sub
+                                     setSeen.Add(frm)
+                                     qAnswers.Dequeue()(frm)
+                                 End Sub
+            tmr.Start()
+            actHandler()
+        End Using
+        Assert.Empty(qAnswers)
+    End Sub
+
+    Private Shared Function Answer(ByVal enuResult As DialogResult) As Action(Of Form)
+        Return Sub(f) f.DialogResult = enuResult
+    End Function
+
+    ''' <summary>Types a full file name into a file dialog and presses its Save/Open button.</summary>
+    Private Shared Function FileAnswer(ByVal strFile As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim objDialog = f.GetType().GetField("owner", Flags).GetValue(f)
+                   DirectCast(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(objDialog), ComboBox).Text = strFile
+                   DirectCast(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(objDialog), Button).PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>
     ''' The database's "no full backup" alert set on the Notification Settings page (error, mail to a
     ''' group) is raised by the tree's immediate notification check, listed in the active alerts
     ''' dialog and on the Dashboard, mailed by the server to the sink, and dismissed from the tree.
@@ -169,5 +202,61 @@ Public Class NotificationsTests
                 m_objServer.Query.ExecuteNonQuery("DROP DATABASE [nt_sales]")
             End Try
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Alert definitions: one created in the manager's definition dialog, exported to a notification
+    ''' package, removed, imported from the package again and synchronised to the managed server when
+    ''' the manager closes; its query tried in ezmsQueryResults.
+    ''' </summary>
+    <Fact>
+    Public Sub DefinitionCreatedIsExportedImportedSyncedOnCloseAndTried()
+        Const strQuery As String = "SELECT name FROM sysobjects WHERE name = N'nt_flag'"
+        Dim strPackage = Path.Combine(m_objStandIn.Folder, "nt_package.xml")
+        Dim fnCategories = Function() s_colServers.SqlManageServer.SQLManage.AlertSettings.AlertCategories(CustomAlertDefinition.AlertAppliesToEnum.DATABASE)
+        Using frm As New ezmsCustomAlertManager()
+            frm.Show()
+            DirectCast(Part(frm, "cmbAppliesTo"), ComboBox).SelectedIndex = 1
+            Answering({Sub(f)
+                           DirectCast(Part(f, "cmbAppliesTo"), ComboBox).SelectedIndex = 1
+                           DirectCast(Part(f, "radExecutionContextDatabase"), RadioButton).Checked = True
+                           DirectCast(Part(f, "radMonitorAdded"), RadioButton).Checked = True
+                           DirectCast(Part(f, "cmbAlertCategory"), ComboBox).Text = "nt category"
+                           For Each strField In {"txtAlertName", "txtAlertLineText", "txtAlertActiveText"}
+                               DirectCast(Part(f, strField), Control).Text = "nt_flag_table"
+                           Next
+                           DirectCast(Part(f, "txtAlertQuery"), Control).Text = strQuery
+                           DirectCast(Part(f, "btnFinish"), Button).PerformClick()
+                       End Sub, Answer(DialogResult.OK)}, Sub() Method(frm, "btnCreateAlert_Click", Nothing, EventArgs.Empty))
+            Assert.Equal(strQuery, fnCategories()("nt category").Alerts("nt_flag_table").BaseQuery)
+
+            Dim lstAlerts = DirectCast(Part(frm, "lstAlerts"), Windows.Forms.ListView)
+            Dim actSelect = Sub() lstAlerts.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(3).Text = "nt_flag_table").Selected = True
+            actSelect()
+            Answering({FileAnswer(strPackage), Answer(DialogResult.OK)}, Sub() Method(frm, "btnExportAlerts_Click", Nothing, EventArgs.Empty))
+            Assert.Contains("nt_flag_table", File.ReadAllText(strPackage))
+            actSelect()
+            Answering({Answer(DialogResult.Yes), Answer(DialogResult.OK)}, Sub() Method(frm, "btnRemoveAlert_Click", Nothing, EventArgs.Empty))
+            Assert.False(fnCategories().ContainsKey("nt category") AndAlso fnCategories()("nt category").Alerts.ContainsKey("nt_flag_table"))
+            Answering({FileAnswer(strPackage), Answer(DialogResult.OK)}, Sub() Method(frm, "btnImportAlerts_Click", Nothing, EventArgs.Empty))
+            Assert.Equal(strQuery, fnCategories()("nt category").Alerts("nt_flag_table").BaseQuery)
+            frm.Close()
+        End Using
+        WaitFor(Function() CInt(m_objServer.Query.ExecuteScalar("SELECT COUNT(*) FROM sqlmanage..EZMPS_ALERT_DEF WHERE alert_name = N'nt_flag_table' AND base_query = N'" & strQuery.Replace("'", "''") & "'")) = 1, "sync")
+
+        ' Its query tried in a database where it finds a row.
+        m_objServer.Query.ExecuteNonQuery("CREATE DATABASE [nt_orders]")
+        Try
+            m_objServer.Query.ExecuteNonQuery("CREATE TABLE [nt_orders]..nt_flag (id int)")
+            Using dlg As New ezmsQueryResults("", strQuery, New SortedDictionary(Of Integer, CustomAlertParam), CustomAlertDefinition.AlertAppliesToEnum.DATABASE)
+                dlg.Show()
+                DirectCast(Part(dlg, "cmbServerContext"), ComboBox).SelectedItem = m_objServer.Name
+                DirectCast(Part(dlg, "cmbDatabaseContext"), ComboBox).SelectedItem = "nt_orders"
+                Method(dlg, "btnTryQuery_Click", Nothing, EventArgs.Empty)
+                Assert.Equal("nt_flag", CStr(DirectCast(DirectCast(Part(dlg, "dgResults"), DataGridView).DataSource, DataTable).Rows(0)(0)))
+            End Using
+        Finally
+            m_objServer.Query.ExecuteNonQuery("DROP DATABASE [nt_orders]")
+        End Try
     End Sub
 End Class
