@@ -112,6 +112,33 @@ Public Class NotificationsTests
     End Function
 
     ''' <summary>
+    ''' Runs a job with the console's server tree loaded (EnterpriseModule.GlobalTreeServer), once the
+    ''' tree lists the database given under the managed server.
+    ''' </summary>
+    Private Sub WithTree(ByVal strDatabase As String, ByVal actJob As Action(Of usrTreeServer))
+        Dim typModule = GetType(frmEntStatus).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule")
+        Using frmTree As New Form(), objTree As New usrTreeServer()
+            frmTree.Controls.Add(objTree)
+            frmTree.Show()
+            typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, objTree)
+            Try
+                objTree.ReloadTreeServerValues()
+                WaitFor(Function()
+                            Try
+                                Return objTree.NodesDatabases(m_objServer.ServerGroupName, m_objServer.Name).Cast(Of TreeNode).Any(Function(n) n.Text = strDatabase)
+                            Catch ex As NullReferenceException
+                                Return False
+                            End Try
+                        End Function, "tree")
+                actJob(objTree)
+            Finally
+                objTree.TreeServerRefreshStop()
+                typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, Nothing)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The database's "no full backup" alert set on the Notification Settings page (error, mail to a
     ''' group) is raised by the tree's immediate notification check, listed in the active alerts
     ''' dialog and on the Dashboard, mailed by the server to the sink, and dismissed from the tree.
@@ -157,33 +184,16 @@ Public Class NotificationsTests
                 End Using
 
                 ' The Dashboard's view of the databases of the server selected in the tree counts it.
-                Dim typModule = GetType(frmEntStatus).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule")
-                Using frmTree As New Form(), objTree As New usrTreeServer()
-                    frmTree.Controls.Add(objTree)
-                    frmTree.Show()
-                    typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, objTree)
-                    Try
-                        objTree.ReloadTreeServerValues()
-                        WaitFor(Function()
-                                    Try
-                                        Return objTree.NodesDatabases(m_objServer.ServerGroupName, m_objServer.Name).Cast(Of TreeNode).Any(Function(n) n.Text = "nt_sales")
-                                    Catch ex As NullReferenceException
-                                        Return False
-                                    End Try
-                                End Function, "tree")
-                        objTree.SetSelection(m_objServer.ServerGroupName, m_objServer.Name)
-                        Using frm As New frmEntStatus()
-                            frm.Show()
-                            Method(frm, "mnuViewDatabasesOnServer_Click", Nothing, EventArgs.Empty)
-                            frm.ForceRefresh()
-                            Dim objHtml = DirectCast(Part(frm, "HtmlWindow1"), HTMLayout.HtmlWindow)
-                            WaitFor(Function() If(objHtml.GetElementById(m_objServer.Name & "#nt_sales")?.InnerText, "").Contains("1 Error"), "Dashboard")
-                        End Using
-                    Finally
-                        objTree.TreeServerRefreshStop()
-                        typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, Nothing)
-                    End Try
-                End Using
+                WithTree("nt_sales", Sub(objTree)
+                                         objTree.SetSelection(m_objServer.ServerGroupName, m_objServer.Name)
+                                         Using frm As New frmEntStatus()
+                                             frm.Show()
+                                             Method(frm, "mnuViewDatabasesOnServer_Click", Nothing, EventArgs.Empty)
+                                             frm.ForceRefresh()
+                                             Dim objHtml = DirectCast(Part(frm, "HtmlWindow1"), HTMLayout.HtmlWindow)
+                                             WaitFor(Function() If(objHtml.GetElementById(m_objServer.Name & "#nt_sales")?.InnerText, "").Contains("1 Error"), "Dashboard")
+                                         End Using
+                                     End Sub)
 
                 ' The server mailed it to the group's recipient through the sink.
                 WaitFor(Function() Directory.Exists(Path.Combine(strMailDir, "new")) AndAlso Directory.GetFiles(Path.Combine(strMailDir, "new")).Length > 0, "mail")
@@ -257,6 +267,51 @@ Public Class NotificationsTests
             End Using
         Finally
             m_objServer.Query.ExecuteNonQuery("DROP DATABASE [nt_orders]")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Notification Settings page: a threshold set in the parameter dialog and the alert turned on
+    ''' for a database are saved as a new suite, the suite is applied to the database selected in the
+    ''' tree, and the page's Clear removes the database's settings again, so it is listed among the
+    ''' databases without notifications.
+    ''' </summary>
+    <Fact>
+    Public Sub ThresholdSavedAsSuiteIsAppliedToADatabaseAndCleared()
+        Const strAlert As String = "DB_BR_04_BackupMonitorOldData#Backup & Restore"
+        m_objServer.Query.ExecuteNonQuery("CREATE DATABASE [nt_suite]")
+        Try
+            WithTree("nt_suite", Sub(objTree)
+                                     Dim nodDatabase = objTree.NodesDatabases(m_objServer.ServerGroupName, m_objServer.Name).Cast(Of TreeNode).Single(Function(n) n.Text = "nt_suite")
+                                     objTree.SetSelection(New List(Of TreeNode) From {nodDatabase})
+                                     Using frm As New ezmsNotificationSettings()
+                                         frm.Show()
+                                         Dim objHtml = DirectCast(Part(frm, "HtmlWindow1"), HTMLayout.HtmlWindow)
+                                         objHtml.GetElementById("disabled|" & strAlert).States.Checked = False
+                                         objHtml.GetElementById("warning|" & strAlert).States.Checked = True
+                                         Dim objLink = Activator.CreateInstance(GetType(HTMLayout.LinkClickedEventArgs), Flags, Nothing, {objHtml.GetElementById("params|" & strAlert), True}, Nothing)
+                                         Answering({Sub(f)
+                                                        DirectCast(f.Controls.Find("numInput1", True).Single(), NumericUpDown).Value = 48
+                                                        f.DialogResult = DialogResult.OK
+                                                    End Sub}, Sub() Method(frm, "HtmlWindow1_LinkClicked", objHtml, objLink))
+                                         Assert.Equal("48", objHtml.GetElementById("params|" & strAlert).Attributes("param1"))
+
+                                         Answering({Sub(f)
+                                                        DirectCast(Part(f, "txtNewRuleName"), TextBox).Text = "nt suite"
+                                                        Method(f, "BtnOk_Click", Nothing, EventArgs.Empty)
+                                                    End Sub, Answer(DialogResult.OK)}, Sub() Method(frm, "mnuSaveSuiteSettings_Click", Nothing, EventArgs.Empty))
+                                         Dim objSuite = s_colServers.SqlManageServer.SQLManage.AlertCfgManager.DatabaseAlertRules("nt suite")
+                                         Assert.Equal("48", objSuite.Categories("Backup & Restore").Alerts("DB_BR_04_BackupMonitorOldData").Params(1).Value)
+
+                                         Answering({Answer(DialogResult.Yes), Sub(f) AddHandler DirectCast(f, ezmsActionBase).ActionCompleted, Sub(b) f.Close()},
+                                                   Sub() Method(frm, "mnuApplyRule_Click", Nothing, EventArgs.Empty))
+                                         Assert.True(objSuite.IsAttachedDatabase(m_objServer.Name, "nt_suite"))
+                                         Dim objCfg = CType(m_objServer.Databases.Item("nt_suite"), Database).AlertCfg("Backup & Restore").Alerts("DB_BR_04_BackupMonitorOldData")
+                                         Assert.Equal({"48", "WARNING"}, {objCfg.Params(1).Value, objCfg.Severity.ToString().ToUpper()})
+                                     End Using
+                                 End Sub)
+        Finally
+            m_objServer.Query.ExecuteNonQuery("DROP DATABASE [nt_suite]")
         End Try
     End Sub
 End Class
