@@ -150,8 +150,9 @@ Partial Public Class Session
         End Get
     End Property
 
-    ''' <summary>The databases SQLite attaches to one connection at most (its build's limit).</summary>
-    Private Const MaxAttached As Integer = 10
+    ''' <summary>The databases attached to one connection at most: SQLite's build allows ten, and VACUUM INTO (BACKUP)
+    ''' attaches one more for itself.</summary>
+    Private Const MaxAttached As Integer = 9
 
     ''' <summary>SQLite cannot attach inside a transaction: BEGIN TRAN opens the databases first, the one in use first.</summary>
     Public Sub BeginTransaction()

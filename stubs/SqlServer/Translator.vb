@@ -109,6 +109,8 @@ Public Class Translator
                 If s.FromClause IsNot Nothing Then sb.Append(" FROM ").Append(String.Join(", ", s.FromClause.TableReferences.Select(Function(t) Table(t))))
                 If s.WhereClause IsNot Nothing Then sb.Append(" WHERE ").Append(Bool(s.WhereClause.SearchCondition))
                 If s.GroupByClause IsNot Nothing Then sb.Append(" GROUP BY ").Append(String.Join(", ", s.GroupByClause.GroupingSpecifications.Select(Function(g) Expr(CType(g, ExpressionGroupingSpecification).Expression))))
+                ' HAVING without GROUP BY makes the whole result one group, as SQLite needs it said
+                If s.HavingClause IsNot Nothing AndAlso s.GroupByClause Is Nothing Then sb.Append(" GROUP BY NULL")
                 If s.HavingClause IsNot Nothing Then sb.Append(" HAVING ").Append(Bool(s.HavingClause.SearchCondition))
                 AppendOrder(sb, q)
                 If s.TopRowFilter IsNot Nothing Then
