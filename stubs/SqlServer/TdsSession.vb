@@ -44,8 +44,11 @@ Public Class TdsSession
         Finally
             If m_session IsNot Nothing Then m_session.Dispose()
             m_client.Close()
+            m_ended.Set()
         End Try
     End Sub
+
+    Private ReadOnly m_ended As New Threading.ManualResetEventSlim
 
 #Region "Packets"
     Private Function ReadExact(ByVal intCount As Integer) As Byte()
@@ -169,7 +172,11 @@ Public Class TdsSession
     Private Sub Request(ByVal bytType As Byte, ByVal body As Byte())
         Dim intStart = CInt(BitConverter.ToUInt32(body, 0))   ' ALL_HEADERS length
         m_session.Out = Me
-        m_session.Kill = Sub() m_client.Close()
+        ' KILL ends the connection and returns once the session has gone (its transaction rolled back)
+        m_session.Kill = Sub()
+                             m_client.Close()
+                             m_ended.Wait(5000)
+                         End Sub
         m_session.Cancelled = Function() m_attention OrElse (m_client.Available > 0 AndAlso PeekAttention())
         Select Case bytType
             Case 1 : m_session.RunBatch(Encoding.Unicode.GetString(body, intStart, body.Length - intStart))
