@@ -42,6 +42,7 @@ Public Class MaintenanceRulesTests
             objServer.Query.ExecuteNonQuery("IF DB_ID(N'mr_db') IS NULL CREATE DATABASE [mr_db]")
             objServer.Query.ExecuteNonQuery("IF OBJECT_ID(N'mr_db..mr_t') IS NULL BEGIN CREATE TABLE mr_db..mr_t (id int, v nvarchar(50)) CREATE INDEX ix_mr_t ON mr_db..mr_t (id) END")
         Next
+        m_objManaged.Query.ExecuteNonQuery("IF DB_ID(N'mr_simple') IS NULL BEGIN CREATE DATABASE [mr_simple] ALTER DATABASE [mr_simple] SET RECOVERY SIMPLE END")
     End Sub
 
     Private Shared Sub WaitFor(ByVal fnDone As Func(Of Boolean))
@@ -61,6 +62,20 @@ Public Class MaintenanceRulesTests
         WaitFor(Function() bolDone)
         Application.DoEvents()
     End Sub
+
+    ''' <summary>The command and result columns of the action window's list.</summary>
+    Private Shared Function Steps(ByVal frm As ezmsActionBase) As List(Of String())
+        Return DirectCast(Part(frm, "lstActionAll"), Windows.Forms.ListView).Items.Cast(Of ListViewItem).Select(Function(i) {i.SubItems(1).Text, i.SubItems(2).Text}).ToList()
+    End Function
+
+    ''' <summary>A category of the Maintenance Rules page with the named rules checked.</summary>
+    Private Shared Function CheckedCategory(ByVal frmPage As frmRuleAttach, ByVal objServer As SQLServer, ByVal enuCategory As MaintenanceRule.RuleCategoryEnum, ByVal ParamArray strRules() As String) As usrRuleLineCategory
+        Dim usrCategory As New usrRuleLineCategory(frmPage, enuCategory, objServer.MaintenanceRules(enuCategory))
+        For Each usrLine In usrCategory.ContentPanel.Controls.OfType(Of usrRuleLine)
+            usrLine.RuleCheck = If(strRules.Contains(usrLine.RuleName), CheckState.Checked, CheckState.Unchecked)
+        Next
+        Return usrCategory
+    End Function
 
     Private Shared Function Part(ByVal obj As Object, ByVal strName As String) As Object
         Return obj.GetType().GetProperty(strName, Flags).GetValue(obj)
@@ -82,12 +97,10 @@ Public Class MaintenanceRulesTests
 
         ' The page's Save: the checked rule line goes to frmActionAttachRules, which the managed server refuses without a key.
         Using frmPage As New frmRuleAttach()
-            Dim usrCategory As New usrRuleLineCategory(frmPage, MaintenanceRule.RuleCategoryEnum.Optimization, m_objManaged.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.Optimization))
-            Dim pnlContent As Panel = usrCategory.ContentPanel
-            pnlContent.Controls.OfType(Of usrRuleLine).Single(Function(l) l.RuleName = strRule).RuleCheck = CheckState.Checked
+            Dim pnlContent As Panel = CheckedCategory(frmPage, m_objManaged, MaintenanceRule.RuleCategoryEnum.Optimization, strRule).ContentPanel
             Using frm As New frmActionAttachRules(Selection(m_objManaged, "mr_db"), New Panel, New Panel, pnlContent, New Panel)
                 RunAction(frm)
-                Assert.False(frm.ExecutionStatus)
+                Assert.StartsWith("Activation error", Steps(frm).Single()(1))
             End Using
         End Using
         Assert.False(m_objManaged.Agent.IsJobExists(JobName(m_objManaged, objRule, "mr_db")))
@@ -99,10 +112,90 @@ Public Class MaintenanceRulesTests
         Assert.True(m_objRepository.Agent.IsJobExists(strJob))
         m_objRepository.Query.ExecuteNonQuery("EXEC msdb..sp_start_job @job_name = N'" & strJob & "'")
         WaitFor(Function() m_objRepository.Agent.SqlJobs.Job(strJob).History.Cast(Of SqlJobHistory).Any(Function(h) h.StepId = 0))
-        Assert.True(SqlJob.SqlJobLastRunOutcomeEnum.Succeeded = m_objRepository.Agent.SqlJobs.Job(strJob).LastRunOutcome, String.Join(" | ", m_objRepository.Agent.SqlJobs.Job(strJob).History.Cast(Of SqlJobHistory).Select(Function(h) h.Message)))
+        Assert.Equal(SqlJob.SqlJobLastRunOutcomeEnum.Succeeded, m_objRepository.Agent.SqlJobs.Job(strJob).LastRunOutcome)
 
         m_objRepository.Databases("mr_db").RuleAttachment(MaintenanceRule.RuleCategoryEnum.Optimization)(strRule).Detach()
         Assert.False(m_objRepository.Agent.IsJobExists(strJob))
+    End Sub
+
+    ''' <summary>
+    ''' "Let BelvoNor Decide" (frmActionAttachRulesDefault) picks the defaults from each database's
+    ''' recovery model: a log backup only where the log is kept, a differential where it is not.
+    ''' Each attach stops at the managed server's activation check.
+    ''' </summary>
+    <Fact>
+    Public Sub DefaultRulesFollowTheRecoveryModel()
+        Dim colSelection As New TreeSelectionCollection()
+        colSelection.Add(Selection(m_objManaged, "mr_db")(0))
+        colSelection.Add(Selection(m_objManaged, "mr_simple")(0))
+        Using frm As New frmActionAttachRulesDefault(colSelection, True, True, True, True, False)
+            RunAction(frm)
+            Dim colTried = Steps(frm).Where(Function(r) r(0).StartsWith("Attaching")).ToList()
+            Assert.All(colTried, Sub(r) Assert.StartsWith("Activation error", r(1)))
+            Dim fnRules = Function(strDb As String) colTried.Where(Function(r) r(0).Contains(" to database " & strDb & " ")).Select(Function(r) r(0).Split(""""c)(1)).ToList()
+            Assert.Equal({"AlneTro SQL: PROD FULL", "AlneTro SQL: FULL DATA DAILY", "AlneTro SQL: LOG DAILY", "AlneTro SQL: SHRINK WEEKLY", "AlneTro SQL: REINDEX WEEKLY", "AlneTro SQL: INTEGRITY WEEKLY"}, fnRules("mr_db"))
+            Assert.Equal({"AlneTro SQL: PROD SIMPLE", "AlneTro SQL: FULL DATA DAILY", "AlneTro SQL: DIFFERENTIAL DAILY", "AlneTro SQL: SHRINK WEEKLY", "AlneTro SQL: REINDEX WEEKLY", "AlneTro SQL: INTEGRITY WEEKLY"}, fnRules("mr_simple"))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A suite saved from the checked lines of the page (SaveRulesToSuite) loads back checked, and
+    ''' applied to a database as the tree does it (each suite rule attached in its category) gives
+    ''' each rule its job.
+    ''' </summary>
+    <Fact>
+    Public Sub SavedSuiteLoadsBackAndItsRulesBecomeJobsWhenApplied()
+        Dim objDefaults As DefaultRuleCollection = m_objRepository.SQLManage.Settings.DefaultRules
+        Dim strRules = {objDefaults.RuleStatisticsDaily, objDefaults.RuleShrinkDaily}
+        Using frmPage As New frmRuleAttach()
+            CheckedCategory(frmPage, m_objRepository, MaintenanceRule.RuleCategoryEnum.Optimization, strRules).SaveRulesToSuite("mr suite")
+            Dim usrLoaded = CheckedCategory(frmPage, m_objRepository, MaintenanceRule.RuleCategoryEnum.Optimization)
+            usrLoaded.LoadMaintenanceSuite("mr suite")
+            Assert.Equal(strRules.OrderBy(Function(r) r), usrLoaded.ContentPanel.Controls.OfType(Of usrRuleLine).Where(Function(l) l.RuleCheck = CheckState.Checked).Select(Function(l) l.RuleName).OrderBy(Function(r) r))
+        End Using
+
+        Dim objDatabase As Database = m_objRepository.Databases("mr_db")
+        For Each objSuiteRule As MaintenanceSuiteRule In m_objRepository.SQLManage.MaintenanceSuites("mr suite").Rules
+            objDatabase.RuleAttachment(objSuiteRule.Category).Attach(objSuiteRule.Name)
+        Next
+        For Each strRule In strRules
+            Assert.True(m_objRepository.Agent.IsJobExists(JobName(m_objRepository, m_objRepository.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.Optimization)(strRule), "mr_db")), strRule)
+        Next
+        m_objRepository.Databases("mr_db").RuleAttachment(MaintenanceRule.RuleCategoryEnum.Optimization).DetachCategoryRules()
+        m_objRepository.SQLManage.MaintenanceSuites("mr suite").Delete()
+    End Sub
+
+    ''' <summary>
+    ''' Immediate index optimisation, shrink, statistics and integrity check: the action windows
+    ''' refuse on a managed server without a key; behind the check the database's own commands run
+    ''' the product's procedures on the server and leave its rows.
+    ''' </summary>
+    <Fact>
+    Public Sub ImmediateOptimisationRunsBehindTheActivationCheck()
+        For Each frm As ezmsActionBase In {New frmActionDbReindex(Selection(m_objManaged, "mr_db")), New frmActionDbShrink(Selection(m_objManaged, "mr_db")),
+                                           New frmActionDbStatistics(Selection(m_objManaged, "mr_db")), New frmActionDbIntegrityCheck(Selection(m_objManaged, "mr_db"), DatabaseBASE.IntegrityRepairType.REPAIR_FAST)}
+            Using frm
+                RunAction(frm)
+                Assert.StartsWith("Activation error", Steps(frm).Single()(1))
+            End Using
+        Next
+
+        m_objRepository.Query.ExecuteNonQuery("DELETE mr_db..mr_t INSERT INTO mr_db..mr_t VALUES (1, N'a') INSERT INTO mr_db..mr_t VALUES (2, N'b')")
+        Dim objDatabase As Database = m_objRepository.Databases("mr_db")
+        objDatabase.DoReindex(True, 0, False, 100, False)
+        objDatabase.DoShrink(True, True, 10, 1)
+        objDatabase.DoUpdateStatistics()
+        objDatabase.DoIntegrityCheck(DatabaseBASE.IntegrityRepairType.REPAIR_FAST)
+        Assert.Equal(2, CInt(m_objRepository.Query.ExecuteScalar("SELECT COUNT(*) FROM mr_db..mr_t")))
+    End Sub
+
+    ''' <summary>A new optimisation rule's wizard names it after the next free MyRuleN and gives it its own job suffix.</summary>
+    <Fact>
+    Public Sub NewOptimisationRuleGetsAFreeNameAndItsOwnSuffix()
+        Using dlg As New ezsmOptimizationWizard(ezsmOptimizationWizard.CommandLineTypeEnum.Failed, Nothing, Nothing, "MyRule1")
+            Assert.Matches("^MyRule\d+: Reindex", dlg.RuleName)
+            Assert.StartsWith("OR_", dlg.RuleSuffix)
+        End Using
     End Sub
 
 End Class
