@@ -31,6 +31,7 @@ Public Module Agent
         Builtins.Procedures("xp_sqlagent_enum_jobs") = AddressOf EnumJobs
         Builtins.Procedures("sp_start_job") = AddressOf StartJob
         Builtins.Procedures("sp_stop_job") = AddressOf StopJob
+        Builtins.Procedures("sp_sqlagent_notify") = AddressOf Notify
     End Sub
 
     Private Function Key(ByVal s As Session, ByVal strJobId As String) As String
@@ -77,6 +78,26 @@ Public Module Agent
         If running Is Nothing Then Throw New TSqlError(22022, 16, "SQLServerAgent Error: Request to stop job " & CStr(job(1)) & " refused because the job is not currently running.")
         running.Cancelled = Function() True
         s.Out.Message(0, 0, "Job '" & CStr(job(1)) & "' stopped successfully.", f.ProcName, 1)
+        Return 0
+    End Function
+
+    ''' <summary>msdb tells the agent of a change; a deleted job that runs stops, and the deletion waits for it.</summary>
+    Private Function Notify(ByVal s As Session, ByVal args As List(Of ProcArgument), ByVal f As Frame) As Integer
+        If Session.AsText(Arg(args, "@action_type", 2)) <> "D" Then Return 0
+        Dim strKey = Key(s, Session.AsText(Arg(args, "@job_id", 1)))
+        Dim running As Session = Nothing
+        SyncLock s_running
+            s_running.TryGetValue(strKey, running)
+        End SyncLock
+        If running Is Nothing Then Return 0
+        running.Cancelled = Function() True
+        Dim started = Now
+        Do While (Now - started).TotalSeconds < 10
+            SyncLock s_running
+                If Not s_running.ContainsKey(strKey) Then Return 0
+            End SyncLock
+            Threading.Thread.Sleep(50)
+        Loop
         Return 0
     End Function
 

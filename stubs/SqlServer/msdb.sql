@@ -86,6 +86,7 @@ CREATE PROCEDURE sp_delete_job @job_id uniqueidentifier = NULL, @job_name nvarch
 DECLARE @rc int
 EXEC @rc = sp_verify_job_identifiers @job_name, @job_id OUTPUT
 IF @rc <> 0 RETURN 1
+EXEC sp_sqlagent_notify @op_type = N'J', @job_id = @job_id, @action_type = N'D'
 DELETE sysjobsteps WHERE job_id = @job_id
 DELETE sysjobschedules WHERE job_id = @job_id
 DELETE sysjobservers WHERE job_id = @job_id
