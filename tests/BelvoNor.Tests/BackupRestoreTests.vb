@@ -118,18 +118,19 @@ Public Class BackupRestoreTests
     ''' to the server through the extension's EncryptKey.
     ''' </summary>
     <Fact>
-    Public Sub EncryptedBackupShowsItsContentAndRestoresWithItsKey()
+    Public Sub EncryptedBackupShowsItsContentAndRestoresOnlyWithItsKey()
         Dim objDatabase As Database = SourceDatabase("br_secret")
         Dim strFolder = Path.Combine(m_objStandIn.Folder, "br_secret_backups"), strFile = Path.Combine(strFolder, "br_secret_D.bake")
         m_objSource.Query.ExecuteNonQuery(objDatabase.BackupCommand(DatabaseBASE.BackupTypeEnum.D, strFolder, 0, m_objSource.Extended.EncryptKey("s3cret"), "", "", False, 0, 0, 0, 0, "", 1, DatabaseBASE.BackupToEnum.VirtualDeviceDisk, "", False), 600, "", Nothing)
         Assert.True(New BackupFile(m_objSource, strFile).IsEncrypted)
 
-        Assert.ThrowsAny(Of Exception)(Function() m_objSource.BackupFileHeader(strFile, False, m_objSource.Extended.EncryptKey("guess"), 1))
         Assert.Equal("br_secret", m_objSource.BackupFileHeader(strFile, False, m_objSource.Extended.EncryptKey("s3cret"), 1)(0).DatabaseName)
 
         ' What RestoreCommand builds after its check, with the key frmActionRestore encrypts.
-        m_objSource.Query.ExecuteNonQuery("EXEC sqlmanage..EP_VDI_RESTORE @DATABASE_NAME = N'', @BACKUP_TYPE = N'D', @FILENAME = N'" & strFile & "', @KEEPOPEN = 0, @COMPRESSED = 0, @ENCRYPTION_KEY = N'" & m_objSource.Extended.EncryptKey("s3cret") & "', " &
-                                          "@FILE = 1, @NEW_DATABASE_NAME = N'br_secret_copy', @NEW_DATABASE_DATA_LOC = NULL, @NEW_DATABASE_LOG_LOC = NULL, @STOPAT = NULL, @SHOW_PROGRESS = 1", 600, "", Nothing)
+        Dim strRestore = "EXEC sqlmanage..EP_VDI_RESTORE @DATABASE_NAME = N'', @BACKUP_TYPE = N'D', @FILENAME = N'" & strFile & "', @KEEPOPEN = 0, @COMPRESSED = 0, @ENCRYPTION_KEY = N'{0}', " &
+                         "@FILE = 1, @NEW_DATABASE_NAME = N'br_secret_copy', @NEW_DATABASE_DATA_LOC = NULL, @NEW_DATABASE_LOG_LOC = NULL, @STOPAT = NULL, @SHOW_PROGRESS = 1"
+        Assert.Contains("password", Assert.ThrowsAny(Of Exception)(Sub() m_objSource.Query.ExecuteNonQuery(String.Format(strRestore, m_objSource.Extended.EncryptKey("guess")), 600, "", Nothing)).Message)
+        m_objSource.Query.ExecuteNonQuery(String.Format(strRestore, m_objSource.Extended.EncryptKey("s3cret")), 600, "", Nothing)
         Assert.Equal("1=one;2=two;3=three", Rows(m_objSource, "br_secret_copy"))
     End Sub
 
