@@ -1,0 +1,217 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports BelvoNor.Engine.Base
+Imports BelvoNor.Engine.Pro
+Imports BelvoNor.Pro.Console
+
+''' <summary>
+''' The Management Center pages (frmMgmCenterServer, frmMgmCenterDatabase) and their panels, through
+''' the engine calls the panels and their context menus make, on a stand-in server logged in by the
+''' console's clsActionLogin; the connections panel and the server page's layout run as forms under Xvfb.
+''' </summary>
+<Collection("StandIn")>
+Public Class ManagementCenterTests
+    Implements IDisposable
+    Private Shared s_objLoggedIn As StandInFixture, s_colServers As SQLServerCollection
+    Private Const Flags As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
+    Private ReadOnly m_objStandIn As StandInFixture
+    Private ReadOnly m_objServer As SQLServer
+    Private m_strDatabaseName As String
+
+    Public Sub New(ByVal objStandIn As StandInFixture)
+        m_objStandIn = objStandIn
+        SyncLock GetType(ManagementCenterTests)
+            If s_objLoggedIn IsNot objStandIn Then
+                Dim objAD As New ADirectory("", "", "")
+                s_colServers = New SQLServerCollection(objStandIn.ServerName(0), True, StandInFixture.Login, StandInFixture.Password, False, objAD)
+                Assert.True(New clsActionLogin(s_colServers.SqlManageServer).Login(Nothing))
+                s_colServers.Add(objStandIn.ServerName(1), True, StandInFixture.Login, StandInFixture.Password, False, "", objAD)
+                Assert.True(New clsActionLogin(s_colServers(objStandIn.ServerName(1))).Login(Nothing))
+                s_objLoggedIn = objStandIn
+            End If
+        End SyncLock
+        m_objServer = s_colServers(objStandIn.ServerName(1))
+        ' The console's global server collection, which the panels read.
+        GetType(frmMgmCenterServer).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule").GetProperty("Servers", Flags).SetValue(Nothing, s_colServers)
+    End Sub
+
+    ''' <summary>A database of its own for a test, made fresh (and dropped when the test ends: the stand-in holds only a few at once).</summary>
+    Private Function NewDatabase(ByVal strName As String) As Database
+        m_strDatabaseName = strName
+        m_objServer.Query.ExecuteNonQuery("IF DB_ID(N'" & strName & "') IS NOT NULL DROP DATABASE [" & strName & "] CREATE DATABASE [" & strName & "]")
+        m_objServer.Query.ExecuteNonQuery("CREATE TABLE [" & strName & "]..t (id int PRIMARY KEY, v nvarchar(20))")
+        Return m_objServer.Databases(strName)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If m_strDatabaseName IsNot Nothing Then m_objServer.Query.ExecuteNonQuery("ALTER DATABASE [" & m_strDatabaseName & "] SET SINGLE_USER WITH ROLLBACK IMMEDIATE DROP DATABASE [" & m_strDatabaseName & "]")
+    End Sub
+
+    ''' <summary>A session of another program, using the database.</summary>
+    Private Function Session(ByVal strDatabaseName As String) As SqlClient.SqlConnection
+        Dim objConnection As New SqlClient.SqlConnection(m_objStandIn.ConnectionString(1) & "Database=" & strDatabaseName & "; Pooling=false")
+        objConnection.Open()
+        Return objConnection
+    End Function
+
+    Private Shared Function Spid(ByVal objConnection As SqlClient.SqlConnection) As Integer
+        Using objCommand = objConnection.CreateCommand()
+            objCommand.CommandText = "SELECT @@SPID"
+            Return CInt(objCommand.ExecuteScalar())
+        End Using
+    End Function
+
+    Private Shared Function Part(ByVal obj As Object, ByVal strName As String) As Object
+        Return obj.GetType().GetProperty(strName, Flags).GetValue(obj)
+    End Function
+
+    ''' <summary>Runs the form's message loop until the condition holds (the panels load on their own threads).</summary>
+    Private Shared Function WaitFor(ByVal fnCondition As Func(Of Boolean)) As Boolean
+        Dim started = Now
+        Do Until fnCondition() OrElse (Now - started).TotalSeconds > 30
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
+        Return fnCondition()
+    End Function
+
+    <Fact>
+    Public Sub ConnectionsPanelListsTheDatabaseSessionsAndKillsOne()
+        NewDatabase("mc_conn")
+        Using objSession = Session("mc_conn")
+            Dim intSpid = Spid(objSession)
+            Dim frmPanel As New frmMgmCenterConnections
+            Try
+                frmPanel.Show()
+                frmPanel.RefreshValues(New TreeSelection(TreeSelection.TreeSelectionTypeEnum.Database, "", m_objServer.Name, "mc_conn", "", m_objServer.Databases("mc_conn")))
+                Dim lstConnections = DirectCast(Part(frmPanel, "lstConnections"), Windows.Forms.ListView)
+                Assert.True(WaitFor(Function() lstConnections.Items.Cast(Of ListViewItem).Any(Function(i) i.SubItems(1).Text = intSpid.ToString)))
+                ' The loader's last step (the count and the loading picture) before the panel closes.
+                Assert.True(WaitFor(Function() Not DirectCast(Part(frmPanel, "picLoading"), Control).Visible))
+            Finally
+                frmPanel.Close()
+            End Try
+
+            ' What the panel's "kill connection" sends for the selected row.
+            m_objServer.KillProcess(intSpid)
+
+            Assert.ThrowsAny(Of Exception)(Function() Spid(objSession))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DatabasePanelsReadTheFilesLocksAndLastCommandOfTheDatabase()
+        Dim objDatabase = NewDatabase("mc_read")
+        Using objSession = Session("mc_read")
+            Using objCommand = objSession.CreateCommand()
+                objCommand.CommandText = "SELECT COUNT(*) FROM t"
+                objCommand.ExecuteScalar()
+            End Using
+            Dim intSpid = Spid(objSession)
+
+            Dim objFile = objDatabase.DatabaseFiles.Cast(Of DatabaseFile).Single(Function(f) f.FileGroupId <> 0)
+            Assert.Equal("mc_read", objFile.LogicalName)
+            Assert.True(objFile.Size > 0)
+            Assert.Contains(intSpid, objDatabase.Locks(-1, -1, False, -1, 100).Cast(Of Lock).Select(Function(l) l.SPID))
+            Assert.Equal("SELECT @@SPID", m_objServer.Connections(intSpid).LastCommand)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PropertyEditedInTheGridAltersTheDatabase()
+        Dim objDatabase = NewDatabase("mc_props")
+        Dim objProperties = objDatabase.Properties
+        Assert.Equal(DatabasePropertiesBASE.RecoveryModelEnum.FULL, objProperties.Recovery)
+
+        objProperties.Recovery = DatabasePropertiesBASE.RecoveryModelEnum.SIMPLE
+        objProperties.AutoShrink = DatabasePropertiesBASE.OnOffEnum.ON
+
+        Assert.Equal("SIMPLE", m_objServer.Query.ExecuteScalar("SELECT CAST(DATABASEPROPERTYEX(N'mc_props', N'Recovery') AS NVARCHAR(20))"))
+        Assert.Equal(DatabasePropertiesBASE.RecoveryModelEnum.SIMPLE, m_objServer.Databases("mc_props").Properties.Recovery)
+        Assert.Equal(DatabasePropertiesBASE.OnOffEnum.ON, m_objServer.Databases("mc_props").Properties.AutoShrink)
+    End Sub
+
+    <Fact>
+    Public Sub SummariesShowTheSelectedServerAndDatabase()
+        NewDatabase("mc_summary")
+        Dim objServerSummary = m_objServer.ServerSummary
+        Assert.Equal(m_objServer.SQLServerName, objServerSummary.Name)
+        Assert.Contains(m_objServer.ProductVersion.ToString, objServerSummary.SqlVersion)
+        Assert.Equal("DEMO VERSION", objServerSummary.ActivationStatus)
+
+        Dim objDatabaseSummary = m_objServer.Databases("mc_summary").Summary
+        Assert.Equal("mc_summary", objDatabaseSummary.Name)
+        Assert.Equal(CStr(m_objServer.Query.ExecuteScalar("SELECT CAST(DATABASEPROPERTYEX(N'mc_summary', N'Collation') AS NVARCHAR(128))")), objDatabaseSummary.Collation)
+    End Sub
+
+    ''' <summary>The backup-history panel's rows for the database, as it lists them.</summary>
+    Private Function History(ByVal strDatabaseName As String) As List(Of BackupHistory)
+        Return m_objServer.Databases(strDatabaseName).BackupHistory(0, "", -1).Cast(Of BackupHistory).ToList()
+    End Function
+
+    <Fact>
+    Public Sub BackupFileCompressedDecompressedCopiedAndDeleted()
+        NewDatabase("mc_backup")
+        Dim strFolder = Path.Combine(m_objStandIn.Folder, "mc_backup") & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(strFolder & "copies")
+        m_objServer.Query.ExecuteNonQuery("BACKUP DATABASE [mc_backup] TO DISK = N'" & strFolder & "mc_backup.bak' WITH INIT")
+        Dim objBackup = History("mc_backup").Single()
+        Assert.Equal(strFolder & "mc_backup.bak", objBackup.File.Name)
+        Assert.True(objBackup.File.Exists)
+
+        ' The panel's compress action: the file, then its history.
+        Dim strCompressed = m_objServer.Extended.FileCompress(objBackup.File.Name)
+        m_objServer.UpdateBackupFileHistory(objBackup.MediaSetId, strCompressed, objBackup.File.Name)
+        Assert.Equal(strFolder & "mc_backup.bakc", History("mc_backup").Single().File.Name)
+        Assert.False(File.Exists(strFolder & "mc_backup.bak"))
+
+        ' Decompress.
+        Dim strPlain = m_objServer.Extended.FileDecompress(strCompressed)
+        m_objServer.UpdateBackupFileHistory(objBackup.MediaSetId, strPlain, strCompressed)
+        objBackup = History("mc_backup").Single()
+        Assert.Equal(strFolder & "mc_backup.bak", objBackup.File.Name)
+        Assert.True(objBackup.File.Exists)
+
+        ' Copy into a folder keeps the name and the history; delete removes the file the history names.
+        m_objServer.Extended.FileCopy(objBackup.File.Name, strFolder & "copies" & Path.DirectorySeparatorChar)
+        Assert.True(File.Exists(strFolder & "copies" & Path.DirectorySeparatorChar & "mc_backup.bak"))
+        m_objServer.Extended.FileDelete(objBackup.File.Name)
+        Assert.False(History("mc_backup").Single().File.Exists)
+    End Sub
+
+    <Fact>
+    Public Sub AlertDismissedLeavesTheAlertsList()
+        NewDatabase("mc_alert")
+        m_objServer.Query.ExecuteNonQuery("INSERT INTO sqlmanage..EZMPS_ALERT_DEF (alert_name, alert_category, applies_to, alert_line_text, monitor_type, base_query, monitor_execution_context, active) " &
+            "VALUES (N'McAlways', N'Backup & Restore', 1, N'Always raised', 0, N'SELECT name FROM master..sysdatabases WHERE name = @DATABASE_NAME', N'master', 1)")
+        m_objServer.Query.ExecuteNonQuery("INSERT INTO sqlmanage..ET_ALERTS_CFG (alert_name, alert_category, applies_to, applies_to_name, severity, popup, email, event_log, snmp, param1) " &
+            "VALUES (N'McAlways', N'Backup & Restore', 1, N'mc_alert', 2, 1, 0, 0, 0, N'')")
+        m_objServer.ImmediateNotificationCheck()
+        Dim objAlert = m_objServer.ActiveAlerts(False, "mc_alert", "", -1, -1).Cast(Of ActiveAlert).Single()
+        Assert.Equal("Always raised", objAlert.Description)
+
+        ' The panel's dismiss, as its context menu and the alert's details window call it.
+        m_objServer.ActiveAlerts(True, "", -1, -1).Item(objAlert.ID).Dismiss()
+
+        Assert.Empty(m_objServer.ActiveAlerts(False, "mc_alert", "", -1, -1))
+        ' A dismissed alert is not raised again while its condition holds.
+        m_objServer.ImmediateNotificationCheck()
+        Assert.Empty(m_objServer.ActiveAlerts(False, "mc_alert", "", -1, -1))
+    End Sub
+
+    <Fact>
+    Public Sub ServerPageDefaultLayoutPlacesItsPanels()
+        Dim frmPage As New frmMgmCenterServer(New TreeSelection(TreeSelection.TreeSelectionTypeEnum.Server, "", m_objServer.Name, "", "", m_objServer))
+        Try
+            ' What "reset layout" loads before it refreshes the panels: the default layout resource,
+            ' each of its entries mapped to a panel by the page.
+            Dim pnlDockPanel = DirectCast(Part(frmPage, "pnlDockPanel"), WeifenLuo.WinFormsUI.Docking.DockPanel)
+            pnlDockPanel.LoadFromXml(GetType(frmMgmCenterServer).Assembly.GetManifestResourceStream("BelvoNor.Pro.Console.MgmCenterServerLayoutDefault.xml"), AddressOf frmPage.DeserializeDockContent)
+            Assert.Equal({"frmMgmCenterAlerts", "frmMgmCenterBackupHistory", "frmMgmCenterConnections", "frmMgmCenterServerDatabases", "frmMgmCenterServerDrives", "frmMgmCenterServerServices", "frmMgmCenterServerSummary"},
+                         pnlDockPanel.Contents.Cast(Of Object).Select(Function(c) c.GetType().Name).OrderBy(Function(s) s).ToArray())
+        Finally
+            frmPage.Dispose()
+        End Try
+    End Sub
+End Class
