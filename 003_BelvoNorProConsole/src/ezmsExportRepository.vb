@@ -241,7 +241,8 @@ Public Class ezmsExportRepository
     Private Sub txtMaintenanceLocation_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtMaintenanceLocation.TextChanged
         Try
             ' Each location box looks only at its own text, so the most recently edited box
-            ' decides whether OK is enabled.
+            ' decides whether OK is enabled. A typed path is the one saved to.
+            m_txtMaintenanceLocation = txtMaintenanceLocation.Text
             If txtMaintenanceLocation.Text <> "" Then
                 ButtonOkEnabled = True
             Else
@@ -254,6 +255,7 @@ Public Class ezmsExportRepository
     End Sub
 
     Private Sub txtNotificationLocation_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtNotificationLocation.TextChanged
+        m_txtNotifactionLocation = txtNotificationLocation.Text
         If txtNotificationLocation.Text <> "" Then
             ButtonOkEnabled = True
         Else

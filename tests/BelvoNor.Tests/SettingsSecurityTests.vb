@@ -168,8 +168,11 @@ Public Class SettingsSecurityTests
     Public Sub RepositoryExportImportedIntoASecondRepositoryGivesTheSameRulesAndSuites()
         Dim strRules = Path.Combine(m_objStandIn.Folder, "h21_rules.xml"), strNotifications = Path.Combine(m_objStandIn.Folder, "h21_notifications.xml")
         Using frm As New ezmsExportRepository()
-            frm.MaintenanceLocation = strRules
-            frm.NotifactionLocation = strNotifications
+            ' Both parts ticked and their locations typed; OK queues these four steps.
+            DirectCast(Part(frm, "chkmaintenance"), CheckBox).Checked = True
+            DirectCast(Part(frm, "chkNotification"), CheckBox).Checked = True
+            DirectCast(Part(frm, "txtMaintenanceLocation"), TextBox).Text = strRules
+            DirectCast(Part(frm, "txtNotificationLocation"), TextBox).Text = strNotifications
             frm.ExportMaintenance(Nothing)
             frm.SaveMaintenanceFile(Nothing)
             frm.ExportNotifaction(Nothing)
