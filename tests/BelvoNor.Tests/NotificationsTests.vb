@@ -87,7 +87,11 @@ Public Class NotificationsTests
         Dim setSeen As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
         Using tmr As New Timer With {.Interval = 300}
             AddHandler tmr.Tick, Sub()
-                                     Dim frm = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not setSeen.Contains(f))
+                                     Dim frm As Form = Nothing
+                                     Try
+                                         frm = Application.OpenForms.Cast(Of Form).ToArray().LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not setSeen.Contains(f))
+                                     Catch ex As InvalidOperationException
+                                     End Try
                                      If frm Is Nothing OrElse qAnswers.Count = 0 Then Exit Sub
                                      setSeen.Add(frm)
                                      qAnswers.Dequeue()(frm)
@@ -312,6 +316,43 @@ Public Class NotificationsTests
                                  End Sub)
         Finally
             m_objServer.Query.ExecuteNonQuery("DROP DATABASE [nt_suite]")
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The tree's notification items for a database: listed among the databases without
+    ''' notifications, given the default database suite (ezmsNotifactionDBDialog, then its action
+    ''' window), no longer listed, and listed again once its notification settings are removed.
+    ''' </summary>
+    <Fact>
+    Public Sub TreeAppliesTheDefaultDatabaseSuiteAndRemovesIt()
+        m_objServer.Query.ExecuteNonQuery("CREATE DATABASE [nt_tree]")
+        Try
+            WithTree("nt_tree", Sub(objTree)
+                                    Dim nodDatabase = objTree.NodesDatabases(m_objServer.ServerGroupName, m_objServer.Name).Cast(Of TreeNode).Single(Function(n) n.Text = "nt_tree")
+                                    objTree.SetSelection(New List(Of TreeNode) From {nodDatabase})
+                                    Dim fnWithout = Function()
+                                                        Using dlg As New ezmsViewDbWithoutNotification(objTree.SelectedItems)
+                                                            dlg.Show()
+                                                            Return DirectCast(Part(dlg, "lstNoNotifiDB"), Windows.Forms.ListView).Items.Cast(Of ListViewItem).Any(Function(i) i.SubItems(2).Text = "nt_tree")
+                                                        End Using
+                                                    End Function
+                                    Assert.True(fnWithout())
+
+                                    objTree.RefreshDatabaseNotificationSuites()
+                                    Answering({Sub(f)
+                                                   DirectCast(Part(f, "radAllSelectedDatabases"), RadioButton).Checked = True
+                                                   Method(f, "BtnOk_Click", Nothing, EventArgs.Empty)
+                                               End Sub}, Sub() DirectCast(Part(objTree, "cmbDatabaseApplyNotificationSuiteDatabase"), ToolStripComboBox).SelectedItem = "BelvoNor Defaults...")
+                                    Assert.True(Run(Application.OpenForms.OfType(Of DynamicActionForm)().Last()))
+                                    Assert.False(fnWithout())
+
+                                    Dim fnPrepare = DirectCast([Delegate].CreateDelegate(GetType(DynamicActionForm.ActionPreperationMethod), objTree, "RemoveDatabaseNotificationSettingsPrepare"), DynamicActionForm.ActionPreperationMethod)
+                                    Assert.True(Run(New DynamicActionForm("Remove Database Notifications", "Remove all notification settings from databases", Nothing, fnPrepare, objTree.SelectedItems)))
+                                    Assert.True(fnWithout())
+                                End Sub)
+        Finally
+            m_objServer.Query.ExecuteNonQuery("DROP DATABASE [nt_tree]")
         End Try
     End Sub
 End Class
