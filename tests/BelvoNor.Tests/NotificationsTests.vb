@@ -196,6 +196,14 @@ Public Class NotificationsTests
                                              frm.ForceRefresh()
                                              Dim objHtml = DirectCast(Part(frm, "HtmlWindow1"), HTMLayout.HtmlWindow)
                                              WaitFor(Function() If(objHtml.GetElementById(m_objServer.Name & "#nt_sales")?.InnerText, "").Contains("1 Error"), "Dashboard")
+                                             ' The Errors filter hides the database and shows it again.
+                                             Dim objItem = objHtml.GetElementById(m_objServer.Name & "#nt_sales")
+                                             Assert.Equal("Error", objItem.Attributes("state"))
+                                             Dim btErrors = DirectCast(Part(frm, "btErrors"), ToolStripButton)
+                                             btErrors.PerformClick()
+                                             Assert.Equal("none", objItem.StyleAttributes("display"))
+                                             btErrors.PerformClick()
+                                             Assert.Equal("block", objItem.StyleAttributes("display"))
                                          End Using
                                      End Sub)
 
