@@ -164,6 +164,75 @@ Public Class SettingsSecurityTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Debian's slapd on a free loopback port with a directory of two users in two groups, in the
+    ''' shape the program reads from Active Directory (user, sAMAccountName, memberOf); installed when
+    ''' missing.
+    ''' </summary>
+    Private Shared Function StartLdapServer(ByVal strFolder As String, ByRef intPort As Integer) As Diagnostics.Process
+        If Not File.Exists("/usr/sbin/slapd") Then
+            Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("sh", "-c ""export DEBIAN_FRONTEND=noninteractive; (apt-get install -y -qq slapd || (apt-get update -qq && apt-get install -y -qq slapd)) >/dev/null 2>&1""") With {.UseShellExecute = False}).WaitForExit()
+        End If
+        Directory.CreateDirectory(Path.Combine(strFolder, "db"))
+        File.WriteAllLines(Path.Combine(strFolder, "ad.schema"), {
+            "attributetype ( 1.2.840.113556.1.4.221 NAME 'sAMAccountName' EQUALITY caseIgnoreMatch SUBSTR caseIgnoreSubstringsMatch SYNTAX 1.3.6.1.4.1.1466.115.121.1.15 SINGLE-VALUE )",
+            "attributetype ( 1.2.840.113556.1.2.102 NAME 'memberOf' EQUALITY distinguishedNameMatch SYNTAX 1.3.6.1.4.1.1466.115.121.1.12 )",
+            "objectclass ( 1.2.840.113556.1.5.9 NAME 'user' SUP top AUXILIARY MAY ( sAMAccountName $ memberOf ) )"})
+        File.WriteAllLines(Path.Combine(strFolder, "slapd.conf"), {"include /etc/ldap/schema/core.schema", "include /etc/ldap/schema/cosine.schema", "include /etc/ldap/schema/inetorgperson.schema",
+            "include " & Path.Combine(strFolder, "ad.schema"), "modulepath /usr/lib/ldap", "moduleload back_mdb", "database mdb", "suffix ""dc=h21,dc=test""",
+            "rootdn ""cn=admin,dc=h21,dc=test""", "rootpw secret", "directory " & Path.Combine(strFolder, "db")})
+        Dim lstLdif As New List(Of String) From {"dn: dc=h21,dc=test", "objectClass: dcObject", "objectClass: organization", "o: h21", "dc: h21", ""}
+        For Each strUser In {"dba1|SQL Admins", "op2|SQL Operators"}
+            Dim strParts = strUser.Split("|"c)
+            lstLdif.AddRange({"dn: cn=" & strParts(0) & ",dc=h21,dc=test", "objectClass: inetOrgPerson", "objectClass: user", "cn: " & strParts(0), "sn: " & strParts(0),
+                              "sAMAccountName: " & strParts(0), "memberOf: cn=" & strParts(1) & ",dc=h21,dc=test", ""})
+        Next
+        File.WriteAllLines(Path.Combine(strFolder, "data.ldif"), lstLdif)
+        Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("/usr/sbin/slapadd", "-f """ & Path.Combine(strFolder, "slapd.conf") & """ -l """ & Path.Combine(strFolder, "data.ldif") & """") With {.UseShellExecute = False}).WaitForExit()
+        Dim objListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        objListener.Start()
+        intPort = CType(objListener.LocalEndpoint, Net.IPEndPoint).Port
+        objListener.Stop()
+        Dim objProcess = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("/usr/sbin/slapd", "-d 0 -f """ & Path.Combine(strFolder, "slapd.conf") & """ -h ldap://127.0.0.1:" & intPort & "/") With {.UseShellExecute = False})
+        Dim started = Now
+        Do
+            Try
+                Using c As New Net.Sockets.TcpClient("127.0.0.1", intPort) : End Using
+                Return objProcess
+            Catch ex As Net.Sockets.SocketException
+                If (Now - started).TotalSeconds > 10 OrElse objProcess.HasExited Then Throw New InvalidOperationException("slapd did not start")
+                Threading.Thread.Sleep(100)
+            End Try
+        Loop
+    End Function
+
+    <Fact>
+    Public Sub DirectoryConnectionListsTheLdapUsersAndShowsAUsersGroups()
+        Dim intPort As Integer
+        Dim objLdap = StartLdapServer(Path.Combine(m_objStandIn.Folder, "h21_ldap"), intPort)
+        Dim objSettings = DirectCast(GetType(frmEntMainPage).Assembly.GetType("BelvoNor.Pro.Console.My.MySettings").GetProperty("Default", Flags).GetValue(Nothing), Configuration.ApplicationSettingsBase)
+        Try
+            ' The connection the dialog saves: an LDAP root, a user and a password.
+            objSettings("ADRootPath") = "LDAP://127.0.0.1:" & intPort & "/DC=h21,DC=test"
+            objSettings("ADUserName") = "cn=admin,dc=h21,dc=test"
+            objSettings("ADPassword") = "secret"
+            Using frm As New ezmsADConnectionSettings()
+                Dim cmbSelectUser = DirectCast(Part(frm, "cmbSelectUser"), ComboBox)
+                WaitFor(Function() cmbSelectUser.Items.Count = 2)
+                Assert.Equal({"dba1", "op2"}, cmbSelectUser.Items.Cast(Of String))
+                cmbSelectUser.Text = "op2"
+                GetType(ezmsADConnectionSettings).GetMethod("btnShowGroups_Click", Flags).Invoke(frm, {Nothing, EventArgs.Empty})
+                Assert.Equal({"SQL Operators"}, DirectCast(Part(frm, "lstUserGroups"), ListBox).Items.Cast(Of String))
+            End Using
+        Finally
+            For Each strSetting In {"ADRootPath", "ADUserName", "ADPassword"}
+                objSettings(strSetting) = ""
+            Next
+            objLdap.Kill()
+            objLdap.WaitForExit(5000)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub RepositoryExportImportedIntoASecondRepositoryGivesTheSameRulesAndSuites()
         Dim strRules = Path.Combine(m_objStandIn.Folder, "h21_rules.xml"), strNotifications = Path.Combine(m_objStandIn.Folder, "h21_notifications.xml")
