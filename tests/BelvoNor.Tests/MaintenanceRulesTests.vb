@@ -189,6 +189,29 @@ Public Class MaintenanceRulesTests
         Assert.Equal(2, CInt(m_objRepository.Query.ExecuteScalar("SELECT COUNT(*) FROM mr_db..mr_t")))
     End Sub
 
+    ''' <summary>
+    ''' A rule made as the optimisation wizard makes it, attached, then edited: re-attaching
+    ''' (frmActionReAttachRules' ReAttach) gives its job the new schedule.
+    ''' </summary>
+    <Fact>
+    Public Sub EditedRuleReattachedGivesItsJobTheNewSchedule()
+        Dim colRules As MaintenanceRuleCollection = m_objRepository.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.Optimization)
+        colRules.NewRule("mr statistics", "MR_STATS", New SqlJobSchedule(8, 64, 1, 0, 0, 0, 20260101, 99991231, 40000, 235959),
+                         New MaintenanceRuleActionStatistics(m_objRepository, 0), "", "", SqlJobStep.StepSubSystemEnum.TSQL, "", "", SqlJobStep.StepSubSystemEnum.TSQL, "", False)
+        Dim objRule As MaintenanceRule = colRules("mr statistics")
+        m_objRepository.Databases("mr_db").RuleAttachment(MaintenanceRule.RuleCategoryEnum.Optimization).Attach(objRule.Name)
+        Dim strJob As String = JobName(m_objRepository, objRule, "mr_db")
+        Assert.Equal(8, m_objRepository.Agent.SqlJobs.Job(strJob).Schedules.Schedule("[EZMENT_Schedule] mr statistics").FreqType)
+
+        objRule.SetSchedule(New SqlJobSchedule(4, 1, 1, 0, 0, 0, 20260101, 99991231, 20000, 235959))
+        m_objRepository.Databases("mr_db").RuleAttachment(MaintenanceRule.RuleCategoryEnum.Optimization)(objRule.Name).ReAttach()
+        Dim objSchedule As SqlJobSchedule = m_objRepository.Agent.SqlJobs.Job(strJob).Schedules.Schedule("[EZMENT_Schedule] mr statistics")
+        Assert.Equal({4, 1, 20000}, {objSchedule.FreqType, objSchedule.FreqInterval, objSchedule.ActiveStartTime})
+
+        m_objRepository.Databases("mr_db").RuleAttachment(MaintenanceRule.RuleCategoryEnum.Optimization)(objRule.Name).Detach()
+        objRule.Delete()
+    End Sub
+
     ''' <summary>A new optimisation rule's wizard names it after the next free MyRuleN and gives it its own job suffix.</summary>
     <Fact>
     Public Sub NewOptimisationRuleGetsAFreeNameAndItsOwnSuffix()
