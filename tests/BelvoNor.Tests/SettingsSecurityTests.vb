@@ -65,6 +65,27 @@ Public Class SettingsSecurityTests
         Return objServer.Query.GetDataSet(strSelect).Tables(0).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray.Select(Function(v) Convert.ToString(v)))).ToArray()
     End Function
 
+    Private Shared Function FreePort() As Integer
+        Dim objListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        objListener.Start()
+        FreePort = CType(objListener.LocalEndpoint, Net.IPEndPoint).Port
+        objListener.Stop()
+    End Function
+
+    ''' <summary>The started server once it takes connections on the port.</summary>
+    Private Shared Function Listening(ByVal objProcess As Diagnostics.Process, ByVal intPort As Integer) As Diagnostics.Process
+        Dim started = Now
+        Do
+            Try
+                Using c As New Net.Sockets.TcpClient("127.0.0.1", intPort) : End Using
+                Return objProcess
+            Catch ex As Net.Sockets.SocketException
+                If (Now - started).TotalSeconds > 10 OrElse objProcess.HasExited Then Throw New InvalidOperationException(objProcess.StartInfo.FileName & " did not start")
+                Threading.Thread.Sleep(100)
+            End Try
+        Loop
+    End Function
+
     ''' <summary>
     ''' Debian's aiosmtpd on a free loopback port, keeping each message as a file in &lt;folder&gt;/box/new
     ''' (see notes-dev/smtp-sink.md); installed when missing.
@@ -74,21 +95,9 @@ Public Class SettingsSecurityTests
             Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("sh", "-c ""apt-get update -qq; DEBIAN_FRONTEND=noninteractive apt-get install -y -qq python3-aiosmtpd""") With {.UseShellExecute = False}).WaitForExit()
         End If
         Directory.CreateDirectory(strFolder)
-        Dim objListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        objListener.Start()
-        intPort = CType(objListener.LocalEndpoint, Net.IPEndPoint).Port
-        objListener.Stop()
+        intPort = FreePort()
         Dim objProcess = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -l 127.0.0.1:" & intPort & " -c aiosmtpd.handlers.Mailbox """ & Path.Combine(strFolder, "box") & """") With {.UseShellExecute = False})
-        Dim started = Now
-        Do
-            Try
-                Using c As New Net.Sockets.TcpClient("127.0.0.1", intPort) : End Using
-                Return objProcess
-            Catch ex As Net.Sockets.SocketException
-                If (Now - started).TotalSeconds > 10 OrElse objProcess.HasExited Then Throw New InvalidOperationException("aiosmtpd did not start")
-                Threading.Thread.Sleep(100)
-            End Try
-        Loop
+        Return Listening(objProcess, intPort)
     End Function
 
     <Fact>
@@ -189,21 +198,9 @@ Public Class SettingsSecurityTests
         Next
         File.WriteAllLines(Path.Combine(strFolder, "data.ldif"), lstLdif)
         Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("/usr/sbin/slapadd", "-f """ & Path.Combine(strFolder, "slapd.conf") & """ -l """ & Path.Combine(strFolder, "data.ldif") & """") With {.UseShellExecute = False}).WaitForExit()
-        Dim objListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        objListener.Start()
-        intPort = CType(objListener.LocalEndpoint, Net.IPEndPoint).Port
-        objListener.Stop()
+        intPort = FreePort()
         Dim objProcess = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("/usr/sbin/slapd", "-d 0 -f """ & Path.Combine(strFolder, "slapd.conf") & """ -h ldap://127.0.0.1:" & intPort & "/") With {.UseShellExecute = False})
-        Dim started = Now
-        Do
-            Try
-                Using c As New Net.Sockets.TcpClient("127.0.0.1", intPort) : End Using
-                Return objProcess
-            Catch ex As Net.Sockets.SocketException
-                If (Now - started).TotalSeconds > 10 OrElse objProcess.HasExited Then Throw New InvalidOperationException("slapd did not start")
-                Threading.Thread.Sleep(100)
-            End Try
-        Loop
+        Return Listening(objProcess, intPort)
     End Function
 
     <Fact>
