@@ -212,6 +212,35 @@ Public Class MaintenanceRulesTests
         objRule.Delete()
     End Sub
 
+    ''' <summary>
+    ''' A sequential rule (the wizards' default) attached to two databases is one job with a step
+    ''' per database (and its monitor step), whose database steps both run; detaching removes a
+    ''' database's step, and the last one the job.
+    ''' </summary>
+    <Fact>
+    Public Sub SequentialRuleIsOneJobWithAStepPerDatabase()
+        m_objRepository.Query.ExecuteNonQuery("IF DB_ID(N'mr_db2') IS NULL CREATE DATABASE [mr_db2]")
+        Dim colRules As MaintenanceRuleCollection = m_objRepository.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined)
+        colRules.NewRule("mr sequence", "MR_SEQ", New SqlJobSchedule(8, 64, 1, 0, 0, 0, 20260101, 99991231, 40000, 235959),
+                         New MaintenanceRuleActionUser(m_objRepository, Nothing, SqlJobStep.StepSubSystemEnum.TSQL, "CREATE TABLE mr_ran (id int)"), "", "", SqlJobStep.StepSubSystemEnum.TSQL, "", "", SqlJobStep.StepSubSystemEnum.TSQL, "", True)
+        For Each strDb In {"mr_db", "mr_db2"}
+            m_objRepository.Databases(strDb).RuleAttachment(MaintenanceRule.RuleCategoryEnum.UserDefined).Attach("mr sequence")
+        Next
+        Dim strJob As String = "EZMENT_" & m_objRepository.NameForFiles & ": mr sequence"
+        Assert.Equal({"[mr_db] mr sequence", "[mr_db2] mr sequence"}, m_objRepository.Agent.SqlJobs.Job(strJob).Steps.Cast(Of SqlJobStep).Select(Function(s) s.Name).Where(Function(n) n.StartsWith("[mr_")).OrderBy(Function(n) n))
+        m_objRepository.Query.ExecuteNonQuery("EXEC msdb..sp_start_job @job_name = N'" & strJob & "'")
+        WaitFor(Function() m_objRepository.Agent.SqlJobs.Job(strJob).History.Cast(Of SqlJobHistory).Any(Function(h) h.StepId = 0))
+        Assert.Equal(2, m_objRepository.Agent.SqlJobs.Job(strJob).History.Cast(Of SqlJobHistory).Count(Function(h) h.StepName.StartsWith("[mr_") AndAlso h.RunStatus = SqlJob.SqlJobLastRunOutcomeEnum.Succeeded))
+        Assert.Equal(2, CInt(m_objRepository.Query.ExecuteScalar("SELECT (SELECT COUNT(*) FROM mr_db..sysobjects WHERE name = N'mr_ran') + (SELECT COUNT(*) FROM mr_db2..sysobjects WHERE name = N'mr_ran')")))
+
+        m_objRepository.Databases("mr_db").RuleAttachment(MaintenanceRule.RuleCategoryEnum.UserDefined)("mr sequence").Detach()
+        Assert.Equal({"[mr_db2] mr sequence"}, m_objRepository.Agent.SqlJobs.Job(strJob).Steps.Cast(Of SqlJobStep).Select(Function(s) s.Name).Where(Function(n) n.StartsWith("[mr_")))
+        m_objRepository.Databases("mr_db2").RuleAttachment(MaintenanceRule.RuleCategoryEnum.UserDefined)("mr sequence").Detach()
+        Assert.False(m_objRepository.Agent.IsJobExists(strJob))
+        colRules("mr sequence").Delete()
+        m_objRepository.Query.ExecuteNonQuery("DROP TABLE mr_db..mr_ran DROP DATABASE [mr_db2]")
+    End Sub
+
     ''' <summary>A new optimisation rule's wizard names it after the next free MyRuleN and gives it its own job suffix.</summary>
     <Fact>
     Public Sub NewOptimisationRuleGetsAFreeNameAndItsOwnSuffix()
