@@ -231,7 +231,7 @@ Public Module Agent
                 intLast = intStep : strLastName = CStr(row(1)) : s.RowCount = intStep
                 Dim log As New MessageLog, stepStart = Now
                 s.Out = log
-                RunStep(s, Session.AsText(row(2)), Session.AsText(row(3)), Session.AsText(row(4)), log)
+                RunStep(s, Session.AsText(row(2)), Tokens(Session.AsText(row(3)), strJobId, intStep, started, s), Session.AsText(row(4)), log)
                 Dim bolOk = Not log.Failed AndAlso Not s.Cancelled()
                 Dim strMessage = "Executed as user: " & strInvoker & ". " & log.Text.ToString() & If(bolOk, "The step succeeded.", "The step failed.")
                 History(s, strJobId, intStep, strLastName, strMessage, If(bolOk, 1, 0), stepStart)
@@ -261,6 +261,33 @@ Public Module Agent
             s.Dispose()
         End Try
     End Sub
+
+    ''' <summary>The agent's tokens in a step's command, $(X) or $(ESCAPE_NONE|SQUOTE|DQUOTE|RBRACKET(X)): JOBID (binary),
+    ''' STEPID, STEPCT, SRVR, MACH, INST, DATE, TIME, STRTDT, STRTTM.</summary>
+    Private Function Tokens(ByVal strCommand As String, ByVal strJobId As String, ByVal intStep As Integer, ByVal started As DateTime, ByVal s As Session) As String
+        Return RegularExpressions.Regex.Replace(strCommand, "\$\((?:ESCAPE_(NONE|SQUOTE|DQUOTE|RBRACKET)\()?([A-Z]+)\)\)?",
+            Function(m)
+                Dim strValue As String
+                Select Case m.Groups(2).Value
+                    Case "JOBID" : strValue = "0x" & BitConverter.ToString(New Guid(strJobId).ToByteArray()).Replace("-", "")
+                    Case "STEPID" : strValue = CStr(intStep)
+                    Case "STEPCT" : strValue = "0"
+                    Case "SRVR", "MACH" : strValue = s.Instance.Name
+                    Case "INST" : strValue = ""
+                    Case "DATE" : strValue = CStr(DateInt(Now))
+                    Case "TIME" : strValue = CStr(TimeInt(Now))
+                    Case "STRTDT" : strValue = CStr(DateInt(started))
+                    Case "STRTTM" : strValue = CStr(TimeInt(started))
+                    Case Else : Return m.Value
+                End Select
+                Select Case m.Groups(1).Value
+                    Case "SQUOTE" : Return strValue.Replace("'", "''")
+                    Case "DQUOTE" : Return strValue.Replace("""", """""")
+                    Case "RBRACKET" : Return strValue.Replace("]", "]]")
+                    Case Else : Return strValue
+                End Select
+            End Function)
+    End Function
 
     Private Sub RunStep(ByVal s As Session, ByVal strSubsystem As String, ByVal strCommand As String, ByVal strDatabase As String, ByVal log As MessageLog)
         Select Case strSubsystem.ToUpperInvariant()

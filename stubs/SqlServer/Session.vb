@@ -192,10 +192,15 @@ Partial Public Class Session
         Return v
     End Function
 
+    ''' <summary>A statement that changes data or schema. In a transaction the first one outside #tables begins it in
+    ''' SQLite: reads take no locks (as under READ COMMITTED), so a transaction that has only read blocks no one and
+    ''' waits for no one.</summary>
     Public Function Run(ByVal strSql As String, Optional ByVal params As Dictionary(Of String, Object) = Nothing) As Integer
-        EnsureBegun()
+        If Not s_tempWrite.IsMatch(strSql) Then EnsureBegun()
         Return Exec(strSql, params)
     End Function
+
+    Private Shared ReadOnly s_tempWrite As New RegularExpressions.Regex("^\s*(INSERT INTO|UPDATE|DELETE FROM|CREATE TABLE|DROP TABLE( IF EXISTS)?|ALTER TABLE|CREATE (UNIQUE )?INDEX|DROP INDEX) temp\.")
 
     Private Function Exec(ByVal strSql As String, Optional ByVal params As Dictionary(Of String, Object) = Nothing) As Integer
         Current = Me
@@ -206,7 +211,6 @@ Partial Public Class Session
 
     ''' <summary>Runs a query and types its columns: the hint, else the declared type, else the values.</summary>
     Public Function Query(ByVal strSql As String, Optional ByVal params As Dictionary(Of String, Object) = Nothing, Optional ByVal hints As List(Of ResultColumn) = Nothing) As ResultTable
-        EnsureBegun()
         Current = Me
         Dim rs As New ResultTable
         Using cmd = Command(strSql, params), r = cmd.ExecuteReader()
@@ -255,7 +259,6 @@ Partial Public Class Session
 
     ''' <summary>Rows into a table through one command.</summary>
     Public Sub InsertRows(ByVal strTable As String, ByVal rows As IEnumerable(Of Object()))
-        EnsureBegun()
         Current = Me
         Using cmd = m_db.CreateCommand()
             For Each r In rows
@@ -304,7 +307,7 @@ Partial Public Class Session
                 Case TdsType.Bit : Return If(TypeOf v Is String, CStr(v) = "1" OrElse CStr(v).ToLowerInvariant() = "true", CLng(v) <> 0)
                 Case TdsType.Float : Return CDbl(v)
                 Case TdsType.DateTime : Return AsDate(v)
-                Case TdsType.Guid : Return AsText(v)
+                Case TdsType.Guid : Return If(TypeOf v Is Byte() AndAlso CType(v, Byte()).Length = 16, New Guid(CType(v, Byte())).ToString().ToUpperInvariant(), AsText(v))
                 Case TdsType.VarBinary : Return If(TypeOf v Is Byte(), v, Encoding.Unicode.GetBytes(AsText(v)))
             End Select
         Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is FormatException OrElse TypeOf ex Is OverflowException
