@@ -243,7 +243,7 @@ Public Module Dbcc
         If CheckPrimaryFile(s, strFile, 0).Rows(0)(0).Equals(0) Then Throw New TSqlError(5172, 16, "The header for file '" & strFile & "' is not a valid database file header.")
         s.Instance.CreateDatabase(strName)
         Dim strNew = s.Instance.DatabaseFile(strName)
-        Using c = s.Instance.Open() : Instance.Exec(c, "UPDATE sysdatabases SET filename = @p0 WHERE name = @p1", strFile, strName) : End Using
+        Using c = s.Instance.Open() : Instance.Exec(c, "UPDATE sysdatabases SET filename = @p0 WHERE name = @p1", Instance.WindowsPath(strFile), strName) : End Using
         SqliteConnection.ClearAllPools()
         For Each x In {strNew, strNew & "-wal", strNew & "-shm"}.Where(Function(y) File.Exists(y)) : File.Delete(x) : Next
         Return 0

@@ -168,8 +168,20 @@ Public Class Instance
         If strFile IsNot Nothing AndAlso File.Exists(strFile) Then File.Delete(strFile)
     End Sub
 
-    ''' <summary>The database leaves the instance; its file stays.</summary>
+    ''' <summary>The database leaves the instance; its file stays, whole (its WAL written back), so it can be moved alone.</summary>
     Public Sub DetachDatabase(ByVal strName As String)
+        Dim strFile = DatabaseFile(strName)
+        If strFile IsNot Nothing AndAlso File.Exists(strFile) Then
+            Using f As New SqliteConnection("Data Source=" & strFile & ";Default Timeout=30")
+                f.Open()
+                Scalar(f, "PRAGMA wal_checkpoint(TRUNCATE)")
+                Try
+                    Scalar(f, "PRAGMA journal_mode = DELETE")
+                Catch ex As SqliteException
+                    ' another session still has it open: its WAL stays, empty
+                End Try
+            End Using
+        End If
         Using c = Open()
             Exec(c, "DELETE FROM sysdatabases WHERE name = @p0", strName)
             Exec(c, "DELETE FROM dboptions WHERE dbname = @p0", strName)
