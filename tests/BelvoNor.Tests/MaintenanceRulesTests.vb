@@ -27,8 +27,11 @@ Public Class MaintenanceRulesTests
                 Assert.True(New clsActionLogin(s_colServers.SqlManageServer).Login(Nothing))
                 s_colServers.Add(objStandIn.ServerName(1), True, StandInFixture.Login, StandInFixture.Password, False, "", objAD)
                 Assert.True(New clsActionLogin(s_colServers(objStandIn.ServerName(1))).Login(Nothing))
-                ' The repository's own sqlmanage gets the product's procedures, as "Manage this server" installs them.
+                ' The repository's own sqlmanage gets the managed server's tables and procedures, as "Manage this server" installs them.
                 Dim objRepositoryManaged As New SQLServer(s_colServers, objStandIn.ServerName(0), True, StandInFixture.Login, StandInFixture.Password, False, True, False, True, False, "", objAD)
+                For Each objTable As Table In objRepositoryManaged.SQLManage.Settings.Tables
+                    objTable.Verify()
+                Next
                 For Each objProcedure As StoredProcedure In objRepositoryManaged.SQLManage.Settings.SP
                     If Not objProcedure.Exists Then objProcedure.Create()
                 Next
