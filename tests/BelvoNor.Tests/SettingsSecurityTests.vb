@@ -132,7 +132,7 @@ Public Class SettingsSecurityTests
             Using frm As New ezmsActivation(Nothing)
                 frm.Show()
                 Dim dgActivation = DirectCast(Part(frm, "dgActivation"), DataGridView)
-                WaitFor(Function() dgActivation.Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells(0).Value) = m_objManaged.Name))
+                WaitFor(Function() Not DirectCast(Part(frm, "m_trdLoadValues"), Threading.Thread).IsAlive)
                 Dim objRow = dgActivation.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = m_objManaged.Name)
                 Assert.StartsWith("DEMO VERSION", CStr(objRow.Cells(1).Value))
 
@@ -140,6 +140,7 @@ Public Class SettingsSecurityTests
                 Assert.Equal("DEMO VERSION (Failed to read activation key)", CStr(objRow.Cells(1).Value))
                 Assert.False(m_objManaged.SQLManage.Activation.Valid)
                 Assert.Equal({"not-a-key"}, Rows(m_objManaged, "SELECT activation_key FROM sqlmanage..ET_SERVER_DETAILS"))
+                frm.Close()
             End Using
         Finally
             m_objManaged.SQLManage.ServerDetails.ActivationKey = strKept
