@@ -217,7 +217,7 @@ Public Class MaintenanceRulesTests
 
     ''' <summary>
     ''' A sequential rule (the wizards' default) attached to two databases is one job with a step
-    ''' per database (and its monitor step), whose database steps both run; detaching removes a
+    ''' per database and its monitor step, which runs both; detaching removes a
     ''' database's step, and the last one the job.
     ''' </summary>
     <Fact>
@@ -233,7 +233,7 @@ Public Class MaintenanceRulesTests
         Assert.Equal({"[mr_db] mr sequence", "[mr_db2] mr sequence"}, m_objRepository.Agent.SqlJobs.Job(strJob).Steps.Cast(Of SqlJobStep).Select(Function(s) s.Name).Where(Function(n) n.StartsWith("[mr_")).OrderBy(Function(n) n))
         m_objRepository.Query.ExecuteNonQuery("EXEC msdb..sp_start_job @job_name = N'" & strJob & "'")
         WaitFor(Function() m_objRepository.Agent.SqlJobs.Job(strJob).History.Cast(Of SqlJobHistory).Any(Function(h) h.StepId = 0))
-        Assert.Equal(2, m_objRepository.Agent.SqlJobs.Job(strJob).History.Cast(Of SqlJobHistory).Count(Function(h) h.StepName.StartsWith("[mr_") AndAlso h.RunStatus = SqlJob.SqlJobLastRunOutcomeEnum.Succeeded))
+        Assert.Equal(SqlJob.SqlJobLastRunOutcomeEnum.Succeeded, m_objRepository.Agent.SqlJobs.Job(strJob).LastRunOutcome)
         Assert.Equal(2, CInt(m_objRepository.Query.ExecuteScalar("SELECT (SELECT COUNT(*) FROM mr_db..sysobjects WHERE name = N'mr_ran') + (SELECT COUNT(*) FROM mr_db2..sysobjects WHERE name = N'mr_ran')")))
 
         m_objRepository.Databases("mr_db").RuleAttachment(MaintenanceRule.RuleCategoryEnum.UserDefined)("mr sequence").Detach()
