@@ -172,7 +172,8 @@ Public Class Instance
     Public Sub DetachDatabase(ByVal strName As String)
         Dim strFile = DatabaseFile(strName)
         If strFile IsNot Nothing AndAlso File.Exists(strFile) Then
-            Using f As New SqliteConnection("Data Source=" & strFile & ";Default Timeout=30")
+            ' opened in WAL as it is: the provider's own default (DELETE) fails while another session has it attached
+            Using f As New SqliteConnection("Data Source=" & strFile & ";Default Timeout=1;Journal Mode=WAL")
                 f.Open()
                 Scalar(f, "PRAGMA wal_checkpoint(TRUNCATE)")
                 Try
