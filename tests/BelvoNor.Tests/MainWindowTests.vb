@@ -14,7 +14,6 @@ Imports BelvoNor.Pro.Console
 Public Class MainWindowTests
     Private Shared s_objLoggedIn As StandInFixture, s_colServers As SQLServerCollection
     Private ReadOnly m_objStandIn As StandInFixture
-    Private Const Flags As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
     ''' <summary>The console's module and settings, which its forms read.</summary>
     Private Shared ReadOnly s_typModule As Type = GetType(frmEntMainPage).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule")
     Private Shared ReadOnly s_objSettings As Object = GetType(frmEntMainPage).Assembly.GetType("BelvoNor.Pro.Console.My.MySettings").GetProperty("Default", Flags).GetValue(Nothing)
@@ -31,28 +30,8 @@ Public Class MainWindowTests
         s_typModule.GetProperty("Servers", Flags).SetValue(Nothing, s_colServers)
     End Sub
 
-    Private Shared Function Part(ByVal obj As Object, ByVal strName As String) As Object
-        Dim p = obj.GetType().GetProperty(strName, Flags)
-        Return If(p IsNot Nothing, p.GetValue(obj), obj.GetType().GetField(strName, Flags).GetValue(obj))
-    End Function
 
-    Private Shared Sub WaitFor(ByVal fnDone As Func(Of Boolean))
-        Dim started = Now
-        Do Until fnDone() OrElse (Now - started).TotalSeconds > 60
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-        Assert.True(fnDone(), "timed out")
-    End Sub
 
-    ''' <summary>Shows the action window and waits for its FinishAll.</summary>
-    Private Shared Sub RunAction(ByVal frm As ezmsActionBase)
-        Dim bolDone As Boolean = False
-        AddHandler frm.ActionCompleted, Sub(b) bolDone = True
-        frm.Show()
-        WaitFor(Function() bolDone)
-        Application.DoEvents()
-    End Sub
 
     <Fact>
     Public Sub ContactInformationIsSavedToTheRepositoryAndShownAgain()

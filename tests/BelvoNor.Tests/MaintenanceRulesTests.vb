@@ -13,7 +13,6 @@ Imports BelvoNor.Pro.Console
 <Collection("StandIn")>
 Public Class MaintenanceRulesTests
     Private Shared s_objLoggedIn As StandInFixture, s_colServers As SQLServerCollection
-    Private Const Flags As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
     Private Shared ReadOnly s_typModule As Type = GetType(frmEntMainPage).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule")
     Private ReadOnly m_objStandIn As StandInFixture
     Private ReadOnly m_objManaged As SQLServer, m_objRepository As SQLServer
@@ -48,23 +47,7 @@ Public Class MaintenanceRulesTests
         m_objManaged.Query.ExecuteNonQuery("IF DB_ID(N'mr_simple') IS NULL BEGIN CREATE DATABASE [mr_simple] ALTER DATABASE [mr_simple] SET RECOVERY SIMPLE END")
     End Sub
 
-    Private Shared Sub WaitFor(ByVal fnDone As Func(Of Boolean))
-        Dim started = Now
-        Do Until fnDone() OrElse (Now - started).TotalSeconds > 60
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-        Assert.True(fnDone(), "timed out")
-    End Sub
 
-    ''' <summary>Shows the action window and waits for its FinishAll.</summary>
-    Private Shared Sub RunAction(ByVal frm As ezmsActionBase)
-        Dim bolDone As Boolean = False
-        AddHandler frm.ActionCompleted, Sub(b) bolDone = True
-        frm.Show()
-        WaitFor(Function() bolDone)
-        Application.DoEvents()
-    End Sub
 
     ''' <summary>The command and result columns of the action window's list.</summary>
     Private Shared Function Steps(ByVal frm As ezmsActionBase) As List(Of String())
@@ -80,9 +63,6 @@ Public Class MaintenanceRulesTests
         Return usrCategory
     End Function
 
-    Private Shared Function Part(ByVal obj As Object, ByVal strName As String) As Object
-        Return obj.GetType().GetProperty(strName, Flags).GetValue(obj)
-    End Function
 
     Private Shared Function Selection(ByVal objServer As SQLServer, ByVal strDatabase As String) As TreeSelectionCollection
         Return New TreeSelectionCollection(New TreeSelection(TreeSelection.TreeSelectionTypeEnum.Database, "", objServer.Name, strDatabase, "", Nothing))

@@ -14,7 +14,6 @@ Imports BelvoNor.Pro.Console
 Public Class ManagementCenterTests
     Implements IDisposable
     Private Shared s_objLoggedIn As StandInFixture, s_colServers As SQLServerCollection
-    Private Const Flags As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
     Private ReadOnly m_objStandIn As StandInFixture
     Private ReadOnly m_objServer As SQLServer
     Private m_strDatabaseName As String
@@ -62,9 +61,6 @@ Public Class ManagementCenterTests
         End Using
     End Function
 
-    Private Shared Function Part(ByVal obj As Object, ByVal strName As String) As Object
-        Return obj.GetType().GetProperty(strName, Flags).GetValue(obj)
-    End Function
 
     ''' <summary>Runs the form's message loop until the condition holds (the panels load on their own threads).</summary>
     Private Shared Function WaitFor(ByVal fnCondition As Func(Of Boolean)) As Boolean

@@ -16,7 +16,6 @@ Public Class NotificationsTests
     Private Shared s_objLoggedIn As StandInFixture, s_colServers As SQLServerCollection
     Private ReadOnly m_objStandIn As StandInFixture
     Private ReadOnly m_objServer As SQLServer
-    Private Const Flags As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
     Private Const NoFullBackup As String = "DB_BR_03_BackupMonitorNoData#Backup & Restore"
 
     Public Sub New(ByVal objStandIn As StandInFixture)
@@ -44,11 +43,6 @@ Public Class NotificationsTests
         m_objServer = s_colServers(objStandIn.ServerName(1))
     End Sub
 
-    Private Shared Function Part(ByVal obj As Object, ByVal strName As String) As Object
-        Dim objProperty = obj.GetType().GetProperty(strName, Flags)
-        If objProperty IsNot Nothing Then Return objProperty.GetValue(obj)
-        Return obj.GetType().GetField(strName, Flags).GetValue(obj)
-    End Function
 
     Private Shared Function Method(ByVal obj As Object, ByVal strName As String, ByVal ParamArray arrArgs As Object()) As Object
         Return obj.GetType().GetMethods(Flags).First(Function(m) m.Name = strName AndAlso m.GetParameters().Length = arrArgs.Length).Invoke(obj, arrArgs)

@@ -45,14 +45,6 @@ Public Class QueryWindowTests
         Loop
     End Function
 
-    Private Shared Sub WaitFor(ByVal fnDone As Func(Of Boolean))
-        Dim started = Now
-        Do Until fnDone() OrElse (Now - started).TotalSeconds > 60
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-        Assert.True(fnDone(), "timed out")
-    End Sub
 
     ''' <summary>
     ''' The query typed in the editor and run by the Execute button (or the menu item named) on the

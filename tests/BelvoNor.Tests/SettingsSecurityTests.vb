@@ -38,22 +38,7 @@ Public Class SettingsSecurityTests
         Return colServers
     End Function
 
-    Private Shared Sub WaitFor(ByVal fnDone As Func(Of Boolean))
-        Dim started = Now
-        Do Until fnDone() OrElse (Now - started).TotalSeconds > 60
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-        Assert.True(fnDone(), "timed out")
-    End Sub
 
-    Private Shared Sub RunAction(ByVal frm As ezmsActionBase)
-        Dim bolDone As Boolean = False
-        AddHandler frm.ActionCompleted, Sub(b) bolDone = True
-        frm.Show()
-        WaitFor(Function() bolDone)
-        Application.DoEvents()
-    End Sub
 
     Private Shared Function Part(ByVal obj As Object, ByVal strName As String) As Object
         Dim objField = obj.GetType().GetField(strName, Flags)
