@@ -20,8 +20,9 @@ if [ -z "${DISPLAY:-}" ]; then
 fi
 export MONO_IOMAP=all
 rc=0; out=$(mktemp)
-timeout 1800 mono "$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
-  tests/BelvoNor.Tests/bin/Debug/net48/BelvoNor.Tests.dll -parallel none | tee "$out" || rc=$?
+# each test is named as it runs; a run still going after 25 minutes prints its threads, then ends
+timeout -s QUIT -k 60 1500 mono "$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
+  tests/BelvoNor.Tests/bin/Debug/net48/BelvoNor.Tests.dll -parallel none -verbose | tee "$out" || rc=$?
 # the plain closing line: "N passed, N failed"
 sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/\1 \2 \3 \4/p' "$out" |
   awk '{ printf "%d passed, %d failed, %d skipped\n", $1-$2-$3-$4, $2+$3, $4 }'

@@ -167,7 +167,9 @@ Public Class ezmsActionBase
             m_trdTimerClass = New Threading.Thread(AddressOf StartTimer)
             m_trdExecution = New Threading.Thread(AddressOf StartExecution)
 
-            m_trdExecution.Start()
+            ' Started from the dialog's queue: under Mono, Load can run while the window is still
+            ' being made, before InvokeRequired can tell the execution thread from the dialog's.
+            Me.BeginInvoke(New MethodInvoker(AddressOf m_trdExecution.Start))
 
             ' Cleared only after the thread starts, so filter toggles raised while the designer
             ' sets Checked are ignored.

@@ -108,7 +108,8 @@ Public Class ezmsActivation
 
             'load activation info using background thread
             m_trdLoadValues = New System.Threading.Thread(AddressOf LoadActivationAsync)
-            m_trdLoadValues.Start()
+            ' Started from the dialog's queue: under Mono, Load can run before InvokeRequired knows the dialog's thread.
+            Me.BeginInvoke(New MethodInvoker(AddressOf m_trdLoadValues.Start))
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
         End Try

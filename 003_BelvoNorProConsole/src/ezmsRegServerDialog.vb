@@ -150,7 +150,8 @@ Public Class ezmsRegServerDialog
 
             ' Any earlier enumeration thread is aborted first so only one refresh runs at a time.
             m_trdServerList = New Thread(AddressOf RefreshServerList)
-            m_trdServerList.Start()
+            ' Started from the dialog's queue: under Mono, Load can run before InvokeRequired knows the dialog's thread.
+            Me.BeginInvoke(New MethodInvoker(AddressOf m_trdServerList.Start))
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
         End Try

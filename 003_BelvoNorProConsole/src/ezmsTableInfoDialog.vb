@@ -93,7 +93,8 @@ Public Class ezmsTableInfoDialog
         Try
             ' Each call starts a new thread that rebuilds the whole list.
             Me.m_trdLoadValues = New Thread(AddressOf LoadValuesAsync)
-            Me.m_trdLoadValues.Start()
+            ' Started from the dialog's queue: under Mono, Load can run before InvokeRequired knows the dialog's thread.
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.m_trdLoadValues.Start))
         Catch ex As Exception
             EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name)
         End Try

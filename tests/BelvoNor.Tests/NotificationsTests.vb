@@ -63,7 +63,7 @@ Public Class NotificationsTests
             frm.Show()
             Dim trdExecution = DirectCast(GetType(ezmsActionBase).GetField("m_trdExecution", Flags).GetValue(frm), Threading.Thread)
             Dim started = Now
-            Do While trdExecution.IsAlive AndAlso (Now - started).TotalSeconds < 120
+            Do Until trdExecution.ThreadState.HasFlag(Threading.ThreadState.Stopped) OrElse (Now - started).TotalSeconds > 120
                 Application.DoEvents()
                 Threading.Thread.Sleep(20)
             Loop

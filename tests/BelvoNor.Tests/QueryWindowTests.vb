@@ -204,7 +204,8 @@ Public Class QueryWindowTests
                     ' Once the run-once file is gone, its second start finds nothing and opens no form.
                     If strStart.EndsWith("Once") AndAlso Not File.Exists(Path.Combine(strOnce, "once.sql")) Then Assert.Null(objForm) : Continue For
                     AddHandler objForm.ActionCompleted, Sub(b) bolDone = True
-                    WaitFor(Function() bolDone OrElse Not DirectCast(Part(objForm, "m_trdExecution"), Threading.Thread).IsAlive)
+                    ' Its thread starts from the form's queue, and may have ended before the handler was added.
+                    WaitFor(Function() bolDone OrElse DirectCast(Part(objForm, "m_trdExecution"), Threading.Thread).ThreadState.HasFlag(Threading.ThreadState.Stopped))
                     Assert.True(objForm.ExecutionStatus)
                     objForm.Dispose()
                 Next

@@ -117,7 +117,7 @@ Public Class SettingsSecurityTests
             Using frm As New ezmsActivation(Nothing)
                 frm.Show()
                 Dim dgActivation = DirectCast(Part(frm, "dgActivation"), DataGridView)
-                WaitFor(Function() Not DirectCast(Part(frm, "m_trdLoadValues"), Threading.Thread).IsAlive)
+                WaitFor(Function() DirectCast(Part(frm, "m_trdLoadValues"), Threading.Thread).ThreadState.HasFlag(Threading.ThreadState.Stopped))
                 Dim objRow = dgActivation.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = m_objManaged.Name)
                 Assert.StartsWith("DEMO VERSION", CStr(objRow.Cells(1).Value))
 
