@@ -219,13 +219,16 @@ Public Class HtmlWindow
         End Select
     End Sub
 
-    ''' <summary>The topmost clickable box under a client point, or Nothing.</summary>
+    ''' <summary>The topmost clickable box under a client point, or Nothing. The tree may have
+    ''' changed since the last paint, so it is laid out first; a link's words take the spaces between them.</summary>
     Private Function BoxAt(ByVal ptClient As Point) As Box
-        If m_objLayout Is Nothing Then Return Nothing
+        Dim objLayout As Fragment = ComputeLayout()
         Dim ptDocument As New Point(ptClient.X - AutoScrollPosition.X - 4, ptClient.Y - AutoScrollPosition.Y - 4)
-        For i As Integer = m_objLayout.Boxes.Count - 1 To 0 Step -1
-            Dim objBox As Box = m_objLayout.Boxes(i)
-            If Not objBox.Rect.Contains(ptDocument) Then Continue For
+        For i As Integer = objLayout.Boxes.Count - 1 To 0 Step -1
+            Dim objBox As Box = objLayout.Boxes(i)
+            Dim rctHit As Rectangle = objBox.Rect
+            If objBox.Kind = BoxKind.Text AndAlso objBox.Link IsNot Nothing Then rctHit.Inflate(4, 0)
+            If Not rctHit.Contains(ptDocument) Then Continue For
             Select Case objBox.Kind
                 Case BoxKind.Check, BoxKind.Radio, BoxKind.Select
                     Return objBox
