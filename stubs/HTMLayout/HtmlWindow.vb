@@ -274,8 +274,8 @@ Public Class HtmlWindow
                     objBox.Element.States.Checked = Not objBox.Element.States.Checked
                 ElseIf Not objBox.Element.States.Checked Then
                     ' A radio button clears the others of its name.
-                    For Each objOther As Element In objHost.Document.FindAllByCSS("input[name=" & objBox.Element.Attributes("name") & "]")
-                        objOther.States.Checked = False
+                    For Each objOther As Element In objHost.Document.FindAllByCSS("input")
+                        If objOther.Attributes("name") = objBox.Element.Attributes("name") Then objOther.States.Checked = False
                     Next
                     objBox.Element.States.Checked = True
                 Else
