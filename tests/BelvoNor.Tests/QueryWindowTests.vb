@@ -105,6 +105,8 @@ Public Class QueryWindowTests
             Dim trdQuery = DirectCast(Part(frm, "m_trdExecuteQuery"), Threading.Thread)
             DirectCast(Part(frm, "mnuStopExecution"), ToolStripItem).PerformClick()
             WaitFor(Function() Not trdQuery.IsAlive)
+            ' The next query on that server runs at once: the stopped one's connection is not reused.
+            Assert.Contains("after stop", Run(frm, "PRINT N'after stop'", 1))
             Assert.True((Now - started).TotalSeconds < 30)
             Assert.True(DirectCast(Part(frm, "mnuExecuteQuery"), ToolStripItem).Enabled)
         End Using
