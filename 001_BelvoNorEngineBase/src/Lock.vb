@@ -37,6 +37,8 @@ Public Class Lock
         ' The chained constructor resets both cache flags to False, so they must be set after
         ' this call, not before.
         Me.New(objServer, strDatabaseName, intIndexId, intObjectId, enuLockType, enuLockMode, enuLockStatus, enuLockOwnerType, intSpid, intBlockingProcessId, intWaitTime, strHostName, strProgramName, strLoginName)
+        m_strIndexName = strIndexName
+        m_strObjectName = strObjectName
 
         ' With both flags True, IndexName and ObjectName never run their lookup queries for
         ' this instance.

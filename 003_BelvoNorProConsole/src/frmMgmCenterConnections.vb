@@ -227,6 +227,8 @@ Partial Public Class frmMgmCenterConnections
                 Dim strLoginName As String = Me.lstConnections.SelectedItems(0).SubItems(3).Text
 
                 Dim frmUserCmd As New frmUserLastCommand(EnterpriseModule.Servers.Item(Me.SelectedItem.ServerName), intSPID)
+                frmUserCmd.lblHost.Text = strHostName
+                frmUserCmd.lblUserName.Text = strLoginName
                 frmUserCmd.ShowDialog(Me)
             End If
         Catch ex As Exception
