@@ -77,20 +77,11 @@ Public Class ManagementCenterTests
         NewDatabase("mc_conn")
         Using objSession = Session("mc_conn")
             Dim intSpid = Spid(objSession)
-            Dim frmPanel As New frmMgmCenterConnections
-            Try
-                frmPanel.Show()
-                frmPanel.RefreshValues(New TreeSelection(TreeSelection.TreeSelectionTypeEnum.Database, "", m_objServer.Name, "mc_conn", "", m_objServer.Databases("mc_conn")))
-                Dim lstConnections = DirectCast(Part(frmPanel, "lstConnections"), Windows.Forms.ListView)
-                Assert.True(WaitFor(Function() lstConnections.Items.Cast(Of ListViewItem).Any(Function(i) i.SubItems(1).Text = intSpid.ToString)))
-                ' The loader's last step (the count and the loading picture) before the panel closes.
-                Assert.True(WaitFor(Function() Not DirectCast(Part(frmPanel, "picLoading"), Control).Visible))
-            Finally
-                frmPanel.Close()
-            End Try
-
-            ' What the panel's "kill connection" sends for the selected row.
-            m_objServer.KillProcess(intSpid)
+            OnPanel(New frmMgmCenterConnections, "mc_conn", Sub(frmPanel)
+                                                                 Row(frmPanel, "lstConnections", 1, intSpid.ToString).Selected = True
+                                                                 ' The panel's "kill connection", confirmed.
+                                                                 Assert.Empty(Answering(frmPanel, "ctxKillConnection_Click", Yes))
+                                                             End Sub)
 
             Assert.ThrowsAny(Of Exception)(Function() Spid(objSession))
         End Using
@@ -196,6 +187,132 @@ Public Class ManagementCenterTests
         Assert.Empty(m_objServer.ActiveAlerts(False, "mc_alert", "", -1, -1))
     End Sub
 
+    ''' <summary>Shows the panel with the database loaded, runs the job on it, and closes it once its loader has ended.</summary>
+    Private Sub OnPanel(ByVal frmPanel As Form, ByVal strDatabaseName As String, ByVal actJob As Action(Of Form))
+        Try
+            frmPanel.Show()
+            CallByName(frmPanel, "RefreshValues", CallType.Method, New TreeSelection(TreeSelection.TreeSelectionTypeEnum.Database, "", m_objServer.Name, strDatabaseName, "", m_objServer.Databases(strDatabaseName)))
+            Assert.True(Loaded(frmPanel))
+            actJob(frmPanel)
+            Assert.True(Loaded(frmPanel))
+        Finally
+            frmPanel.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Whether the panel's loader thread has ended (a panel closed while it runs ends the process).</summary>
+    Private Shared Function Loaded(ByVal frmPanel As Form) As Boolean
+        Return WaitFor(Function() DirectCast(Part(frmPanel, "m_trdValues"), Threading.Thread).ThreadState.HasFlag(Threading.ThreadState.Stopped))
+    End Function
+
+    ''' <summary>The row of the panel's list whose column holds the text.</summary>
+    Private Shared Function Row(ByVal frmPanel As Form, ByVal strList As String, ByVal intColumn As Integer, ByVal strText As String) As ListViewItem
+        Return DirectCast(Part(frmPanel, strList), Windows.Forms.ListView).Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(intColumn).Text = strText)
+    End Function
+
+    ''' <summary>
+    ''' Runs a panel's handler that opens modal windows: from a timer of the modal loop each new one gets the next
+    ''' answer; any other (an error box, an action window that stays open) is closed once its work has ended, and named
+    ''' in the result.
+    ''' </summary>
+    Private Shared Function Answering(ByVal frmPanel As Form, ByVal strHandler As String, ByVal ParamArray arrAnswers As Action(Of Form)()) As List(Of String)
+        Dim qAnswers As New Queue(Of Action(Of Form))(arrAnswers), lstOthers As New List(Of String)
+        Dim setSeen As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
+        Using tmr As New Timer With {.Interval = 200}
+            AddHandler tmr.Tick, Sub()
+                                     Dim frm = Application.OpenForms.Cast(Of Form).ToArray().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not setSeen.Contains(f))
+                                     If frm Is Nothing Then Exit Sub
+                                     If qAnswers.Count > 0 Then
+                                         setSeen.Add(frm)
+                                         qAnswers.Dequeue()(frm)
+                                     ElseIf Not TypeOf frm Is ezmsActionBase OrElse DirectCast(GetType(ezmsActionBase).GetField("m_trdExecution", Flags).GetValue(frm), Threading.Thread).ThreadState.HasFlag(Threading.ThreadState.Stopped) Then
+                                         setSeen.Add(frm)
+                                         lstOthers.Add(frm.Text)
+                                         frm.DialogResult = DialogResult.Cancel
+                                     End If
+                                 End Sub
+            tmr.Start()
+            frmPanel.GetType().GetMethod(strHandler, Flags).Invoke(frmPanel, {frmPanel, EventArgs.Empty})
+        End Using
+        Assert.Empty(qAnswers)
+        Return lstOthers
+    End Function
+
+    Private Shared ReadOnly Yes As Action(Of Form) = Sub(f) f.DialogResult = DialogResult.Yes
+
+    <Fact>
+    Public Sub FilesPanelMovesADatabaseFileWhileTheDatabaseIsDetached()
+        NewDatabase("mc_move")
+        m_objServer.Query.ExecuteNonQuery("INSERT INTO [mc_move]..t VALUES (1, N'kept')")
+        Dim strFolder = Path.Combine(m_objStandIn.Folder, "mc_moved")
+        Directory.CreateDirectory(strFolder)
+        Dim strWindowsFolder = "C:" & strFolder.Replace("/", "\"), strFile As String = Nothing
+        OnPanel(New frmMgmCenterDatabaseFiles, "mc_move", Sub(frmPanel)
+                                                              Dim itmData = Row(frmPanel, "lstFiles", 1, "DATA")
+                                                              itmData.Selected = True
+                                                              strFile = Path.GetFileName(itmData.SubItems(3).Text.Replace("\", "/"))
+                                                              ' The dialog takes the new folder, the question is answered yes, the action
+                                                              ' window detaches, moves and attaches.
+                                                              Assert.Empty(Answering(frmPanel, "ctxMoveDatabaseFile_Click",
+                                                                                     Sub(f)
+                                                                                         DirectCast(Part(f, "txtNewLocation"), TextBox).Text = strWindowsFolder
+                                                                                         DirectCast(Part(f, "btnMoveFile"), Button).PerformClick()
+                                                                                     End Sub, Yes))
+                                                          End Sub)
+
+        Assert.Equal(strWindowsFolder & "\" & strFile, m_objServer.Query.ExecuteScalar("SELECT filename FROM master..sysdatabases WHERE name = N'mc_move'"))
+        Assert.Equal("kept", m_objServer.Query.ExecuteScalar("SELECT v FROM [mc_move]..t"))
+    End Sub
+
+    <Fact>
+    Public Sub LocksPanelShowsTheBlockedSessionAndKillsItsBlocker()
+        NewDatabase("mc_block")
+        Using objBlocker = Session("mc_block"), objWaiter = Session("mc_block")
+            Dim intBlocker = Spid(objBlocker), intWaiter = Spid(objWaiter)
+            Dim fnRun = Sub(c As SqlClient.SqlConnection, strSql As String)
+                            Using objCommand = c.CreateCommand()
+                                objCommand.CommandText = strSql
+                                objCommand.ExecuteNonQuery()
+                            End Using
+                        End Sub
+            fnRun(objBlocker, "BEGIN TRAN INSERT INTO t VALUES (1, N'held')")
+            Dim tskWaiter = Threading.Tasks.Task.Run(Sub() fnRun(objWaiter, "INSERT INTO t VALUES (2, N'waited')"))
+            Assert.True(WaitFor(Function() CInt(m_objServer.Query.ExecuteScalar("SELECT blocked FROM master..sysprocesses WHERE spid = " & intWaiter)) = intBlocker))
+
+            OnPanel(New frmMgmCenterLocks, "mc_block", Sub(frmPanel)
+                                                           ' The waiting lock, on the table, names its blocker.
+                                                           Dim itmWaiting = Row(frmPanel, "lstLocks", 6, "Waiting")
+                                                           Assert.Equal({"t", intWaiter.ToString, intBlocker.ToString}, {itmWaiting.SubItems(2).Text, itmWaiting.SubItems(8).Text, itmWaiting.SubItems(9).Text})
+                                                           itmWaiting.Selected = True
+                                                           Assert.Empty(Answering(frmPanel, "ctxKillBlockingProcess_Click", Yes))
+                                                       End Sub)
+
+            ' The blocker's transaction is rolled back and the waiting insert goes through.
+            Assert.True(tskWaiter.Wait(30000))
+            Assert.ThrowsAny(Of Exception)(Function() Spid(objBlocker))
+            Assert.Equal(2, CInt(m_objServer.Query.ExecuteScalar("SELECT SUM(id) FROM [mc_block]..t")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ConnectionsPanelShowsTheLastCommandOfASessionWithItsHostAndUser()
+        NewDatabase("mc_last")
+        Using objSession = Session("mc_last")
+            Dim intSpid = Spid(objSession), strHost As String = Nothing, arrShown As String() = Nothing
+            OnPanel(New frmMgmCenterConnections, "mc_last", Sub(frmPanel)
+                                                                 Dim itmSession = Row(frmPanel, "lstConnections", 1, intSpid.ToString)
+                                                                 itmSession.Selected = True
+                                                                 strHost = itmSession.SubItems(2).Text
+                                                                 Assert.Empty(Answering(frmPanel, "lstConnections_DoubleClick",
+                                                                                        Sub(f)
+                                                                                            arrShown = {"lblSpid", "lblHost", "lblUserName", "txtCommand"}.Select(Function(n) DirectCast(Part(f, n), Control).Text).ToArray()
+                                                                                            f.Close()
+                                                                                        End Sub))
+                                                             End Sub)
+            Assert.NotEqual("", strHost)
+            Assert.Equal({intSpid.ToString, strHost, StandInFixture.Login, "SELECT @@SPID"}, arrShown)
+        End Using
+    End Sub
     <Fact>
     Public Sub ServerPageDefaultLayoutPlacesItsPanels()
         Dim frmPage As New frmMgmCenterServer(New TreeSelection(TreeSelection.TreeSelectionTypeEnum.Server, "", m_objServer.Name, "", "", m_objServer))
