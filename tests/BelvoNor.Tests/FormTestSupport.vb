@@ -12,6 +12,30 @@ Friend Module FormTestSupport
         Return If(p IsNot Nothing, p.GetValue(obj), obj.GetType().GetField(strName, Flags).GetValue(obj))
     End Function
 
+    Private s_timStrayBoxes As Threading.Timer
+    Private ReadOnly s_dicBoxesSeen As New Dictionary(Of Form, Date)
+
+    ''' <summary>
+    ''' A message box still open after 30 seconds is one no test answers: its text goes to the
+    ''' output and it is closed, so its test goes on (and fails) instead of hanging the run.
+    ''' </summary>
+    Friend Sub CloseStrayMessageBoxes()
+        If s_timStrayBoxes Is Nothing Then s_timStrayBoxes = New Threading.Timer(AddressOf CloseStrayMessageBoxes, Nothing, 5000, 5000)
+    End Sub
+
+    Private Sub CloseStrayMessageBoxes(ByVal state As Object)
+        Try
+            For Each frm In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList()
+                If Not s_dicBoxesSeen.ContainsKey(frm) Then s_dicBoxesSeen(frm) = Now
+                If (Now - s_dicBoxesSeen(frm)).TotalSeconds > 30 Then
+                    Console.WriteLine("Closed a message box that no test answered: " & CStr(frm.GetType().GetField("msgbox_text", Flags).GetValue(frm)))
+                    frm.BeginInvoke(New MethodInvoker(AddressOf frm.Close))
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+    End Sub
+
     Friend Sub WaitFor(ByVal fnDone As Func(Of Boolean))
         Dim started = Now
         Do Until fnDone() OrElse (Now - started).TotalSeconds > 60

@@ -15,6 +15,7 @@ Public Class StandInFixture
     Private ReadOnly m_process As Diagnostics.Process
 
     Public Sub New()
+        CloseStrayMessageBoxes()
         Folder = Path.Combine(Path.GetTempPath(), "standin-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Folder)
         Ports = {FreePort(), FreePort(), FreePort()}
