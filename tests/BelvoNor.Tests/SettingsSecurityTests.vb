@@ -6,13 +6,14 @@ Imports BelvoNor.Engine.Pro
 Imports BelvoNor.Pro.Console
 
 ''' <summary>
-''' Global settings (the SMTP test mail), security profiles, activation keys and the export and
-''' import of repository information, on stand-in servers logged in the way the console does it.
+''' Global Settings (backup, SNMP, TSM, SMTP recipients, FTP locations, the SMTP test mail), security
+''' profiles, the directory connection, activation keys and the export and import of repository
+''' information, on stand-in servers logged in the way the console does it. A managed server without
+''' a key refuses its own settings; behind that check the tests write what the engine would.
 ''' </summary>
 <Collection("StandIn")>
 Public Class SettingsSecurityTests
     Private Shared s_objLoggedIn As StandInFixture, s_colServers As SQLServerCollection
-    Private Const Flags As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
     Private Shared ReadOnly s_typModule As Type = GetType(frmEntMainPage).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule")
     Private ReadOnly m_objStandIn As StandInFixture
     Private ReadOnly m_objManaged As SQLServer, m_objRepository As SQLServer
@@ -38,13 +39,63 @@ Public Class SettingsSecurityTests
         Return colServers
     End Function
 
-
-
-    Private Shared Function Part(ByVal obj As Object, ByVal strName As String) As Object
-        Dim objField = obj.GetType().GetField(strName, Flags)
-        If objField IsNot Nothing Then Return objField.GetValue(obj)
-        Return obj.GetType().GetProperty(strName, Flags).GetValue(obj)
+    ''' <summary>
+    ''' Runs a handler that may open modal windows and answers each new one from a timer of the
+    ''' modal loop, in turn: a file dialog gets the next answer typed as its file name, a message box
+    ''' the next answer as its result (OK once none is left). Gives the message boxes' texts.
+    ''' </summary>
+    Private Shared Function Answered(ByVal actHandler As Action, ByVal ParamArray arrAnswers() As Object) As List(Of String)
+        Dim lstTexts As New List(Of String), qAnswers As New Queue(Of Object)(arrAnswers)
+        Dim setSeen As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
+        Using tmr As New Timer With {.Interval = 200}
+            AddHandler tmr.Tick, Sub()
+                                     For Each frm In Application.OpenForms.Cast(Of Form).ToArray()
+                                         If Not frm.Modal OrElse Not frm.Visible OrElse Not setSeen.Add(frm) Then Continue For
+                                         Dim objAnswer As Object = If(qAnswers.Count > 0, qAnswers.Dequeue(), DialogResult.OK)
+                                         Dim objDialog = TryCast(frm.GetType().GetField("owner", Flags)?.GetValue(frm), FileDialog)
+                                         If objDialog Is Nothing Then
+                                             lstTexts.Add(CStr(frm.GetType().GetField("msgbox_text", Flags)?.GetValue(frm)))
+                                             frm.DialogResult = CType(objAnswer, DialogResult)
+                                         Else
+                                             DirectCast(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(objDialog), ComboBox).Text = CStr(objAnswer)
+                                             DirectCast(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(objDialog), Button).PerformClick()
+                                         End If
+                                     Next
+                                 End Sub
+            tmr.Start()
+            actHandler()
+        End Using
+        Return lstTexts
     End Function
+
+    ''' <summary>A click as the user makes it (a check box's Click comes after its Checked changes).</summary>
+    Private Shared Sub Click(ByVal ctl As Control)
+        GetType(Control).GetMethod("OnClick", Flags).Invoke(ctl, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Types each "name|text" into the page's text box of that name.</summary>
+    Private Shared Sub Fill(ByVal ctlPage As Control, ByVal ParamArray arrFields() As String)
+        For Each strField In arrFields
+            DirectCast(Part(ctlPage, strField.Split("|"c)(0)), TextBox).Text = strField.Split("|"c)(1)
+        Next
+    End Sub
+
+    ''' <summary>The settings page frmServerSettings shows for its selected node.</summary>
+    Private Shared Function Page(ByVal frm As frmServerSettings) As Control
+        Return DirectCast(Part(frm, "pnlContent"), Panel).Controls(0)
+    End Function
+
+    ''' <summary>Selects a server's node under a category of frmServerSettings' tree and gives its page.</summary>
+    Private Shared Function ServerPage(ByVal frm As frmServerSettings, ByVal strCategory As String, ByVal strServer As String) As Control
+        Dim treeSettings = DirectCast(Part(frm, "treeSettings"), TreeView)
+        treeSettings.SelectedNode = treeSettings.Nodes(strCategory).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = strServer)
+        Return Page(frm)
+    End Function
+
+    ''' <summary>Waits until the activation window's loader, started from its queue, has run to its end.</summary>
+    Private Shared Sub WaitForActivationLoader(ByVal frm As ezmsActivation)
+        WaitFor(Function() DirectCast(Part(frm, "m_trdLoadValues"), Threading.Thread).ThreadState.HasFlag(Threading.ThreadState.Stopped))
+    End Sub
 
     Private Shared Function Rows(ByVal objServer As SQLServer, ByVal strSelect As String) As String()
         Return objServer.Query.GetDataSet(strSelect).Tables(0).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray.Select(Function(v) Convert.ToString(v)))).ToArray()
@@ -108,23 +159,46 @@ Public Class SettingsSecurityTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Help > Activation lists each server with its status and local key; the local keys are exported
+    ''' to XML; a key typed into the grid or imported from XML is stored for its server and, as it does
+    ''' not validate, leaves the server in demo.
+    ''' </summary>
     <Fact>
-    Public Sub ActivationWindowShowsAnUnreadableKeyAsDemo()
+    Public Sub ActivationWindowRefusesUnreadableKeysAndExportsAndImportsThem()
         Dim strKept As String = m_objManaged.SQLManage.ServerDetails.ActivationKey
+        Dim strExport = Path.Combine(m_objStandIn.Folder, "h21_local_keys.xml"), strImport = Path.Combine(m_objStandIn.Folder, "h21_license_keys.xml")
         ' Help > Activation asks for the contact information first when the company is not known.
         If m_objRepository.SQLManage.RepositoryDetails.CompanyName = "" Then m_objRepository.SQLManage.RepositoryDetails.CompanyName = "H21 Ltd"
         Try
             Using frm As New ezmsActivation(Nothing)
                 frm.Show()
                 Dim dgActivation = DirectCast(Part(frm, "dgActivation"), DataGridView)
-                WaitFor(Function() DirectCast(Part(frm, "m_trdLoadValues"), Threading.Thread).ThreadState.HasFlag(Threading.ThreadState.Stopped))
+                WaitForActivationLoader(frm)
                 Dim objRow = dgActivation.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = m_objManaged.Name)
                 Assert.StartsWith("DEMO VERSION", CStr(objRow.Cells(1).Value))
+                Dim strLocalKey As String = m_objManaged.SQLManage.LocalActivation.LocalActivationKey
+                Assert.NotEmpty(strLocalKey)
+                Assert.Equal(strLocalKey, CStr(objRow.Cells(2).Value))
+
+                Assert.Equal({"Local Activation details SUCCESSFULLY exported to file" & vbNewLine & "(" & strExport & ")"}, Answered(Sub() DirectCast(Part(frm, "btnExport"), Button).PerformClick(), strExport))
+                Dim xmlExport As New Xml.XmlDocument
+                xmlExport.Load(strExport)
+                Dim xmlServer = xmlExport.SelectNodes("/SQLManageActivation/Server").Cast(Of Xml.XmlElement).Single(Function(x) x("ServerName").InnerText = m_objManaged.Name)
+                Assert.StartsWith("DEMO VERSION", xmlServer("Status").InnerText)
+                Assert.Equal(strLocalKey, xmlServer("LocalKey").InnerText)
 
                 objRow.Cells(3).Value = "not-a-key"
                 Assert.Equal("DEMO VERSION (Failed to read activation key)", CStr(objRow.Cells(1).Value))
                 Assert.False(m_objManaged.SQLManage.Activation.Valid)
                 Assert.Equal({"not-a-key"}, Rows(m_objManaged, "SELECT activation_key FROM sqlmanage..ET_SERVER_DETAILS"))
+
+                File.WriteAllText(strImport, "<LicenseKeys><Keys><Key><ServerName>" & m_objManaged.Name & "</ServerName><LocalKey>" & strLocalKey & "</LocalKey><ActivationKey>h21-imported</ActivationKey></Key></Keys></LicenseKeys>")
+                Assert.Empty(Answered(Sub() DirectCast(Part(frm, "btnImportActivation"), Button).PerformClick(), strImport))
+                WaitForActivationLoader(frm)
+                objRow = dgActivation.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = m_objManaged.Name)
+                Assert.Equal("DEMO VERSION (Failed to read activation key)|h21-imported", objRow.Cells(1).Value & "|" & objRow.Cells(3).Value)
+                Assert.Equal({"h21-imported"}, Rows(m_objManaged, "SELECT activation_key FROM sqlmanage..ET_SERVER_DETAILS"))
                 frm.Close()
             End Using
         Finally
@@ -204,7 +278,8 @@ Public Class SettingsSecurityTests
                 WaitFor(Function() cmbSelectUser.Items.Count = 2)
                 Assert.Equal({"dba1", "op2"}, cmbSelectUser.Items.Cast(Of String))
                 cmbSelectUser.Text = "op2"
-                GetType(ezmsADConnectionSettings).GetMethod("btnShowGroups_Click", Flags).Invoke(frm, {Nothing, EventArgs.Empty})
+                ' A failed lookup says so in a message box, which is answered and shown as the failure.
+                Assert.Empty(Answered(Sub() GetType(ezmsADConnectionSettings).GetMethod("btnShowGroups_Click", Flags).Invoke(frm, {Nothing, EventArgs.Empty})))
                 Assert.Equal({"SQL Operators"}, DirectCast(Part(frm, "lstUserGroups"), ListBox).Items.Cast(Of String))
             End Using
         Finally
@@ -261,6 +336,189 @@ Public Class SettingsSecurityTests
             Assert.Equal(strExpected(0), Rows(objSecondRepository, c_strRules))
             Assert.Equal(strExpected(1), Rows(objSecondRepository, c_strSuites))
             Assert.Equal(strExpected(2), Rows(objSecondRepository, c_strAlerts))
+        End Using
+    End Sub
+
+
+    ''' <summary>
+    ''' Global Settings' backup page saves the repository's defaults; a server's own page stops at its
+    ''' activation check; behind it, a server whose row says it inherits is shown linked in the tree and
+    ''' its page shows the defaults.
+    ''' </summary>
+    <Fact>
+    Public Sub GlobalBackupSettingsSaveTheDefaultsAndAnInheritingServerShowsThem()
+        Using frm As New frmServerSettings()
+            frm.Show()
+            Try
+                Dim usrDefaults = Page(frm)
+                DirectCast(Part(usrDefaults, "radLocationManual"), RadioButton).Checked = True
+                DirectCast(Part(usrDefaults, "txtLocationManual"), TextBox).Text = "/backups/h21/"
+                DirectCast(Part(usrDefaults, "chkBackupFolderDate"), CheckBox).Checked = True
+                Assert.Equal({"AlneTro SQL Advanced Settings were SUCCESSFULLY saved."}, Answered(Sub() DirectCast(Part(frm, "btnSaveSettings"), Button).PerformClick()))
+                Assert.Equal({"/backups/h21/|True|False"}, Rows(m_objRepository, "SELECT default_backup_folder, backup_folder_date, inherit_defaults FROM sqlmanage..ET_SERVER_SETTINGS_DEFAULT"))
+
+                Dim usrServer = ServerPage(frm, "Backup Settings", m_objManaged.Name)
+                Assert.StartsWith("Activation error", Answered(Sub() Click(Part(usrServer, "chkInheritDefaultSettings"))).Single())
+                Assert.Empty(Rows(m_objManaged, "SELECT * FROM sqlmanage..ET_SERVER_SETTINGS"))
+
+                ' What SetValuesSecure writes for an inheriting server after its check.
+                m_objManaged.Query.ExecuteNonQuery("INSERT INTO sqlmanage..ET_SERVER_SETTINGS (default_backup_folder, backup_folder_server, backup_folder_database, backup_folder_type, backup_folder_date, backup_expired_delete_physical, backup_expired_delete_history, inherit_defaults) VALUES (N'', 0, 0, 0, 0, 1, 0, 1)")
+                frm.UpdateInherited()
+                Dim treeSettings = DirectCast(Part(frm, "treeSettings"), TreeView)
+                WaitFor(Function() treeSettings.Nodes("Backup Settings").Nodes(0).ImageKey = "server_linked")
+                treeSettings.SelectedNode = treeSettings.Nodes("Backup Settings")
+                usrServer = ServerPage(frm, "Backup Settings", m_objManaged.Name)
+                Assert.True(DirectCast(Part(usrServer, "chkInheritDefaultSettings"), CheckBox).Checked)
+                Assert.Equal("/backups/h21/", DirectCast(Part(usrServer, "txtLocationManual"), TextBox).Text)
+                Assert.True(DirectCast(Part(usrServer, "chkBackupFolderDate"), CheckBox).Checked)
+            Finally
+                m_objRepository.AdvancedSettings.Delete()
+                m_objManaged.Query.ExecuteNonQuery("DELETE sqlmanage..ET_SERVER_SETTINGS")
+            End Try
+            frm.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Opened on its SNMP node, as the notification dialogs open it: the defaults are saved; a server
+    ''' taking them stops at its activation check.
+    ''' </summary>
+    <Fact>
+    Public Sub SnmpDefaultsAreSavedAndAServerTakingThemStopsAtItsActivationCheck()
+        Using frm As New frmServerSettings("SNMP Server Settings")
+            frm.Show()
+            Try
+                Dim usrDefaults = Page(frm)
+                Fill(usrDefaults, "txtSnmpHost|127.0.0.1", "txtSnmpCommunity|h21")
+                DirectCast(Part(usrDefaults, "numSnmpPort"), NumericUpDown).Value = 1162
+                Assert.Equal({"SNMP Server Settings were saved SUCCESSFULLY"}, Answered(Sub() DirectCast(Part(usrDefaults, "btnSaveSettings"), Button).PerformClick()))
+                Assert.Equal({"127.0.0.1|1162|h21|False"}, Rows(m_objRepository, "SELECT snmp_host_name, snmp_port, snmp_community, inherit_defaults FROM sqlmanage..ET_SNMP_SERVER_DEFAULT"))
+
+                Dim usrServer = ServerPage(frm, "SNMP Server Settings", m_objManaged.Name)
+                Assert.StartsWith("Activation error", Answered(Sub() Click(Part(usrServer, "chkInheritDefaultSettings"))).Single())
+                Assert.Empty(Rows(m_objManaged, "SELECT * FROM sqlmanage..ET_SNMP_SERVER"))
+            Finally
+                m_objRepository.SnmpSettings.ClearValues()
+            End Try
+            frm.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The TSM defaults are saved with the password encrypted; the connection test runs through the
+    ''' repository server's extension, which reports that no TSM server is there.
+    ''' </summary>
+    <Fact>
+    Public Sub TsmDefaultsAreSavedAndTheirTestReportsTheServersRefusal()
+        Using frm As New frmServerSettings("TSM Settings")
+            frm.Show()
+            Try
+                Dim usrDefaults = Page(frm)
+                DirectCast(Part(usrDefaults, "radServerNodeCustomName"), RadioButton).Checked = True
+                Fill(usrDefaults, "txtServerNodeCustomName|H21NODE", "txtServerNodePassword|secret", "txtTsmConfigurationFile|/opt/tivoli/dsm.opt")
+                Assert.Equal({"TSM Settings were saved SUCCESSFULLY"}, Answered(Sub() DirectCast(Part(usrDefaults, "btnSaveSettings"), Button).PerformClick()))
+                Assert.Equal({"H21NODE|/opt/tivoli/dsm.opt|False"}, Rows(m_objRepository, "SELECT tsm_node, tsm_file, inherit_defaults FROM sqlmanage..ET_TSM_DEFAULT"))
+                Assert.DoesNotContain("secret", Rows(m_objRepository, "SELECT tsm_password FROM sqlmanage..ET_TSM_DEFAULT").Single())
+                Assert.Equal("secret", m_objRepository.TsmSettings.TsmPassword)
+
+                Assert.Equal({"TSM is not available: the stand-in has no TSM server."}, Answered(Sub() DirectCast(Part(usrDefaults, "btnTest"), Button).PerformClick()))
+            Finally
+                m_objRepository.TsmSettings.ClearValues()
+            End Try
+            frm.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A recipient added to a new group is kept in the repository and copied to each managed server;
+    ''' deleting the selected group, once confirmed, removes it from both.
+    ''' </summary>
+    <Fact>
+    Public Sub SmtpGroupWithARecipientReachesTheManagedServersAndIsDeletedFromThem()
+        Using frm As New frmServerSettings("SMTP Recipients")
+            frm.Show()
+            Try
+                Dim usrRecipients = Page(frm)
+                DirectCast(Part(usrRecipients, "btnNewSmtpGroup"), Button).PerformClick()
+                Fill(usrRecipients, "txtSmtpGroupName|h21 group", "txtRecipientName|Ann", "txtRecipientEmail|ann@example.org")
+                Assert.Empty(Answered(Sub() DirectCast(Part(usrRecipients, "btnAddRecipient"), Button).PerformClick()))
+                Dim lstSmtpGroup = DirectCast(Part(usrRecipients, "lstSmtpGroup"), ListBox)
+                Assert.Equal("h21 group", CStr(lstSmtpGroup.SelectedItem))
+                Assert.Equal({"Ann|ann@example.org"}, Rows(m_objRepository, "SELECT recipient_name, recipient_addr FROM sqlmanage..ET_SMTP_RECIPIENTS_DEFAULT WHERE recipient_group = N'h21 group'"))
+                WaitFor(Function() m_objManaged.SmtpGroups("h21 group") IsNot Nothing)
+
+                Assert.Equal({"Are you sure you wish to delete all selected SMTP groups?"}, Answered(Sub() DirectCast(Part(usrRecipients, "btnDeleteSmtpGroup"), Button).PerformClick(), DialogResult.Yes))
+                Assert.Null(m_objRepository.SmtpGroups("h21 group"))
+                Assert.DoesNotContain("h21 group", lstSmtpGroup.Items.Cast(Of String))
+                WaitFor(Function() m_objManaged.SmtpGroups("h21 group") Is Nothing)
+            Finally
+                For Each objServer In {m_objRepository, m_objManaged}
+                    If objServer.SmtpGroups("h21 group") IsNot Nothing Then objServer.SmtpGroups("h21 group").Delete()
+                Next
+            End Try
+            frm.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' An FTP location is saved and its test button uploads a file through it: the repository
+    ''' server's extension to Debian's vsftpd on loopback (BackupRestoreTests' server).
+    ''' </summary>
+    <Fact>
+    Public Sub FtpLocationIsSavedAndItsTestUploadsAFile()
+        Dim strFile = Path.Combine(m_objStandIn.Folder, "h21_" & Guid.NewGuid().ToString("N") & ".txt")
+        File.WriteAllText(strFile, "h21 FTP test")
+        Dim objFtp = DirectCast(GetType(BackupRestoreTests).GetMethod("StartFtpServer", Flags).Invoke(Nothing, {Path.Combine(m_objStandIn.Folder, "h21_ftp")}), Diagnostics.Process)
+        Try
+            Using frm As New frmServerSettings("FTP Settings & Locations")
+                frm.Show()
+                Dim usrFtp = Page(frm)
+                DirectCast(Part(usrFtp, "btnNewFtp"), Button).PerformClick()
+                Fill(usrFtp, "txtFtpLocationName|h21 uploads", "txtFtpServer|127.0.0.1", "txtFtpUserName|anonymous", "txtFtpPassword|h21@example.org", "txtUploadFolder|up")
+                Assert.Equal({"FTP Settings were SUCCESSFULLY saved."}, Answered(Sub() DirectCast(Part(usrFtp, "btnSaveFtp"), Button).PerformClick()))
+                Assert.Equal("h21 uploads", CStr(DirectCast(Part(usrFtp, "lstFtpLocations"), ListBox).SelectedItem))
+
+                DirectCast(Part(usrFtp, "txtTextFileUpload"), TextBox).Text = strFile
+                Assert.Equal({"The file was uploaded SUCCESSFULLY to FTP location 'h21 uploads'."}, Answered(Sub() DirectCast(Part(usrFtp, "btnTestFtp"), Button).PerformClick()))
+                frm.Close()
+            End Using
+            Dim objRequest = CType(Net.WebRequest.Create("ftp://127.0.0.1/up/" & Path.GetFileName(strFile)), Net.FtpWebRequest)
+            objRequest.Method = Net.WebRequestMethods.Ftp.GetFileSize
+            Using objResponse = objRequest.GetResponse()
+                Assert.Equal(New FileInfo(strFile).Length, objResponse.ContentLength)
+            End Using
+        Finally
+            If m_objRepository.FtpSettings("h21 uploads") IsNot Nothing Then m_objRepository.FtpSettings("h21 uploads").Delete()
+            If objFtp IsNot Nothing Then objFtp.Kill() : objFtp.WaitForExit()
+        End Try
+    End Sub
+
+    ''' <summary>The settings pages refuse what they cannot save or test, and say why.</summary>
+    <Fact>
+    Public Sub SettingsPagesRefuseIncompleteEntries()
+        Using frm As New frmServerSettings()
+            frm.Show()
+            Dim usrBackup = Page(frm)
+            DirectCast(Part(usrBackup, "radLocationManual"), RadioButton).Checked = True
+            Assert.Equal({"Please supply a valid destination folder or select the AlneTro SQL automatic location"}, Answered(Sub() DirectCast(Part(frm, "btnSaveSettings"), Button).PerformClick()))
+            Assert.False(m_objRepository.AdvancedSettings.HasSettings)
+
+            Dim treeSettings = DirectCast(Part(frm, "treeSettings"), TreeView)
+            treeSettings.SelectedNode = treeSettings.Nodes("SMTP Recipients")
+            Dim usrRecipients = Page(frm)
+            Fill(usrRecipients, "txtSmtpGroupName|h21 refused", "txtRecipientName|Bob", "txtRecipientEmail|bob at example.org")
+            Assert.Equal({"Invalid SMTP Recipient email address"}, Answered(Sub() DirectCast(Part(usrRecipients, "btnAddRecipient"), Button).PerformClick()))
+            Assert.Null(m_objRepository.SmtpGroups("h21 refused"))
+
+            treeSettings.SelectedNode = treeSettings.Nodes("FTP Settings & Locations")
+            Dim usrFtp = Page(frm)
+            DirectCast(Part(usrFtp, "txtFtpServer"), TextBox).Text = "127.0.0.1"
+            Assert.Equal({"FTP Location name is invalid", "Please select a saved FTP location to test"},
+                         Answered(Sub()
+                                      DirectCast(Part(usrFtp, "btnSaveFtp"), Button).PerformClick()
+                                      DirectCast(Part(usrFtp, "btnTestFtp"), Button).PerformClick()
+                                  End Sub))
+            frm.Close()
         End Using
     End Sub
 
