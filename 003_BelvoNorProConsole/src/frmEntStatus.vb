@@ -210,7 +210,7 @@ Public Class frmEntStatus
                             If Not EnterpriseModule.GlobalTreeServer.NodesDatabases(ts.GroupName, ts.ServerName) Is Nothing Then
                                 For Each ns As TreeNode In EnterpriseModule.GlobalTreeServer.NodesDatabases(ts.GroupName, ts.ServerName)
                                     Try
-                                        Dim objDatabase As Database = EnterpriseModule.Servers(ts.ServerName).Databases(ns.Text)
+                                        Dim objDatabase As Database = EnterpriseModule.Servers(ts.ServerName).DatabasesCached(ns.Text)
                                         If Not m_arrCurrentlySelectedObjects.Contains(objDatabase) Then
                                             m_arrCurrentlySelectedObjects.Add(objDatabase)
                                         End If
@@ -231,7 +231,7 @@ Public Class frmEntStatus
                         For Each ns As TreeNode In EnterpriseModule.GlobalTreeServer.NodesServers(ts.GroupName)
                             Try
                                 'Retrieve databases objects on selected server
-                                For Each objDb As Database In EnterpriseModule.Servers(ns.Text).Databases.Values
+                                For Each objDb As Database In EnterpriseModule.Servers(ns.Text).DatabasesCached.Values
                                     If Not m_arrCurrentlySelectedObjects.Contains(objDb) Then
                                         m_arrCurrentlySelectedObjects.Add(objDb)
                                     End If
