@@ -209,7 +209,11 @@ Partial Public Class usrMcAlerts
             ' The Finally also runs after the early Exit Subs inside the Try. Only the current
             ' load hides the picture, so a stale load cannot hide the picture that a newer load is
             ' showing.
-            If uidSync = m_uidSync Then Me.Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
+            ' The window may have been closed while it loaded; its handle is gone then.
+            Try
+                If uidSync = m_uidSync Then Me.Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
+            Catch objException As Exception
+            End Try
         End Try
     End Sub
 

@@ -61,9 +61,8 @@ Public Class NotificationsTests
     Private Shared Function Run(ByVal frm As ezmsActionBase) As Boolean
         Using frm
             frm.Show()
-            Dim trdExecution = DirectCast(GetType(ezmsActionBase).GetField("m_trdExecution", Flags).GetValue(frm), Threading.Thread)
             Dim started = Now
-            Do Until trdExecution.ThreadState.HasFlag(Threading.ThreadState.Stopped) OrElse (Now - started).TotalSeconds > 120
+            Do Until ActionDone(frm) OrElse (Now - started).TotalSeconds > 120
                 Application.DoEvents()
                 Threading.Thread.Sleep(20)
             Loop
@@ -72,12 +71,20 @@ Public Class NotificationsTests
         End Using
     End Function
 
+    ''' <summary>Whether an action window's thread (started from its queue) has run and ended.</summary>
+    Private Shared Function ActionDone(ByVal frm As ezmsActionBase) As Boolean
+        Dim trdExecution = DirectCast(GetType(ezmsActionBase).GetField("m_trdExecution", Flags).GetValue(frm), Threading.Thread)
+        Return trdExecution IsNot Nothing AndAlso trdExecution.ThreadState.HasFlag(Threading.ThreadState.Stopped)
+    End Function
+
     ''' <summary>
     ''' Runs a handler that opens modal windows, answering each new one in turn (a message box, a file
-    ''' dialog, a dialog of the program) from a timer of the modal loop.
+    ''' dialog, a dialog of the program) from a timer of the modal loop; action windows take none.
+    ''' One that no answer is left for, or whose answer fails, is cancelled and fails the test, so that
+    ''' it cannot hang the run.
     ''' </summary>
     Private Shared Sub Answering(ByVal arrAnswers As Action(Of Form)(), ByVal actHandler As Action)
-        Dim qAnswers As New Queue(Of Action(Of Form))(arrAnswers)
+        Dim qAnswers As New Queue(Of Action(Of Form))(arrAnswers), lstUnanswered As New List(Of String)
         Dim setSeen As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
         Using tmr As New Timer With {.Interval = 300}
             AddHandler tmr.Tick, Sub()
@@ -86,14 +93,48 @@ Public Class NotificationsTests
                                          frm = Application.OpenForms.Cast(Of Form).ToArray().LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not setSeen.Contains(f))
                                      Catch ex As InvalidOperationException
                                      End Try
-                                     If frm Is Nothing OrElse qAnswers.Count = 0 Then Exit Sub
+                                     If frm Is Nothing Then Exit Sub
                                      setSeen.Add(frm)
-                                     qAnswers.Dequeue()(frm)
+                                     ' An action window closes itself after a success while the option is on; else it is closed once done.
+                                     If TypeOf frm Is ezmsActionBase Then CloseWhenDone(frm) : Exit Sub
+                                     Try
+                                         If qAnswers.Count > 0 Then qAnswers.Dequeue()(frm) : Exit Sub
+                                         lstUnanswered.Add(frm.GetType().Name & " " & frm.Text)
+                                     Catch ex As Exception
+                                         lstUnanswered.Add(frm.GetType().Name & ": " & ex.Message)
+                                     End Try
+                                     frm.DialogResult = DialogResult.Cancel
                                  End Sub
             tmr.Start()
             actHandler()
         End Using
+        Assert.Empty(lstUnanswered)
         Assert.Empty(qAnswers)
+    End Sub
+
+    ''' <summary>Runs act from the modal loop once fnReady holds (or 60 seconds have passed).</summary>
+    Private Shared Sub WhenReady(ByVal fnReady As Func(Of Boolean), ByVal act As Action)
+        Dim started = Now
+        Dim tmrReady As New Timer With {.Interval = 100}
+        AddHandler tmrReady.Tick, Sub()
+                                      If Not fnReady() AndAlso (Now - started).TotalSeconds < 60 Then Exit Sub
+                                      tmrReady.Dispose()
+                                      act()
+                                  End Sub
+        tmrReady.Start()
+    End Sub
+
+    ''' <summary>Closes an action window shown modally once its steps have run.</summary>
+    Private Shared ReadOnly CloseWhenDone As Action(Of Form) = Sub(f) WhenReady(Function() ActionDone(DirectCast(f, ezmsActionBase)), AddressOf f.Close)
+
+    ''' <summary>Sets an alert's first threshold on the page in its parameter dialog, which a click on its link opens.</summary>
+    Private Shared Sub SetThreshold(ByVal frm As ezmsNotificationSettings, ByVal strAlert As String, ByVal intValue As Integer)
+        Dim objHtml = DirectCast(Part(frm, "HtmlWindow1"), HTMLayout.HtmlWindow)
+        Dim objLink = Activator.CreateInstance(GetType(HTMLayout.LinkClickedEventArgs), Flags, Nothing, {objHtml.GetElementById("params|" & strAlert), True}, Nothing)
+        Answering({Sub(f)
+                       DirectCast(f.Controls.Find("numInput1", True).Single(), NumericUpDown).Value = intValue
+                       f.DialogResult = DialogResult.OK
+                   End Sub}, Sub() Method(frm, "HtmlWindow1_LinkClicked", objHtml, objLink))
     End Sub
 
     Private Shared Function Answer(ByVal enuResult As DialogResult) As Action(Of Form)
@@ -115,7 +156,8 @@ Public Class NotificationsTests
     ''' </summary>
     Private Sub WithTree(ByVal strDatabase As String, ByVal actJob As Action(Of usrTreeServer))
         Dim typModule = GetType(frmEntStatus).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule")
-        Using frmTree As New Form(), objTree As New usrTreeServer()
+        ' The main page (not shown) stands as EnterpriseModule.GlobalMainPage, which the tree's commands read.
+        Using frmMain As New frmEntMainPage(), frmTree As New Form(), objTree As New usrTreeServer()
             frmTree.Controls.Add(objTree)
             frmTree.Show()
             typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, objTree)
@@ -132,6 +174,7 @@ Public Class NotificationsTests
             Finally
                 objTree.TreeServerRefreshStop()
                 typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, Nothing)
+                typModule.GetProperty("GlobalMainPage", Flags).SetValue(Nothing, Nothing)
             End Try
         End Using
     End Sub
@@ -220,6 +263,18 @@ Public Class NotificationsTests
         End Using
     End Sub
 
+    ''' <summary>Fills the alert definition wizard for a database alert that fires while its query returns rows.</summary>
+    Private Shared Sub FillDefinition(ByVal f As Form, ByVal strCategory As String, ByVal strName As String, ByVal strQuery As String)
+        DirectCast(Part(f, "cmbAppliesTo"), ComboBox).SelectedIndex = 1
+        DirectCast(Part(f, "radExecutionContextDatabase"), RadioButton).Checked = True
+        DirectCast(Part(f, "radMonitorAdded"), RadioButton).Checked = True
+        DirectCast(Part(f, "cmbAlertCategory"), ComboBox).Text = strCategory
+        For Each strField In {"txtAlertName", "txtAlertLineText", "txtAlertActiveText"}
+            DirectCast(Part(f, strField), Control).Text = strName
+        Next
+        DirectCast(Part(f, "txtAlertQuery"), Control).Text = strQuery
+    End Sub
+
     ''' <summary>
     ''' Alert definitions: one created in the manager's definition dialog, exported to a notification
     ''' package, removed, imported from the package again and synchronised to the managed server when
@@ -234,14 +289,7 @@ Public Class NotificationsTests
             frm.Show()
             DirectCast(Part(frm, "cmbAppliesTo"), ComboBox).SelectedIndex = 1
             Answering({Sub(f)
-                           DirectCast(Part(f, "cmbAppliesTo"), ComboBox).SelectedIndex = 1
-                           DirectCast(Part(f, "radExecutionContextDatabase"), RadioButton).Checked = True
-                           DirectCast(Part(f, "radMonitorAdded"), RadioButton).Checked = True
-                           DirectCast(Part(f, "cmbAlertCategory"), ComboBox).Text = "nt category"
-                           For Each strField In {"txtAlertName", "txtAlertLineText", "txtAlertActiveText"}
-                               DirectCast(Part(f, strField), Control).Text = "nt_flag_table"
-                           Next
-                           DirectCast(Part(f, "txtAlertQuery"), Control).Text = strQuery
+                           FillDefinition(f, "nt category", "nt_flag_table", strQuery)
                            DirectCast(Part(f, "btnFinish"), Button).PerformClick()
                        End Sub, Answer(DialogResult.OK)}, Sub() Method(frm, "btnCreateAlert_Click", Nothing, EventArgs.Empty))
             Assert.Equal(strQuery, fnCategories()("nt category").Alerts("nt_flag_table").BaseQuery)
@@ -295,11 +343,7 @@ Public Class NotificationsTests
                                          Dim objHtml = DirectCast(Part(frm, "HtmlWindow1"), HTMLayout.HtmlWindow)
                                          objHtml.GetElementById("disabled|" & strAlert).States.Checked = False
                                          objHtml.GetElementById("warning|" & strAlert).States.Checked = True
-                                         Dim objLink = Activator.CreateInstance(GetType(HTMLayout.LinkClickedEventArgs), Flags, Nothing, {objHtml.GetElementById("params|" & strAlert), True}, Nothing)
-                                         Answering({Sub(f)
-                                                        DirectCast(f.Controls.Find("numInput1", True).Single(), NumericUpDown).Value = 48
-                                                        f.DialogResult = DialogResult.OK
-                                                    End Sub}, Sub() Method(frm, "HtmlWindow1_LinkClicked", objHtml, objLink))
+                                         SetThreshold(frm, strAlert, 48)
                                          Assert.Equal("48", objHtml.GetElementById("params|" & strAlert).Attributes("param1"))
 
                                          Answering({Sub(f)
@@ -309,11 +353,17 @@ Public Class NotificationsTests
                                          Dim objSuite = s_colServers.SqlManageServer.SQLManage.AlertCfgManager.DatabaseAlertRules("nt suite")
                                          Assert.Equal("48", objSuite.Categories("Backup & Restore").Alerts("DB_BR_04_BackupMonitorOldData").Params(1).Value)
 
-                                         Answering({Answer(DialogResult.Yes), Sub(f) AddHandler DirectCast(f, ezmsActionBase).ActionCompleted, Sub(b) f.Close()},
+                                         Answering({Answer(DialogResult.Yes)},
                                                    Sub() Method(frm, "mnuApplyRule_Click", Nothing, EventArgs.Empty))
                                          Assert.True(objSuite.IsAttachedDatabase(m_objServer.Name, "nt_suite"))
                                          Dim objCfg = CType(m_objServer.Databases.Item("nt_suite"), Database).AlertCfg("Backup & Restore").Alerts("DB_BR_04_BackupMonitorOldData")
                                          Assert.Equal({"48", "WARNING"}, {objCfg.Params(1).Value, objCfg.Severity.ToString().ToUpper()})
+
+                                         ' Remove Settings, confirmed, runs its action window: the database leaves the suite with no settings.
+                                         Answering({Answer(DialogResult.Yes)}, Sub() Method(frm, "mnuClearSettings_Click", Nothing, EventArgs.Empty))
+                                         Assert.True(Run(Application.OpenForms.OfType(Of DynamicActionForm)().Last()))
+                                         Assert.False(objSuite.IsAttachedDatabase(m_objServer.Name, "nt_suite"))
+                                         Assert.Equal(0, CInt(m_objServer.Query.ExecuteScalar("SELECT COUNT(*) FROM sqlmanage..ET_ALERTS_CFG WHERE applies_to_name = N'nt_suite'")))
                                      End Using
                                  End Sub)
         Finally
@@ -356,5 +406,241 @@ Public Class NotificationsTests
         Finally
             m_objServer.Query.ExecuteNonQuery("DROP DATABASE [nt_tree]")
         End Try
+    End Sub
+    Private Const DriveAlert As String = "SR_LD_01_AnyDriveMonitor#Logical Drives"
+
+    ''' <summary>The first threshold of the server's drive alert, as saved on the server (Nothing when it has none).</summary>
+    Private Function DriveThreshold() As Object
+        Return m_objServer.Query.ExecuteScalar("SELECT param1 FROM sqlmanage..ET_ALERTS_CFG WHERE alert_name = N'SR_LD_01_AnyDriveMonitor'")
+    End Function
+
+    ''' <summary>
+    ''' Runs a job with the managed server selected in the tree, then removes the server's own
+    ''' notification settings through the engine, as the tree's removal does.
+    ''' </summary>
+    Private Sub WithServerSelected(ByVal actJob As Action(Of usrTreeServer))
+        Try
+            WithTree("master", Sub(objTree)
+                                   objTree.SetSelection(m_objServer.ServerGroupName, m_objServer.Name)
+                                   actJob(objTree)
+                               End Sub)
+        Finally
+            For Each objAlert In m_objServer.AlertCfg.Values.SelectMany(Function(c) c.Alerts.Values).ToList()
+                objAlert.Remove()
+            Next
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Saves, from the page drawn for the selected server, the drive alert as an error below the
+    ''' threshold given: for the server named, or else as the server suite named.
+    ''' </summary>
+    Private Function SaveDriveAlert(ByVal strServerName As String, ByVal strSuite As String, ByVal strThreshold As String) As AlertCfgRule
+        Using frm As New ezmsNotificationSettings()
+            frm.Show()
+            Dim objHtml = DirectCast(Part(frm, "HtmlWindow1"), HTMLayout.HtmlWindow)
+            objHtml.GetElementById("disabled|" & DriveAlert).States.Checked = False
+            objHtml.GetElementById("error|" & DriveAlert).States.Checked = True
+            objHtml.GetElementById("params|" & DriveAlert).Attributes("param1") = strThreshold
+            Method(frm, "SaveOnScreenSettings", CustomAlertDefinition.AlertAppliesToEnum.SERVER, strServerName, "", strSuite)
+        End Using
+        Return If(strSuite = "", Nothing, s_colServers.SqlManageServer.SQLManage.AlertCfgManager.ServerAlertRules(strSuite))
+    End Function
+
+    ''' <summary>Runs the action window a command just opened; True when all its steps succeeded.</summary>
+    Private Shared Function RunOpenedAction() As Boolean
+        Return Run(Application.OpenForms.OfType(Of DynamicActionForm)().Last())
+    End Function
+
+    ''' <summary>
+    ''' Notification Settings page for the server selected in the tree: the drive alert turned on
+    ''' with a threshold from its parameter dialog is saved, then saved as a suite, which Load draws
+    ''' and Reload draws again without an unsaved edit, and applied to the server. The server's own
+    ''' change leaves the suite only once its warning is confirmed; Remove Settings clears it.
+    ''' </summary>
+    <Fact>
+    Public Sub ServerThresholdIsSavedAsASuiteLoadedReloadedAppliedLeftAndCleared()
+        WithServerSelected(Sub(objTree)
+                               Using frm As New ezmsNotificationSettings()
+                                   frm.Show()
+                                   Dim objHtml = DirectCast(Part(frm, "HtmlWindow1"), HTMLayout.HtmlWindow)
+                                   Dim actSave = Sub() Method(frm, "mnuSaveChanges_Click", Nothing, EventArgs.Empty)
+                                   objHtml.GetElementById("disabled|" & DriveAlert).States.Checked = False
+                                   objHtml.GetElementById("warning|" & DriveAlert).States.Checked = True
+                                   SetThreshold(frm, DriveAlert, 4096)
+                                   Answering({}, actSave)
+                                   Assert.Equal("4096", DriveThreshold())
+
+                                   Answering({Sub(f)
+                                                  DirectCast(Part(f, "txtNewRuleName"), TextBox).Text = "nt drives"
+                                                  Method(f, "BtnOk_Click", Nothing, EventArgs.Empty)
+                                              End Sub, Answer(DialogResult.OK)}, Sub() Method(frm, "mnuSaveSuiteSettings_Click", Nothing, EventArgs.Empty))
+                                   ' The server drawn again, as a click in the tree does; the suite loaded from the menu's list.
+                                   frm.GlobalTreeServer_TreeAfterSelect(Nothing, Nothing)
+                                   Assert.Equal("", Part(frm, "CurrentlyDrawnRule"))
+                                   DirectCast(Part(frm, "cmbLoadRule"), ToolStripComboBox).SelectedItem = "nt drives"
+                                   Assert.Equal("nt drives", Part(frm, "CurrentlyDrawnRule"))
+                                   SetThreshold(frm, DriveAlert, 8192)
+                                   Method(frm, "mnuReloadSettings_Click", Nothing, EventArgs.Empty)
+                                   Assert.Equal("4096", objHtml.GetElementById("params|" & DriveAlert).Attributes("param1"))
+
+                                   Answering({Answer(DialogResult.Yes)}, Sub() Method(frm, "mnuApplyRule_Click", Nothing, EventArgs.Empty))
+                                   Dim objSuite = s_colServers.SqlManageServer.SQLManage.AlertCfgManager.ServerAlertRules("nt drives")
+                                   Assert.True(objSuite.IsAttachedServer(m_objServer.Name))
+
+                                   ' A change on the suite's server: Cancel on the warning saves nothing, OK leaves the suite and saves.
+                                   frm.GlobalTreeServer_TreeAfterSelect(Nothing, Nothing)
+                                   SetThreshold(frm, DriveAlert, 8192)
+                                   Answering({Answer(DialogResult.Cancel)}, actSave)
+                                   Assert.True(objSuite.IsAttachedServer(m_objServer.Name))
+                                   Assert.Equal("4096", DriveThreshold())
+                                   Answering({Answer(DialogResult.OK)}, actSave)
+                                   Assert.False(objSuite.IsAttachedServer(m_objServer.Name))
+                                   Assert.Equal("8192", DriveThreshold())
+
+                                   Answering({Answer(DialogResult.Yes)}, Sub() Method(frm, "mnuClearSettings_Click", Nothing, EventArgs.Empty))
+                                   Assert.True(RunOpenedAction())
+                                   Assert.Null(DriveThreshold())
+                               End Using
+                           End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The tree's notification items for a server: a server suite applied from its combo
+    ''' (ezmsNotifactionSrvDialog, then the action window), the immediate check raising its drive
+    ''' alert, the active alerts dialog listing it, the server's alerts dismissed and its settings
+    ''' removed, which also takes it out of the suite.
+    ''' </summary>
+    <Fact>
+    Public Sub TreeAppliesAServerSuiteChecksListsDismissesAndRemoves()
+        Dim fnActive = Function() m_objServer.ActiveAlerts(False, "Logical Drives", -1, -1).Count
+        WithServerSelected(Sub(objTree)
+                               ' A suite whose drive alert holds on any drive.
+                               Dim objSuite = SaveDriveAlert("", "nt tree drives", Integer.MaxValue.ToString())
+                               objTree.RefreshServerNotificationSuites()
+                               Answering({Sub(f) Method(f, "BtnOk_Click", Nothing, EventArgs.Empty)},
+                                         Sub() DirectCast(Part(objTree, "cmbServerApplyNotificationSuiteServer"), ToolStripComboBox).SelectedItem = "nt tree drives")
+                               Assert.True(RunOpenedAction())
+                               Assert.True(objSuite.IsAttachedServer(m_objServer.Name))
+                               Assert.Equal(Integer.MaxValue.ToString(), DriveThreshold())
+
+                               Answering({}, Sub() Method(objTree, "ctxServerImmediateNotificationCheck_Click", Nothing, EventArgs.Empty))
+                               Assert.Equal(1, fnActive())
+                               Dim strListed As String = ""
+                               Dim fnList = Function(f As Form) DirectCast(Part(Part(f, "usrAlerts"), "lstAlerts"), Windows.Forms.ListView)
+                               Answering({Sub(f) WhenReady(Function() fnList(f).Items.Count > 0, Sub()
+                                                                                                 strListed = fnList(f).Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(5).Text).FirstOrDefault()
+                                                                                                 f.Close()
+                                                                                             End Sub)},
+                                         Sub() Method(objTree, "ctxNotificationActiveAlerts_Click", Nothing, EventArgs.Empty))
+                               Assert.Equal("Logical Drives", strListed)
+
+                               Answering({Answer(DialogResult.Yes)}, Sub() Method(objTree, "RemoveServerActiveAlertsHandler", Nothing, EventArgs.Empty))
+                               Assert.True(RunOpenedAction())
+                               Assert.Equal(0, fnActive())
+                               Answering({Answer(DialogResult.Yes)}, Sub() Method(objTree, "RemoveServerNotificationSettingsHandler", Nothing, EventArgs.Empty))
+                               Assert.True(RunOpenedAction())
+                               Assert.Null(DriveThreshold())
+                               Assert.False(objSuite.IsAttachedServer(m_objServer.Name))
+                           End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The server defaults applied from the tree take the notification choices of
+    ''' ezmsNotifactionSrvDialog (a named suite locks them), which refuses mail without a group;
+    ''' they replace the server's own settings and take it out of its suite.
+    ''' </summary>
+    <Fact>
+    Public Sub ServerDefaultsTakeTheDialogsMailGroupAndLeaveTheSuite()
+        s_colServers.SqlManageServer.SmtpRecipients.SetRecipient("Defaults", "defaults@nt.example", "nt_defaults")
+        WithServerSelected(Sub(objTree)
+                               Dim objSuite = SaveDriveAlert("", "nt own drives", "7")
+                               objSuite.AttachServer(m_objServer.Name)
+                               SaveDriveAlert(m_objServer.Name, "", "7")
+                               Assert.Equal("7", DriveThreshold())
+
+                               objTree.RefreshServerNotificationSuites()
+                               Dim dlg As Form = Nothing, bolRefusedOpen As Boolean = False
+                               Answering({Sub(f)
+                                              dlg = f
+                                              DirectCast(Part(f, "chkNotifySmtp"), CheckBox).Checked = True
+                                              f.BeginInvoke(New MethodInvoker(Sub() Method(f, "BtnOk_Click", Nothing, EventArgs.Empty)))
+                                          End Sub,
+                                          Sub(f)
+                                              bolRefusedOpen = dlg.Visible
+                                              f.DialogResult = DialogResult.OK
+                                              dlg.BeginInvoke(New MethodInvoker(Sub()
+                                                                                    DirectCast(Part(dlg, "cmbSmtpGroup"), ComboBox).SelectedItem = "nt_defaults"
+                                                                                    Method(dlg, "BtnOk_Click", Nothing, EventArgs.Empty)
+                                                                                End Sub))
+                                          End Sub},
+                                         Sub() DirectCast(Part(objTree, "cmbServerApplyNotificationSuiteServer"), ToolStripComboBox).SelectedItem = "BelvoNor Defaults...")
+                               Assert.True(bolRefusedOpen)
+                               Assert.True(RunOpenedAction())
+
+                               Assert.False(objSuite.IsAttachedServer(m_objServer.Name))
+                               Assert.NotEqual("7", DriveThreshold())
+                               Dim dtGroups = m_objServer.Query.GetDataSet("SELECT DISTINCT email_group FROM sqlmanage..ET_ALERTS_CFG WHERE applies_to = 0").Tables(0)
+                               Assert.Equal({"nt_defaults"}, dtGroups.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
+                           End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' An alert definition given a numeric parameter in ezmsCustomAlertParamDefinition has its
+    ''' query tried from the wizard with the parameter's value (ezmsQueryResults); edited, the
+    ''' parameter's new default and the new query are saved.
+    ''' </summary>
+    <Fact>
+    Public Sub DefinitionsParameterIsTriedInItsQueryAndEdited()
+        Dim fnDefinition = Function() s_colServers.SqlManageServer.SQLManage.AlertSettings.AlertCategories(CustomAlertDefinition.AlertAppliesToEnum.DATABASE)("nt params").Alerts("nt_param_alert")
+        Using frm As New ezmsCustomAlertManager()
+            frm.Show()
+            DirectCast(Part(frm, "cmbAppliesTo"), ComboBox).SelectedIndex = 1
+            Dim dlgWizard As Form = Nothing, strTried As String = ""
+            ' Each step runs once the window before it has closed.
+            Dim actFinish = Sub(f As Form) WhenReady(Function() Not f.Visible, AddressOf DirectCast(Part(dlgWizard, "btnFinish"), Button).PerformClick)
+            Answering({Sub(f)
+                           dlgWizard = f
+                           FillDefinition(f, "nt params", "nt_param_alert", "SELECT @PARAM1 AS nt_threshold")
+                           f.BeginInvoke(New MethodInvoker(Sub() Method(f, "btnAddParam_Click", Nothing, EventArgs.Empty)))
+                       End Sub,
+                       Sub(f)
+                           Dim objParam = DirectCast(Part(f, "CustomAlertParam"), CustomAlertParam)
+                           objParam.ControlType = CustomAlertParameter.AlertParamControlTypeEnum.NUMERIC
+                           objParam.MaximumValue = 100000
+                           objParam.DefaultNumericValue = 4096
+                           f.DialogResult = DialogResult.OK
+                           WhenReady(Function() Not f.Visible, Sub() dlgWizard.BeginInvoke(New MethodInvoker(Sub() Method(dlgWizard, "btnTryQuery_Click", Nothing, EventArgs.Empty))))
+                       End Sub,
+                       Sub(f)
+                           Dim dgResults = DirectCast(Part(f, "dgResults"), DataGridView)
+                           f.BeginInvoke(New MethodInvoker(Sub() Method(f, "btnTryQuery_Click", Nothing, EventArgs.Empty)))
+                           WhenReady(Function() dgResults.DataSource IsNot Nothing, Sub()
+                                                                                       strTried = CStr(TryCast(dgResults.DataSource, DataTable)?.Rows(0)(0))
+                                                                                       f.Close()
+                                                                                       actFinish(f)
+                                                                                   End Sub)
+                       End Sub, Answer(DialogResult.OK)}, Sub() Method(frm, "btnCreateAlert_Click", Nothing, EventArgs.Empty))
+            Assert.Equal("4096", strTried)
+            Assert.Equal(4096, fnDefinition().Params(1).NumericDefaultValue)
+
+            DirectCast(Part(frm, "lstAlerts"), Windows.Forms.ListView).Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(3).Text = "nt_param_alert").Selected = True
+            Answering({Sub(f)
+                           dlgWizard = f
+                           For Each intStep In {2, 3}
+                               DirectCast(Part(f, "btnNext"), Button).PerformClick()
+                           Next
+                           DirectCast(Part(f, "lstParams"), Windows.Forms.ListView).Items(0).Selected = True
+                           f.BeginInvoke(New MethodInvoker(Sub() Method(f, "lstParams_DoubleClick", Nothing, EventArgs.Empty)))
+                       End Sub,
+                       Sub(f)
+                           DirectCast(Part(f, "CustomAlertParam"), CustomAlertParam).DefaultNumericValue = 8192
+                           f.DialogResult = DialogResult.OK
+                           DirectCast(Part(dlgWizard, "txtAlertQuery"), Control).Text = "SELECT @PARAM1 AS nt_edited"
+                           actFinish(f)
+                       End Sub, Answer(DialogResult.OK)}, Sub() Method(frm, "btnEditAlert_Click", Nothing, EventArgs.Empty))
+            Assert.Equal(8192, fnDefinition().Params(1).NumericDefaultValue)
+            Assert.Equal("SELECT @PARAM1 AS nt_edited", fnDefinition().BaseQuery)
+        End Using
     End Sub
 End Class
