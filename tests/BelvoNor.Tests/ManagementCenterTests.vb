@@ -27,6 +27,8 @@ Public Class ManagementCenterTests
                 Assert.True(New clsActionLogin(s_colServers.SqlManageServer).Login(Nothing))
                 s_colServers.Add(objStandIn.ServerName(1), True, StandInFixture.Login, StandInFixture.Password, False, "", objAD)
                 Assert.True(New clsActionLogin(s_colServers(objStandIn.ServerName(1))).Login(Nothing))
+                ' The repository listed too: the activation check lets it through.
+                s_colServers.Add(s_colServers.SqlManageServer)
                 s_objLoggedIn = objStandIn
             End If
         End SyncLock
@@ -187,55 +189,78 @@ Public Class ManagementCenterTests
         Assert.Empty(m_objServer.ActiveAlerts(False, "mc_alert", "", -1, -1))
     End Sub
 
-    ''' <summary>Shows the panel with the database loaded, runs the job on it, and closes it once its loader has ended.</summary>
-    Private Sub OnPanel(ByVal frmPanel As Form, ByVal strDatabaseName As String, ByVal actJob As Action(Of Form))
+    ''' <summary>
+    ''' Shows the panel with the database loaded, runs the job on the part that holds its list and handlers (the panel or
+    ''' the user control named), and closes the panel once its loader has ended, on failure too.
+    ''' </summary>
+    Private Sub OnPanel(ByVal frmPanel As Form, ByVal strDatabaseName As String, ByVal actJob As Action(Of Object), Optional ByVal strPart As String = Nothing, Optional ByVal objServer As SQLServer = Nothing)
+        objServer = If(objServer, m_objServer)
+        Dim objPart As Object = If(strPart Is Nothing, frmPanel, Part(frmPanel, strPart))
         Try
             frmPanel.Show()
-            CallByName(frmPanel, "RefreshValues", CallType.Method, New TreeSelection(TreeSelection.TreeSelectionTypeEnum.Database, "", m_objServer.Name, strDatabaseName, "", m_objServer.Databases(strDatabaseName)))
-            Assert.True(Loaded(frmPanel))
-            actJob(frmPanel)
-            Assert.True(Loaded(frmPanel))
+            CallByName(frmPanel, "RefreshValues", CallType.Method, New TreeSelection(TreeSelection.TreeSelectionTypeEnum.Database, "", objServer.Name, strDatabaseName, "", objServer.Databases(strDatabaseName)))
+            Assert.True(Loaded(objPart))
+            actJob(objPart)
         Finally
+            Loaded(objPart)
             frmPanel.Close()
         End Try
     End Sub
 
     ''' <summary>Whether the panel's loader thread has ended (a panel closed while it runs ends the process).</summary>
-    Private Shared Function Loaded(ByVal frmPanel As Form) As Boolean
-        Return WaitFor(Function() DirectCast(Part(frmPanel, "m_trdValues"), Threading.Thread).ThreadState.HasFlag(Threading.ThreadState.Stopped))
+    Private Shared Function Loaded(ByVal objPart As Object) As Boolean
+        Return WaitFor(Function() DirectCast(Part(objPart, "m_trdValues"), Threading.Thread).ThreadState.HasFlag(Threading.ThreadState.Stopped))
     End Function
 
     ''' <summary>The row of the panel's list whose column holds the text.</summary>
-    Private Shared Function Row(ByVal frmPanel As Form, ByVal strList As String, ByVal intColumn As Integer, ByVal strText As String) As ListViewItem
-        Return DirectCast(Part(frmPanel, strList), Windows.Forms.ListView).Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(intColumn).Text = strText)
+    Private Shared Function Row(ByVal objPart As Object, ByVal strList As String, ByVal intColumn As Integer, ByVal strText As String) As ListViewItem
+        Return DirectCast(Part(objPart, strList), Windows.Forms.ListView).Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(intColumn).Text = strText)
+    End Function
+
+    Private Shared Function Executed(ByVal frmAction As Form) As Boolean
+        Dim trdExecution = DirectCast(GetType(ezmsActionBase).GetField("m_trdExecution", Flags).GetValue(frmAction), Threading.Thread)
+        Return trdExecution IsNot Nothing AndAlso trdExecution.ThreadState.HasFlag(Threading.ThreadState.Stopped)
     End Function
 
     ''' <summary>
-    ''' Runs a panel's handler that opens modal windows: from a timer of the modal loop each new one gets the next
-    ''' answer; any other (an error box, an action window that stays open) is closed once its work has ended, and named
-    ''' in the result.
+    ''' Runs a panel's handler that opens modal windows: from a timer of the modal loop each new one but an action window
+    ''' gets the next answer; an action window is closed once its work has ended, and named in the result when that
+    ''' failed, as is any window beyond the answers (an error box), which is cancelled.
     ''' </summary>
-    Private Shared Function Answering(ByVal frmPanel As Form, ByVal strHandler As String, ByVal ParamArray arrAnswers As Action(Of Form)()) As List(Of String)
+    Private Shared Function Answering(ByVal objPart As Object, ByVal strHandler As String, ByVal ParamArray arrAnswers As Action(Of Form)()) As List(Of String)
         Dim qAnswers As New Queue(Of Action(Of Form))(arrAnswers), lstOthers As New List(Of String)
         Dim setSeen As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
         Using tmr As New Timer With {.Interval = 200}
             AddHandler tmr.Tick, Sub()
-                                     Dim frm = Application.OpenForms.Cast(Of Form).ToArray().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not setSeen.Contains(f))
-                                     If frm Is Nothing Then Exit Sub
-                                     If qAnswers.Count > 0 Then
+                                     For Each frm In Application.OpenForms.Cast(Of Form).ToArray().Where(Function(f) f.Modal AndAlso f.Visible AndAlso Not setSeen.Contains(f))
+                                         If TypeOf frm Is ezmsActionBase Then
+                                             If Not Executed(frm) Then Continue For
+                                             If Not DirectCast(frm, ezmsActionBase).ExecutionStatus Then lstOthers.Add(frm.Text)
+                                         ElseIf qAnswers.Count > 0 Then
+                                             setSeen.Add(frm)
+                                             qAnswers.Dequeue()(frm)
+                                             Exit Sub
+                                         Else
+                                             lstOthers.Add(frm.Text)
+                                         End If
                                          setSeen.Add(frm)
-                                         qAnswers.Dequeue()(frm)
-                                     ElseIf Not TypeOf frm Is ezmsActionBase OrElse DirectCast(GetType(ezmsActionBase).GetField("m_trdExecution", Flags).GetValue(frm), Threading.Thread).ThreadState.HasFlag(Threading.ThreadState.Stopped) Then
-                                         setSeen.Add(frm)
-                                         lstOthers.Add(frm.Text)
                                          frm.DialogResult = DialogResult.Cancel
-                                     End If
+                                         Exit Sub
+                                     Next
                                  End Sub
             tmr.Start()
-            frmPanel.GetType().GetMethod(strHandler, Flags).Invoke(frmPanel, {frmPanel, EventArgs.Empty})
+            objPart.GetType().GetMethod(strHandler, Flags).Invoke(objPart, {objPart, EventArgs.Empty})
         End Using
         Assert.Empty(qAnswers)
         Return lstOthers
+    End Function
+
+    ''' <summary>Whether the action window a handler left open ran its work without failure (it is closed then).</summary>
+    Private Shared Function Ran(ByVal frmAction As ezmsActionBase) As Boolean
+        Assert.True(WaitFor(Function() Executed(frmAction)))
+        Application.DoEvents()
+        If Not frmAction.IsDisposed Then frmAction.Close()
+        Return frmAction.ExecutionStatus
     End Function
 
     Private Shared ReadOnly Yes As Action(Of Form) = Sub(f) f.DialogResult = DialogResult.Yes
@@ -313,6 +338,73 @@ Public Class ManagementCenterTests
             Assert.Equal({intSpid.ToString, strHost, StandInFixture.Login, "SELECT @@SPID"}, arrShown)
         End Using
     End Sub
+    <Fact>
+    Public Sub BackupHistoryPanelMovesABackupFileWithItsHistory()
+        NewDatabase("mc_bakmove")
+        Dim strFolder = "C:" & m_objStandIn.Folder.Replace("/", "\") & "\"
+        Directory.CreateDirectory(Path.Combine(m_objStandIn.Folder, "mc_archive"))
+        m_objServer.Query.ExecuteNonQuery("BACKUP DATABASE [mc_bakmove] TO DISK = N'" & strFolder & "mc_bakmove.bak' WITH INIT")
+        OnPanel(New frmMgmCenterBackupHistory, "mc_bakmove", Sub(usrBackups)
+                                                                 Row(usrBackups, "lstBackupList", 4, strFolder & "mc_bakmove.bak").Selected = True
+                                                                 ' Confirmed, and dlgBackupFileRelocation takes the folder; the move runs in the
+                                                                 ' action window the handler leaves open.
+                                                                 Assert.Empty(Answering(usrBackups, "ctxMoveFileAndHistory_Click", Yes,
+                                                                                        Sub(f)
+                                                                                            DirectCast(Part(f, "txtLocation"), TextBox).Text = strFolder & "mc_archive\"
+                                                                                            DirectCast(Part(f, "btnOK"), Button).PerformClick()
+                                                                                        End Sub))
+                                                                 Assert.True(Ran(Application.OpenForms.OfType(Of DynamicActionForm)().Last()))
+                                                             End Sub, "UsrMcDbBackup1")
+
+        Assert.Equal(strFolder & "mc_archive\mc_bakmove.bak", History("mc_bakmove").Single().File.Name)
+        Assert.True(File.Exists(Path.Combine(m_objStandIn.Folder, "mc_archive", "mc_bakmove.bak")))
+        Assert.False(File.Exists(Path.Combine(m_objStandIn.Folder, "mc_bakmove.bak")))
+    End Sub
+
+    <Fact>
+    Public Sub IndexesPanelRebuildsAFragmentedIndex()
+        NewDatabase("mc_index")
+        ' Rows of two tables written in turn scatter the index's pages.
+        m_objServer.Query.ExecuteNonQuery("USE [mc_index] CREATE TABLE frag (id int PRIMARY KEY, v nvarchar(200)) CREATE INDEX ix_frag_v ON frag (v) " &
+            "DECLARE @i int SET @i = 0 WHILE @i < 600 BEGIN INSERT INTO frag VALUES (@i, REPLICATE(CAST(NEWID() AS nvarchar(36)), 4)) INSERT INTO t VALUES (@i, N'x') SET @i = @i + 1 END")
+        OnPanel(New FrmMgmIndexesDefrag, "mc_index", Sub(usrIndexes)
+                                                         Dim itmIndex = Row(usrIndexes, "lstIndexes", 5, "ix_frag_v")
+                                                         Assert.True(CDbl(itmIndex.SubItems(11).Text) > 10)
+                                                         itmIndex.Selected = True
+                                                         ' ezmsRebuildSelectedIndexes takes a fill factor; the action window rebuilds.
+                                                         Assert.Empty(Answering(usrIndexes, "ctxRebuildIndexes_Click",
+                                                                                Sub(f)
+                                                                                    DirectCast(Part(f, "radFillFactorManual"), RadioButton).Checked = True
+                                                                                    f.DialogResult = DialogResult.OK
+                                                                                End Sub))
+                                                         Assert.True(Loaded(usrIndexes))
+                                                         ' The reloaded list shows it whole.
+                                                         Assert.Equal(0.0, CDbl(Row(usrIndexes, "lstIndexes", 5, "ix_frag_v").SubItems(11).Text))
+                                                     End Sub, "usrIndexDefrag")
+    End Sub
+
+    <Fact>
+    Public Sub ConnectionsPanelKillsAllSessionsOfTheDatabase()
+        Dim objRepository = s_colServers(m_objStandIn.ServerName(0))
+        objRepository.Query.ExecuteNonQuery("IF DB_ID(N'mc_killall') IS NOT NULL DROP DATABASE [mc_killall] CREATE DATABASE [mc_killall]")
+        Try
+            Using objFirst As New SqlClient.SqlConnection(m_objStandIn.ConnectionString(0) & "Database=mc_killall; Pooling=false"),
+                  objSecond As New SqlClient.SqlConnection(m_objStandIn.ConnectionString(0) & "Database=mc_killall; Pooling=false")
+                objFirst.Open()
+                objSecond.Open()
+                Spid(objFirst)
+                Spid(objSecond)
+                ' Confirmed on the link and again in the action window for the sessions it found.
+                OnPanel(New frmMgmCenterConnections, "mc_killall", Sub(frmPanel) Assert.Empty(Answering(frmPanel, "lnkKillAll_Click", Yes, Yes)), Nothing, objRepository)
+
+                Assert.ThrowsAny(Of Exception)(Function() Spid(objFirst))
+                Assert.ThrowsAny(Of Exception)(Function() Spid(objSecond))
+            End Using
+        Finally
+            objRepository.Query.ExecuteNonQuery("DROP DATABASE [mc_killall]")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ServerPageDefaultLayoutPlacesItsPanels()
         Dim frmPage As New frmMgmCenterServer(New TreeSelection(TreeSelection.TreeSelectionTypeEnum.Server, "", m_objServer.Name, "", "", m_objServer))
