@@ -189,9 +189,10 @@ Public Class ezmsViewDbWithoutNotification
     End Sub
     Private Sub StartTimer()
         Try
-            ' Toggles the label every 300 ms until the refresh flag is cleared.
+            ' Toggles the label every 300 ms until the refresh flag is cleared, on the dialog's own
+            ' thread (under Mono a control touched from this one breaks the dialog).
             While m_bolRefreshing
-                Me.IndicateTimer()
+                Me.BeginInvoke(New MethodInvoker(AddressOf IndicateTimer))
                 System.Threading.Thread.Sleep(300)
             End While
         Catch ex As Exception
@@ -203,7 +204,8 @@ Public Class ezmsViewDbWithoutNotification
     Private Sub IndicateTimer()
         Try
             ' Starting from an empty or completed text, the first tick shows "Loading database
-            ' list...".
+            ' list...". A tick that arrives after the load has finished leaves "COMPLETED".
+            If Not m_bolRefreshing Then Exit Sub
             If lblLoading.Text = "Loading database list..." Then
                 lblLoading.Text = "Loading database list... please wait..."
             Else

@@ -386,6 +386,9 @@ Public Class NotificationsTests
                                     Dim fnWithout = Function()
                                                         Using dlg As New ezmsViewDbWithoutNotification(objTree.SelectedItems)
                                                             dlg.Show()
+                                                            ' Its loading label's ticks come through the dialog's queue, none after the end.
+                                                            Application.DoEvents()
+                                                            Assert.Equal("Loading database list... COMPLETED", DirectCast(Part(dlg, "lblLoading"), Label).Text)
                                                             Return DirectCast(Part(dlg, "lstNoNotifiDB"), Windows.Forms.ListView).Items.Cast(Of ListViewItem).Any(Function(i) i.SubItems(2).Text = "nt_tree")
                                                         End Using
                                                     End Function
