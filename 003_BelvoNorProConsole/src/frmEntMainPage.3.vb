@@ -310,7 +310,7 @@ Partial Public Class frmEntMainPage
                 Case TreeSelection.TreeSelectionTypeEnum.Group
                     ' A group cannot be shown on its own, so the first item in the group is
                     ' selected and the page is then chosen for that item.
-                    UsrTreeServer1.SetSelection(UsrTreeServer1(UsrTreeServer1.SelectedItems(0).GroupName)(0).Text)
+                    UsrTreeServer1.SetSelection(UsrTreeServer1.SelectedItems(0).GroupName, UsrTreeServer1(UsrTreeServer1.SelectedItems(0).GroupName)(0).Text)
                     ' SyncLock is re-entrant on the same thread, so this recursive call does
                     ' not deadlock. It ends once the selection is a server or a database. A
                     ' group with no items would fail on the (0) index above.
