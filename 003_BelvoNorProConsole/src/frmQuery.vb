@@ -120,11 +120,12 @@ Public Class frmQuery
     Private Event ExecutionFinish As ExecutionFinishEventHandler
 
     ''' <summary>
-    ''' Raised from the worker thread, so this runs there and touches controls directly. That relies
-    ''' on CheckForIllegalCrossThreadCalls being False.
+    ''' Raised from the worker thread and run on the form's: under Mono, a status strip changed from
+    ''' another thread while it paints corrupts its invalid region (a crash in libgdiplus).
     ''' </summary>
     Private Sub ExecutionStartHandler() Handles Me.ExecutionStart
         Try
+            If Me.InvokeRequired Then Me.Invoke(New ExecutionStartEventHandler(AddressOf ExecutionStartHandler)) : Return
             m_bolReportReady = False
             m_bolExecuting = True
 
@@ -149,11 +150,12 @@ Public Class frmQuery
     End Sub
 
     ''' <summary>
-    ''' Runs on the worker thread, or on the UI thread when Stop is pressed with no worker.
-    ''' m_bolExecuting is cleared in Finally even if a step fails.
+    ''' Raised from the worker thread, or on the UI thread when Stop is pressed with no worker; runs
+    ''' on the UI thread. m_bolExecuting is cleared in Finally even if a step fails.
     ''' </summary>
     Private Sub ExecutionFinishHandler(ByVal lngRowCount As Long) Handles Me.ExecutionFinish
         Try
+            If Me.InvokeRequired Then Me.Invoke(New ExecutionFinishEventHandler(AddressOf ExecutionFinishHandler), lngRowCount) : Return
             mnuStopExecution.Enabled = False
             mnuExecuteQuery.Enabled = True
             mnuExecuteQueryRepository.Enabled = True
@@ -559,12 +561,13 @@ Public Class frmQuery
             Dim bolDatabaseColumn As Boolean = False
 
             ' The old grids were already taken off the panel by delRemoveResults above, and
-            ' Controls.Clear does not dispose them, so they are disposed here.
+            ' Controls.Clear does not dispose them, so they are disposed here, on the form's thread
+            ' (under Mono, a grid destroyed from another thread can still be painting).
             If m_dgCollection Is Nothing Then
                 m_dgCollection = New Collection
             Else
                 For Each ctrControl As DataGridView In m_dgCollection
-                    ctrControl.Dispose()
+                    Me.Invoke(New MethodInvoker(AddressOf ctrControl.Dispose))
                     ctrControl = Nothing
                 Next
 
@@ -1267,11 +1270,13 @@ Public Class frmQuery
     End Sub
 
     ''' <summary>
-    ''' Called during query execution and appends to txtResults directly. Each message is prefixed
-    ''' with the server name and switches to the Messages tab.
+    ''' Called during query execution on the worker thread and appends to txtResults on the form's
+    ''' (under Mono, a text box changed from another thread while it paints fails). Each message is
+    ''' prefixed with the server name and switches to the Messages tab.
     ''' </summary>
     Private Sub SqlMessageHandler(ByVal sender As Object, ByVal e As SqlClient.SqlInfoMessageEventArgs)
         Try
+            If Me.InvokeRequired Then Me.Invoke(New SqlClient.SqlInfoMessageEventHandler(AddressOf SqlMessageHandler), sender, e) : Return
             If sender IsNot Nothing AndAlso sender.GetType Is GetType(SqlConnection) Then
                 Try
                     txtResults.AppendText("[" & CType(sender, SqlConnection).DataSource & "]: ")
