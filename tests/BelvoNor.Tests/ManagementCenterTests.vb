@@ -190,7 +190,7 @@ Public Class ManagementCenterTests
     End Sub
 
     ''' <summary>
-    ''' Shows the panel with the database loaded, runs the job on the part that holds its list and handlers (the panel or
+    ''' Shows the panel with the database (or, for Nothing, the server) loaded, runs the job on the part that holds its list and handlers (the panel or
     ''' the user control named), and closes the panel once its loader has ended, on failure too.
     ''' </summary>
     Private Sub OnPanel(ByVal frmPanel As Form, ByVal strDatabaseName As String, ByVal actJob As Action(Of Object), Optional ByVal strPart As String = Nothing, Optional ByVal objServer As SQLServer = Nothing)
@@ -198,7 +198,8 @@ Public Class ManagementCenterTests
         Dim objPart As Object = If(strPart Is Nothing, frmPanel, Part(frmPanel, strPart))
         Try
             frmPanel.Show()
-            CallByName(frmPanel, "RefreshValues", CallType.Method, New TreeSelection(TreeSelection.TreeSelectionTypeEnum.Database, "", objServer.Name, strDatabaseName, "", objServer.Databases(strDatabaseName)))
+            CallByName(frmPanel, "RefreshValues", CallType.Method, If(strDatabaseName Is Nothing, New TreeSelection(TreeSelection.TreeSelectionTypeEnum.Server, "", objServer.Name, "", "", objServer),
+                                                                      New TreeSelection(TreeSelection.TreeSelectionTypeEnum.Database, "", objServer.Name, strDatabaseName, "", objServer.Databases(strDatabaseName))))
             Assert.True(Loaded(objPart))
             actJob(objPart)
         Finally
@@ -403,6 +404,15 @@ Public Class ManagementCenterTests
         Finally
             objRepository.Query.ExecuteNonQuery("DROP DATABASE [mc_killall]")
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub ServerPanelsListTheDatabasesServicesAndDrivesOfTheServer()
+        NewDatabase("mc_server")
+        OnPanel(New frmMgmCenterServerDatabases, Nothing, Sub(frmPanel) Row(frmPanel, "lstDatabases", 1, "mc_server"))
+        OnPanel(New frmMgmCenterServerServices, Nothing, Sub(frmPanel) Assert.Equal("Running", Row(frmPanel, "lstServices", 1, "MSSQLSERVER").SubItems(2).Text))
+        ' A chart for each drive.
+        OnPanel(New frmMgmCenterServerDrives, Nothing, Sub(frmPanel) Assert.NotEmpty(DirectCast(Part(frmPanel, "pnlContent"), Control).Controls))
     End Sub
 
     <Fact>
