@@ -236,16 +236,21 @@ Public Class DashboardTests
     ''' </summary>
     <Fact>
     Public Sub FiltersHideTheirItemsAndOneSeverityStaysShown()
-        Dim objListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        objListener.Start()
-        Dim strOff = "127.0.0.1," & DirectCast(objListener.LocalEndpoint, Net.IPEndPoint).Port
-        objListener.Stop()
+        ' A port held but not listening: connections to it are refused.
+        Dim objPort As New Net.Sockets.Socket(Net.Sockets.AddressFamily.InterNetwork, Net.Sockets.SocketType.Stream, Net.Sockets.ProtocolType.Tcp)
+        objPort.Bind(New Net.IPEndPoint(Net.IPAddress.Loopback, 0))
+        Dim strOff = "127.0.0.1," & DirectCast(objPort.LocalEndPoint, Net.IPEndPoint).Port
         s_colServers.Add(strOff, True, StandInFixture.Login, StandInFixture.Password, False, "", New ADirectory("", "", ""))
         Try
             WithDashboard(Sub(frm, objTree)
                               Dim fnButton = Function(s As String) DirectCast(Part(frm, s), ToolStripButton)
                               frm.ForceRefresh()
-                              WaitFor(Function() TextOf(frm, strOff).Contains("Server connection is unavailable") AndAlso Counted(frm) = 3)
+                              ' Each connection check of that server waits out the driver's 15-second timeout (again every 30 seconds).
+                              Dim started = Now
+                              Do Until (TextOf(frm, strOff).Contains("Server connection is unavailable") AndAlso Counted(frm) = 3) OrElse (Now - started).TotalSeconds > 180
+                                  Application.DoEvents()
+                                  Threading.Thread.Sleep(20)
+                              Loop
                               Dim objOff = Html(frm).GetElementById(strOff), objOk = Html(frm).GetElementById(m_objServer2.Name)
                               Assert.Equal({"Error", "gray gray white white", "Ok"}, {objOff.Attributes("state"), objOff.StyleAttributes("background-color"), objOk.Attributes("state")})
                               Assert.True(Val(fnButton("btErrors").Text) >= 1)
@@ -261,6 +266,7 @@ Public Class DashboardTests
                           End Sub)
         Finally
             s_colServers.Servers.Remove(strOff)
+            objPort.Close()
         End Try
     End Sub
 
