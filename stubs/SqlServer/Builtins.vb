@@ -56,6 +56,17 @@ Public Module Builtins
         Dim a = CType(st, AlterDatabaseSetStatement)
         Dim strName = s.Instance.DatabaseName(a.DatabaseName.Value)
         If strName Is Nothing Then Throw New TSqlError(5011, 14, "User does not have permission to alter database '" & a.DatabaseName.Value & "', the database does not exist, or the database is not in a state that allows access checks.")
+        ' WITH ROLLBACK IMMEDIATE first ends the other sessions that use the database, as KILL does
+        If a.Termination IsNot Nothing AndAlso a.Termination.ImmediateRollback Then
+            Dim others As List(Of Session)
+            SyncLock s.Instance.Sessions
+                others = s.Instance.Sessions.Values.Where(Function(x) x IsNot s AndAlso String.Equals(x.Database, strName, StringComparison.OrdinalIgnoreCase)).ToList()
+            End SyncLock
+            For Each x In others
+                x.Cancelled = Function() True
+                If x.Kill IsNot Nothing Then x.Kill() Else x.Dispose()
+            Next
+        End If
         For Each o In a.Options
             Dim strProp As String = Nothing, value As Object = Nothing
             Select Case True
