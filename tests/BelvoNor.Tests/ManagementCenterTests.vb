@@ -340,7 +340,7 @@ Public Class ManagementCenterTests
         End Using
     End Sub
     <Fact>
-    Public Sub BackupHistoryPanelMovesABackupFileWithItsHistory()
+    Public Sub BackupHistoryPanelMovesABackupFileWithItsHistoryAndDeletesIt()
         NewDatabase("mc_bakmove")
         Dim strFolder = "C:" & m_objStandIn.Folder.Replace("/", "\") & "\"
         Directory.CreateDirectory(Path.Combine(m_objStandIn.Folder, "mc_archive"))
@@ -355,11 +355,21 @@ Public Class ManagementCenterTests
                                                                                             DirectCast(Part(f, "btnOK"), Button).PerformClick()
                                                                                         End Sub))
                                                                  Assert.True(Ran(Application.OpenForms.OfType(Of DynamicActionForm)().Last()))
+                                                                 Assert.Equal(strFolder & "mc_archive\mc_bakmove.bak", History("mc_bakmove").Single().File.Name)
+                                                                 Assert.True(File.Exists(Path.Combine(m_objStandIn.Folder, "mc_archive", "mc_bakmove.bak")))
+                                                                 Assert.False(File.Exists(Path.Combine(m_objStandIn.Folder, "mc_bakmove.bak")))
+
+                                                                 ' The moved file listed again, then deleted (its history stays: deleting that is behind
+                                                                 ' the activation check, on every server).
+                                                                 CallByName(usrBackups, "RefreshValues", CallType.Method, Part(usrBackups, "SelectedItem"), "")
+                                                                 Assert.True(Loaded(usrBackups))
+                                                                 Row(usrBackups, "lstBackupList", 4, strFolder & "mc_archive\mc_bakmove.bak").Selected = True
+                                                                 Assert.Empty(Answering(usrBackups, "ctxDeletePhysical_Click", Yes))
+                                                                 Assert.True(Ran(Application.OpenForms.OfType(Of DynamicActionForm)().Last()))
                                                              End Sub, "UsrMcDbBackup1")
 
-        Assert.Equal(strFolder & "mc_archive\mc_bakmove.bak", History("mc_bakmove").Single().File.Name)
-        Assert.True(File.Exists(Path.Combine(m_objStandIn.Folder, "mc_archive", "mc_bakmove.bak")))
-        Assert.False(File.Exists(Path.Combine(m_objStandIn.Folder, "mc_bakmove.bak")))
+        Assert.False(History("mc_bakmove").Single().File.Exists)
+        Assert.False(File.Exists(Path.Combine(m_objStandIn.Folder, "mc_archive", "mc_bakmove.bak")))
     End Sub
 
     <Fact>
