@@ -6,9 +6,10 @@ Imports BelvoNor.Engine.Pro
 Imports BelvoNor.Pro.Console
 
 ''' <summary>
-''' The Management Center pages (frmMgmCenterServer, frmMgmCenterDatabase) and their panels, through
-''' the engine calls the panels and their context menus make, on a stand-in server logged in by the
-''' console's clsActionLogin; the connections panel and the server page's layout run as forms under Xvfb.
+''' The Management Center pages (frmMgmCenterServer, frmMgmCenterDatabase) and their panels, on a stand-in
+''' server logged in by the console's clsActionLogin: the panels run as forms under Xvfb, loaded for the
+''' selected server or database, and their context menus' own handlers answer their dialogs; a few jobs
+''' go through the engine calls the panels make.
 ''' </summary>
 <Collection("StandIn")>
 Public Class ManagementCenterTests
