@@ -40,24 +40,26 @@ Public Class SettingsSecurityTests
     End Function
 
     ''' <summary>
-    ''' Runs a handler that may open modal windows and answers each new one from a timer of the
-    ''' modal loop, in turn: a file dialog gets the next answer typed as its file name, a message box
-    ''' the next answer as its result (OK once none is left). Gives the message boxes' texts.
+    ''' Runs a handler that may open modal windows and answers each new one from a timer of the modal
+    ''' loop with the next answer (OK once none is left), again on each tick while it stays open: a file
+    ''' dialog gets its answer typed as its file name, a message box gets it as its result. Gives the
+    ''' message boxes' texts.
     ''' </summary>
     Private Shared Function Answered(ByVal actHandler As Action, ByVal ParamArray arrAnswers() As Object) As List(Of String)
         Dim lstTexts As New List(Of String), qAnswers As New Queue(Of Object)(arrAnswers)
-        Dim setSeen As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
+        Dim setBefore As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)), dicGiven As New Dictionary(Of Form, Object)
         Using tmr As New Timer With {.Interval = 200}
             AddHandler tmr.Tick, Sub()
-                                     For Each frm In Application.OpenForms.Cast(Of Form).ToArray()
-                                         If Not frm.Modal OrElse Not frm.Visible OrElse Not setSeen.Add(frm) Then Continue For
-                                         Dim objAnswer As Object = If(qAnswers.Count > 0, qAnswers.Dequeue(), DialogResult.OK)
+                                     For Each frm In Application.OpenForms.Cast(Of Form).ToArray().Where(Function(f) f.Modal AndAlso f.Visible AndAlso Not setBefore.Contains(f))
                                          Dim objDialog = TryCast(frm.GetType().GetField("owner", Flags)?.GetValue(frm), FileDialog)
+                                         If Not dicGiven.ContainsKey(frm) Then
+                                             dicGiven.Add(frm, If(qAnswers.Count > 0, qAnswers.Dequeue(), DialogResult.OK))
+                                             If objDialog Is Nothing Then lstTexts.Add(CStr(frm.GetType().GetField("msgbox_text", Flags)?.GetValue(frm)))
+                                         End If
                                          If objDialog Is Nothing Then
-                                             lstTexts.Add(CStr(frm.GetType().GetField("msgbox_text", Flags)?.GetValue(frm)))
-                                             frm.DialogResult = CType(objAnswer, DialogResult)
+                                             frm.DialogResult = CType(dicGiven(frm), DialogResult)
                                          Else
-                                             DirectCast(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(objDialog), ComboBox).Text = CStr(objAnswer)
+                                             DirectCast(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(objDialog), ComboBox).Text = CStr(dicGiven(frm))
                                              DirectCast(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(objDialog), Button).PerformClick()
                                          End If
                                      Next
@@ -170,6 +172,8 @@ Public Class SettingsSecurityTests
         Dim strExport = Path.Combine(m_objStandIn.Folder, "h21_local_keys.xml"), strImport = Path.Combine(m_objStandIn.Folder, "h21_license_keys.xml")
         ' Help > Activation asks for the contact information first when the company is not known.
         If m_objRepository.SQLManage.RepositoryDetails.CompanyName = "" Then m_objRepository.SQLManage.RepositoryDetails.CompanyName = "H21 Ltd"
+        ' Mono's file dialogs open in the Desktop folder, and say so in a message box when it is missing.
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
         Try
             Using frm As New ezmsActivation(Nothing)
                 frm.Show()
