@@ -131,7 +131,6 @@ Public Class frmMgmCenterDatabaseFiles
             Next
             If uidSync <> m_uidSync Then Exit Sub
             Me.Invoke(New LoadUserControlValuesDelegate(AddressOf LoadUserControlValues), New Object() {objDatabase.DataSize, objDatabase.LogSize})
-            lblDescription.Text = usrDbSize.DataLabel & vbCrLf & usrDbSize.LogLabel
             If uidSync <> m_uidSync Then Exit Sub
             Me.Invoke(New EnterpriseModule.AddListItemsDelegate(AddressOf EnterpriseModule.AddListItems), New Object() {lstFiles, lstItems})
             If uidSync <> m_uidSync Then Exit Sub
@@ -146,6 +145,8 @@ Public Class frmMgmCenterDatabaseFiles
     Private Sub LoadUserControlValues(ByRef lngDataSize As Long, ByRef lngLogSize As Long)
         Try
             usrDbSize.LoadValues(lngDataSize, lngLogSize)
+            ' On the window's thread, with the sizes just read.
+            lblDescription.Text = usrDbSize.DataLabel & vbCrLf & usrDbSize.LogLabel
         Catch ex As Exception
         End Try
     End Sub

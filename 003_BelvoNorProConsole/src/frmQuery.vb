@@ -1322,19 +1322,13 @@ Public Class frmQuery
 
     ''' <summary>
     ''' The browser's own dialog; where the browser has none (Mono's WebBrowser), the same dialog
-    ''' over a document printing the report's text.
+    ''' over m_pdReport, a document printing the report's text.
     ''' </summary>
-    Private Sub ShowReportDialog(ByVal delBrowserDialog As Action)
+    Private Sub ShowReportDialog(ByVal delBrowserDialog As Action, ByVal delReportDialog As Action)
         Try
             delBrowserDialog()
         Catch ex As NotImplementedException
-            If delBrowserDialog.Method.Name = "ShowPageSetupDialog" Then
-                Call New PageSetupDialog With {.Document = m_pdReport}.ShowDialog(Me)
-            ElseIf delBrowserDialog.Method.Name = "ShowPrintPreviewDialog" Then
-                Call New PrintPreviewDialog With {.Document = m_pdReport}.ShowDialog(Me)
-            ElseIf New PrintDialog With {.Document = m_pdReport}.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                m_pdReport.Print()
-            End If
+            delReportDialog()
         End Try
     End Sub
 
@@ -1463,7 +1457,7 @@ Public Class frmQuery
             GenerateReport()
             SetQueryTextFocus()
 
-            ShowReportDialog(AddressOf webReport.ShowPageSetupDialog)
+            ShowReportDialog(AddressOf webReport.ShowPageSetupDialog, Sub() Call New PageSetupDialog With {.Document = m_pdReport}.ShowDialog(Me))
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
         End Try
@@ -1475,7 +1469,7 @@ Public Class frmQuery
             GenerateReport()
             SetQueryTextFocus()
 
-            ShowReportDialog(AddressOf webReport.ShowPrintPreviewDialog)
+            ShowReportDialog(AddressOf webReport.ShowPrintPreviewDialog, Sub() Call New PrintPreviewDialog With {.Document = m_pdReport}.ShowDialog(Me))
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
         End Try
@@ -1487,7 +1481,9 @@ Public Class frmQuery
             GenerateReport()
             SetQueryTextFocus()
 
-            ShowReportDialog(AddressOf webReport.ShowPrintDialog)
+            ShowReportDialog(AddressOf webReport.ShowPrintDialog, Sub()
+                                                                    If New PrintDialog With {.Document = m_pdReport}.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then m_pdReport.Print()
+                                                                End Sub)
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
         End Try
