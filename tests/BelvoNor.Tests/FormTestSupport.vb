@@ -36,14 +36,20 @@ Friend Module FormTestSupport
         End Try
     End Sub
 
-    Friend Sub WaitFor(ByVal fnDone As Func(Of Boolean))
+    Friend Sub WaitFor(ByVal fnDone As Func(Of Boolean), Optional ByVal strWhat As String = Nothing)
         Dim started = Now
         Do Until fnDone() OrElse (Now - started).TotalSeconds > 60
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         Loop
-        Assert.True(fnDone(), "timed out")
+        Assert.True(fnDone(), If(strWhat Is Nothing, "timed out", "timed out: " & strWhat))
     End Sub
+
+    ''' <summary>Whether an action window's thread (started from its queue) has run and ended.</summary>
+    Friend Function ActionDone(ByVal frm As ezmsActionBase) As Boolean
+        Dim trdExecution = DirectCast(GetType(ezmsActionBase).GetField("m_trdExecution", Flags).GetValue(frm), Threading.Thread)
+        Return trdExecution IsNot Nothing AndAlso trdExecution.ThreadState.HasFlag(Threading.ThreadState.Stopped)
+    End Function
 
     ''' <summary>Shows the action window and waits for its FinishAll.</summary>
     Friend Sub RunAction(ByVal frm As ezmsActionBase)

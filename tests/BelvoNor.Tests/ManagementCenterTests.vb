@@ -219,11 +219,6 @@ Public Class ManagementCenterTests
         Return DirectCast(Part(objPart, strList), Windows.Forms.ListView).Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(intColumn).Text = strText)
     End Function
 
-    Private Shared Function Executed(ByVal frmAction As Form) As Boolean
-        Dim trdExecution = DirectCast(GetType(ezmsActionBase).GetField("m_trdExecution", Flags).GetValue(frmAction), Threading.Thread)
-        Return trdExecution IsNot Nothing AndAlso trdExecution.ThreadState.HasFlag(Threading.ThreadState.Stopped)
-    End Function
-
     ''' <summary>
     ''' Runs a panel's handler that opens modal windows: from a timer of the modal loop each new one but an action window
     ''' gets the next answer; an action window is closed once its work has ended, and named in the result when that
@@ -236,7 +231,7 @@ Public Class ManagementCenterTests
             AddHandler tmr.Tick, Sub()
                                      For Each frm In Application.OpenForms.Cast(Of Form).ToArray().Where(Function(f) f.Modal AndAlso f.Visible AndAlso Not setSeen.Contains(f))
                                          If TypeOf frm Is ezmsActionBase Then
-                                             If Not Executed(frm) Then Continue For
+                                             If Not ActionDone(DirectCast(frm, ezmsActionBase)) Then Continue For
                                              If Not DirectCast(frm, ezmsActionBase).ExecutionStatus Then lstOthers.Add(frm.Text)
                                          ElseIf qAnswers.Count > 0 Then
                                              setSeen.Add(frm)
@@ -259,7 +254,7 @@ Public Class ManagementCenterTests
 
     ''' <summary>Whether the action window a handler left open ran its work without failure (it is closed then).</summary>
     Private Shared Function Ran(ByVal frmAction As ezmsActionBase) As Boolean
-        Assert.True(WaitFor(Function() Executed(frmAction)))
+        Assert.True(WaitFor(Function() ActionDone(frmAction)))
         Application.DoEvents()
         If Not frmAction.IsDisposed Then frmAction.Close()
         Return frmAction.ExecutionStatus

@@ -48,15 +48,6 @@ Public Class NotificationsTests
         Return obj.GetType().GetMethods(Flags).First(Function(m) m.Name = strName AndAlso m.GetParameters().Length = arrArgs.Length).Invoke(obj, arrArgs)
     End Function
 
-    Private Shared Sub WaitFor(ByVal fnDone As Func(Of Boolean), ByVal strWhat As String)
-        Dim started = Now
-        Do Until fnDone() OrElse (Now - started).TotalSeconds > 60
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-        Assert.True(fnDone(), "timed out: " & strWhat)
-    End Sub
-
     ''' <summary>Shows an action form as the tree does and waits for its steps; True when all succeeded.</summary>
     Private Shared Function Run(ByVal frm As ezmsActionBase) As Boolean
         Using frm
@@ -69,12 +60,6 @@ Public Class NotificationsTests
             Application.DoEvents()
             Return frm.ExecutionStatus
         End Using
-    End Function
-
-    ''' <summary>Whether an action window's thread (started from its queue) has run and ended.</summary>
-    Private Shared Function ActionDone(ByVal frm As ezmsActionBase) As Boolean
-        Dim trdExecution = DirectCast(GetType(ezmsActionBase).GetField("m_trdExecution", Flags).GetValue(frm), Threading.Thread)
-        Return trdExecution IsNot Nothing AndAlso trdExecution.ThreadState.HasFlag(Threading.ThreadState.Stopped)
     End Function
 
     ''' <summary>

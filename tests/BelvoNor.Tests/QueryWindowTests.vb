@@ -144,10 +144,7 @@ Public Class QueryWindowTests
                 Call New Xml.Serialization.XmlSerializer(GetType(Script_Multiple)).Serialize(w, objLibrary)
             End Using
             File.WriteAllText(Path.Combine(strServed, "h18served.sql"), "SELECT 18 AS served")
-            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-            l.Start()
-            Dim intPort = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-            l.Stop()
+            Dim intPort = StandInFixture.FreePort()
             objHttp = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("python3", "-m http.server " & intPort & " --bind 127.0.0.1 --directory """ & strServed & """") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
             WaitFor(Function()
                         Try

@@ -40,13 +40,12 @@ Public Class ServersTreeTests
     Private Shared Function Run(ByVal frm As ezmsActionBase) As List(Of String)
         Using frm
             frm.Show()
-            Dim trdExecution = DirectCast(GetType(ezmsActionBase).GetField("m_trdExecution", Flags).GetValue(frm), Threading.Thread)
             Dim started = Now
-            Do Until trdExecution.ThreadState.HasFlag(Threading.ThreadState.Stopped) OrElse (Now - started).TotalSeconds > 180
+            Do Until ActionDone(frm) OrElse (Now - started).TotalSeconds > 180
                 Application.DoEvents()
                 Threading.Thread.Sleep(20)
             Loop
-            Assert.True(trdExecution.ThreadState.HasFlag(Threading.ThreadState.Stopped), "timed out")
+            Assert.True(ActionDone(frm), "timed out")
             Application.DoEvents()
             Dim lstFailed = DirectCast(GetType(ezmsActionBase).GetProperty("lstActionFailed", Flags).GetValue(frm), System.Windows.Forms.ListView)
             Return lstFailed.Items.Cast(Of ListViewItem).Select(Function(r) r.SubItems(1).Text & ": " & r.SubItems(2).Text).ToList()

@@ -103,13 +103,6 @@ Public Class SettingsSecurityTests
         Return objServer.Query.GetDataSet(strSelect).Tables(0).Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray.Select(Function(v) Convert.ToString(v)))).ToArray()
     End Function
 
-    Private Shared Function FreePort() As Integer
-        Dim objListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        objListener.Start()
-        FreePort = CType(objListener.LocalEndpoint, Net.IPEndPoint).Port
-        objListener.Stop()
-    End Function
-
     ''' <summary>The started server once it takes connections on the port.</summary>
     Private Shared Function Listening(ByVal objProcess As Diagnostics.Process, ByVal intPort As Integer) As Diagnostics.Process
         Dim started = Now
@@ -133,7 +126,7 @@ Public Class SettingsSecurityTests
             Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("sh", "-c ""apt-get update -qq; DEBIAN_FRONTEND=noninteractive apt-get install -y -qq python3-aiosmtpd""") With {.UseShellExecute = False}).WaitForExit()
         End If
         Directory.CreateDirectory(strFolder)
-        intPort = FreePort()
+        intPort = StandInFixture.FreePort()
         Dim objProcess = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -l 127.0.0.1:" & intPort & " -c aiosmtpd.handlers.Mailbox """ & Path.Combine(strFolder, "box") & """") With {.UseShellExecute = False})
         Return Listening(objProcess, intPort)
     End Function
@@ -262,7 +255,7 @@ Public Class SettingsSecurityTests
         Next
         File.WriteAllLines(Path.Combine(strFolder, "data.ldif"), lstLdif)
         Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("/usr/sbin/slapadd", "-f """ & Path.Combine(strFolder, "slapd.conf") & """ -l """ & Path.Combine(strFolder, "data.ldif") & """") With {.UseShellExecute = False}).WaitForExit()
-        intPort = FreePort()
+        intPort = StandInFixture.FreePort()
         Dim objProcess = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("/usr/sbin/slapd", "-d 0 -f """ & Path.Combine(strFolder, "slapd.conf") & """ -h ldap://127.0.0.1:" & intPort & "/") With {.UseShellExecute = False})
         Return Listening(objProcess, intPort)
     End Function

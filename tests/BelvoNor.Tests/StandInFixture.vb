@@ -52,7 +52,7 @@ Public Class StandInFixture
         Return "Server=" & ServerName(intInstance) & "; Integrated Security=false; uid=" & Login & "; pwd=" & Password & ";"
     End Function
 
-    Private Shared Function FreePort() As Integer
+    Friend Shared Function FreePort() As Integer
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()
         Dim intPort = CType(l.LocalEndpoint, IPEndPoint).Port
