@@ -63,8 +63,7 @@ Public Module Builtins
                 others = s.Instance.Sessions.Values.Where(Function(x) x IsNot s AndAlso String.Equals(x.Database, strName, StringComparison.OrdinalIgnoreCase)).ToList()
             End SyncLock
             For Each x In others
-                x.Cancelled = Function() True
-                If x.Kill IsNot Nothing Then x.Kill() Else x.Dispose()
+                x.Terminate()
             Next
         End If
         For Each o In a.Options

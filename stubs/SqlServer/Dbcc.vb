@@ -189,9 +189,7 @@ Public Module Dbcc
         Dim target As Session = Nothing
         SyncLock s.Instance.Sessions : s.Instance.Sessions.TryGetValue(intSpid, target) : End SyncLock
         If target Is Nothing Then Throw New TSqlError(6106, 16, "Process ID " & intSpid & " is not an active process ID.")
-        target.Cancelled = Function() True
-        ' a client's connection closes and its session ends with it
-        If target.Kill IsNot Nothing Then target.Kill() Else target.Dispose()
+        target.Terminate()
     End Sub
 
     Private Function DatabaseSize(ByVal s As Session, ByVal strName As String) As Long

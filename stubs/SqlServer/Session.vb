@@ -38,6 +38,13 @@ Partial Public Class Session
     Public Cancelled As Func(Of Boolean) = Function() False
     ''' <summary>Ends the connection (KILL).</summary>
     Public Kill As Action
+
+    ''' <summary>Ends the session as KILL does: its running batch stops and its connection closes.</summary>
+    Public Sub Terminate()
+        Cancelled = Function() True
+        ' a client's connection closes and its session ends with it
+        If Kill IsNot Nothing Then Kill() Else Dispose()
+    End Sub
     Public BatchFailed As Boolean
     Public NoCount As Boolean
     Public TranCount As Integer
