@@ -10,27 +10,20 @@ Public Class ezmsBackupDatabaseWizard
 
     ''' <summary>
     ''' Rebuilds the shared settings object from the controls on every read, and may encrypt the key
-    ''' each time. Destination, CopyTo and FTPSettings are written only while their option is on, so
-    ''' a value stored earlier stays in the object after the option is turned off. Any exception,
-    ''' including an empty encrypted key, makes the getter return Nothing.
+    ''' each time. Destination, CopyTo and FTPSettings are empty while their option is off. Any
+    ''' exception, including an empty encrypted key, makes the getter return Nothing.
     ''' </summary>
     Public ReadOnly Property Settings() As BelvoNor.Engine.Base.DatabaseBASE.DatabaseBackupSettings
         Get
             Try
                 'Backup To
-                If radBackupLocationManual.Checked Then
-                    m_objBackupSettings.Destination = txtBackupLocation.Text
-                End If
+                m_objBackupSettings.Destination = If(radBackupLocationManual.Checked, txtBackupLocation.Text, "")
 
                 'Copy To
-                If chkBackupLocationCopy.Checked Then
-                    m_objBackupSettings.CopyTo = txtBackupLocationCopy.Text
-                End If
+                m_objBackupSettings.CopyTo = If(chkBackupLocationCopy.Checked, txtBackupLocationCopy.Text, "")
 
                 'Send To
-                If chkBackupLocationFtp.Checked Then
-                    m_objBackupSettings.FTPSettings = cmbBackupLocationFtp.Text
-                End If
+                m_objBackupSettings.FTPSettings = If(chkBackupLocationFtp.Checked, cmbBackupLocationFtp.Text, "")
 
                 'physical file
                 If radBackupLocationDefault.Checked Or radBackupLocationManual.Checked Then

@@ -201,6 +201,30 @@ Public Class BackupRestoreTests
     End Sub
 
     ''' <summary>
+    ''' The immediate backup wizard's Settings, which Summary shows and usrTreeServer's backup handlers
+    ''' hand to frmActionDbBackup, keep a manual location, copy location and FTP target only while
+    ''' their option is on: turned off again, none is handed on.
+    ''' </summary>
+    <Fact>
+    Public Sub BackupWizardHandsOnNoLocationWhoseOptionIsTurnedOff()
+        Using frmWizard As New ezmsBackupDatabaseWizard
+            Dim cmbFtp = DirectCast(Part(frmWizard, "cmbBackupLocationFtp"), Windows.Forms.ComboBox)
+            cmbFtp.Items.Add("br uploads")
+            cmbFtp.SelectedIndex = 0
+            DirectCast(Part(frmWizard, "txtBackupLocation"), Windows.Forms.TextBox).Text = "C:\br_backups"
+            DirectCast(Part(frmWizard, "txtBackupLocationCopy"), Windows.Forms.TextBox).Text = "C:\br_copies"
+            For Each bolOn In {True, False}
+                DirectCast(Part(frmWizard, "radBackupLocationManual"), Windows.Forms.RadioButton).Checked = bolOn
+                DirectCast(Part(frmWizard, "radBackupLocationDefault"), Windows.Forms.RadioButton).Checked = Not bolOn
+                DirectCast(Part(frmWizard, "chkBackupLocationCopy"), Windows.Forms.CheckBox).Checked = bolOn
+                DirectCast(Part(frmWizard, "chkBackupLocationFtp"), Windows.Forms.CheckBox).Checked = bolOn
+                Dim objSettings = frmWizard.Settings
+                Assert.Equal(If(bolOn, {"C:\br_backups", "C:\br_copies", "br uploads"}, {"", "", ""}), {objSettings.Destination, objSettings.CopyTo, objSettings.FTPSettings})
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Debian's vsftpd on 127.0.0.1:21 taking anonymous uploads into &lt;folder&gt;/up, installed when
     ''' missing; Nothing when one already listens there.
     ''' </summary>
