@@ -304,6 +304,7 @@ Partial Public Class usrTreeServer
                 backup.BlockSize = backupwiz.Settings.BlockSize
                 backup.BufferCount = backupwiz.Settings.BufferCount
                 backup.MaxTransferSize = backupwiz.Settings.MaxTransferSize
+                backup.BackupDescription = backupwiz.Settings.BackupDescription
                 backup.NumberOfThreads = backupwiz.Settings.NumberOfThreads
                 backup.BackupTo = backupwiz.Settings.BackupTo
                 backup.TsmManagementClass = backupwiz.Settings.TsmManagementClass
@@ -334,6 +335,7 @@ Partial Public Class usrTreeServer
                 backup.BlockSize = backupwiz.Settings.BlockSize
                 backup.BufferCount = backupwiz.Settings.BufferCount
                 backup.MaxTransferSize = backupwiz.Settings.MaxTransferSize
+                backup.BackupDescription = backupwiz.Settings.BackupDescription
                 backup.NumberOfThreads = backupwiz.Settings.NumberOfThreads
                 backup.BackupTo = backupwiz.Settings.BackupTo
                 backup.TsmManagementClass = backupwiz.Settings.TsmManagementClass
