@@ -479,10 +479,12 @@ Public Class usrMcDbBackup
     End Sub
     Private Sub MoveBackupFile(ByVal objParam As Object)
         Dim objTransferBackupFile As TransferBackupFile = CType(objParam, TransferBackupFile)
-        CType(Servers(SelectedItem.ServerName), SQLServerBASE).Extended.FileMove(objTransferBackupFile.BackupFile, objTransferBackupFile.Destination)
-        ' The new history path is Destination followed by GetFileName of the old path, so
-        ' Destination has to end with a separator.
-        CType(Servers(SelectedItem.ServerName), SQLServerBASE).UpdateBackupFileHistory(objTransferBackupFile.MediaSetId, objTransferBackupFile.Destination & EnterpriseModule.GetFileName(objTransferBackupFile.BackupFile), objTransferBackupFile.BackupFile)
+        ' The new history path is the folder followed by GetFileName of the old path, so a folder
+        ' typed or browsed without a final "\" gets one.
+        Dim strDestination As String = objTransferBackupFile.Destination
+        If strDestination.Substring(strDestination.Length - 1, 1) <> "\" Then strDestination &= "\"
+        CType(Servers(SelectedItem.ServerName), SQLServerBASE).Extended.FileMove(objTransferBackupFile.BackupFile, strDestination)
+        CType(Servers(SelectedItem.ServerName), SQLServerBASE).UpdateBackupFileHistory(objTransferBackupFile.MediaSetId, strDestination & EnterpriseModule.GetFileName(objTransferBackupFile.BackupFile), objTransferBackupFile.BackupFile)
     End Sub
     Private Sub CopyBackupFile(ByVal objParam As Object)
         Dim objTransferBackupFile As TransferBackupFile = CType(objParam, TransferBackupFile)

@@ -343,11 +343,11 @@ Public Class ManagementCenterTests
         m_objServer.Query.ExecuteNonQuery("BACKUP DATABASE [mc_bakmove] TO DISK = N'" & strFolder & "mc_bakmove.bak' WITH INIT")
         OnPanel(New frmMgmCenterBackupHistory, "mc_bakmove", Sub(usrBackups)
                                                                  Row(usrBackups, "lstBackupList", 4, strFolder & "mc_bakmove.bak").Selected = True
-                                                                 ' Confirmed, and dlgBackupFileRelocation takes the folder; the move runs in the
-                                                                 ' action window the handler leaves open.
+                                                                 ' Confirmed, and dlgBackupFileRelocation takes the folder (typed without a final
+                                                                 ' separator); the move runs in the action window the handler leaves open.
                                                                  Assert.Empty(Answering(usrBackups, "ctxMoveFileAndHistory_Click", Yes,
                                                                                         Sub(f)
-                                                                                            DirectCast(Part(f, "txtLocation"), TextBox).Text = strFolder & "mc_archive\"
+                                                                                            DirectCast(Part(f, "txtLocation"), TextBox).Text = strFolder & "mc_archive"
                                                                                             DirectCast(Part(f, "btnOK"), Button).PerformClick()
                                                                                         End Sub))
                                                                  Assert.True(Ran(Application.OpenForms.OfType(Of DynamicActionForm)().Last()))
