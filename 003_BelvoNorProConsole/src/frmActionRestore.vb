@@ -311,12 +311,11 @@ Public Class frmActionRestore
                         blnStatus = Me.RestoreFromFile(Me.RestoreFromServerName, Me.RestoreToServerName, RestoreFromDatabaseName, RestoreToDatabaseName, False, strFileName, DatabaseBASE.RestoreTypeEnum.DATABASE, True, System.DateTime.MinValue, Me.RestoreFromFilePosition)
                         If blnStatus = False Then Exit For
                     Case "LOG"
-                        ' Only the log entry whose recorded name matches the chosen file gets the
-                        ' caller's point in time and KeepOpenWhenFinished. Every earlier file
-                        ' passes True and DateTime.MinValue so that later files in the chain can
-                        ' still be applied. The match uses the recorded name, not the path
-                        ' translated for the target server.
-                        If objBackupHistory.File.Name = Me.RestoreFromFileName Then
+                        ' Only the log entry whose file, as the target server reads it, is the
+                        ' chosen file gets the caller's point in time and KeepOpenWhenFinished.
+                        ' Every earlier file passes True and DateTime.MinValue so that later files
+                        ' in the chain can still be applied.
+                        If strFileName = Me.RestoreFromFileName Then
                             'If the last restore file then complete with recovery 
                             blnStatus = Me.RestoreFromFile(Me.RestoreFromServerName, Me.RestoreToServerName, RestoreFromDatabaseName, RestoreToDatabaseName, False, strFileName, DatabaseBASE.RestoreTypeEnum.Log, Me.KeepOpenWhenFinished, RestoreToPointInTime, Me.RestoreFromFilePosition)
                             If blnStatus = False Then Exit For
