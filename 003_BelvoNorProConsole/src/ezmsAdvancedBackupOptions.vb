@@ -105,16 +105,6 @@ Public Class ezmsAdvancedBackupOptions
 
     End Sub
 
-    Private Sub ezmsAdvancedBackupOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Try
-            ' Reapplies the current selection; for the custom item this reloads the three values
-            ' from saved settings. The handler ignores e.
-            cmbSettings_SelectedIndexChanged(sender, Nothing)
-        Catch ex As System.Exception
-            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name)
-        End Try
-    End Sub
-
     ''' <summary>
     ''' Value is a Decimal converted to Integer; the largest maximum, 4194304, fits.
     ''' </summary>
