@@ -1695,9 +1695,8 @@ Public Class SQLServerBASE
                       & "delete msdb..restorehistory where backup_set_id in " & vbCrLf _
                       & "(select backup_set_id from msdb..backupset where media_set_id = @MSI) " & vbCrLf
 
-        ' Backup file group rows are deleted only when Version is 2005. Every other version
-        ' skips this step.
-        If Version = 2005 Then
+        ' Backup file group rows exist from SQL Server 2005 on, so only 2000 skips this step.
+        If Version <> 2000 Then
             strSqlCommand = strSqlCommand & vbCrLf _
                       & "delete msdb..backupfilegroup where backup_set_id in " & vbCrLf _
                       & "(select backup_set_id from msdb..backupset where media_set_id = @MSI) " & vbCrLf

@@ -225,6 +225,28 @@ Public Class BackupRestoreTests
     End Sub
 
     ''' <summary>
+    ''' Deleting a backup's history (the Management Center's backup panel) refuses without a key;
+    ''' behind the check, SQLServerBASE's DeleteBackupHistory on a server that reports SQL Server
+    ''' 2008 takes the set's file group rows (written from 2005 on) with the rest of its history.
+    ''' </summary>
+    <Fact>
+    Public Sub BackupHistoryDeletedOnSqlServer2008TakesItsFileGroupRows()
+        Dim objDatabase As Database = SourceDatabase("br_history")
+        m_objSource.Query.ExecuteNonQuery(objDatabase.BackupCommand(DatabaseBASE.BackupTypeEnum.D, Path.Combine(m_objStandIn.Folder, "br_history_backups"), 0, "", "", "", False, 0, 0, 0, 0, "", 1, DatabaseBASE.BackupToEnum.VirtualDeviceDisk, "", False), 600, "", Nothing)
+        Dim objRow As DataRow = m_objSource.Query.ExecuteDataSelect("SELECT backup_set_id, media_set_id FROM msdb..backupset WHERE database_name = N'br_history'").Rows(0)
+        m_objSource.Query.ExecuteNonQuery("INSERT INTO msdb..backupfilegroup (backup_set_id, name, filegroup_id, type) VALUES (" & CInt(objRow(0)) & ", N'PRIMARY', 1, 'FG')")
+        Assert.StartsWith("Activation error", Assert.ThrowsAny(Of Exception)(Sub() m_objSource.DeleteBackupHistory(CInt(objRow(1)))).Message)
+
+        ' What SQLServer.DeleteBackupHistory runs after its check, on a server whose product version is 10.50.
+        Dim objServer As New SQLServerBASE(m_objSource.Name, True, StandInFixture.Login, StandInFixture.Password, False, True, False, False, False, "")
+        GetType(SQLServerBASE).GetField("m_strProductVersion", Flags).SetValue(objServer, "10.50.1600.1")
+        GetType(SQLServerBASE).GetField("m_bolProductVersionCache", Flags).SetValue(objServer, True)
+        objServer.DeleteBackupHistory(CInt(objRow(1)))
+
+        Assert.Equal(0, CInt(m_objSource.Query.ExecuteScalar("SELECT (SELECT COUNT(*) FROM msdb..backupfilegroup WHERE backup_set_id = " & CInt(objRow(0)) & ") + (SELECT COUNT(*) FROM msdb..backupset WHERE media_set_id = " & CInt(objRow(1)) & ")")))
+    End Sub
+
+    ''' <summary>
     ''' Debian's vsftpd on 127.0.0.1:21 taking anonymous uploads into &lt;folder&gt;/up, installed when
     ''' missing; Nothing when one already listens there.
     ''' </summary>
