@@ -131,7 +131,8 @@ Partial Public Class frmMgmCenterConnections
             ' Replaces the count set during loading with the number of rows actually shown.
             Me.lblConnections.Text = Me.lstConnections.Items.Count.ToString
 
-            Me.lnkKillAll.Enabled = (Me.lstConnections.Items.Count > 0)
+            ' frmActionDbKillAllConn acts on database selections only.
+            Me.lnkKillAll.Enabled = (Me.lstConnections.Items.Count > 0) AndAlso Me.SelectedItem.SelectionType = TreeSelection.TreeSelectionTypeEnum.Database
 
             If Me.lstConnections.Items.Count = 0 Then
                 ' IndexOfKey matches the column's Name, so this depends on the Name set in the
