@@ -373,12 +373,13 @@ Partial Public Class ezmsFastImplementationWizard
             Else
                 strResult += "Disabled"
             End If
-            If cmbMaintenanceApplySuiteName.SelectedIndex = 0 And chkMaintenanceApply.Checked Then
+            If chkMaintenanceApply.Checked Then
                 strResult += "</span><br>"
                 strResult += "Maitenance Suite Name  : <span style='color:blue;'>"
                 strResult += cmbMaintenanceApplySuiteName.SelectedItem.ToString
                 strResult += "</span><br>"
-                strResult += "<a id='Preview_Maitenance' href='Preview_Maitenance'> Click To Preview..</a></br>"
+                ' The preview shows the defaults, so only their entry offers it.
+                If cmbMaintenanceApplySuiteName.SelectedIndex = 0 Then strResult += "<a id='Preview_Maitenance' href='Preview_Maitenance'> Click To Preview..</a></br>"
             End If
             strResult += "</span><br>"
 

@@ -344,7 +344,8 @@ Public Class frmActionMaintAndNotifAttach
     End Sub
     ''' <summary>
     ''' Replaces the selected maintenance categories on one database with the defaults for its type
-    ''' and size. Each step reports on its own; a failed attach does not stop the following ones.
+    ''' and size, or the chosen suite's categories with its rules. Each step reports on its own; a
+    ''' failed attach does not stop the following ones.
     ''' </summary>
     Private Sub CheckAndApplyDatabaseMaintenance(ByVal strServerName As String, ByVal strDatabaseName As String)
         Try
@@ -361,6 +362,24 @@ Public Class frmActionMaintAndNotifAttach
                     Exit Sub
                 Else
                     Me.Finish(True, "")
+                End If
+                ' A named suite replaces the categories it holds with exactly its rules, as the tree's
+                ' Apply Maintenance Suite does.
+                If MaintenanceApplySuiteName <> "" AndAlso MaintenanceApplySuiteName <> EnterpriseModule.MAINTENANCE_RULES_DEFAULTS Then
+                    Dim colSuiteRules = EnterpriseModule.Servers.SqlManageServer.SQLManage.MaintenanceSuites(MaintenanceApplySuiteName).Rules.Cast(Of MaintenanceSuiteRule)()
+                    For Each enuCategory In colSuiteRules.Select(Function(r) r.Category).Distinct()
+                        Me.Start("Detaching current " & enuCategory.ToString & " rules from database " & strDatabaseName & " (" & strServerName & ")")
+                        Try
+                            objDatabase.RuleAttachment(enuCategory).DetachCategoryRules()
+                            Me.Finish(True, "")
+                        Catch ex As Exception
+                            Me.Finish(False, ex.Message)
+                        End Try
+                    Next
+                    For Each objSuiteRule In colSuiteRules
+                        AttachRule(strServerName, objDatabase, objSuiteRule.Category, objSuiteRule.Name)
+                    Next
+                    Exit Sub
                 End If
                 Me.Start("Collecting information for database " & strDatabaseName & " (" & strServerName & ")")
                 Dim enuRecoveryModel As Engine.Base.DatabasePropertiesBASE.RecoveryModelEnum
