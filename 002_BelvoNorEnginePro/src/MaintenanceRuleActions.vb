@@ -340,12 +340,10 @@ Public Class MaintenanceRuleActionUser
             Return StrParam1
         End Get
         Set(ByVal Value As String)
-            ' The 3200 limit applies to the raw input, before trimming and quote doubling. A
-            ' 3200-character command with 10 quotes is stored as 3210 characters.
+            ' The 3200 limit applies to the raw input, before trimming.
             If Value.Length > 3200 Then Throw New Exception("String value for custom actions cannot exceed 3200 charecters")
-            ' Quotes are doubled on write, so the getter returns escaped text: it's becomes it''s.
-            ' Writing the getter's result back doubles them again.
-            StrParam1 = Trim(Value).Replace("'", "''")
+            ' Kept as typed; Update escapes the quotes when it writes the row.
+            StrParam1 = Trim(Value)
         End Set
     End Property
 
@@ -361,7 +359,7 @@ Public Class MaintenanceRuleActionUser
 
     ''' <summary>
     ''' For subsystem 0, an empty command yields "SELECT NULL". Every other subsystem returns the
-    ''' stored, escaped text unchanged, even when it is empty. The database name is ignored.
+    ''' stored text unchanged, even when it is empty. The database name is ignored.
     ''' </summary>
     Public Overrides Function ActionSQL(ByVal strDatabaseName As String) As String
         If ActionType = 0 Then
