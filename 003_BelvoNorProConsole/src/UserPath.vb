@@ -15,9 +15,7 @@ Public Class UserPath
     ''' </summary>
     Public ReadOnly Property Description() As String
         Get
-            ' Stored text stays raw; trimming and doubling of single quotes happen on every read,
-            ' so " it's " comes back as "it''s".
-            Return Trim(m_strPathDesc).Replace("'", "''")
+            Return Trim(m_strPathDesc)
         End Get
     End Property
 
@@ -32,8 +30,7 @@ Public Class UserPath
 
     Public ReadOnly Property Value() As String
         Get
-            ' Same trimming and quote doubling as Description.
-            Return Trim(m_strPathValue).Replace("'", "''")
+            Return Trim(m_strPathValue)
         End Get
     End Property
 

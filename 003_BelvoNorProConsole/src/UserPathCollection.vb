@@ -6,8 +6,7 @@ Public Class UserPathCollection
     Default Public Overloads ReadOnly Property Item(ByVal strDescription As String) As UserPath
         Get
             For Each r As UserPath In List
-                ' Compares with the escaped, trimmed Description, so the key must use that form;
-                ' the first match wins, none gives Nothing.
+                ' Compares with the trimmed Description; the first match wins, none gives Nothing.
                 If r.Description = strDescription Then
                     Return r
                 End If
