@@ -369,9 +369,8 @@ Public Class ezmsCustomAlertDefinition
             ' A hard limit of 8 parameters per alert.
             If AlertParams.Count >= 8 Then Throw New Exception("You may only add up to 8 parameters per alert")
 
-            ' The new id is Count + 1; with three parameters the new one gets 4. If that id is
-            ' already a key, Add throws and the message is shown.
-            Dim objAlertParam As New CustomAlertParam(AlertParams.Count + 1, 80, Engine.Pro.CustomAlertParameter.AlertParamControlTypeEnum.TEXTUAL, "", "", Engine.Pro.CustomAlertParameter.AlertParamListSourceEnum.Manual, "", "", 0, 0, 0, "", "")
+            ' The new id is one past the largest; with 1 and 3 left after a removal it gets 4.
+            Dim objAlertParam As New CustomAlertParam(AlertParams.Keys.LastOrDefault() + 1, 80, Engine.Pro.CustomAlertParameter.AlertParamControlTypeEnum.TEXTUAL, "", "", Engine.Pro.CustomAlertParameter.AlertParamListSourceEnum.Manual, "", "", 0, 0, 0, "", "")
             Dim frmParam As New ezmsCustomAlertParamDefinition(objAlertParam)
 
             If frmParam.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
