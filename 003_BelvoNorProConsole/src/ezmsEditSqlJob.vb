@@ -869,6 +869,7 @@ Public Class ezmsEditSqlJob
                         Throw New Exception("Please supply a valid job name")
                     End If
                     Servers(Me.JobServerName).Agent.SqlJobs.AddJob(Me.JobName, Me.JobEnabled, Me.JobDescription, Me.JobCategory, Me.JobOwner, 1)
+                    m_objJob = Servers(Me.JobServerName).Agent.SqlJobs.Job(Me.JobName)
                 End If
 
 
