@@ -518,9 +518,9 @@ Public Class SqlJobHistory
         Get
             Dim dtmDate As DateTime
             Dim strTime As String
-            ' Both values must be positive, so a run logged at exactly midnight (run_time 0),
-            ' or a null read as -1, gives an empty string. Run time 143005 means 14:30:05.
-            If RunDate > 0 And RunTime > 0 Then
+            ' A run logged at exactly midnight has run_time 0; no date, or a null read as -1,
+            ' gives an empty string. Run time 143005 means 14:30:05.
+            If RunDate > 0 And RunTime >= 0 Then
                 dtmDate = CType(TranslateIntegerDBToDate(CStr(RunDate)), DateTime)
                 strTime = CType(TranslateIntegerDBToTime(CStr(RunTime)), DateTime).ToShortTimeString
                 Return dtmDate.ToShortDateString & " " & strTime

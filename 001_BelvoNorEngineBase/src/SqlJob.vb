@@ -324,9 +324,8 @@ Public Class SqlJob
 
     Public ReadOnly Property LastRun() As String
         Get
-            ' Both parts must be positive, otherwise the result is an empty string. That
-            ' includes a time value of 0.
-            If LastRunDate > 0 And LastRunTime > 0 Then
+            ' Without a date the result is an empty string; time 0 is midnight.
+            If LastRunDate > 0 And LastRunTime >= 0 Then
                 Return TranslateIntegerDBToDate(CStr(LastRunDate)).ToShortDateString + " " + TranslateIntegerDBToTime(CStr(LastRunTime)).ToShortTimeString
             Else
                 Return ""
@@ -370,8 +369,8 @@ Public Class SqlJob
 
     Public ReadOnly Property NextRun() As String
         Get
-            ' Same rule as LastRun: both parts must be positive or the result is empty.
-            If NextRunDate > 0 And NextRunTime > 0 Then
+            ' Same rule as LastRun.
+            If NextRunDate > 0 And NextRunTime >= 0 Then
                 Return TranslateIntegerDBToDate(CStr(NextRunDate)).ToShortDateString + " " + TranslateIntegerDBToTime(CStr(NextRunTime)).ToShortTimeString
             Else
                 Return ""

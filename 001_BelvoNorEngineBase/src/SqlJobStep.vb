@@ -275,10 +275,10 @@ Public Class SqlJobStep
 
     Public ReadOnly Property LastRun() As String
         Get
-            ' Both parts must be positive. A step that never ran reports 0 for each, and then
-            ' an empty string is returned instead of a decoded date. The text follows the
-            ' current culture's short date and time formats.
-            If LastRunDate > 0 And LastRunTime > 0 Then
+            ' A step that never ran reports date 0, and then an empty string is returned
+            ' instead of a decoded date; time 0 is midnight. The text follows the current
+            ' culture's short date and time formats.
+            If LastRunDate > 0 And LastRunTime >= 0 Then
                 Return TranslateIntegerDBToDate(LastRunDate).ToShortDateString & " " & TranslateIntegerDBToTime(LastRunTime).ToShortTimeString
             Else
                 Return ""
