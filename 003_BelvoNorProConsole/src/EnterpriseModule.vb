@@ -2301,9 +2301,8 @@ Module EnterpriseModule
         End If
     End Function
     ''' <summary>
-    ''' Converts text made by FormatBytes back into a byte count. CLng rounds the number to a whole
-    ''' value before scaling, so "1.50 KB" becomes 2 * 1024 = 2048 and "0.98 KB" becomes 1 * 1024 =
-    ''' 1024. Text without a known marker returns 0.
+    ''' Converts text made by FormatBytes back into a byte count. The number is scaled as read, so
+    ''' "1.50 KB" becomes 1.5 * 1024 = 1536. Text without a known marker returns 0.
     ''' </summary>
     Public Function GetBytesFromString(ByVal strValue As String) As Long
         Const MARKER_BYTES As String = " bytes"
@@ -2329,25 +2328,25 @@ Module EnterpriseModule
         If strValue.Contains(MARKER_BYTES) Then
             Return CLng(Trim(strValue.Replace(MARKER_BYTES, "")))
         ElseIf strValue.Contains(MARKER_KB) Then
-            Return CLng(CLng(Trim(strValue.Replace(MARKER_KB, ""))) * CONST_KB)
+            Return CLng(CDbl(Trim(strValue.Replace(MARKER_KB, ""))) * CONST_KB)
         ElseIf strValue.Contains(MARKER_MB) Then
-            Return CLng(CLng(Trim(strValue.Replace(MARKER_MB, ""))) * CONST_MB)
+            Return CLng(CDbl(Trim(strValue.Replace(MARKER_MB, ""))) * CONST_MB)
         ElseIf strValue.Contains(MARKER_GB) Then
-            Return CLng(CLng(Trim(strValue.Replace(MARKER_GB, ""))) * CONST_GB)
+            Return CLng(CDbl(Trim(strValue.Replace(MARKER_GB, ""))) * CONST_GB)
         ElseIf strValue.Contains(MARKER_TB) Then
-            Return CLng(CLng(Trim(strValue.Replace(MARKER_TB, ""))) * CONST_TB)
+            Return CLng(CDbl(Trim(strValue.Replace(MARKER_TB, ""))) * CONST_TB)
         ElseIf strValue.Contains(MARKER_PB) Then
-            Return CLng(CLng(Trim(strValue.Replace(MARKER_PB, ""))) * CONST_PB)
+            Return CLng(CDbl(Trim(strValue.Replace(MARKER_PB, ""))) * CONST_PB)
         ElseIf strValue.Contains(MARKER_EB) Then
             ' From EB upward the product can pass Long.MaxValue, and CLng then throws
             ' OverflowException to the caller. 7 EB still fits, while 8 EB is 2^63, one past
             ' Long.MaxValue. Any ZB or YB value other than 0 overflows. ListViewSorter.Compare
             ' calls this without a Try.
-            Return CLng(CLng(Trim(strValue.Replace(MARKER_EB, ""))) * CONST_EB)
+            Return CLng(CDbl(Trim(strValue.Replace(MARKER_EB, ""))) * CONST_EB)
         ElseIf strValue.Contains(MARKER_ZB) Then
-            Return CLng(CLng(Trim(strValue.Replace(MARKER_ZB, ""))) * CONST_ZB)
+            Return CLng(CDbl(Trim(strValue.Replace(MARKER_ZB, ""))) * CONST_ZB)
         ElseIf strValue.Contains(MARKER_YB) Then
-            Return CLng(CLng(Trim(strValue.Replace(MARKER_YB, ""))) * CONST_YB)
+            Return CLng(CDbl(Trim(strValue.Replace(MARKER_YB, ""))) * CONST_YB)
         End If
 
         Return 0
