@@ -122,6 +122,26 @@ Public Class MaintenanceRulesTests
     End Sub
 
     ''' <summary>
+    ''' Fast Implementation with a named suite: the wizard's summary names it and the run attaches
+    ''' exactly the suite's rules, each stopping at the managed server's activation check.
+    ''' </summary>
+    <Fact>
+    Public Sub FastImplementationAttachesTheChosenSuitesRules()
+        Const strSuite As String = "SAP Business One Maintenance Suite"
+        Using dlg As New ezmsFastImplementationWizard(New TreeSelectionCollection(New TreeSelection(TreeSelection.TreeSelectionTypeEnum.Server, "", m_objManaged.Name, "", "", m_objManaged)))
+            DirectCast(Part(dlg, "cmbMaintenanceApplySuiteName"), ComboBox).SelectedItem = strSuite
+            Assert.Contains(strSuite, dlg.ToStringHTML())
+            Using frm As New frmActionMaintAndNotifAttach(Selection(m_objManaged, "mr_db"), dlg.MaintenanceApply, dlg.MaintenanceApplySuiteName, False, False, "", False, "", False, False, False, "", False, "", False, False, False)
+                RunAction(frm)
+                Dim colTried = Steps(frm).Where(Function(r) r(0).StartsWith("Attaching")).ToList()
+                Assert.All(colTried, Sub(r) Assert.StartsWith("Activation error", r(1)))
+                Assert.Equal(m_objRepository.SQLManage.MaintenanceSuites(strSuite).Rules.Cast(Of MaintenanceSuiteRule).Select(Function(r) r.Name).OrderBy(Function(n) n),
+                             colTried.Select(Function(r) r(0).Split(""""c)(1)).OrderBy(Function(n) n))
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A suite saved from the checked lines of the page (SaveRulesToSuite) loads back checked, and
     ''' applied to a database as the tree does it (each suite rule attached in its category) gives
     ''' each rule its job.
@@ -222,6 +242,20 @@ Public Class MaintenanceRulesTests
         Assert.False(m_objRepository.Agent.IsJobExists(strJob))
         colRules("mr sequence").Delete()
         m_objRepository.Query.ExecuteNonQuery("DROP TABLE mr_db..mr_ran DROP DATABASE [mr_db2]")
+    End Sub
+
+    ''' <summary>A user-defined rule's custom command keeps its quotes as typed, also when the wizard's edit saves it again.</summary>
+    <Fact>
+    Public Sub CustomCommandKeepsItsQuotesWhenSavedAgain()
+        Const strCommand As String = "PRINT 'hello'"
+        Dim fnAction = Function() m_objRepository.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined)("mr quoted").ActionUser
+        m_objRepository.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined).NewRule("mr quoted", "MR_QUOTED", New SqlJobSchedule(8, 64, 1, 0, 0, 0, 20260101, 99991231, 40000, 235959),
+                         New MaintenanceRuleActionUser(m_objRepository, Nothing, SqlJobStep.StepSubSystemEnum.TSQL, strCommand), "", "", SqlJobStep.StepSubSystemEnum.TSQL, "", "", SqlJobStep.StepSubSystemEnum.TSQL, "", False)
+        Assert.Equal(strCommand, fnAction().ActionCommand)
+
+        fnAction().SetValues(SqlJobStep.StepSubSystemEnum.TSQL, fnAction().ActionCommand)
+        Assert.Equal(strCommand, fnAction().ActionCommand)
+        m_objRepository.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined)("mr quoted").Delete()
     End Sub
 
     ''' <summary>A new optimisation rule's wizard names it after the next free MyRuleN and gives it its own job suffix.</summary>
