@@ -574,6 +574,25 @@ Public Class NotificationsTests
     End Sub
 
     ''' <summary>
+    ''' Alert Parameters of the definition wizard: after a parameter that is not the last is
+    ''' removed, Add Parameter takes the key one past the largest.
+    ''' </summary>
+    <Fact>
+    Public Sub ParameterAddedAfterARemovalTakesTheNextKey()
+        Using dlg As New ezmsCustomAlertDefinition()
+            dlg.Show()
+            DirectCast(Part(dlg, "tabControl1"), TabControl).SelectedTab = DirectCast(Part(dlg, "tabParameters"), TabPage)
+            For i = 1 To 3
+                Answering({Answer(DialogResult.OK)}, Sub() Method(dlg, "btnAddParam_Click", Nothing, EventArgs.Empty))
+            Next
+            DirectCast(Part(dlg, "lstParams"), Windows.Forms.ListView).Items(1).Selected = True
+            Answering({Answer(DialogResult.Yes)}, Sub() Method(dlg, "btnRemoveParam_Click", Nothing, EventArgs.Empty))
+            Answering({Answer(DialogResult.OK)}, Sub() Method(dlg, "btnAddParam_Click", Nothing, EventArgs.Empty))
+            Assert.Equal({1, 3, 4}, dlg.AlertParams.Keys)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' An alert definition given a numeric parameter in ezmsCustomAlertParamDefinition has its
     ''' query tried from the wizard with the parameter's value (ezmsQueryResults); edited, the
     ''' parameter's new default and the new query are saved.
