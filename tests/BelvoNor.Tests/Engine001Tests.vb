@@ -1,8 +1,8 @@
 Imports BelvoNor.Engine.Base
 
 ''' <summary>
-''' 001's own rules that need no server: the stored-secret encryption, job schedules, backup
-''' history types and files, and the directory with no LDAP path.
+''' 001's own rules that need no server: the stored-secret encryption, job schedules and run
+''' times, backup history types and files, and the directory with no LDAP path.
 ''' </summary>
 Public Class Engine001Tests
 
@@ -51,6 +51,19 @@ Public Class Engine001Tests
 
         Assert.Equal(strType, objHistory.Type)
         Assert.Equal(enuBackupType, objHistory.BackupType)
+    End Sub
+
+    <Fact>
+    Public Sub RunAtMidnightShowsItsDateAndNoDateShowsNothing()
+        Dim strMidnight As String = New Date(2026, 12, 14).ToShortDateString & " " & New Date(2026, 12, 14).ToShortTimeString
+        Dim objJob As New SqlJob(Nothing, Guid.Empty, "nightly", True, "", 1, "", "", Now, Now, 20261214, 0, SqlJob.SqlJobLastRunOutcomeEnum.Succeeded, 20261214, 0, SqlJob.SqlJobRunStatusEnum.Unknown, 1, 1, "", "", "")
+        Dim objStep As New SqlJobStep(Nothing, objJob, 1, "step", SqlJobStep.StepSubSystemEnum.TSQL, "", 0, SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, 0,
+                                      SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, 0, "", "", 0, 0, SqlJob.SqlJobLastRunOutcomeEnum.Succeeded, 0, 0, 20261214, 0)
+        Dim objHistory As New SqlJobHistory(Nothing, objJob, 0, "nightly", "", SqlJob.SqlJobLastRunOutcomeEnum.Succeeded, 20261214, 0, 1)
+
+        Assert.Equal({strMidnight, strMidnight, strMidnight, strMidnight}, {objJob.LastRun, objJob.NextRun, objStep.LastRun, objHistory.HistoryRunDate})
+        Dim objNever As New SqlJob(Nothing, Guid.Empty, "never", True, "", 1, "", "", Now, Now, 0, 0, SqlJob.SqlJobLastRunOutcomeEnum.Unknown, 0, 0, SqlJob.SqlJobRunStatusEnum.Unknown, 1, 0, "", "", "")
+        Assert.Equal({"", ""}, {objNever.LastRun, objNever.NextRun})
     End Sub
 
     <Fact>
