@@ -4,7 +4,8 @@ Imports BelvoNor.Engine.Pro
 ''' <summary>
 ''' The engine calls behind the server tree's menu items (003 usrTreeServer), against the SQL Server
 ''' stand-in: a repository and a managed server set up as the console's login sets them up, then
-''' the database status change, xp_cmdshell on and off, and the server group name.
+''' the database status change, xp_cmdshell on and off, and the server group name; and the size
+''' text its summaries and the size columns read back.
 ''' </summary>
 <Collection("StandIn")>
 Public Class Handlers003Tests
@@ -67,6 +68,21 @@ Public Class Handlers003Tests
         Assert.Equal("O'Neil group", m_objServer.ServerGroupName)
         Assert.Equal("O'Neil group", m_colServers.SqlManageServer.Query.ExecuteScalar("SELECT server_group_name FROM sqlmanage..ET_SERVERS WHERE server_name = N'" & m_objServer.Name & "'"))
         Assert.Contains("O'Neil group", m_colServers.ServerGroupNames.Cast(Of String))
+    End Sub
+
+    ''' <summary>
+    ''' Size text as FormatBytes writes it is scaled as read: a size column sorts 1.40 MB after
+    ''' 1.20 MB (ListViewSorter), and the tree's summed table sizes add 1.50 KB and 1.40 KB to 2.90 KB.
+    ''' </summary>
+    <Fact>
+    Public Sub SizeTextIsScaledAsRead()
+        Dim typModule As Type = GetType(BelvoNor.Pro.Console.frmEntMainPage).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule")
+        Dim fnBytes = Function(strSize As String) CLng(typModule.GetMethod("GetBytesFromString").Invoke(Nothing, {strSize}))
+        Dim typSorter As Type = typModule.GetNestedType("ListViewSorter")
+        Dim objSorter = DirectCast(Activator.CreateInstance(typSorter, 1, [Enum].ToObject(typSorter.GetNestedType("SortOrderEnum"), 0)), Collections.IComparer)
+
+        Assert.True(objSorter.Compare(New Windows.Forms.ListViewItem({"", "1.40 MB"}), New Windows.Forms.ListViewItem({"", "1.20 MB"})) > 0)
+        Assert.Equal("2.90 KB", typModule.GetMethod("FormatBytes").Invoke(Nothing, {CDbl(fnBytes("1.50 KB") + fnBytes("1.40 KB")), True}))
     End Sub
 
 End Class
