@@ -100,7 +100,6 @@ Partial Class dlgBackupFileRelocation
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.AliceBlue
         Me.CancelButton = Me.btnCancel
-        Me.ClientSize = New System.Drawing.Size(387, 100)
         Me.ControlBox = False
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOK)
@@ -113,6 +112,7 @@ Partial Class dlgBackupFileRelocation
         Me.Padding = New System.Windows.Forms.Padding(3)
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Move/Copy Backup Files"
+        Me.ClientSize = New System.Drawing.Size(387, 100)
         Me.grpTransfer.ResumeLayout(False)
         Me.grpTransfer.PerformLayout()
         Me.ResumeLayout(False)

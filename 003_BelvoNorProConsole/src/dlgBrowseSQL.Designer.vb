@@ -86,7 +86,6 @@ Partial Class dlgBrowseSQL
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.WhiteSmoke
         Me.CancelButton = Me.btnCancel
-        Me.ClientSize = New System.Drawing.Size(260, 283)
         Me.ControlBox = False
         Me.Controls.Add(Me.grpBrowser)
         Me.Controls.Add(Me.btnCancel)
@@ -98,6 +97,7 @@ Partial Class dlgBrowseSQL
         Me.Name = "dlgBrowseSQL"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = " SQL Servers & Databases Browser"
+        Me.ClientSize = New System.Drawing.Size(260, 283)
         Me.grpBrowser.ResumeLayout(False)
         Me.ResumeLayout(False)
 

@@ -118,7 +118,6 @@ Partial Class dlgMoveDatabaseFile
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.AliceBlue
         Me.CancelButton = Me.btnCancel
-        Me.ClientSize = New System.Drawing.Size(394, 110)
         Me.ControlBox = False
         Me.Controls.Add(Me.grpMoveFileSettings)
         Me.Controls.Add(Me.btnCancel)
@@ -131,6 +130,7 @@ Partial Class dlgMoveDatabaseFile
         Me.Padding = New System.Windows.Forms.Padding(3)
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Move Database File"
+        Me.ClientSize = New System.Drawing.Size(394, 110)
         Me.grpMoveFileSettings.ResumeLayout(False)
         Me.grpMoveFileSettings.PerformLayout()
         Me.ResumeLayout(False)

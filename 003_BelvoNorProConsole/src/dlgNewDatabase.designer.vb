@@ -550,7 +550,6 @@ Partial Class dlgNewDatabase
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.WhiteSmoke
-        Me.ClientSize = New System.Drawing.Size(582, 405)
         Me.ControlBox = False
         Me.Controls.Add(Me.grpLog)
         Me.Controls.Add(Me.grpData)
@@ -565,6 +564,7 @@ Partial Class dlgNewDatabase
         Me.Padding = New System.Windows.Forms.Padding(3)
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = " New Empty Database Creation"
+        Me.ClientSize = New System.Drawing.Size(582, 405)
         Me.grpProperties.ResumeLayout(False)
         Me.grpProperties.PerformLayout()
         Me.grpLog.ResumeLayout(False)

@@ -135,7 +135,6 @@ Partial Class dlgRestoreFileRelocation
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.WhiteSmoke
-        Me.ClientSize = New System.Drawing.Size(447, 213)
         Me.ControlBox = False
         Me.Controls.Add(Me.btnAbort)
         Me.Controls.Add(Me.btnOk)
@@ -148,6 +147,7 @@ Partial Class dlgRestoreFileRelocation
         Me.Padding = New System.Windows.Forms.Padding(3)
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = " Backup File Location For Database Restore"
+        Me.ClientSize = New System.Drawing.Size(447, 213)
         Me.grpLocation.ResumeLayout(False)
         Me.grpLocation.PerformLayout()
         Me.ResumeLayout(False)

@@ -83,7 +83,6 @@ Partial Class dlgTextInput
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.WhiteSmoke
         Me.CancelButton = Me.btnCancel
-        Me.ClientSize = New System.Drawing.Size(261, 127)
         Me.ControlBox = False
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOK)
@@ -96,6 +95,7 @@ Partial Class dlgTextInput
         Me.Padding = New System.Windows.Forms.Padding(3)
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = " Text Input"
+        Me.ClientSize = New System.Drawing.Size(261, 127)
         Me.grpInput.ResumeLayout(False)
         Me.grpInput.PerformLayout()
         Me.ResumeLayout(False)

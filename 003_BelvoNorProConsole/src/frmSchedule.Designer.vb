@@ -725,7 +725,6 @@ Partial Class frmSchedule
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.WhiteSmoke
         Me.CancelButton = Me.btnCancel
-        Me.ClientSize = New System.Drawing.Size(458, 256)
         Me.ControlBox = False
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOK)
@@ -743,6 +742,7 @@ Partial Class frmSchedule
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = " Schedule Settings"
+        Me.ClientSize = New System.Drawing.Size(458, 256)
         Me.grpDuration.ResumeLayout(False)
         Me.grpFrequency.ResumeLayout(False)
         CType(Me.numFreqEvery, System.ComponentModel.ISupportInitialize).EndInit()
