@@ -267,4 +267,18 @@ Public Class MaintenanceRulesTests
         End Using
     End Sub
 
+    ''' <summary>A new backup rule's wizard and its schedule dialog open with their buttons whole: no content over the wizard's button row, OK inside the schedule dialog.</summary>
+    <Fact>
+    Public Sub RuleWizardAndItsScheduleDialogShowTheirButtonsWhole()
+        Using dlg As New ezmsDbBackupRuleWizard(False, "Backup Rule", "Backup Rule", False, Nothing, "MyRule1", "BD_1", "", New SqlJobSchedule(SqlJobSchedule.WeekDaysEnum.Sun, SqlJobSchedule.RecurrrencyTypeEnum.Weekly, 1, 0, 0, 0, 20260101, 99991231, 210000, 235959))
+            dlg.Show()
+            Assert.InRange(dlg.tabControl1.Bottom, 0, dlg.btnNext.Parent.Top)
+            Assert.InRange(dlg.tabControl1.Right, 0, dlg.ClientSize.Width)
+            Using frmSchedule = DirectCast(Part(dlg, "m_objSchedule"), Form)
+                frmSchedule.Show(dlg)
+                Assert.True(frmSchedule.ClientRectangle.Contains(DirectCast(Part(frmSchedule, "btnOK"), Button).Bounds))
+            End Using
+        End Using
+    End Sub
+
 End Class
