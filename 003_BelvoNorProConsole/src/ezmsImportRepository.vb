@@ -93,10 +93,21 @@ Public Class ezmsImportRepository
             ' so this comparison holds.
             Dim result As DialogResult = MsgBox("WARNING !!!" + vbCrLf + "All maintenance rules and notifications will be overwriten, would you like to continue?.", MsgBoxStyle.YesNo)
             If result = DialogResult.Yes Then
+                ' A path typed into a Location box is loaded here; Browse loads the file it picks.
                 If chkmaintenance.Checked Then
+                    If txtMaintenanceLocation.Text <> m_txtMaintenanceLocation Then
+                        XmlDocRules.XmlResolver = Nothing
+                        XmlDocRules.Load(txtMaintenanceLocation.Text)
+                        m_txtMaintenanceLocation = txtMaintenanceLocation.Text
+                    End If
                     ImportMaintanceRule()
                 End If
                 If chkNotification.Checked Then
+                    If txtNotificationLocation.Text <> m_txtNotifactionLocation Then
+                        XmlDocNotification.XmlResolver = Nothing
+                        XmlDocNotification.Load(txtNotificationLocation.Text)
+                        m_txtNotifactionLocation = txtNotificationLocation.Text
+                    End If
                     ImportNotification()
                 End If
             End If
@@ -125,8 +136,8 @@ Public Class ezmsImportRepository
             Dim XmlNodesRules As Xml.XmlNodeList
             Dim objaction As Xml.XmlNodeList
             ' Reads the field rather than the property. It stays Nothing unless a file was browsed
-            ' or the property was read or set, and then nothing is imported. An empty document
-            ' gives empty node lists and queues nothing.
+            ' or typed, or the property was read or set, and then nothing is imported. An empty
+            ' document gives empty node lists and queues nothing.
             If Not m_objXmlDocRules Is Nothing Then
                 objSelectRules = m_objXmlDocRules.SelectNodes("//Rules/Rule")
                 For Each objXmlRule As Xml.XmlElement In objSelectRules
@@ -546,8 +557,8 @@ Public Class ezmsImportRepository
 #End Region
 
     ''' <summary>
-    ''' A typed path enables OK, but only the Browse handlers load a document. The last text box
-    ''' changed decides the state, even if the other one is still filled.
+    ''' A typed path enables OK, which loads it. The last text box changed decides the state, even
+    ''' if the other one is still filled.
     ''' </summary>
     Private Sub txtMaintenanceLocation_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtMaintenanceLocation.TextChanged
         Try
