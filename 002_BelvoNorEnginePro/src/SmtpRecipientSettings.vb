@@ -81,11 +81,10 @@ Public Class SmtpRecipientSettings
    End Sub
    '----------------------------
    Public Sub DeleteSecure()
-      ' Matches on recipient_name only, so rows with this name are removed from every group, not
-      ' just this Group.
       Me.Server.Query.ExecuteNonQuery( _
          "DELETE sqlmanage.." & _
-         Me.BaseTable & " WHERE [recipient_name] = N'" & Me.Name.Replace("'", "''") & "'", 60, "", Nothing)
+         Me.BaseTable & " WHERE [recipient_name] = N'" & Me.Name.Replace("'", "''") & "' AND [recipient_group] = @recipient_group", 60, "", Nothing, _
+         New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@recipient_group", Me.Group)})
    End Sub
    '----------------------------
 End Class

@@ -127,16 +127,16 @@ Public Class usrSmtpRecepientSettings
 			End If
 			
 			For Each item In lstRecipients.SelectedItems
-				' Recipients are looked up by name on the central server and deleted only if they
-				' are found there.
-				If Servers.SqlManageServer.SmtpRecipients(item.SubItems(1).Text) IsNot Nothing Then
-					Servers.SqlManageServer.SmtpRecipients(item.SubItems(1).Text).Delete
+				' Recipients are looked up by name in the group shown on the central server and
+				' deleted only if they are found there.
+				If Servers.SqlManageServer.SmtpGroups(txtSmtpGroupName.Text).Recipients(item.SubItems(1).Text) IsNot Nothing Then
+					Servers.SqlManageServer.SmtpGroups(txtSmtpGroupName.Text).Recipients(item.SubItems(1).Text).Delete
 				End If
 				Try
 					' One thread is started for each removed recipient. If a thread fails to
 					' start, the error is logged and the loop continues with the next recipient.
 					thread = new Threading.Thread(AddressOf DeleteRecipientUpdate)
-					thread.Start(item.SubItems(1).Text)
+					thread.Start(New String() {txtSmtpGroupName.Text, item.SubItems(1).Text})
 				Catch ex as Exception
 					ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
 				End Try				
@@ -148,16 +148,18 @@ Public Class usrSmtpRecepientSettings
 	End Sub
 	
 	Private Sub DeleteRecipientUpdate(objParam As Object)
+		Dim strRecipientGroup As String
 		Dim strRecipientName As String
 		Dim srvSql As SQLServer
 		Try
-			strRecipientName = objParam
+			strRecipientGroup = objParam(0)
+			strRecipientName = objParam(1)
 			For Each srvSql In servers.Servers.Values
 				Try
 					' Each managed server has its own Try block, so one failing server does not
 					' stop the copy to the others.
-					If srvSql.SmtpRecipients(strRecipientName) IsNot Nothing Then
-						srvSql.SmtpRecipients(strRecipientName).Delete
+					If srvSql.SmtpGroups(strRecipientGroup) IsNot Nothing AndAlso srvSql.SmtpGroups(strRecipientGroup).Recipients(strRecipientName) IsNot Nothing Then
+						srvSql.SmtpGroups(strRecipientGroup).Recipients(strRecipientName).Delete
 					End If
 				Catch ex As Exception
 					ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
