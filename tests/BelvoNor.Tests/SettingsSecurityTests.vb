@@ -42,8 +42,8 @@ Public Class SettingsSecurityTests
     ''' <summary>
     ''' Runs a handler that may open modal windows and answers each new one from a timer of the modal
     ''' loop with the next answer (OK once none is left), again on each tick while it stays open: a file
-    ''' dialog gets its answer typed as its file name, a message box gets it as its result. Gives the
-    ''' message boxes' texts.
+    ''' dialog gets its answer typed as its file name, a message box gets it as its result, an action
+    ''' window takes none. Gives the message boxes' texts.
     ''' </summary>
     Private Shared Function Answered(ByVal actHandler As Action, ByVal ParamArray arrAnswers() As Object) As List(Of String)
         Dim lstTexts As New List(Of String), qAnswers As New Queue(Of Object)(arrAnswers)
@@ -51,6 +51,11 @@ Public Class SettingsSecurityTests
         Using tmr As New Timer With {.Interval = 200}
             AddHandler tmr.Tick, Sub()
                                      For Each frm In Application.OpenForms.Cast(Of Form).ToArray().Where(Function(f) f.Modal AndAlso f.Visible AndAlso Not setBefore.Contains(f))
+                                         ' An action window is closed once its steps have run.
+                                         If TypeOf frm Is ezmsActionBase Then
+                                             If ActionDone(DirectCast(frm, ezmsActionBase)) Then frm.DialogResult = DialogResult.OK
+                                             Continue For
+                                         End If
                                          Dim objDialog = TryCast(frm.GetType().GetField("owner", Flags)?.GetValue(frm), FileDialog)
                                          If Not dicGiven.ContainsKey(frm) Then
                                              dicGiven.Add(frm, If(qAnswers.Count > 0, qAnswers.Dequeue(), DialogResult.OK))
@@ -315,17 +320,18 @@ Public Class SettingsSecurityTests
             objSecondRepository.Query.ExecuteNonQuery("DELETE sqlmanage..ET_RULES DELETE sqlmanage..ET_RULES_SUITE DELETE sqlmanage..ET_ALERTS_RULES")
             s_typModule.GetProperty("Servers", Flags).SetValue(Nothing, colSecond)
             Try
-                ' What OK runs after its warning is answered Yes: the notifications are written at once,
-                ' the rules and suites queued for the action window.
+                ' Both locations typed, not browsed, in the dialog as Repository > Import Information shows
+                ' it: OK, its warning answered Yes, loads them, writes the notifications at once and runs
+                ' the rules and suites in the action window.
                 Using frm As New ezmsImportRepository()
-                    frm.XmlDocRules.Load(strRules)
-                    frm.XmlDocNotification.Load(strNotifications)
-                    GetType(ezmsImportRepository).GetMethod("ImportMaintanceRule", Flags).Invoke(frm, Nothing)
-                    GetType(ezmsImportRepository).GetMethod("ImportNotification", Flags).Invoke(frm, Nothing)
-                    Using frmAction As New DynamicActionForm(DirectCast(Part(frm, "m_colActions"), DynamicActionMethodCollection))
-                        RunAction(frmAction)
-                        Assert.True(frmAction.ExecutionStatus)
-                    End Using
+                    Dim lstTexts As List(Of String) = Nothing
+                    AddHandler frm.Shown, Sub() frm.BeginInvoke(New MethodInvoker(Sub()
+                                                                                      DirectCast(Part(frm, "txtMaintenanceLocation"), TextBox).Text = strRules
+                                                                                      DirectCast(Part(frm, "txtNotificationLocation"), TextBox).Text = strNotifications
+                                                                                      lstTexts = Answered(Sub() DirectCast(Part(frm, "btnOk"), Button).PerformClick(), DialogResult.Yes)
+                                                                                  End Sub))
+                    frm.ShowDialog()
+                    Assert.Single(lstTexts)
                 End Using
             Finally
                 s_typModule.GetProperty("Servers", Flags).SetValue(Nothing, s_colServers)
@@ -451,6 +457,38 @@ Public Class SettingsSecurityTests
             Finally
                 For Each objServer In {m_objRepository, m_objManaged}
                     If objServer.SmtpGroups("h21 group") IsNot Nothing Then objServer.SmtpGroups("h21 group").Delete()
+                Next
+            End Try
+            frm.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A name that stands in two groups, removed from the group shown, stays in the other one, in
+    ''' the repository and on the managed server.
+    ''' </summary>
+    <Fact>
+    Public Sub RecipientRemovedFromOneGroupStaysInTheOther()
+        Dim fnGroups = Function(objServer As SQLServer) objServer.SmtpGroups.Cast(Of SmtpGroupSettings).Where(Function(g) g.Recipients("h27 Eve") IsNot Nothing).Select(Function(g) g.Name).ToArray()
+        Using frm As New frmServerSettings("SMTP Recipients")
+            Try
+                For Each objServer In {m_objRepository, m_objManaged}
+                    objServer.SmtpRecipients.SetRecipient("h27 Eve", "eve@example.org", "h27 a")
+                    objServer.SmtpRecipients.SetRecipient("h27 Eve", "eve@example.org", "h27 b")
+                Next
+                frm.Show()
+                Dim usrRecipients = Page(frm)
+                DirectCast(Part(usrRecipients, "lstSmtpGroup"), ListBox).SelectedItem = "h27 b"
+                DirectCast(Part(usrRecipients, "lstRecipients"), Windows.Forms.ListView).Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(1).Text = "h27 Eve").Selected = True
+                Assert.Empty(Answered(Sub() DirectCast(Part(usrRecipients, "btnRemoveRecipient"), Button).PerformClick()))
+                Assert.Equal({"h27 a"}, fnGroups(m_objRepository))
+                WaitFor(Function() Not fnGroups(m_objManaged).Contains("h27 b"))
+                Assert.Equal({"h27 a"}, fnGroups(m_objManaged))
+            Finally
+                For Each objServer In {m_objRepository, m_objManaged}
+                    For Each strGroup In {"h27 a", "h27 b"}
+                        If objServer.SmtpGroups(strGroup) IsNot Nothing Then objServer.SmtpGroups(strGroup).Delete()
+                    Next
                 Next
             End Try
             frm.Close()
