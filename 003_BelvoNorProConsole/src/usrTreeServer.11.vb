@@ -56,11 +56,11 @@ Partial Public Class usrTreeServer
             Dim preparedAction As New DynamicActionForm("Apply Database Notification", _
 "Apply '" & attachStructure.RuleName & "' notification suite to databases", _
 CType(My.Resources.Resource_Reports.ResourceManager.GetObject("note_pinned"), Drawing.Bitmap), AddressOf ApplyDatabaseNotificationSuitePrepare, attachStructure)
+            ' Raised on the window's thread once the action window has run its steps; not when the
+            ' dialog is cancelled or validation fails, because both leave the method before this line.
+            AddHandler preparedAction.ActionCompleted, Sub(bolHasErrors) RaiseEvent TreeNotificationChanged()
             preparedAction.Show()
             preparedAction.Focus()
-            ' Not raised when the dialog is cancelled or validation fails, because both leave the
-            ' method before this line.
-            RaiseEvent TreeNotificationChanged()
         Catch ex As Exception
             EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, _
                 System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
@@ -158,9 +158,9 @@ CType(My.Resources.Resource_Reports.ResourceManager.GetObject("note_pinned"), Dr
             Dim preparedAction As New DynamicActionForm("Apply Server Notifications", _
 "Apply '" & attachStructure.RuleName & "' notification suite to servers", _
 CType(My.Resources.Resource_Reports.ResourceManager.GetObject("note_pinned"), Drawing.Bitmap), AddressOf ApplyServerNotificationSuitePrepare, attachStructure)
+            AddHandler preparedAction.ActionCompleted, Sub(bolHasErrors) RaiseEvent TreeNotificationChanged()
             preparedAction.Show()
             preparedAction.Focus()
-            RaiseEvent TreeNotificationChanged()
         Catch ex As Exception
             EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, _
                 System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
