@@ -495,7 +495,8 @@ Public Class NotificationsTests
 
     ''' <summary>
     ''' The tree's notification items for a server: a server suite applied from its combo
-    ''' (ezmsNotifactionSrvDialog, then the action window), the immediate check raising its drive
+    ''' (ezmsNotifactionSrvDialog, then the action window) and drawn on the open Notification
+    ''' Settings page, the immediate check raising its drive
     ''' alert, the active alerts dialog listing it, the server's alerts dismissed and its settings
     ''' removed, which also takes it out of the suite.
     ''' </summary>
@@ -506,11 +507,16 @@ Public Class NotificationsTests
                                ' A suite whose drive alert holds on any drive.
                                Dim objSuite = SaveDriveAlert("", "nt tree drives", Integer.MaxValue.ToString())
                                objTree.RefreshServerNotificationSuites()
-                               Answering({Sub(f) Method(f, "BtnOk_Click", Nothing, EventArgs.Empty)},
-                                         Sub() DirectCast(Part(objTree, "cmbServerApplyNotificationSuiteServer"), ToolStripComboBox).SelectedItem = "nt tree drives")
-                               Assert.True(RunOpenedAction())
-                               Assert.True(objSuite.IsAttachedServer(m_objServer.Name))
-                               Assert.Equal(Integer.MaxValue.ToString(), DriveThreshold())
+                               Using frm As New ezmsNotificationSettings()
+                                   frm.Show()
+                                   Answering({Sub(f) Method(f, "BtnOk_Click", Nothing, EventArgs.Empty)},
+                                             Sub() DirectCast(Part(objTree, "cmbServerApplyNotificationSuiteServer"), ToolStripComboBox).SelectedItem = "nt tree drives")
+                                   Assert.True(RunOpenedAction())
+                                   Assert.True(objSuite.IsAttachedServer(m_objServer.Name))
+                                   Assert.Equal(Integer.MaxValue.ToString(), DriveThreshold())
+                                   ' The Notification Settings page open meanwhile is drawn again with the suite's threshold.
+                                   Assert.Equal(Integer.MaxValue.ToString(), DirectCast(Part(frm, "HtmlWindow1"), HTMLayout.HtmlWindow).GetElementById("params|" & DriveAlert).Attributes("param1"))
+                               End Using
 
                                Answering({}, Sub() Method(objTree, "ctxServerImmediateNotificationCheck_Click", Nothing, EventArgs.Empty))
                                Assert.Equal(1, fnActive())
