@@ -18,6 +18,12 @@ Partial Public Class usrTreeServer
 
     Private Sub ApplyDatabaseNotificationSuite(ByRef cmbObject As ToolStripComboBox)
         Try
+            ' A choice in the combo closes its list and the context menu that holds it; under Mono
+            ' they stayed open, and live, behind the dialog and after it.
+            cmbObject.DroppedDown = False
+            Me.cntServer.Close()
+            Me.cntDatabase.Close()
+            Me.ctxServerGroup.Close()
 
             ' Validation failures are thrown into the Catch below to be logged; the Finally still
             ' puts the combos back on the placeholder.
@@ -134,6 +140,9 @@ CType(My.Resources.Resource_Reports.ResourceManager.GetObject("note_pinned"), Dr
     ''' </summary>
     Private Sub ApplyServerNotificationSuite(ByRef cmbObject As ToolStripComboBox)
         Try
+            cmbObject.DroppedDown = False
+            Me.cntServer.Close()
+            Me.ctxServerGroup.Close()
             If EnterpriseModule.GlobalTreeServer.SelectedItems.Count = 0 Then
                 Throw New Exception("Invalid selection, please select at least one item for this operation")
             End If
