@@ -213,6 +213,9 @@ Public Class frmActionMainLogin
                                 EnterpriseModule.Servers.SqlManageServer.SQLManage.RepositoryRegisteredServers.AddServer(objServer.Name, SqlAuthentication, _
                                     UserName, Password, 10, UseOleDb, ServerGroupName)
                                 Finish(True)
+                                ' The open page (the Dashboard, on a first start) is built again to
+                                ' show the server, on the window's thread.
+                                If GlobalMainPage IsNot Nothing Then GlobalMainPage.Invoke(New MethodInvoker(Sub() If GlobalMainPage.CurrentOpenMdi IsNot Nothing Then GlobalMainPage.CurrentOpenMdi.ForceRefresh()))
                             Catch ex As Exception
                                 Finish(False, ex.Message)
                                 Throw ex
