@@ -5,6 +5,9 @@ set -euo pipefail
 cd "$(dirname "$0")"
 command -v mono >/dev/null && command -v Xvfb >/dev/null && command -v xauth >/dev/null || {
   apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq mono-complete xvfb xauth >/dev/null; }
+# Help > Open Help File: Mono's Help.ShowHelp starts the viewer MONO_HELP_VIEWER names (Debian's xchm)
+command -v xchm >/dev/null || { apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq xchm >/dev/null; }
+export MONO_HELP_VIEWER=xchm
 exe=003_BelvoNorProConsole/src/bin/Debug/net48/BelvoNorProConsole.exe
 [ -f "$exe" ] || dotnet build BelvoNor.sln -nologo -v q
 stubs/SqlServer/start.sh
