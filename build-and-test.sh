@@ -6,6 +6,10 @@ need=()
 command -v mono >/dev/null || need+=(mono-complete)
 command -v Xvfb >/dev/null || need+=(xvfb)
 command -v xauth >/dev/null || need+=(xauth)
+# the tests' own peers (LDAP, FTP, SMTP sink), checked as the tests check them
+[ -f /usr/sbin/slapd ] || need+=(slapd)
+[ -f /usr/sbin/vsftpd ] || need+=(vsftpd)
+[ -f /usr/lib/python3/dist-packages/aiosmtpd/__init__.py ] || need+=(python3-aiosmtpd)
 if [ ${#need[@]} -gt 0 ]; then
   apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
 fi
