@@ -57,11 +57,8 @@ Public Class frmQuery
     ''' run clears it.
     ''' </summary>
     Private m_bolReportReady As Boolean = False
-    ''' <summary>
-    ''' Shared by every open frmQuery, so a run in any editor clears and replaces these.
-    ''' </summary>
-    Private Shared m_dgCollection As Collection
-    Private Shared m_dsQuery As DataSet
+    Private m_dgCollection As Collection
+    Private m_dsQuery As DataSet
 
     ''' <summary>
     ''' Bundles the query text and mode so they can pass through Thread.Start as a single Object.

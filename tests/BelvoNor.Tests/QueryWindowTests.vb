@@ -75,7 +75,7 @@ Public Class QueryWindowTests
             For i = 1 To 2
                 Dim strMessages = Run(frm, strQuery, i)
                 Assert.Contains("[" & m_objStandIn.ServerName(i) & "]: hello from SERVER" & i, strMessages)
-                Dim dsQuery = DirectCast(Part(GetType(frmQuery), "m_dsQuery"), DataSet)
+                Dim dsQuery = DirectCast(Part(frm, "m_dsQuery"), DataSet)
                 Assert.Equal("SERVER" & i, dsQuery.Tables(0).Rows.Cast(Of DataRow).Single()("server"))
                 Dim dgResults = DirectCast(DirectCast(Part(frm, "pnlContent"), Panel).Controls.OfType(Of DataGridView).Single(), DataGridView)
                 Assert.Equal(1, dgResults.Rows.Count)
@@ -91,12 +91,26 @@ Public Class QueryWindowTests
     End Sub
 
     <Fact>
+    Public Sub EachEditorKeepsItsOwnResults()
+        Using frmOne As New frmQuery(), frmTwo As New frmQuery()
+            frmOne.Show()
+            frmTwo.Show()
+            Run(frmOne, "SELECT 'WINDOW_ONE' AS w", 1)
+            Run(frmTwo, "SELECT 'WINDOW_TWO' AS w2", 1)
+            ' The second editor's run leaves the first's rows (which its Save writes) and its grid.
+            Assert.Equal("WINDOW_ONE", DirectCast(Part(frmOne, "m_dsQuery"), DataSet).Tables(0).Rows(0)("w"))
+            Dim dgResults = DirectCast(Part(frmOne, "pnlContent"), Panel).Controls.OfType(Of DataGridView).Single()
+            Assert.Equal("WINDOW_ONE", dgResults.Rows(0).Cells(0).Value)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RepositoryQueryRunsThereInMasterAndStopEndsARunningQuery()
         Using frm As New frmQuery()
             frm.Show()
             Dim strMessages = Run(frm, "PRINT N'hello from ' + @@SERVERNAME SELECT DB_NAME() AS db", "mnuExecuteQueryRepository", 1)
             Assert.Contains("[" & m_objStandIn.ServerName(0) & "]: hello from REPOSITORY", strMessages)
-            Assert.Equal("master", DirectCast(Part(GetType(frmQuery), "m_dsQuery"), DataSet).Tables(0).Rows(0)("db"))
+            Assert.Equal("master", DirectCast(Part(frm, "m_dsQuery"), DataSet).Tables(0).Rows(0)("db"))
 
             Dim started = Now
             DirectCast(Part(frm, "txtQuery"), RichTextBox).Text = "WAITFOR DELAY '00:01:00'"
