@@ -631,8 +631,6 @@ Public Class frmQuery
                         m_dsQuery = New DataSet
 
                         Dim dsWork As DataSet = Nothing
-                        Dim dtWork As DataTable = Nothing
-                        Dim drWork As DataRow = Nothing
 
                         bolServerColumn = False
                         bolDatabaseColumn = False
@@ -694,95 +692,7 @@ Public Class frmQuery
                                         ' once all selections are merged.
                                         lngRowCount = 0
 
-                                        For Each dtQueryTable As DataTable In dsWork.Tables
-                                            If Not dicDictionary.ContainsKey(dtQueryTable.TableName) Then
-                                                dicDictionary.Add(dtQueryTable.TableName, New Dictionary(Of String, Dictionary(Of String, DataRow)))
-                                            End If
-
-                                            ' The column layout of a merged table is fixed by the
-                                            ' first result that creates it: Duplicate, then Server
-                                            ' name, then Database name, then the query columns.
-                                            ' Later results only fill columns whose names already
-                                            ' exist.
-                                            If m_dsQuery.Tables(dtQueryTable.TableName) Is Nothing Then
-                                                dtWork = New DataTable(dtQueryTable.TableName)
-
-                                                If objExecuteQueryParams.ComparisonQuery Then
-                                                    dtWork.Columns.Add(New DataColumn("Duplicate", GetType(Boolean)))
-                                                End If
-
-                                                If bolServerColumn Then
-                                                    dtWork.Columns.Add(New DataColumn("Server name"))
-                                                End If
-
-                                                If bolDatabaseColumn Then
-                                                    dtWork.Columns.Add(New DataColumn("Database name"))
-                                                End If
-
-                                                For Each dcQueryColumn As DataColumn In dtQueryTable.Columns
-                                                    ' A query column already named "Duplicate", "Server
-                                                    ' name" or "Database name" makes Add throw. That
-                                                    ' selection's results are then reported as an error
-                                                    ' in the messages.
-                                                    dtWork.Columns.Add(dcQueryColumn.ColumnName, dcQueryColumn.DataType)
-                                                Next
-
-                                                m_dsQuery.Tables.Add(dtWork)
-                                            End If
-
-                                            For Each drQueryRow As DataRow In dtQueryTable.Rows
-                                                drWork = m_dsQuery.Tables(dtQueryTable.TableName).NewRow
-
-                                                If bolServerColumn Then
-                                                    drWork("Server name") = objSelect.ServerName
-                                                End If
-
-                                                If bolDatabaseColumn Then
-                                                    drWork("Database name") = objSelect.DatabaseName
-                                                End If
-
-                                                ' The key is only registered once a row arrives, so
-                                                ' a selection whose result has zero rows (or whose
-                                                ' query failed) adds no key. The comparison below
-                                                ' then runs over the remaining selections only, and
-                                                ' rows present on all of those are dropped.
-                                                If Not dicDictionary(dtQueryTable.TableName).ContainsKey(objSelect.ServerName & "," & objSelect.DatabaseName) Then
-                                                    dicDictionary(dtQueryTable.TableName).Add(objSelect.ServerName & "," & objSelect.DatabaseName, New Dictionary(Of String, DataRow))
-                                                End If
-
-                                                ' The signature uses only the query's own columns,
-                                                ' not "Server name" or "Database name", so the same
-                                                ' row from two servers matches. Example: id=1 and
-                                                ' name=abc give "id=1,name=abc".
-                                                Dim strRowSignature As String = ""
-
-                                                For Each dcQueryColumn As DataColumn In dtQueryTable.Columns
-                                                    If m_dsQuery.Tables(dtQueryTable.TableName).Columns.Contains(dcQueryColumn.ColumnName) Then
-                                                        drWork(dcQueryColumn.ColumnName) = drQueryRow(dcQueryColumn.ColumnName)
-
-                                                        If objExecuteQueryParams.ComparisonQuery Then
-                                                            If strRowSignature <> "" Then
-                                                                strRowSignature &= ","
-                                                            End If
-
-                                                            strRowSignature &= dcQueryColumn.ColumnName & "=" & drQueryRow(dcQueryColumn.ColumnName).ToString
-                                                        End If
-                                                    End If
-                                                Next
-
-                                                If objExecuteQueryParams.ComparisonQuery Then
-                                                    ' Within one server/database key only the first row
-                                                    ' with a given signature is kept, and later
-                                                    ' identical rows are discarded. Rows are added to
-                                                    ' the table only after the comparison, not here.
-                                                    If Not dicDictionary(dtQueryTable.TableName)(objSelect.ServerName & "," & objSelect.DatabaseName).ContainsKey(strRowSignature) Then
-                                                        dicDictionary(dtQueryTable.TableName)(objSelect.ServerName & "," & objSelect.DatabaseName).Add(strRowSignature, drWork)
-                                                    End If
-                                                Else
-                                                    m_dsQuery.Tables(dtQueryTable.TableName).Rows.Add(drWork)
-                                                End If
-                                            Next
-                                        Next
+                                        MergeResults(dsWork, objSelect, objExecuteQueryParams, bolServerColumn, bolDatabaseColumn, dicDictionary)
                                     End If
                                 Catch exSelection As Exception
                                     Select Case objSelect.SelectionType
@@ -804,69 +714,7 @@ Public Class frmQuery
                             If objExecuteQueryParams.ComparisonQuery Then
                                 Me.Invoke(delAppendResult, "[" & Now.ToString() & "]: COMPARING RESULTS, removing duplicate values..." & vbCrLf)
 
-                                Try
-                                    ' In comparison mode a row counts as a duplicate only when the
-                                    ' same signature is found under every server/database key of
-                                    ' the table. lngDuplicateCount starts at 1 for the row itself
-                                    ' and is compared with the number of keys. Example with keys
-                                    ' A, B and C: a row present in all three reaches 3 and is
-                                    ' marked on both sides. A row present only in A and B reaches
-                                    ' 2 and is kept from both. So "unique" means "missing from at
-                                    ' least one selection".
-                                    For Each strTableName As String In dicDictionary.Keys
-                                        For Each strServer As String In dicDictionary(strTableName).Keys
-                                            For Each strRowSignature As String In dicDictionary(strTableName)(strServer).Keys
-                                                Dim lngDuplicateCount As Integer = 1
-
-                                                For Each strDupServer As String In dicDictionary(strTableName).Keys
-                                                    If strDupServer = strServer Then
-                                                        Continue For
-                                                    End If
-
-                                                    If dicDictionary(strTableName)(strDupServer).ContainsKey(strRowSignature) Then
-                                                        lngDuplicateCount += 1
-
-                                                        ' With a single key for the table the inner loop
-                                                        ' always skips, so no row is ever marked and every
-                                                        ' row is shown.
-                                                        If lngDuplicateCount = dicDictionary(strTableName).Keys.Count Then
-                                                            dicDictionary(strTableName)(strDupServer)(strRowSignature)("Duplicate") = True
-                                                            dicDictionary(strTableName)(strServer)(strRowSignature)("Duplicate") = True
-                                                        End If
-                                                    End If
-                                                Next
-                                            Next
-                                        Next
-                                    Next
-
-                                    Dim lngUniqueRowCount As Long = 0
-
-                                    For Each strTableName As String In dicDictionary.Keys
-                                        If m_dsQuery.Tables.Contains(strTableName) Then
-                                            For Each strServer As String In dicDictionary(strTableName).Keys
-                                                For Each drUnique As DataRow In dicDictionary(strTableName)(strServer).Values
-                                                    If m_dsQuery.Tables(strTableName).Columns.Contains("Duplicate") AndAlso Not IsDBNull(drUnique("Duplicate")) AndAlso drUnique("Duplicate") = True Then
-                                                        Continue For
-                                                    End If
-
-                                                    m_dsQuery.Tables(strTableName).Rows.Add(drUnique)
-                                                    lngUniqueRowCount += 1
-                                                Next
-                                            Next
-
-                                            If m_dsQuery.Tables(strTableName).Columns.Contains("Duplicate") Then
-                                                ' Removing "Duplicate" keeps it out of the grids and
-                                                ' the CSV. It also makes "Server name" column 0 and
-                                                ' "Database name" column 1, which the colouring
-                                                ' below relies on.
-                                                m_dsQuery.Tables(strTableName).Columns.Remove("Duplicate")
-                                            End If
-                                        End If
-                                    Next
-
-                                    lngRowCount = lngUniqueRowCount
-                                Catch ex As Exception
-                                End Try
+                                lngRowCount = CompareResults(dicDictionary)
                             Else
                                 For Each dtQueryTable As DataTable In m_dsQuery.Tables
                                     lngRowCount += CLng(dtQueryTable.Rows.Count)
@@ -1006,6 +854,173 @@ Public Class frmQuery
             RaiseEvent ExecutionFinish(lngRowCount)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Merges one selection's results (a multi-server run, behind the activation check) into
+    ''' m_dsQuery, or in comparison mode into dicDictionary under the selection's key.
+    ''' </summary>
+    Private Sub MergeResults(ByVal dsWork As DataSet, ByVal objSelect As TreeSelection, ByVal objExecuteQueryParams As ExecuteQueryParams, ByVal bolServerColumn As Boolean, ByVal bolDatabaseColumn As Boolean, ByVal dicDictionary As Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, DataRow))))
+        Dim dtWork As DataTable = Nothing
+        Dim drWork As DataRow = Nothing
+
+        For Each dtQueryTable As DataTable In dsWork.Tables
+            If Not dicDictionary.ContainsKey(dtQueryTable.TableName) Then
+                dicDictionary.Add(dtQueryTable.TableName, New Dictionary(Of String, Dictionary(Of String, DataRow)))
+            End If
+
+            ' The column layout of a merged table is fixed by the
+            ' first result that creates it: Duplicate, then Server
+            ' name, then Database name, then the query columns.
+            ' Later results only fill columns whose names already
+            ' exist.
+            If m_dsQuery.Tables(dtQueryTable.TableName) Is Nothing Then
+                dtWork = New DataTable(dtQueryTable.TableName)
+
+                If objExecuteQueryParams.ComparisonQuery Then
+                    dtWork.Columns.Add(New DataColumn("Duplicate", GetType(Boolean)))
+                End If
+
+                If bolServerColumn Then
+                    dtWork.Columns.Add(New DataColumn("Server name"))
+                End If
+
+                If bolDatabaseColumn Then
+                    dtWork.Columns.Add(New DataColumn("Database name"))
+                End If
+
+                For Each dcQueryColumn As DataColumn In dtQueryTable.Columns
+                    ' A query column already named "Duplicate", "Server
+                    ' name" or "Database name" makes Add throw. That
+                    ' selection's results are then reported as an error
+                    ' in the messages.
+                    dtWork.Columns.Add(dcQueryColumn.ColumnName, dcQueryColumn.DataType)
+                Next
+
+                m_dsQuery.Tables.Add(dtWork)
+            End If
+
+            ' The key is registered before any row arrives, so a selection whose result has zero
+            ' rows takes part in the comparison (one whose query failed adds no key).
+            If Not dicDictionary(dtQueryTable.TableName).ContainsKey(objSelect.ServerName & "," & objSelect.DatabaseName) Then
+                dicDictionary(dtQueryTable.TableName).Add(objSelect.ServerName & "," & objSelect.DatabaseName, New Dictionary(Of String, DataRow))
+            End If
+
+            For Each drQueryRow As DataRow In dtQueryTable.Rows
+                drWork = m_dsQuery.Tables(dtQueryTable.TableName).NewRow
+
+                If bolServerColumn Then
+                    drWork("Server name") = objSelect.ServerName
+                End If
+
+                If bolDatabaseColumn Then
+                    drWork("Database name") = objSelect.DatabaseName
+                End If
+
+                ' The signature uses only the query's own columns,
+                ' not "Server name" or "Database name", so the same
+                ' row from two servers matches. Example: id=1 and
+                ' name=abc give "id=1,name=abc".
+                Dim strRowSignature As String = ""
+
+                For Each dcQueryColumn As DataColumn In dtQueryTable.Columns
+                    If m_dsQuery.Tables(dtQueryTable.TableName).Columns.Contains(dcQueryColumn.ColumnName) Then
+                        drWork(dcQueryColumn.ColumnName) = drQueryRow(dcQueryColumn.ColumnName)
+
+                        If objExecuteQueryParams.ComparisonQuery Then
+                            If strRowSignature <> "" Then
+                                strRowSignature &= ","
+                            End If
+
+                            strRowSignature &= dcQueryColumn.ColumnName & "=" & drQueryRow(dcQueryColumn.ColumnName).ToString
+                        End If
+                    End If
+                Next
+
+                If objExecuteQueryParams.ComparisonQuery Then
+                    ' Within one server/database key only the first row
+                    ' with a given signature is kept, and later
+                    ' identical rows are discarded. Rows are added to
+                    ' the table only after the comparison, not here.
+                    If Not dicDictionary(dtQueryTable.TableName)(objSelect.ServerName & "," & objSelect.DatabaseName).ContainsKey(strRowSignature) Then
+                        dicDictionary(dtQueryTable.TableName)(objSelect.ServerName & "," & objSelect.DatabaseName).Add(strRowSignature, drWork)
+                    End If
+                Else
+                    m_dsQuery.Tables(dtQueryTable.TableName).Rows.Add(drWork)
+                End If
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Adds the rows of dicDictionary that are missing from at least one selection to m_dsQuery;
+    ''' returns their count.
+    ''' </summary>
+    Private Function CompareResults(ByVal dicDictionary As Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, DataRow)))) As Long
+        Try
+            ' In comparison mode a row counts as a duplicate only when the
+            ' same signature is found under every server/database key of
+            ' the table. lngDuplicateCount starts at 1 for the row itself
+            ' and is compared with the number of keys. Example with keys
+            ' A, B and C: a row present in all three reaches 3 and is
+            ' marked on both sides. A row present only in A and B reaches
+            ' 2 and is kept from both. So "unique" means "missing from at
+            ' least one selection".
+            For Each strTableName As String In dicDictionary.Keys
+                For Each strServer As String In dicDictionary(strTableName).Keys
+                    For Each strRowSignature As String In dicDictionary(strTableName)(strServer).Keys
+                        Dim lngDuplicateCount As Integer = 1
+
+                        For Each strDupServer As String In dicDictionary(strTableName).Keys
+                            If strDupServer = strServer Then
+                                Continue For
+                            End If
+
+                            If dicDictionary(strTableName)(strDupServer).ContainsKey(strRowSignature) Then
+                                lngDuplicateCount += 1
+
+                                ' With a single key for the table the inner loop
+                                ' always skips, so no row is ever marked and every
+                                ' row is shown.
+                                If lngDuplicateCount = dicDictionary(strTableName).Keys.Count Then
+                                    dicDictionary(strTableName)(strDupServer)(strRowSignature)("Duplicate") = True
+                                    dicDictionary(strTableName)(strServer)(strRowSignature)("Duplicate") = True
+                                End If
+                            End If
+                        Next
+                    Next
+                Next
+            Next
+
+            Dim lngUniqueRowCount As Long = 0
+
+            For Each strTableName As String In dicDictionary.Keys
+                If m_dsQuery.Tables.Contains(strTableName) Then
+                    For Each strServer As String In dicDictionary(strTableName).Keys
+                        For Each drUnique As DataRow In dicDictionary(strTableName)(strServer).Values
+                            If m_dsQuery.Tables(strTableName).Columns.Contains("Duplicate") AndAlso Not IsDBNull(drUnique("Duplicate")) AndAlso drUnique("Duplicate") = True Then
+                                Continue For
+                            End If
+
+                            m_dsQuery.Tables(strTableName).Rows.Add(drUnique)
+                            lngUniqueRowCount += 1
+                        Next
+                    Next
+
+                    If m_dsQuery.Tables(strTableName).Columns.Contains("Duplicate") Then
+                        ' Removing "Duplicate" keeps it out of the grids and
+                        ' the CSV. It also makes "Server name" column 0 and
+                        ' "Database name" column 1, which the colouring
+                        ' below relies on.
+                        m_dsQuery.Tables(strTableName).Columns.Remove("Duplicate")
+                    End If
+                End If
+            Next
+
+            Return lngUniqueRowCount
+        Catch ex As Exception
+            Return 0
+        End Try
+    End Function
 
     ''' <summary>
     ''' Same as the Execute button: a plain run, neither comparison nor repository.

@@ -104,6 +104,30 @@ Public Class QueryWindowTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A comparison query over three databases, from behind the activation check (it refuses a run
+    ''' on several servers without a key): what the run fetches for each Database selection is
+    ''' merged and compared. A row found in two databases and missing from the third, whose result
+    ''' is empty, is shown from both.
+    ''' </summary>
+    <Fact>
+    Public Sub ComparisonShowsARowMissingFromADatabaseWithNoRows()
+        Dim objServer = s_colServers(m_objStandIn.ServerName(1))
+        Dim objParams As New frmQuery.ExecuteQueryParams("SELECT N'x' AS v WHERE DB_NAME() <> N'model'", False, True)
+        Using frm As New frmQuery()
+            GetType(frmQuery).GetField("m_dsQuery", Flags).SetValue(frm, New DataSet)
+            Dim dicDictionary As New Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, DataRow)))
+            For Each strDatabase In {"master", "msdb", "model"}
+                Dim dsWork = objServer.Query.GetDataSet(objParams.Query, 6000, strDatabase)
+                Dim objSelect As New TreeSelection(TreeSelection.TreeSelectionTypeEnum.Database, "", objServer.Name, strDatabase, "", objServer)
+                GetType(frmQuery).GetMethod("MergeResults", Flags).Invoke(frm, {dsWork, objSelect, objParams, True, True, dicDictionary})
+            Next
+            Assert.Equal(2L, CLng(GetType(frmQuery).GetMethod("CompareResults", Flags).Invoke(frm, {dicDictionary})))
+            Dim dtShown = DirectCast(Part(frm, "m_dsQuery"), DataSet).Tables(0)
+            Assert.Equal({"master", "msdb"}, dtShown.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Database name"))).OrderBy(Function(n) n))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub RepositoryQueryRunsThereInMasterAndStopEndsARunningQuery()
         Using frm As New frmQuery()
