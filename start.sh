@@ -16,4 +16,11 @@ if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:99
   for _ in $(seq 1 50); do [ -e /tmp/.X11-unix/X99 ] && break; sleep 0.1; done
 fi
+# The printer: CUPS with its PDF printer (prints land in ~/PDF), started and made the default when missing.
+command -v cupsd >/dev/null && [ -e /usr/lib/cups/backend/cups-pdf ] || {
+  apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq cups printer-driver-cups-pdf >/dev/null; }
+pgrep -x cupsd >/dev/null || cupsd
+for _ in $(seq 1 50); do lpstat -r >/dev/null 2>&1 && break; sleep 0.1; done
+lpstat -d 2>/dev/null | grep -q ': PDF$' ||
+  { lpadmin -p PDF -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd -E && lpadmin -d PDF; } 2>/dev/null || true
 MONO_IOMAP=all exec mono "$exe"
