@@ -23,4 +23,6 @@ pgrep -x cupsd >/dev/null || cupsd
 for _ in $(seq 1 50); do lpstat -r >/dev/null 2>&1 && break; sleep 0.1; done
 lpstat -d 2>/dev/null | grep -q ': PDF$' ||
   { lpadmin -p PDF -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd -E && lpadmin -d PDF; } 2>/dev/null || true
+# Mono's X11 driver opens no input method: with one, libX11's Xutf8LookupString can crash Mono (SIGSEGV) as keys are typed.
+export MONO_WINFORMS_XIM_STYLE=disabled
 MONO_IOMAP=all exec mono "$exe"
