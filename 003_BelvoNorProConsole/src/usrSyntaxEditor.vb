@@ -165,9 +165,10 @@ Public Class usrSyntaxEditor
             Dim intSelectionStart As Integer = Me.SelectionStart 'Orginal position for return after processing is complete
              
             Me.SelectionStart() = Me.GetFirstCharIndexOfCurrentLine() 'Move cursor increments to begining of current line
-            ' The selection is widened to the whole line only when the caret is past the first
-            ' line.
-            If Me.GetLineFromCharIndex(Me.GetFirstCharIndexOfCurrentLine()) > 0 Then MyBase.SelectionLength() = Me.Lines(Me.GetLineFromCharIndex(Me.GetFirstCharIndexOfCurrentLine())).Length ' Define process area so changes will be performance only against text in selection
+            ' The selection is widened to the whole line, the first line too (left unreset, colours
+            ' set there on empty selections after a replaced selection left a run past the line's
+            ' end under Mono, and the next paint threw).
+            MyBase.SelectionLength() = Me.Lines(Me.GetLineFromCharIndex(Me.GetFirstCharIndexOfCurrentLine())).Length ' Define process area so changes will be performance only against text in selection
             Me.SelectionColor() = Color.Black 'Reset color to black for processing
 
             ' Text that is empty or only whitespace gets no word colouring.
