@@ -122,7 +122,11 @@ Partial Public Class frmMgmCenterConnections
         Finally
             ' Only the current load hides the picture. A superseded load leaves it to the newer
             ' one.
-            If uidSync = m_uidSync Then Me.Invoke(New EnterpriseModule.StopLoadingPicDelegate(AddressOf EnterpriseModule.StopLoadingPic), Me.picLoading)
+            ' The window may have been closed while it loaded; its handle is gone then.
+            Try
+                If uidSync = m_uidSync Then Me.Invoke(New EnterpriseModule.StopLoadingPicDelegate(AddressOf EnterpriseModule.StopLoadingPic), Me.picLoading)
+            Catch objException As Exception
+            End Try
         End Try
     End Sub
 
