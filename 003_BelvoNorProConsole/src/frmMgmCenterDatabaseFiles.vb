@@ -138,7 +138,11 @@ Public Class frmMgmCenterDatabaseFiles
         Catch : Finally
             ' Only the load that is still current hides the loading picture, so a stale load
             ' cannot hide the indicator of the newer load that replaced it.
-            If uidSync = m_uidSync Then Me.Invoke(New EnterpriseModule.StopLoadingPicDelegate(AddressOf EnterpriseModule.StopLoadingPic), New Object() {picLoading})
+            ' The window may have been closed while it loaded; its handle is gone then.
+            Try
+                If uidSync = m_uidSync Then Me.Invoke(New EnterpriseModule.StopLoadingPicDelegate(AddressOf EnterpriseModule.StopLoadingPic), New Object() {picLoading})
+            Catch objException As Exception
+            End Try
         End Try
     End Sub
 

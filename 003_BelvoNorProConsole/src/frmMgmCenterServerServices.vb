@@ -155,7 +155,11 @@ Public Class frmMgmCenterServerServices
         Finally
             ' Only the current load hides the indicator. A superseded load leaves it to the newer
             ' one.
-            If uidSync = m_uidSync Then Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
+            ' The window may have been closed while it loaded; its handle is gone then.
+            Try
+                If uidSync = m_uidSync Then Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
+            Catch objException As Exception
+            End Try
         End Try
     End Sub
 
