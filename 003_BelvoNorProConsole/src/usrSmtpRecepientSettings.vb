@@ -197,9 +197,9 @@ Public Class usrSmtpRecepientSettings
 			
 			Try
 				thread = new Threading.Thread(AddressOf AddRecipientUpdate)
-				' The thread gets the settings read back by name from the central server, so
-				' managed servers receive the values that were stored.
-				thread.Start(Servers.SqlManageServer.SmtpRecipients(Trim(txtRecipientName.Text)))
+				' The thread gets the settings read back by name from the group just saved to on the
+				' central server, so managed servers receive the values that were stored.
+				thread.Start(Servers.SqlManageServer.SmtpGroups(Trim(txtSmtpGroupName.Text)).Recipients(Trim(txtRecipientName.Text)))
 			Catch ex As Exception
 				' Rethrowing sends the error to the outer handler and skips the list reload.
 				Throw New Exception("Failed to start recipient syncronization to managed servers (" & ex.Message & ")")

@@ -432,6 +432,14 @@ Public Class SettingsSecurityTests
         End Using
     End Sub
 
+    Private Sub DeleteSmtpGroups(ByVal ParamArray arrGroups() As String)
+        For Each objServer In {m_objRepository, m_objManaged}
+            For Each strGroup In arrGroups
+                If objServer.SmtpGroups(strGroup) IsNot Nothing Then objServer.SmtpGroups(strGroup).Delete()
+            Next
+        Next
+    End Sub
+
     ''' <summary>
     ''' A recipient added to a new group is kept in the repository and copied to each managed server;
     ''' deleting the selected group, once confirmed, removes it from both.
@@ -455,9 +463,7 @@ Public Class SettingsSecurityTests
                 Assert.DoesNotContain("h21 group", lstSmtpGroup.Items.Cast(Of String))
                 WaitFor(Function() m_objManaged.SmtpGroups("h21 group") Is Nothing)
             Finally
-                For Each objServer In {m_objRepository, m_objManaged}
-                    If objServer.SmtpGroups("h21 group") IsNot Nothing Then objServer.SmtpGroups("h21 group").Delete()
-                Next
+                DeleteSmtpGroups("h21 group")
             End Try
             frm.Close()
         End Using
@@ -485,11 +491,30 @@ Public Class SettingsSecurityTests
                 WaitFor(Function() Not fnGroups(m_objManaged).Contains("h27 b"))
                 Assert.Equal({"h27 a"}, fnGroups(m_objManaged))
             Finally
-                For Each objServer In {m_objRepository, m_objManaged}
-                    For Each strGroup In {"h27 a", "h27 b"}
-                        If objServer.SmtpGroups(strGroup) IsNot Nothing Then objServer.SmtpGroups(strGroup).Delete()
-                    Next
-                Next
+                DeleteSmtpGroups("h27 a", "h27 b")
+            End Try
+            frm.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A name already in one group, added to another, reaches the managed server in that other group.
+    ''' </summary>
+    <Fact>
+    Public Sub RecipientAddedToASecondGroupReachesTheManagedServerInIt()
+        Dim strGroups = "SELECT recipient_group FROM sqlmanage..ET_SMTP_RECIPIENTS WHERE recipient_name = N'h31 Bob'"
+        Using frm As New frmServerSettings("SMTP Recipients")
+            Try
+                m_objRepository.SmtpRecipients.SetRecipient("h31 Bob", "bob@example.org", "h31 a")
+                frm.Show()
+                Dim usrRecipients = Page(frm)
+                DirectCast(Part(usrRecipients, "btnNewSmtpGroup"), Button).PerformClick()
+                Fill(usrRecipients, "txtSmtpGroupName|h31 b", "txtRecipientName|h31 Bob", "txtRecipientEmail|bob@example.org")
+                Assert.Empty(Answered(Sub() DirectCast(Part(usrRecipients, "btnAddRecipient"), Button).PerformClick()))
+                WaitFor(Function() Rows(m_objManaged, strGroups).Length > 0)
+                Assert.Equal({"h31 b"}, Rows(m_objManaged, strGroups))
+            Finally
+                DeleteSmtpGroups("h31 a", "h31 b")
             End Try
             frm.Close()
         End Using
