@@ -1494,7 +1494,7 @@ Public Class frmQuery
             SetQueryTextFocus()
 
             ShowReportDialog(AddressOf webReport.ShowPrintDialog, Sub()
-                                                                    If New PrintDialog With {.Document = m_pdReport}.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then m_pdReport.Print()
+                                                                    If New PrintDialog With {.Document = m_pdReport}.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then m_pdReport.PrintController = New Printing.StandardPrintController : m_pdReport.Print() ' Mono's preview and print dialogs leave their own controllers on it
                                                                 End Sub)
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
