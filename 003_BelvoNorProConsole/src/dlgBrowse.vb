@@ -16,6 +16,7 @@ Public Class dlgBrowse
     Private m_strStartLocation As String = ""
     Private m_strSelectedServerName As String = ""
     Private m_objSelectedTreeItem As TreeSelection
+    Private m_strSelectedPath As String
 
     Public Sub New()
         InitializeComponent()
@@ -81,10 +82,12 @@ Public Class dlgBrowse
     End Property
 
     ''' <summary>
-    ''' The full path of the selected folder or file ("" for none or a server node).
+    ''' The full path of the selected folder or file ("" for none or a server node); once OK
+    ''' is pressed, the one chosen then (under Mono the closed dialog's tree selects nothing).
     ''' </summary>
     Public ReadOnly Property SelectedPath() As String
         Get
+            If m_strSelectedPath IsNot Nothing Then Return m_strSelectedPath
             If treeBrowser.SelectedNode Is Nothing OrElse treeBrowser.SelectedNode.Tag Is Nothing Then Return ""
             Return treeBrowser.SelectedNode.Tag.ToString()
         End Get
@@ -199,6 +202,7 @@ Public Class dlgBrowse
         Try
             ' Throwing shows the message and keeps the dialog open for another choice.
             If SelectedPath = "" Then Throw New Exception("Please select a folder" & IIf(ShowFiles, " or a file", "").ToString())
+            m_strSelectedPath = SelectedPath
             m_bolCancelled = False
             Me.Close()
         Catch ex As Exception

@@ -369,6 +369,22 @@ Public Class ManagementCenterTests
     End Sub
 
     <Fact>
+    Public Sub BrowseFillsInTheFolderChosenInTheServerFoldersBrowser()
+        Using dlgRelocation As New dlgBackupFileRelocation(m_objServer.Name, dlgBackupFileRelocation.TransferTypeEnum.MOVE)
+            dlgRelocation.Show()
+            ' The browser opens at the server's drives: C: expanded, its tmp folder selected, OK.
+            Assert.Empty(Answering(dlgRelocation, "btnBrowse_Click",
+                                   Sub(f)
+                                       Dim treDrive = DirectCast(Part(f, "treeBrowser"), TreeView).Nodes(0).Nodes(0)
+                                       treDrive.Expand()
+                                       treDrive.TreeView.SelectedNode = treDrive.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "tmp")
+                                       DirectCast(Part(f, "btnOk"), Button).PerformClick()
+                                   End Sub))
+            Assert.Equal("C:\tmp", dlgRelocation.FinalLocation)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub IndexesPanelRebuildsAFragmentedIndex()
         NewDatabase("mc_index")
         ' Rows of two tables written in turn scatter the index's pages.
