@@ -1345,8 +1345,8 @@ Public Class frmQuery
     End Sub
 
     Private Sub m_pdReport_PrintPage(ByVal sender As Object, ByVal e As Printing.PrintPageEventArgs) Handles m_pdReport.PrintPage
-        ' Rows on lines, cells apart by tabs, tags dropped; each page goes on where the last ended.
-        Dim strText As String = System.Text.RegularExpressions.Regex.Replace(m_strReportHtml.Replace("</tr>", vbLf).Replace("</td>", vbTab).Replace("<br>", vbLf), "<[^>]*>|\r", "")
+        ' Rows on lines, cells apart by tabs, the report's own tags dropped (a "<" in the query or a cell stays); each page goes on where the last ended.
+        Dim strText As String = System.Text.RegularExpressions.Regex.Replace(m_strReportHtml.Replace("</tr>", vbLf).Replace("</td>", vbTab).Replace("<br>", vbLf), "</?(html|body|table|tr|td|br|font|B|I|b)( [^>]*)?>|\r", "")
         strText = strText.Substring(Math.Min(m_intReportPrinted, strText.Length))
         Dim intChars, intLines As Integer
         Using fntReport As New Font("Verdana", 8)
