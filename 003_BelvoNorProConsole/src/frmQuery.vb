@@ -1481,7 +1481,10 @@ Public Class frmQuery
             GenerateReport()
             SetQueryTextFocus()
 
-            ShowReportDialog(AddressOf webReport.ShowPrintPreviewDialog, Sub() Call New PrintPreviewDialog With {.Document = m_pdReport}.ShowDialog(Me))
+            ShowReportDialog(AddressOf webReport.ShowPrintPreviewDialog, Sub()
+                                                                           m_pdReport.PrintController = New Printing.StandardPrintController ' a preview reuses the controller left by the last one
+                                                                           Call New PrintPreviewDialog With {.Document = m_pdReport}.ShowDialog(Me)
+                                                                       End Sub)
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
         End Try
