@@ -57,7 +57,9 @@ Public Class Instance
 
     ''' <summary>A connection to master alone, for the instance's own bookkeeping.</summary>
     Public Function Open() As SqliteConnection
-        Dim c As New SqliteConnection("Data Source=" & Path.Combine(Folder, "master.sqlite") & ";Default Timeout=30")
+        ' in WAL as Start sets it: in the provider's default (DELETE) a COMMIT waits for a statement reading sysdatabases whose
+        ' DATABASEPROPERTYEX opens master again, which waits for the COMMIT, and every other read of master waits with them
+        Dim c As New SqliteConnection("Data Source=" & Path.Combine(Folder, "master.sqlite") & ";Default Timeout=30;Journal Mode=WAL")
         c.Open()
         Return c
     End Function
@@ -128,9 +130,8 @@ Public Class Instance
                             ({"Collation", "SQL_Latin1_General_CP1_CI_AS"}), ({"IsAutoCreateStatistics", "1"}), ({"IsAutoUpdateStatistics", "1"})}
                 Exec(c, "INSERT OR REPLACE INTO dboptions VALUES (@p0, @p1, @p2)", strName, kv(0), kv(1))
             Next
-            Using f As New SqliteConnection("Data Source=" & strFile)
+            Using f As New SqliteConnection("Data Source=" & strFile & ";Journal Mode=WAL")
                 f.Open()
-                Scalar(f, "PRAGMA journal_mode = WAL")
                 Exec(f, "CREATE TABLE IF NOT EXISTS __procs (name nvarchar(128) COLLATE NOCASE PRIMARY KEY, id int, crdate datetime, body ntext)")
             End Using
         End Using
