@@ -123,7 +123,7 @@ Public Class Instance
 
     Public Sub CreateDatabase(ByVal strName As String, Optional ByVal strRestoredFile As String = Nothing)
         Using c = Open()
-            Dim intId = CInt(Scalar(c, "SELECT IFNULL(MAX(dbid), 0) + 1 FROM sysdatabases"))
+            Dim intId = If(strName.ToLowerInvariant() = "tempdb", 2, CInt(Scalar(c, "SELECT IFNULL(MAX(dbid), 0) + 1 FROM sysdatabases"))) ' tempdb keeps dbid 2 when it is made again at a start
             Dim strFile = If(strRestoredFile, If(strName.ToLowerInvariant() = "master", Path.Combine(Folder, "master.sqlite"), Path.Combine(Folder, "db" & intId & "_" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".sqlite")))
             Exec(c, "INSERT INTO sysdatabases (name, dbid, mode, status, status2, crdate, category, cmptlevel, filename, version) VALUES (@p0, @p1, 0, 16, 1090519040, @p2, 0, 90, @p3, 611)", strName, intId, Session.AsText(Now), WindowsPath(strFile))
             For Each kv In {({"Status", "ONLINE"}), ({"Updateability", "READ_WRITE"}), ({"UserAccess", "MULTI_USER"}), ({"Recovery", If(strName.ToLowerInvariant() = "tempdb", "SIMPLE", "FULL")}),
