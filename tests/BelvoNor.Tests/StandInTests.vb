@@ -162,11 +162,14 @@ Public Class StandInTests
         m_objServer.Query.ExecuteNonQuery("CREATE TABLE tempdb..si_sched (a int) EXEC msdb..sp_add_job @job_name = N'si_sched' EXEC msdb..sp_add_jobserver @job_name = N'si_sched' " &
             "EXEC msdb..sp_add_jobstep @job_name = N'si_sched', @step_name = N'one', @command = N'INSERT tempdb..si_sched VALUES (1)', @database_name = N'tempdb' " &
             "EXEC msdb..sp_add_jobschedule @job_name = N'si_sched', @name = N'every second', @freq_type = 4, @freq_interval = 1, @freq_subday_type = 2, @freq_subday_interval = 1")
+        ' the job's outcome is written after its step's row, so it is the outcome that is waited for
+        Dim strRuns = "SELECT COUNT(*) FROM msdb..sysjobhistory h JOIN msdb..sysjobs j ON h.job_id = j.job_id WHERE j.name = N'si_sched' AND h.step_id = 0 AND h.message LIKE N'%invoked by Schedule%'"
         Dim started = Now
-        Do Until CInt(m_objServer.Query.ExecuteScalar("SELECT COUNT(*) FROM tempdb..si_sched")) >= 2 OrElse (Now - started).TotalSeconds > 20
+        Do Until CInt(m_objServer.Query.ExecuteScalar(strRuns)) >= 2 OrElse (Now - started).TotalSeconds > 20
             Threading.Thread.Sleep(300)
         Loop
-        Assert.True(CInt(m_objServer.Query.ExecuteScalar("SELECT COUNT(*) FROM msdb..sysjobhistory h JOIN msdb..sysjobs j ON h.job_id = j.job_id WHERE j.name = N'si_sched' AND h.step_id = 0 AND h.message LIKE N'%invoked by Schedule%'")) >= 2)
+        Assert.True(CInt(m_objServer.Query.ExecuteScalar(strRuns)) >= 2)
+        Assert.True(CInt(m_objServer.Query.ExecuteScalar("SELECT COUNT(*) FROM tempdb..si_sched")) >= 2)
         m_objServer.Query.ExecuteNonQuery("EXEC msdb..sp_update_job @job_name = N'si_sched', @enabled = 0")
     End Sub
 
