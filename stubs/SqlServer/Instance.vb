@@ -17,7 +17,6 @@ Public Class Instance
     Public Sub Start()
         Directory.CreateDirectory(Folder)
         Using c = Open()
-            Scalar(c, "PRAGMA journal_mode = WAL")
             Exec(c, "CREATE TABLE IF NOT EXISTS sysdatabases (name nvarchar(128) COLLATE NOCASE PRIMARY KEY, dbid int, sid varbinary(85), mode smallint, status int, status2 int, crdate datetime, reserved datetime, category int, cmptlevel tinyint, filename nvarchar(260), version smallint)")
             Exec(c, "CREATE TABLE IF NOT EXISTS dboptions (dbname nvarchar(128) COLLATE NOCASE, prop nvarchar(128) COLLATE NOCASE, value, PRIMARY KEY (dbname, prop))")
         End Using
@@ -57,7 +56,7 @@ Public Class Instance
 
     ''' <summary>A connection to master alone, for the instance's own bookkeeping.</summary>
     Public Function Open() As SqliteConnection
-        ' in WAL as Start sets it: in the provider's default (DELETE) a COMMIT waits for a statement reading sysdatabases whose
+        ' in WAL: in the provider's default (DELETE) a COMMIT waits for a statement reading sysdatabases whose
         ' DATABASEPROPERTYEX opens master again, which waits for the COMMIT, and every other read of master waits with them
         Dim c As New SqliteConnection("Data Source=" & Path.Combine(Folder, "master.sqlite") & ";Default Timeout=30;Journal Mode=WAL")
         c.Open()
