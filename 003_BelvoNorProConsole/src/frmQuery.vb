@@ -1345,11 +1345,13 @@ Public Class frmQuery
     End Sub
 
     Private Sub m_pdReport_PrintPage(ByVal sender As Object, ByVal e As Printing.PrintPageEventArgs) Handles m_pdReport.PrintPage
-        ' Rows on lines, cells apart by tabs, the report's own tags dropped (a "<" in the query or a cell stays); each page goes on where the last ended.
-        Dim strText As String = System.Text.RegularExpressions.Regex.Replace(m_strReportHtml.Replace("</tr>", vbLf).Replace("</td>", vbTab).Replace("<br>", vbLf), "</?(html|body|table|tr|td|br|font|B|I|b)( [^>]*)?>|\r", "")
+        ' Rows on lines, cells apart by tabs, the report's own tags and the line breaks after them dropped (a "<" in the query or a cell stays); each page goes on where the last ended.
+        Dim strText As String = System.Text.RegularExpressions.Regex.Replace(System.Text.RegularExpressions.Regex.Replace(m_strReportHtml, "(</?(html|body|table|tr|td)( [^>]*)?>)\r?\n", "$1").Replace("</tr>", vbLf).Replace("</td>", vbTab).Replace("<br>", vbLf), "</?(html|body|table|tr|td|br|font|B|I|b)( [^>]*)?>|\r", "")
         strText = strText.Substring(Math.Min(m_intReportPrinted, strText.Length))
         Dim intChars, intLines As Integer
         Using fntReport As New Font("Verdana", 8)
+            ' Mono's printer page is in points, the margins in hundredths of an inch (as on Windows and in the preview); its Graphics is the same on every page, so the scale is set, not added.
+            If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not m_pdReport.PrintController.IsPreview Then e.Graphics.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
             e.Graphics.MeasureString(strText, fntReport, e.MarginBounds.Size, StringFormat.GenericTypographic, intChars, intLines)
             e.Graphics.DrawString(strText, fntReport, Brushes.Black, e.MarginBounds, StringFormat.GenericTypographic)
         End Using
