@@ -131,7 +131,7 @@ Public Class DatabaseSchemaItem
     Get
       ' Built on first read and then reused. The constructor of DatabaseObjectSpaceUsed runs the
       ' query, so later reads never refresh the figures.
-      If m_objSpaceUsed Is Nothing Then m_objSpaceUsed = New DatabaseObjectSpaceUsed(Server, DatabaseName, TABLE_NAME)
+      If m_objSpaceUsed Is Nothing Then m_objSpaceUsed = New DatabaseObjectSpaceUsed(Server, DatabaseName, CStr(IIf(TABLE_SCHEMA = "", TABLE_NAME, "[" & Replace(TABLE_SCHEMA, "]", "]]") & "].[" & Replace(TABLE_NAME, "]", "]]") & "]")))
       Return m_objSpaceUsed
     End Get
   End Property
