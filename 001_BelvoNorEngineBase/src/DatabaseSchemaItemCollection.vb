@@ -47,6 +47,7 @@ Public Class DatabaseSchemaItemCollection
       "[" & Replace(DatabaseName, "]", "]]") & "].[INFORMATION_SCHEMA].[TABLES] inf " & vbCrLf & _
       "ON " & vbCrLf & _
       "obj.[name] = inf.[TABLE_NAME] " & vbCrLf & _
+      "AND obj.[id] = OBJECT_ID(QUOTENAME(inf.[TABLE_CATALOG]) + N'.' + QUOTENAME(inf.[TABLE_SCHEMA]) + N'.' + QUOTENAME(inf.[TABLE_NAME])) " & vbCrLf & _
       "WHERE " & vbCrLf
     ' An empty filter lists tables, views and system tables. Otherwise only the one given type
     ' code is listed, with its quotes doubled.
