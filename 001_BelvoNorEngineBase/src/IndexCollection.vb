@@ -52,6 +52,7 @@ Public Class IndexCollection
       "INNER JOIN " & vbCrLf & _
       "[INFORMATION_SCHEMA].[TABLES] inf " & vbCrLf & _
       vbTab & "ON obj.[name] = inf.[TABLE_NAME] " & vbCrLf & _
+      vbTab & "AND obj.[id] = OBJECT_ID(QUOTENAME(inf.[TABLE_SCHEMA]) + N'.' + QUOTENAME(inf.[TABLE_NAME])) " & vbCrLf & _
       "WHERE " & vbCrLf & _
       "ind.[name] IS NOT NULL " & vbCrLf & _
       "AND ind.[name] != N'' " & vbCrLf & _
