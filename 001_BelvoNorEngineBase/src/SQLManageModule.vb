@@ -780,9 +780,9 @@ Public Module SQLManageModule
             If objValue = 0 Then
                 Return "NULL"
             End If
-            Return objValue
+            Return Convert.ToString(objValue, Globalization.CultureInfo.InvariantCulture)
         End If
-        If objValue = Nothing Or Trim(objValue) = "" Then
+        If IsDBNull(objValue) OrElse (objValue = Nothing Or Trim(objValue) = "") Then
             Return "NULL"
         Else
             ' Quotes are doubled and the N prefix keeps Unicode text: O'Brien gives N'O''Brien'.
