@@ -131,8 +131,8 @@ Public Class SQLServerAgent
             Dim bolReturn As Boolean = False
             Try
                 ' Job names are quoted by doubling single quotes. Only the first returned row is
-                ' examined. Any error, for example an unknown job or missing rights, is swallowed,
-                ' so False means either not running or not checked.
+                ' examined. Any error, for example an unknown job or missing rights, is passed on
+                ' to the caller, so False means the job was checked and is not running.
                 For Each dtrJobStatus As DataRow In Server.Query.ExecuteDataSelect("EXEC msdb..sp_help_job @job_name = N'" & strJobName.Replace("'", "''") & "', @job_aspect = N'JOB'", 60, "", True, Nothing).Rows
                     ' current_execution_status 1 means executing. A null status counts as not
                     ' running.
@@ -142,6 +142,7 @@ Public Class SQLServerAgent
                     Exit For
                 Next
             Catch ex As Exception
+                Throw
             End Try
             Return bolReturn
         End Get
@@ -215,7 +216,7 @@ Public Class SQLServerAgent
                 End If
                 Return True
             Catch ex As Exception
-                Return False
+                Throw
             End Try
         End Get
     End Property
