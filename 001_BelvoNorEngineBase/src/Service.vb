@@ -164,15 +164,15 @@ Public Class Service
 
         ' ServiceController.Start only sends the command and does not wait for the service to
         ' reach Running.
-        Dim srvController As New ServiceProcess.ServiceController(Name, Server.MachineNameDataSource)
-        srvController.Start()
-        Server.Audit("Server Services", "Service started", "Service [" & Name & "] was started using "".NET""", "", Name)
-        Return True
+        Using srvController As New ServiceProcess.ServiceController(Name, Server.MachineNameDataSource)
+          srvController.Start()
+          Server.Audit("Server Services", "Service started", "Service [" & Name & "] was started using "".NET""", "", Name)
+          Return True
+        End Using
 
       Catch ex1 As Exception
-        ' Only the "not installed" error is rethrown or turned into False, matched by its exact
-        ' message text. Any other failure runs off the end of the function, which returns False
-        ' regardless of bolThrowExceptionOnFailure.
+        ' The "not installed" error is matched by its exact message text. Any failure is rethrown
+        ' when bolThrowExceptionOnFailure is set, and otherwise returns False.
         If ex1.GetType Is GetType(InvalidOperationException) Then
           If ex1.GetBaseException.Message = "The specified service does not exist as an installed service" Then
             If bolThrowExceptionOnFailure Then
@@ -182,6 +182,8 @@ Public Class Service
             End If
           End If
         End If
+        If bolThrowExceptionOnFailure Then Throw
+        Return False
       End Try
 
     End Try
@@ -223,10 +225,11 @@ Public Class Service
 
       Try
 
-        Dim srvController As New ServiceProcess.ServiceController(Name, Server.MachineNameDataSource)
-        srvController.Stop()
-        Server.Audit("Server Services", "Service stopped", "Service [" & Name & "] was stopped using "".NET""", "", Name)
-        Return True
+        Using srvController As New ServiceProcess.ServiceController(Name, Server.MachineNameDataSource)
+          srvController.Stop()
+          Server.Audit("Server Services", "Service stopped", "Service [" & Name & "] was stopped using "".NET""", "", Name)
+          Return True
+        End Using
 
       Catch ex1 As Exception
         If ex1.GetType Is GetType(InvalidOperationException) Then
@@ -238,6 +241,8 @@ Public Class Service
             End If
           End If
         End If
+        If bolThrowExceptionOnFailure Then Throw
+        Return False
       End Try
 
     End Try
@@ -271,19 +276,20 @@ Public Class Service
 
       Try
 
-        Dim srvController As New ServiceProcess.ServiceController(Name, Server.MachineNameDataSource)
+        Using srvController As New ServiceProcess.ServiceController(Name, Server.MachineNameDataSource)
 
-        ' Status is queried again here, so a state change since the first attempt changes which
-        ' command is sent.
-        If Status() = ServiceProcess.ServiceControllerStatus.Paused Then
-          srvController.Continue()
-          Server.Audit("Server Services", "Service continued", "Service [" & Name & "] was continued using "".NET""", "", Name)
-          Exit Try
-        Else
-          srvController.Pause()
-          Server.Audit("Server Services", "Service paused", "Service [" & Name & "] was paused using "".NET""", "", Name)
-          Exit Try
-        End If
+          ' Status is queried again here, so a state change since the first attempt changes which
+          ' command is sent.
+          If Status() = ServiceProcess.ServiceControllerStatus.Paused Then
+            srvController.Continue()
+            Server.Audit("Server Services", "Service continued", "Service [" & Name & "] was continued using "".NET""", "", Name)
+            Return True
+          Else
+            srvController.Pause()
+            Server.Audit("Server Services", "Service paused", "Service [" & Name & "] was paused using "".NET""", "", Name)
+            Return True
+          End If
+        End Using
 
       Catch ex1 As Exception
         If ex1.GetType Is GetType(InvalidOperationException) Then
@@ -295,6 +301,8 @@ Public Class Service
             End If
           End If
         End If
+        If bolThrowExceptionOnFailure Then Throw
+        Return False
       End Try
 
     End Try
