@@ -105,14 +105,14 @@ Public Class ServiceCollection
         ' The column is upper-cased before comparison, so only upper-case entries in this list can
         ' match.
         strSQL &= "UPPER([ServiceName]) IN (N'" & _
-                      Replace(Server.ServiceName, "'", "''") & "', N'" & _
+                      Replace(Server.ServiceName.ToUpper, "'", "''") & "', N'" & _
                       Replace(Server.Agent.ServiceName, "'", "''") & "', N'" & _
-                      "SQLBrowser" & "', N'" & _
-                      "SQLWriter" & "', N'" & _
-                      "MsDtsServer" & "', N'" & _
-                      Replace(Server.OlapServiceName.ToString, "'", "''") & "', N'" & _
+                      "SQLBROWSER" & "', N'" & _
+                      "SQLWRITER" & "', N'" & _
+                      "MSDTSSERVER" & "', N'" & _
+                      Replace(Server.OlapServiceName.ToString.ToUpper, "'", "''") & "', N'" & _
                       Replace(Server.ReportingServicesServiceName.ToUpper, "'", "''") & "', N'" & _
-                      Replace(Server.FullTextSearchServiceName, "'", "''") & "') "
+                      Replace(Server.FullTextSearchServiceName.ToUpper, "'", "''") & "') "
       End If
 
       strSQL &= vbNewLine & "DROP TABLE #tblServices"
