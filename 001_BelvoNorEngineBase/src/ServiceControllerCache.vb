@@ -44,6 +44,10 @@ Public Class ServiceControllerCache
       m_bolStatusChecked = False
       m_strException = ex.Message
 
+    Finally
+
+      m_srvServiceController.Dispose()
+
     End Try
 
   End Sub
