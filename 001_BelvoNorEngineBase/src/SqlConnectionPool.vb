@@ -64,6 +64,7 @@ Public Module SqlConnectionPool
                     GetConnection = _pool(connectionString).Item(_pool(connectionString).Count - 1)
                     _pool(connectionString).RemoveAt(_pool(connectionString).Count - 1)
                     If GetConnection.State <> ConnectionState.Open Then
+                        GetConnection.Dispose()
                         GetConnection = New SqlConnection(connectionString)
                     End If
                 Else
