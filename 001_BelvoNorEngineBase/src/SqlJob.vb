@@ -174,7 +174,9 @@ Public Class SqlJob
         Set(ByVal Value As Integer)
             If Me.m_intStartStepId <> Value Then
                 If Not Me.[Server] Is Nothing Then
+                    Me.[Server].ValidateSecurity(PrivilegesBASE.PrivilegesEnum.ServerAdministrator, True)
                     Me.[Server].Query.ExecuteNonQuery("EXEC msdb..sp_update_job @job_name = N'" + Me.Name.Replace("'", "''") + "', @start_step_id = " + Value.ToString, 60, "", Nothing)
+                    Me.[Server].Audit("Scheduled Operations", "Job property [StartStepId] changed", "Job [" + Me.Name + "] StartStepId changed to [" + Value.ToString + "]", "", Me.Name)
                 End If
             End If
             Me.m_intStartStepId = Value
