@@ -31,9 +31,8 @@ Public Class SqlJobCategoryCollection
     End Sub
 
     Public Sub VerifyCategory(ByVal strCategoryName As String)
-        ' The default comparer is case-sensitive, so a name that differs only in case counts
-        ' as missing.
-        If Not Me.ContainsKey(strCategoryName) Then
+        ' The lookup ignores case, so a name that differs only in case counts as present.
+        If Not Me.Keys.Contains(strCategoryName, StringComparer.OrdinalIgnoreCase) Then
             Me.[Server].Query.ExecuteNonQuery("EXEC msdb..sp_add_category N'JOB', N'LOCAL', N'" + strCategoryName.Replace("'", "''") + "'", 60, "", Nothing)
             ' Reloads the whole list so the new category appears with its server id.
             CreateCollection()
