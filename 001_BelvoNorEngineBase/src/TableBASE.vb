@@ -80,7 +80,8 @@ Public Class TableBASE
 			Select Case col.ColumnType
 				' Only character types take a length. Identity is written only for the other
 				' types.
-				Case "char", "nchar", "ntext", "nvarchar", "text", "varchar"
+				Case "ntext", "text"
+				Case "char", "nchar", "nvarchar", "varchar"
 					strScript &= "(" & col.ColumnLength.ToString & ") "
 				Case Else
 					If col.Identity = True Then
@@ -114,7 +115,9 @@ Public Class TableBASE
 			' existing data is kept.
 			strScript &= "IF NOT EXISTS (SELECT [name] FROM [" & QuoteIdentifier(DatabaseName) & "]..[syscolumns] WHERE [name] = N'" & QuoteLiteral(col.ColumnName) & "' AND [id] = (SELECT DISTINCT TOP 1 [id] FROM [" & QuoteIdentifier(DatabaseName) & "]..[sysobjects] WHERE [xtype] = N'U' AND [name] = N'" & QuoteLiteral(Name) & "')) ALTER TABLE [" & QuoteIdentifier(DatabaseName) & "]..[" & QuoteIdentifier(Name) & "] ADD [" & QuoteIdentifier(col.ColumnName) & "] " & col.ColumnType.ToString
 			Select Case col.ColumnType
-				Case "char", "nchar", "ntext", "nvarchar", "text", "varchar"
+				Case "ntext", "text"
+					strScript &= " "
+				Case "char", "nchar", "nvarchar", "varchar"
 					strScript &= "(" & col.ColumnLength.ToString & ") "
 
 				Case Else
@@ -137,7 +140,12 @@ Public Class TableBASE
 			Select Case col.ColumnType
 				Case "char", "nchar", "nvarchar", "varchar"
 					strScript &= " ELSE "
-					strScript &= "IF ((SELECT TOP 1 [prec] FROM [sqlmanage]..[syscolumns] WHERE [name] = N'" & QuoteLiteral(col.ColumnName.ToString) & "' AND [id] = (SELECT DISTINCT TOP 1 [id] FROM [sqlmanage]..[sysobjects] WHERE [xtype] = N'U' AND [name] = N'" & QuoteLiteral(Name.ToString) & "')) != " & col.ColumnLength.ToString & ") ALTER TABLE [sqlmanage]..[" & QuoteIdentifier(Name.ToString) & "] ALTER COLUMN [" & QuoteIdentifier(col.ColumnName.ToString) & "] nvarchar(" & col.ColumnLength.ToString & ")"
+					strScript &= "IF ((SELECT TOP 1 [prec] FROM [" & QuoteIdentifier(DatabaseName) & "]..[syscolumns] WHERE [name] = N'" & QuoteLiteral(col.ColumnName.ToString) & "' AND [id] = (SELECT DISTINCT TOP 1 [id] FROM [" & QuoteIdentifier(DatabaseName) & "]..[sysobjects] WHERE [xtype] = N'U' AND [name] = N'" & QuoteLiteral(Name.ToString) & "')) != " & col.ColumnLength.ToString & ") ALTER TABLE [" & QuoteIdentifier(DatabaseName) & "]..[" & QuoteIdentifier(Name.ToString) & "] ALTER COLUMN [" & QuoteIdentifier(col.ColumnName.ToString) & "] " & col.ColumnType.ToString & "(" & col.ColumnLength.ToString & ")"
+					If col.AllowNulls = False Then
+						strScript &= " NOT NULL"
+					Else
+						strScript &= " NULL"
+					End If
 			End Select
 			bolFirst = False
 		Next
@@ -193,7 +201,7 @@ Public Class TableBASE
 	End Sub
 
 	Public Sub Delete(Optional ByVal objParam As Object = Nothing)
-		Server.Query.ExecuteNonQuery("DROP TABLE [sqlmanage]..[" & QuoteIdentifier(Name) & "]", 90, "", Nothing)
+		Server.Query.ExecuteNonQuery("DROP TABLE [" & QuoteIdentifier(DatabaseName) & "]..[" & QuoteIdentifier(Name) & "]", 90, "", Nothing)
 	End Sub
 
 	Public ReadOnly Property Exists() As Boolean
