@@ -263,7 +263,7 @@ Public Class ActiveAlertCollection
     
         If Trim(DatabaseName) = "" Then
             'dismiss  server alerts
-            Server.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_ALERTS SET current_status = 2, end_date = GETDATE() WHERE applies_to = 0", 60, "", Nothing)
+            Server.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_ALERTS SET current_status = 2, end_date = GETDATE() WHERE current_status = 1 AND applies_to = 0", 60, "", Nothing)
             ' The audit entry is written after the update statement.
             Server.Audit("Alerts", _
                 "All alerts dismissed", _
@@ -272,7 +272,7 @@ Public Class ActiveAlertCollection
                 "")
         Else
             'dismiss database alerts
-            Server.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_ALERTS SET current_status = 2, end_date = GETDATE() WHERE applies_to = 1 AND applies_to_name = N'" & DatabaseName.Replace("'", "''") & "'", 60, "", Nothing)
+            Server.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_ALERTS SET current_status = 2, end_date = GETDATE() WHERE current_status = 1 AND applies_to = 1 AND applies_to_name = N'" & DatabaseName.Replace("'", "''") & "'", 60, "", Nothing)
             Server.Audit("Alerts", _
                 "All alerts dismissed", _
                 "All database (" & DatabaseName & ") alerts were dismissed", _
