@@ -243,6 +243,7 @@ Public Class AdvancedSettings
         m_bolExpiredDeletePhysical = bolExpiredDeletePhysical
         m_bolExpiredDeleteHistory = bolExpiredDeleteHistory
         m_bolInheritSettings = bolInheritSettings
+        m_bolHasSettings = True
 
     End Sub
 
@@ -266,6 +267,7 @@ Public Class AdvancedSettings
         ' After Delete, InheritSettings reads True and the other values return to their
         ' defaults.
         m_bolInheritSettings = True
+        m_bolHasSettings = False
 
     End Sub
 
