@@ -1,3 +1,4 @@
+Imports System.Collections.Generic
 Imports BelvoNor.Engine.Base.PrivilegesBASE
 Imports BelvoNor.Engine.Base.Query
 
@@ -34,6 +35,30 @@ Public Class AlertCfgRule
             Return m_objServer
         End Get
     End Property
+
+    'returns the key under which the server is stored in AttachedServers
+    Friend Function AttachedServerKey(ByVal strServerName As String) As String
+        For Each strKey As String In New String() {strServerName, LCase(strServerName), UCase(strServerName)}
+            Try
+                Dim objEntry As Object = AttachedServers(strKey)
+                Return strKey
+            Catch ex As KeyNotFoundException
+            End Try
+        Next
+        Return strServerName
+    End Function
+
+    'returns the key under which the database is stored in the server's AttachedDatabases
+    Private Function AttachedDatabaseKey(ByVal strServerKey As String, ByVal strDatabaseName As String) As String
+        For Each strKey As String In New String() {strDatabaseName, LCase(strDatabaseName), UCase(strDatabaseName)}
+            Try
+                Dim objEntry As Object = AttachedServers(strServerKey).AttachedDatabases.Item(strKey)
+                Return strKey
+            Catch ex As KeyNotFoundException
+            End Try
+        Next
+        Return strDatabaseName
+    End Function
 
 #End Region
 
@@ -162,6 +187,7 @@ Public Class AlertCfgRule
             If Not AttachedServers.ContainsKey(strServerName) Then
                 AttachedServers.Add(strServerName)
             End If
+            strServerName = AttachedServerKey(strServerName)
             ' A database is added under its server's entry, which the block above guarantees
             ' exists.
             If strDatabaseName <> "" Then
@@ -195,7 +221,7 @@ Public Class AlertCfgRule
 
     Public Function IsAttachedDatabase(ByVal strServerName As String, ByVal strDatabaseName As String) As Boolean
         If AttachedServers.ContainsKey(strServerName) Then
-            If AttachedServers(strServerName).AttachedDatabases.ContainsKey(strDatabaseName) Then
+            If AttachedServers(AttachedServerKey(strServerName)).AttachedDatabases.ContainsKey(strDatabaseName) Then
                 Return True
             End If
         End If
@@ -216,7 +242,7 @@ Public Class AlertCfgRule
     Public Sub DetachServer(ByVal strServerName As String)
     
         If AttachedServers.ContainsKey(strServerName) Then
-            AttachedServers.Item(strServerName).Detach()
+            AttachedServers.Item(AttachedServerKey(strServerName)).Detach()
         End If
     
     End Sub
@@ -236,8 +262,9 @@ Public Class AlertCfgRule
     Public Sub DetachDatabase(ByVal strServerName As String, ByVal strDatabaseName As String)
     
         If AttachedServers.ContainsKey(strServerName) Then
+            strServerName = AttachedServerKey(strServerName)
             If AttachedServers(strServerName).AttachedDatabases.ContainsKey(strDatabaseName) Then
-                AttachedServers(strServerName).AttachedDatabases.Item(strDatabaseName).Detach()
+                AttachedServers(strServerName).AttachedDatabases.Item(AttachedDatabaseKey(strServerName, strDatabaseName)).Detach()
                 If AttachedServers(strServerName).AttachedDatabases.Count = 0 Then
                     AttachedServers.Remove(strServerName)
                 End If
