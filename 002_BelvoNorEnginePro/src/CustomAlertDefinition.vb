@@ -343,8 +343,8 @@ Public Class CustomAlertDefinition
                 ' quotes doubled, so stored values must match the trimmed form.
                 Server.Query.ExecuteNonQuery("DELETE sqlmanage..ET_ALERTS_CFG WHERE [applies_to] = " & CInt(AppliesTo) & " AND [alert_name] = N'" & Trim(Name).Replace("'", "''") & "' AND [alert_category] = N'" & Trim(AlertCategory.Name).Replace("'", "''") & "'", 60, "", Nothing)
 
-                ' Update the inactive alerts sqlmanage where has_been_cleared is false only
-                Server.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_ALERTS SET [current_status] = 2, [end_date] = GETDATE() WHERE [alert_name] = N'" & Trim(Name).Replace("'", "''") & "' AND [applies_to] = " & AppliesTo & " AND [category] = N'" & Trim(AlertCategory.Name).Replace("'", "''") & "'", 60, "", Nothing)
+                ' Update the alerts in sqlmanage that are still open (current_status 1) only
+                Server.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_ALERTS SET [current_status] = 2, [end_date] = GETDATE() WHERE [alert_name] = N'" & Trim(Name).Replace("'", "''") & "' AND [applies_to] = " & AppliesTo & " AND [category] = N'" & Trim(AlertCategory.Name).Replace("'", "''") & "' AND [current_status] = 1", 60, "", Nothing)
 
             Catch ex As Exception
                 ' alert configuration table do not exist
@@ -464,9 +464,9 @@ Public Class CustomAlertDefinition
             enuDefaultSeverity <> DefaultSeverity Or _
             bolAutoDismissAlert <> AutoDismissAlert Then
 
-            ' A rename re-keys this object in its category before any SQL runs. If the new name is
-            ' already taken, the exception is thrown before anything is written. The check runs
-            ' only when the old name is present as a key.
+            ' A rename is checked in its category before any SQL runs and re-keyed after the updates
+            ' succeed. If the new name is already taken, the exception is thrown before anything is
+            ' written. The check runs only when the old name is present as a key.
             If strAlertName <> Name Then
                 ' Remove from this collection
                 If AlertCategory.Alerts.ContainsKey(Name) Then
@@ -474,8 +474,6 @@ Public Class CustomAlertDefinition
                         ' Should never occure (Unique index was created in the definition table)
                         Throw New Exception("Unable to change alert name to '" & strAlertName & "' because another alert by that name already exist in the category")
                     End If
-                    AlertCategory.Alerts.Remove(Name)
-                    AlertCategory.Alerts.AddToDictionary(strAlertName, Me)
                 End If
             End If
 
@@ -513,6 +511,14 @@ Public Class CustomAlertDefinition
                         "AND [alert_category] = N'" & Trim(AlertCategory.Name).Replace("'", "''") & "' " & _
                         "AND [alert_name] = N'" & Trim(Name).Replace("'", "''") & "'"
                 Server.Query.ExecuteNonQuery(strSQL, 60, "", Nothing)
+            End If
+
+            If strAlertName <> Name Then
+                ' Remove from this collection
+                If AlertCategory.Alerts.ContainsKey(Name) Then
+                    AlertCategory.Alerts.Remove(Name)
+                    AlertCategory.Alerts.AddToDictionary(strAlertName, Me)
+                End If
             End If
 
             ' Fields change only after both updates succeed. If a query throws, the object keeps
