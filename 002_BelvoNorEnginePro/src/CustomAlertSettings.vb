@@ -225,6 +225,7 @@ Public Class CustomAlertSettings
         ' The source is the repository server's collection. Me(enuAppliesTo) is the managed
         ' server's structure that gets updated.
         For Each objCategory As CustomAlertDefinitionCategory In Server.ServerCollection.SqlManageServer.SQLManage.AlertSettings.AlertCategories(enuAppliesTo).Values
+            strAlerts = ""
             ' The category is added first so the Me(enuAppliesTo)(objCategory.Name) lookups below
             ' always find it.
             If Not Me(enuAppliesTo).ContainsKey(objCategory.Name) Then
@@ -354,8 +355,8 @@ Public Class CustomAlertSettings
                 strAlerts &= "N'" & objAlert.Name.Replace("'", "''") & "'"
             Next
 
-            ' strAlerts is declared outside the category loop and never cleared, so it holds names
-            ' from every category handled so far, not only this one. Definitions in this category
+            ' strAlerts is cleared at the start of each category, so it holds only the names of
+            ' this category. Definitions in this category
             ' whose name is not in that list are deleted.
             strQuery = "DELETE sqlmanage.." & AlertDefinitionTableName & " WHERE alert_category = N'" & Trim(objCategory.Name).Replace("'", "''") & "' AND applies_to = " & objCategory.AppliesTo
             If strAlerts <> "" Then
@@ -372,14 +373,15 @@ Public Class CustomAlertSettings
             Server.Query.ExecuteNonQuery(strQuery, 60)
 
             Try
+                If strAlerts <> "" Then strAlerts = " AND [alert_name] NOT IN (" & strAlerts & ")"
                 'Marks as deleted the alerts that were removed
-                Server.Query.ExecuteNonQuery("DELETE sqlmanage..ET_ALERTS_CFG WHERE [applies_to] = " & objCategory.AppliesTo & " AND [alert_category] = N'" & Trim(objCategory.Name).Replace("'", "''") & "' AND [alert_name] NOT IN (" & strAlerts & ")", 60)
+                Server.Query.ExecuteNonQuery("DELETE sqlmanage..ET_ALERTS_CFG WHERE [applies_to] = " & objCategory.AppliesTo & " AND [alert_category] = N'" & Trim(objCategory.Name).Replace("'", "''") & "'" & strAlerts, 60)
                 ' Open alerts are not deleted. They are closed by setting current_status and
                 ' end_date, while their configuration rows are deleted.
-                Server.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_ALERTS SET [current_status] = 2, [end_date] = GETDATE() WHERE [applies_to] = " & objCategory.AppliesTo & " AND [category] = N'" & Trim(objCategory.Name).Replace("'", "''") & "' AND [alert_name] NOT IN (" & strAlerts & ")", 60)
+                Server.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_ALERTS SET [current_status] = 2, [end_date] = GETDATE() WHERE [current_status] = 1 AND [applies_to] = " & objCategory.AppliesTo & " AND [category] = N'" & Trim(objCategory.Name).Replace("'", "''") & "'" & strAlerts, 60)
             Catch ex As Exception
-                'The ET_ALERTS_CFG will darse an exception on the repository server, thus we do not do anything about it
-                'anyway, since this should only run on managed servers
+                'This only runs on managed servers, so a failure here is passed on to the caller
+                Throw
             End Try
 
 
@@ -400,6 +402,12 @@ Public Class CustomAlertSettings
         End If
         Server.Query.ExecuteNonQuery(strQuery, 60)
 
+        strQuery = "DELETE sqlmanage.." & AlertParamTableName & " WHERE applies_to = " & enuAppliesTo
+        If strCategories <> "" Then
+            strQuery &= " AND [alert_category] NOT IN (" & strCategories & ")"
+        End If
+        Server.Query.ExecuteNonQuery(strQuery, 60)
+
         'Marks as deleted the alert category alerts that were removed
         Try
             strQuery = "DELETE sqlmanage..ET_ALERTS_CFG WHERE [applies_to] = " & enuAppliesTo
@@ -408,14 +416,14 @@ Public Class CustomAlertSettings
             End If
             Server.Query.ExecuteNonQuery(strQuery, 60)
 
-            strQuery = "UPDATE sqlmanage..ET_ALERTS SET [current_status] = 2, [end_date] = GETDATE() WHERE [applies_to] = " & enuAppliesTo
+            strQuery = "UPDATE sqlmanage..ET_ALERTS SET [current_status] = 2, [end_date] = GETDATE() WHERE [current_status] = 1 AND [applies_to] = " & enuAppliesTo
             If strCategories <> "" Then
                 strQuery &= " AND [category] NOT IN (" & strCategories & ")"
             End If
             Server.Query.ExecuteNonQuery(strQuery, 60)
         Catch ex As Exception
-            'The ET_ALERTS_CFG will darse an exception on the repository server, thus we do not do anything about it
-            'anyway, since this should only run on managed servers
+            'This only runs on managed servers, so a failure here is passed on to the caller
+            Throw
         End Try
 
     End Sub
