@@ -99,11 +99,11 @@ Public Class DrpRuleCollection
     End Sub
 
     Private Sub Add(ByVal intDrpRuleId As Integer, ByVal strDrpRuleName As String, ByVal bolDrpRuleEnabled As Boolean, ByVal strSourceServerName As String, ByVal strDestinationDatabaseNameSuffix As String, ByVal enuDrpType As DrpRule.DrpTypeEnum, ByVal enuDrpBackupType As DrpRule.DrpBackupTypeEnum, ByVal enuDrpPushBackupType As DrpRule.DrpPushBackupTypeEnum, ByVal strForceBackupLocation As String, ByVal intForceBackupExpirationDays As Integer, ByVal bolInitiateFullBackupIfNeeded As Boolean, ByVal intFreqType As Integer, ByVal intFreqInterval As Integer, ByVal intFreqSubdayType As Integer, ByVal intFreqSubdayInterval As Integer, ByVal intFreqRelativeInterval As Integer, ByVal intFreqRecurrenceFactor As Integer, ByVal intActiveStartDate As Integer, ByVal intActiveEndDate As Integer, ByVal intActiveStartTime As Integer, ByVal intActiveEndTime As Integer)
-        ' Each dictionary gets its own DrpRule instance built from the same values, so state
-        ' changed through ByName is not seen through ById. A repeated name or id makes
+        ' Both dictionaries hold the same DrpRule instance, so state changed through ByName is
+        ' also seen through ById. A repeated name or id makes
         ' Dictionary.Add throw and stops the load partway, leaving ByName one entry ahead of ById.
         ByName.Add(strDrpRuleName, New DrpRule(Server, intDrpRuleId, strDrpRuleName, bolDrpRuleEnabled, strSourceServerName, strDestinationDatabaseNameSuffix, enuDrpType, enuDrpBackupType, enuDrpPushBackupType, strForceBackupLocation, intForceBackupExpirationDays, bolInitiateFullBackupIfNeeded, intFreqType, intFreqInterval, intFreqSubdayType, intFreqSubdayInterval, intFreqRelativeInterval, intFreqRecurrenceFactor, intActiveStartDate, intActiveEndDate, intActiveStartTime, intActiveEndTime))
-        ById.Add(intDrpRuleId, New DrpRule(Server, intDrpRuleId, strDrpRuleName, bolDrpRuleEnabled, strSourceServerName, strDestinationDatabaseNameSuffix, enuDrpType, enuDrpBackupType, enuDrpPushBackupType, strForceBackupLocation, intForceBackupExpirationDays, bolInitiateFullBackupIfNeeded, intFreqType, intFreqInterval, intFreqSubdayType, intFreqSubdayInterval, intFreqRelativeInterval, intFreqRecurrenceFactor, intActiveStartDate, intActiveEndDate, intActiveStartTime, intActiveEndTime))
+        ById.Add(intDrpRuleId, ByName(strDrpRuleName))
     End Sub
 
 #End Region
