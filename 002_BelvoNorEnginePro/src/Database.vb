@@ -26,8 +26,10 @@ Partial Public Class Database
     Public ReadOnly Property CurrentStatus() As SQLServerBASE.CurrentStatusEnum
         Get
             Try
+                Dim enuAlertSeverity As Alert.AlertSeverityEnum = Me.AlertSeverity
+                If Not m_bolAlertSeverityCache Then Return SQLServerBASE.CurrentStatusEnum.Disconnected
 
-                Select Case Me.AlertSeverity
+                Select Case enuAlertSeverity
                     Case Alert.AlertSeverityEnum.INFORMATION, Alert.AlertSeverityEnum.SUCCEEDED
                         Return SQLServerBASE.CurrentStatusEnum.OK
                     Case Alert.AlertSeverityEnum.WARNING
@@ -155,9 +157,9 @@ Partial Public Class Database
                 End Select
 
                 RuleAttachment(MaintenanceRule.RuleCategoryEnum.Backup).Attach(Server.ServerCollection.SqlManageServer.SQLManage.Settings.DefaultRules.RuleBackupDataDaily)
-                ' Simple recovery gets RuleBackupLogDaily here. Every other model gets
+                ' Every model other than Simple gets RuleBackupLogDaily here. Simple recovery gets
                 ' RuleBackupDiffDaily.
-                If enuDatabaseRecovery = Base.DatabasePropertiesBASE.RecoveryModelEnum.Simple Then
+                If enuDatabaseRecovery <> Base.DatabasePropertiesBASE.RecoveryModelEnum.Simple Then
                     RuleAttachment(MaintenanceRule.RuleCategoryEnum.Backup).Attach(Server.ServerCollection.SqlManageServer.SQLManage.Settings.DefaultRules.RuleBackupLogDaily)
                 Else
                     RuleAttachment(MaintenanceRule.RuleCategoryEnum.Backup).Attach(Server.ServerCollection.SqlManageServer.SQLManage.Settings.DefaultRules.RuleBackupDiffDaily)
@@ -185,7 +187,7 @@ Partial Public Class Database
                 ' the daily full backup of the smallest band.
                 RuleAttachment(MaintenanceRule.RuleCategoryEnum.Backup).Attach(Server.ServerCollection.SqlManageServer.SQLManage.Settings.DefaultRules.RuleBackupDataWeekly)
                 RuleAttachment(MaintenanceRule.RuleCategoryEnum.Backup).Attach(Server.ServerCollection.SqlManageServer.SQLManage.Settings.DefaultRules.RuleBackupDiffDailyOnce)
-                If enuDatabaseRecovery = Base.DatabasePropertiesBASE.RecoveryModelEnum.Simple Then
+                If enuDatabaseRecovery <> Base.DatabasePropertiesBASE.RecoveryModelEnum.Simple Then
                     RuleAttachment(MaintenanceRule.RuleCategoryEnum.Backup).Attach(Server.ServerCollection.SqlManageServer.SQLManage.Settings.DefaultRules.RuleBackupLogDaily)
                 Else
                     RuleAttachment(MaintenanceRule.RuleCategoryEnum.Backup).Attach(Server.ServerCollection.SqlManageServer.SQLManage.Settings.DefaultRules.RuleBackupDiffDaily)
@@ -280,8 +282,7 @@ Partial Public Class Database
         ' Activation is checked before the base repair runs.
         If Not Me.Server.SQLManage.IsSQLManageServer AndAlso Not Me.Server.SQLManage.Activation.Valid Then Throw New Exception("Activation error: " & Me.Server.SQLManage.Activation.Message)
 
-        MyBase.FixDatabaseUser(strUserName)
-        Return Nothing
+        Return MyBase.FixDatabaseUser(strUserName)
     End Function
 
 #End Region
