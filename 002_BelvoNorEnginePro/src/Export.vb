@@ -114,7 +114,7 @@ Public Class [Export]
                     ' When rule_category is 0, the rule_category column itself is not written.
                     ' Instead, every matching ET_ACTION_PROP row is added as an ActionProp
                     ' element.
-                    Case (v_objDataColumn.Caption = "rule_category") And (obj_row("rule_category") = 0)
+                    Case (v_objDataColumn.Caption = "rule_category") AndAlso Not IsDBNull(obj_row("rule_category")) AndAlso (obj_row("rule_category") = 0)
 
                         ' A null action_id is queried as -1.
                         v_strCommand2 = "SELECT * FROM sqlmanage..ET_ACTION_PROP WHERE id = '" & Trim(SQLManageModule.IgnoreNullInteger(obj_row("action_id"), -1).ToString) & "'"
