@@ -94,7 +94,7 @@ Public Class Import
         ' InvalidCastException on non-numeric text before any SQL is sent. The nine params,
         ' the action and the action type go through EmptyToNull and are placed in the VALUES
         ' list without added quotes.
-        strSQL = "DELETE sqlmanage..ET_ALERTS_RULES WHERE alert_name = N'" & Replace(strAlertName, "'", "''") & _
+        strSQL = "DELETE sqlmanage..ET_ALERTS_RULES WHERE alert_name = N'" & Trim$(strAlertName).Replace("'", "''") & _
                      "' AND applies_to = " & CStr(AppliesTo) & " AND rule_name = N'" & Replace(RuleName, "'", "''") & "' AND applies_to_name = N'" & Replace(strAppliesToName, "'", "''") & "' " & vbCrLf & _
                      "INSERT INTO sqlmanage..ET_ALERTS_RULES (alert_name, applies_to, applies_to_name, rule_name, severity, popup, email, email_group, " & _
                      "event_log, param1, param2, param3, param4, param5, param6, param7, param8, param9, alert_action, action_type) VALUES (N'" & Trim$(strAlertName).Replace("'", "''") & "', " & _
@@ -222,7 +222,7 @@ Public Class Import
                      "SET @RuleCategory = " & CStr(intRuleCategory) & " " & vbCrLf & _
                      "SET @strRuleName = '" & Replace(strRuleName, "'", "''") & " '" & vbCrLf & _
                      "SET @StrRuleSuite = '" & Replace(StrRuleSuite, "'", "''") & "' " & vbCrLf & _
-                     "Delete from sqlmanage..ET_RULES_SUITE where rule_category ='" & CStr(intRuleCategory) & "' and rule_name='" & Replace(strRuleName, "'", "''") & "' and suite_name='" & Replace(StrRuleSuite, "'", "''") & "'" & vbCrLf & _
+                     "Delete from sqlmanage..ET_RULES_SUITE where rule_category ='" & CStr(intRuleCategory) & "' and rule_name='" & Trim$(strRuleName).Replace("'", "''") & "' and suite_name='" & Trim$(StrRuleSuite).Replace("'", "''") & "'" & vbCrLf & _
                      "INSERT INTO sqlmanage..ET_RULES_SUITE (rule_category, rule_name, suite_name) " & vbCr & _
                      "VALUES (" & CStr(intRuleCategory) & ", N'" & _
                      Trim$(strRuleName).Replace("'", "''") & "', N'" & Trim$(StrRuleSuite).Replace("'", "''") & "')"
@@ -362,7 +362,7 @@ Public Class Import
                  CStr(ActiveStartTime) & ", " & _
                  CStr(ActiveEndTime) & ") " & vbCrLf & _
                  "Set @ScheduleIdentity= @@IDENTITY" & vbCrLf & _
-                 "Delete from sqlmanage..ET_RULES where rule_category ='" & CStr(rule_category) & "' and rule_name='" & Replace(rule_name, "'", "''") & "'" & _
+                 "Delete from sqlmanage..ET_RULES where rule_category ='" & CStr(rule_category) & "' and rule_name='" & Trim$(rule_name).Replace("'", "''") & "'" & _
                  "INSERT INTO sqlmanage..ET_RULES (rule_category, rule_name, rule_desc, rule_suffix, action_id, schedule_id, last_update, success_command, success_type, success_database, fail_command, fail_type, fail_database,sequential_rule) " & vbCr & _
                  "VALUES (" & CStr(rule_category) & ", N'" & _
                  Trim$(rule_name).Replace("'", "''") & "', N'" & _
@@ -407,7 +407,7 @@ Public Class Import
                      CStr(NumericRoundAbortEnabled) & ", " & _
                      CStr(QuotedIdentifiersEnabled) & ") " & vbCrLf & _
                      "Set @ActionIdentity= @@IDENTITY" & vbCrLf & _
-                     "Delete from sqlmanage..ET_RULES where rule_category ='" & CStr(rule_category) & "' and rule_name='" & Replace(rule_name, "'", "''") & "'" & _
+                     "Delete from sqlmanage..ET_RULES where rule_category ='" & CStr(rule_category) & "' and rule_name='" & Trim$(rule_name).Replace("'", "''") & "'" & _
                      "INSERT INTO sqlmanage..ET_RULES (rule_category, rule_name, rule_desc, rule_suffix, action_id, schedule_id, last_update, success_command, success_type, success_database, fail_command, fail_type, fail_database,sequential_rule) " & vbCr & _
                      "VALUES (" & CStr(rule_category) & ", N'" & _
                      Trim$(rule_name).Replace("'", "''") & "', N'" & _
