@@ -206,7 +206,7 @@ Public Class MaintenanceRule
                     ' Each property clause starts with ", ", and this strips the first one. For
                     ' example ", Status: <value>, AutoClose: <value>" becomes "Status: <value>,
                     ' AutoClose: <value>". Properties left at NA are omitted.
-                    strDescription = strDescription.Substring(2, strDescription.Length - 2)
+                    If strDescription.Length >= 2 Then strDescription = strDescription.Substring(2, strDescription.Length - 2)
                     strDescription = "Database properties rule. (" & strDescription
                     strDescription &= ")"
 
@@ -744,7 +744,12 @@ Public Class MaintenanceRule
             Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
 
             ' Update
-            Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_RULES SET action_id = " & Value.Update & " WHERE [id] = " & Id.ToString, 60, "", Nothing)
+            Dim intActionId As Integer = Value.Update
+            Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_RULES SET action_id = " & intActionId & " WHERE [id] = " & Id.ToString, 60, "", Nothing)
+
+            ' Update memory object
+            m_intActionId = intActionId
+            ClearActionCache()
 
         End Set
     End Property
@@ -772,9 +777,11 @@ Public Class MaintenanceRule
             Server.ValidateSecurity(PrivilegesBASE.PrivilegesEnum.MaintenanceAdministrator, True)
 
             ' Update
-            Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_RULES SET action_id = " & Value.Update & " WHERE [id] = " & Id.ToString, 60, "", Nothing)
+            Dim intActionId As Integer = Value.Update
+            Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_RULES SET action_id = " & intActionId & " WHERE [id] = " & Id.ToString, 60, "", Nothing)
 
             ' Update memory object
+            m_intActionId = intActionId
             m_objActionProperties = Nothing
 
         End Set
