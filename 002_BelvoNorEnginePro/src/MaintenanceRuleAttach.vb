@@ -204,7 +204,7 @@ Public Class MaintenanceRuleAttachCollection
     Public Sub Attach(ByVal strRuleName As String)
         ' Throws when the trimmed name is not a rule in this category.
         If Server.MaintenanceRules(RuleCategory)(Trim(strRuleName)) Is Nothing Then Throw New Exception("The rule " & strRuleName & " doesnt exist in the " & RuleCategory.ToString & " category")
-        Server.MaintenanceRules(RuleCategory)(strRuleName).AttachJob(DatabaseName)
+        Server.MaintenanceRules(RuleCategory)(Trim(strRuleName)).AttachJob(DatabaseName)
         Dim strSql As String = ""
         ' Upsert: an existing row only gets attach_date refreshed, otherwise a row is inserted.
         ' Both branches take the date from the database server's clock.
