@@ -54,6 +54,7 @@ Public Class MaintenanceRuleCollection
     ''' </summary>
     Public Function NewRuleProp(ByVal strRuleName As String, ByRef objAction As MaintenanceRuleActionProperties, Optional ByVal strRuleDescription As String = "") As Integer
         Dim intRuleId As Integer
+        strRuleName = Trim(strRuleName)
         If Not Me(strRuleName) Is Nothing Then Throw New Exception("The rule " & strRuleName & " already exist in this category")
         Dim strSql As String = ""
         strSql = "INSERT INTO sqlmanage..ET_RULES (rule_category, rule_name, rule_desc, rule_suffix, action_id, schedule_id, last_update) " & vbCr & _
@@ -61,7 +62,7 @@ Public Class MaintenanceRuleCollection
           "SELECT @@IDENTITY"
         intRuleId = CInt(Server.ServerCollection.SqlManageServer.Query.ExecuteScalar(strSql))
         Add(intRuleId, strRuleName, m_enuRuleCategory, "", 0, 0, Trim(strRuleDescription))
-        ' The list entry keeps the untrimmed name, so it is looked up by that same string.
+        ' The list entry keeps the trimmed name, so it is looked up by that same string.
         Me(strRuleName).ActionProperties = objAction
         Return intRuleId
     End Function
@@ -72,6 +73,7 @@ Public Class MaintenanceRuleCollection
     ''' </summary>
     Public Function NewRule(ByVal strRuleName As String, ByVal strRuleSuffix As String, ByRef objSchedule As SqlJobSchedule, ByRef objAction As MaintenanceRuleActionBase, ByVal strRuleDescription As String, ByVal strSuccessCommand As String, ByVal enuSuccessType As SqlJobStep.StepSubSystemEnum, ByVal strSuccessDatabase As String, ByVal strFailCommand As String, ByVal enuFailType As SqlJobStep.StepSubSystemEnum, ByVal strFailDatabase As String, ByVal bolSequentialRule As Boolean) As Integer
         Dim intRuleId As Integer
+        strRuleName = Trim(strRuleName)
         If Not Me(strRuleName) Is Nothing Then Throw New Exception("The rule " & strRuleName & " already exist in this category")
         Dim strSql As String = ""
         strSql = "INSERT INTO sqlmanage..ET_RULES (rule_category, rule_name, rule_desc, rule_suffix, action_id, schedule_id, last_update, success_command, success_type, success_database, fail_command, fail_type, fail_database, sequential_rule) " & vbCrLf & _
