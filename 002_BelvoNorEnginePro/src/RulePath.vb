@@ -189,6 +189,7 @@ Public Class RulePathCollection
         ' Replace any path that has the same description
         If Item(strPathDesc) IsNot Nothing Then
             Item(strPathDesc).Delete()
+            List.Remove(Item(strPathDesc))
         End If
 
         If Not Server.SQLManage.IsSQLManageServer AndAlso Not Server.SQLManage.Activation.Valid Then
@@ -197,7 +198,7 @@ Public Class RulePathCollection
 
         Dim strSQL As String = ""
         strSQL = "INSERT INTO sqlmanage..ET_PATHS (rule_id, path_desc, path_type, path_value, backup_location) VALUES (" & RuleId & ", N'" & Trim(strPathDesc).Replace("'", "''") & "', " & CInt(enuPathType) & ", N'" & Trim(strPathValue).Replace("'", "''") & "', N'" & If(BackupLocation, "").Replace("'", "''") & "') " & vbNewLine & "SELECT @@IDENTITY"
-        Add(CInt(Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery(strSQL)), RuleId, enuPathType, strPathValue, strPathDesc)
+        Add(CInt(Server.ServerCollection.SqlManageServer.Query.ExecuteScalar(strSQL)), RuleId, enuPathType, strPathValue, strPathDesc)
     End Sub
 
     Private Sub CreateCollection()
@@ -217,6 +218,7 @@ Public Class RulePathCollection
 
     Public Sub RemoveAllPaths()
         Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("DELETE sqlmanage..ET_PATHS WHERE [rule_id] = " & RuleId.ToString)
+        List.Clear()
     End Sub
 
     Private Sub Add(ByVal intPathId As Integer, ByVal intRuleId As Integer, ByVal enuPathType As RulePath.PathTypeEnum, ByVal strPathValue As String, ByVal strPathDesc As String)
