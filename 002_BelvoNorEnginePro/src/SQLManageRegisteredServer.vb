@@ -106,7 +106,7 @@ Public Class SQLManageRegisteredServer
 			End Try
 		End Get
 		Set(ByVal Value As String)
-			m_strEncryptPassword = SQLManageEncrypt(Trim(Value), SQLManageModulePro.ServerEncryptionKey)
+			m_strEncryptPassword = SQLManageEncrypt(Value, SQLManageModulePro.ServerEncryptionKey)
 			Server.ServerCollection.SqlManageServer.Query.ExecuteNonQuery("UPDATE sqlmanage..ET_SERVERS SET [password] = N'" & m_strEncryptPassword & "', last_update = GETDATE() WHERE [server_name] = N'" & Replace(ServerName, "'", "''") & "'")
 		End Set
 	End Property
@@ -186,8 +186,8 @@ Public Class SQLManageRegisteredServerCollection
 	Private Sub CreateCollection()
 		Dim drows As DataRow
 		Try
-			' Any exception, including one partway through the rows, is swallowed. The
-			' collection then holds only the rows read so far, possibly none.
+			' Any exception, including one partway through the rows, is passed on to the
+			' caller, so a failed load is never mistaken for an empty or complete list.
 			For Each drows In Server.ServerCollection.SqlManageServer.Query.ExecuteDataSelect("SELECT * FROM sqlmanage..ET_SERVERS ORDER BY server_name ASC").Rows
 				' Credentials stay encrypted in memory. Null columns become defaults: empty
 				' text, timeout 10, OLE DB off.
@@ -201,7 +201,7 @@ Public Class SQLManageRegisteredServerCollection
 					IgnoreNullString(drows("server_group_name"), ""))
 			Next
 		Catch ex As Exception
-
+			Throw
 		End Try
 	End Sub
 
@@ -267,7 +267,7 @@ Public Class SQLManageRegisteredServerCollection
 					"N'" & Trim(strServerName).Replace("'", "''") & "', " & _
 					"N'" & SQLManageEncrypt(bolSqlAuthentication.ToString(), SQLManageModulePro.ServerEncryptionKey) & "', " & _
 					"N'" & SQLManageEncrypt(Trim(strUserName), SQLManageModulePro.ServerEncryptionKey) & "', " & _
-					"N'" & SQLManageEncrypt(Trim(strPassword), SQLManageModulePro.ServerEncryptionKey) & "', " & _
+					"N'" & SQLManageEncrypt(strPassword, SQLManageModulePro.ServerEncryptionKey) & "', " & _
 					intTimeout.ToString() & ", " & _
 					"GETDATE(), " & _
 					"GETDATE(), " & _
