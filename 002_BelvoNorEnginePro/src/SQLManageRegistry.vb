@@ -47,6 +47,7 @@ Public Class SQLManageRegistry
 		Dim rk_key As RegistryKey
 		Try
 			rk_key = Registry.LocalMachine.CreateSubKey(RegKey)
+			If Not rk_key Is Nothing Then rk_key.Close()
 		Catch ex As Exception
 			Throw ex
 		End Try
@@ -94,7 +95,11 @@ Public Class SQLManageRegistryServer
 			Try
 				Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey)
 				' A missing key or value throws inside the Try and reads as True.
-				Return SQLManageDecrypt(rk_key.GetValue("SECURITY"), SQLManageModulePro.ServerEncryptionKey)
+				Try
+					Return SQLManageDecrypt(rk_key.GetValue("SECURITY"), SQLManageModulePro.ServerEncryptionKey)
+				Finally
+					If Not rk_key Is Nothing Then rk_key.Close()
+				End Try
 			Catch ex As Exception
 				Return True
 			End Try
@@ -102,13 +107,17 @@ Public Class SQLManageRegistryServer
 		Set(ByVal Value As Boolean)
 			' OpenSubKey returns Nothing when the key is missing, so SetValue then throws.
 			Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey, True)
-			rk_key.SetValue("SECURITY", SQLManageEncrypt(Value, SQLManageModulePro.ServerEncryptionKey))
-			' When Value is True, USERNAME and PASSWORD are overwritten with plain empty strings,
-			' not encrypted ones.
-			If Value Then
-				rk_key.SetValue("USERNAME", "")
-				rk_key.SetValue("PASSWORD", "")
-			End If
+			Try
+				rk_key.SetValue("SECURITY", SQLManageEncrypt(Value, SQLManageModulePro.ServerEncryptionKey))
+				' When Value is True, USERNAME and PASSWORD are overwritten with plain empty strings,
+				' not encrypted ones.
+				If Value Then
+					rk_key.SetValue("USERNAME", "")
+					rk_key.SetValue("PASSWORD", "")
+				End If
+			Finally
+				If Not rk_key Is Nothing Then rk_key.Close()
+			End Try
 		End Set
 	End Property
 
@@ -116,14 +125,22 @@ Public Class SQLManageRegistryServer
 		Get
 			Try
 				Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey)
-				Return SQLManageDecrypt(rk_key.GetValue("USEOLEDB"), SQLManageModulePro.ServerEncryptionKey)
+				Try
+					Return SQLManageDecrypt(rk_key.GetValue("USEOLEDB"), SQLManageModulePro.ServerEncryptionKey)
+				Finally
+					If Not rk_key Is Nothing Then rk_key.Close()
+				End Try
 			Catch ex As Exception
 				Return False
 			End Try
 		End Get
 		Set(ByVal Value As Boolean)
 			Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey, True)
-			rk_key.SetValue("USEOLEDB", SQLManageEncrypt(Value, SQLManageModulePro.ServerEncryptionKey))
+			Try
+				rk_key.SetValue("USEOLEDB", SQLManageEncrypt(Value, SQLManageModulePro.ServerEncryptionKey))
+			Finally
+				If Not rk_key Is Nothing Then rk_key.Close()
+			End Try
 		End Set
 	End Property
 
@@ -131,14 +148,22 @@ Public Class SQLManageRegistryServer
 		Get
 			Try
 				Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey)
-				Return SQLManageDecrypt(rk_key.GetValue("USERNAME"), SQLManageModulePro.ServerEncryptionKey)
+				Try
+					Return SQLManageDecrypt(rk_key.GetValue("USERNAME"), SQLManageModulePro.ServerEncryptionKey)
+				Finally
+					If Not rk_key Is Nothing Then rk_key.Close()
+				End Try
 			Catch ex As Exception
 				Return ""
 			End Try
 		End Get
 		Set(ByVal Value As String)
 			Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey, True)
-			rk_key.SetValue("USERNAME", SQLManageEncrypt(Trim(Value), SQLManageModulePro.ServerEncryptionKey))
+			Try
+				rk_key.SetValue("USERNAME", SQLManageEncrypt(Trim(Value), SQLManageModulePro.ServerEncryptionKey))
+			Finally
+				If Not rk_key Is Nothing Then rk_key.Close()
+			End Try
 		End Set
 	End Property
 
@@ -146,14 +171,22 @@ Public Class SQLManageRegistryServer
 		Get
 			Try
 				Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey)
-				Return SQLManageDecrypt(rk_key.GetValue("PASSWORD"), SQLManageModulePro.ServerEncryptionKey)
+				Try
+					Return SQLManageDecrypt(rk_key.GetValue("PASSWORD"), SQLManageModulePro.ServerEncryptionKey)
+				Finally
+					If Not rk_key Is Nothing Then rk_key.Close()
+				End Try
 			Catch ex As Exception
 				Return ""
 			End Try
 		End Get
 		Set(ByVal Value As String)
 			Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey, True)
-			rk_key.SetValue("PASSWORD", SQLManageEncrypt(Trim(Value), SQLManageModulePro.ServerEncryptionKey))
+			Try
+				rk_key.SetValue("PASSWORD", SQLManageEncrypt(Value, SQLManageModulePro.ServerEncryptionKey))
+			Finally
+				If Not rk_key Is Nothing Then rk_key.Close()
+			End Try
 		End Set
 	End Property
 
@@ -162,6 +195,7 @@ Public Class SQLManageRegistryServer
 		' DeleteSubKeyTree throws if the subkey does not exist. The object stays in the
 		' collection.
 		rk_key.DeleteSubKeyTree(SQLManageRegistryServerCollection.KeyName(Name))
+		rk_key.Close()
 	End Sub
 
 	Public ReadOnly Property Name() As String
@@ -217,17 +251,20 @@ Public Class SQLManageRegistryServerCollection
 
 
 	Public Sub AddServer(ByVal strServerName As String, ByVal bolSqlAuthentication As Boolean, Optional ByVal strUsername As String = "", Optional ByVal strPassword As String = "", Optional ByVal bolUseOleDb As Boolean = False)
+		strServerName = Trim(strServerName)
 		If Item(strServerName) Is Nothing Then
 			' The subkey name is the encrypted trimmed name. CreateSubKey also opens an existing
 			' key.
 			Dim rk_key As RegistryKey = Registry.LocalMachine.CreateSubKey(RegKey & "\" & KeyName(Trim(strServerName)))
 			rk_key.SetValue("SECURITY", SQLManageEncrypt(bolSqlAuthentication.ToString(), SQLManageModulePro.ServerEncryptionKey))
 			rk_key.SetValue("USERNAME", SQLManageEncrypt(Trim(strUsername), SQLManageModulePro.ServerEncryptionKey))
-			rk_key.SetValue("PASSWORD", SQLManageEncrypt(Trim(strPassword), SQLManageModulePro.ServerEncryptionKey))
+			rk_key.SetValue("PASSWORD", SQLManageEncrypt(strPassword, SQLManageModulePro.ServerEncryptionKey))
 			rk_key.SetValue("USEOLEDB", SQLManageEncrypt(bolUseOleDb.ToString(), SQLManageModulePro.ServerEncryptionKey))
-			' The entry keeps the untrimmed name, which its RegKey then encrypts.
+			rk_key.Close()
+			' The entry keeps the trimmed name, matching the subkey its RegKey encrypts.
 			Add(strServerName)
 		Else
+			Registry.LocalMachine.CreateSubKey(RegKey & "\" & KeyName(strServerName)).Close()
 			Me(strServerName).SqlAuthentication = bolSqlAuthentication
 			Me(strServerName).UserName = strUsername
 			Me(strServerName).Password = strPassword
@@ -246,6 +283,7 @@ Public Class SQLManageRegistryServerCollection
 			Catch ex As Exception
 			End Try
 		Next
+		rk_key.Close()
 	End Sub
 
 	''' <summary>
@@ -269,8 +307,8 @@ Public Class SQLManageRegistryServerCollection
 	End Sub
 
 	''' <summary>
-	''' Only registry subkeys are deleted, and each failure is ignored. The in-memory list is left
-	''' unchanged.
+	''' Registry subkeys are deleted, and each failure is ignored. The in-memory list is then
+	''' cleared.
 	''' </summary>
 	Public Sub RemoveAllServers()
 		Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey, True)
@@ -281,5 +319,7 @@ Public Class SQLManageRegistryServerCollection
 			Catch ex As Exception
 			End Try
 		Next
+		rk_key.Close()
+		List.Clear()
 	End Sub
 End Class
