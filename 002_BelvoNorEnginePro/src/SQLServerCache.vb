@@ -9,6 +9,7 @@ Public Class SQLServerCache
 
     Private m_objServer As SQLServer
     Private m_bolUpdating As Boolean = False
+    Private ReadOnly m_objUpdateLock As New Object
 
     Private m_lngDataSize, m_lngLogSize As Long
     Private m_colLogicalDrives As LogicalDriveCollection
@@ -33,9 +34,11 @@ Public Class SQLServerCache
     Public Sub UpdateAllCache()
         ' A call made while a refresh is already running returns at once instead of starting a
         ' second one.
-        If m_bolUpdating Then Exit Sub
-        Try
+        SyncLock m_objUpdateLock
+            If m_bolUpdating Then Exit Sub
             m_bolUpdating = True
+        End SyncLock
+        Try
             UpdateCacheSizes()
             UpdateCacheStatus()
             UpdateCacheConnections()
@@ -45,7 +48,9 @@ Public Class SQLServerCache
             m_enuCurrentStatus = SQLServerBASE.CurrentStatusEnum.Disconnected
         Finally
             ' Cleared even after an error, so the next call can refresh again.
-            m_bolUpdating = False
+            SyncLock m_objUpdateLock
+                m_bolUpdating = False
+            End SyncLock
         End Try
     End Sub
     Private Sub UpdateCacheSizes()
