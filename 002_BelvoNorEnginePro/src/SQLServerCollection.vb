@@ -40,8 +40,12 @@ Public Class SQLServerCollection
     Default Public ReadOnly Property Item(ByVal strServerName As String) As SQLServer
         Get
             ' Returns Nothing when the name is not a key as given, upper-cased or lower-cased.
-            If Servers.ContainsKey(strServerName) Or Servers.ContainsKey(strServerName.ToUpper) Or Servers.ContainsKey(strServerName.ToLower) Then
+            If Servers.ContainsKey(strServerName.ToUpper) Then
                 Return Servers.Item(strServerName.ToUpper)
+            ElseIf Servers.ContainsKey(strServerName) Then
+                Return Servers.Item(strServerName)
+            ElseIf Servers.ContainsKey(strServerName.ToLower) Then
+                Return Servers.Item(strServerName.ToLower)
             End If
             Return Nothing
         End Get
