@@ -154,17 +154,17 @@ Public Class SmtpSettings
       '----------------------------
       ' Encrypt data
       '----------------------------
-      Me.m_strUserName = Trim(Me.Server.Extended.Encrypt(strUserName, SQLManageModulePro.SmtpEncryptionKey)).Replace("'", "''")
-      ' The encrypted output is trimmed and quote-escaped for the statement. These fields hold
-      ' that escaped cipher text only until the plain values are restored below.
-      Me.m_strPassword = Trim(Me.Server.Extended.Encrypt(strPassword, SQLManageModulePro.SmtpEncryptionKey)).Replace("'", "''")
+      Dim strEncUserName As String = Trim(Me.Server.Extended.Encrypt(strUserName, SQLManageModulePro.SmtpEncryptionKey)).Replace("'", "''")
+      ' The encrypted output is trimmed and quote-escaped for the statement. These locals hold
+      ' that escaped cipher text; the fields are set only after the write succeeds.
+      Dim strEncPassword As String = Trim(Me.Server.Extended.Encrypt(strPassword, SQLManageModulePro.SmtpEncryptionKey)).Replace("'", "''")
       '----------------------------
       Dim strQuery As String = ""
       '----------------------------
       strQuery = "DELETE sqlmanage..[" & Me.BaseTable & "] " & vbCrLf & _
          "INSERT INTO sqlmanage..[" & Me.BaseTable & "] (smtp_server_name, " & _
             "smtp_username, smtp_password, smtp_from_addr, inherit_defaults) " & vbCrLf & _
-            " VALUES (N'" & Trim(strServerName).Replace("'", "''") & "', N'" & Me.m_strUserName & "', N'" & Me.m_strPassword & "', N'" & Trim(strFromAddress).Replace("'", "''") & "', " & _
+            " VALUES (N'" & Trim(strServerName).Replace("'", "''") & "', N'" & strEncUserName & "', N'" & strEncPassword & "', N'" & Trim(strFromAddress).Replace("'", "''") & "', " & _
             BooleanToBit(bolInheritDefaults) & ")"
       '----------------------------
       Me.Server.Query.ExecuteNonQuery(strQuery, 60, "", Nothing)
@@ -176,6 +176,7 @@ Public Class SmtpSettings
       Me.m_strPassword = strPassword
       Me.m_strFromAddress = strFromAddress
       Me.m_bolInehritDefaults = bolInheritDefaults
+      Me.m_bolHasSettings = True
       '----------------------------
    End Sub
    '----------------------------
