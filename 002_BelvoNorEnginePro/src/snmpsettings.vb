@@ -176,6 +176,7 @@ Public Class SnmpSettings
         m_intPort = intPort
         m_strCommunity = strCommunity
         m_bolInehritDefaults = bolInheritDefaults
+        m_bolHasSettings = True
 
     End Sub
 
