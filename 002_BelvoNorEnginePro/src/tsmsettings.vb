@@ -189,6 +189,7 @@ Public Class TsmSettings
         m_strTsmPassword = strPassword
         m_strTsmOptionFile = strOptionFile
         m_bolInehritDefaults = bolInheritDefaults
+        m_bolHasSettings = True
 
     End Sub
 
