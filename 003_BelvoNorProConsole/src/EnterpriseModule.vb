@@ -2127,6 +2127,8 @@ Module EnterpriseModule
             objStreamReader = Nothing
         Catch ex As Exception
             ActivityLogger.Exception(ex, "", MethodBase.GetCurrentMethod.Name)
+        Finally
+            If objStreamReader IsNot Nothing Then objStreamReader.Close()
         End Try
     End Sub
     ''' <summary>
@@ -2262,6 +2264,8 @@ Module EnterpriseModule
 
         Catch ex As Exception
             ActivityLogger.Exception(ex, "", MethodBase.GetCurrentMethod.Name)
+        Finally
+            If objStreamReader IsNot Nothing Then objStreamReader.Close()
         End Try
     End Sub
     ''' <summary>
@@ -2647,23 +2651,25 @@ Module EnterpriseModule
             objWebReq = WebRequest.Create(strWebAddr)
             objURIResponse = objWebReq.GetResponse()
 
-            ResponseStream = objURIResponse.GetResponseStream
+            Try
+                ResponseStream = objURIResponse.GetResponseStream
 
-            objEncoding = Encoding.GetEncoding("utf-8")
-            objStreamReader = New StreamReader(ResponseStream, objEncoding)
+                objEncoding = Encoding.GetEncoding("utf-8")
+                objStreamReader = New StreamReader(ResponseStream, objEncoding)
 
-            ' ReDim 256 gives 257 slots (0 to 256), and each read asks for 256 characters.
-            ReDim ByteArr(256)
+                ' ReDim 256 gives 257 slots (0 to 256), and each read asks for 256 characters.
+                ReDim ByteArr(256)
 
-            ' Read the response
-            BytesRead = objStreamReader.Read(ByteArr, 0, 256)
-            Do Until BytesRead <= 0
-                strReturnValue = strReturnValue & New String(ByteArr, 0, BytesRead)
+                ' Read the response
                 BytesRead = objStreamReader.Read(ByteArr, 0, 256)
-            Loop
-
-            objStreamReader.Close()
-            objURIResponse.Close()
+                Do Until BytesRead <= 0
+                    strReturnValue = strReturnValue & New String(ByteArr, 0, BytesRead)
+                    BytesRead = objStreamReader.Read(ByteArr, 0, 256)
+                Loop
+            Finally
+                If objStreamReader IsNot Nothing Then objStreamReader.Close()
+                objURIResponse.Close()
+            End Try
 
             Return Trim(strReturnValue)
         Catch ex As Exception
