@@ -24,8 +24,8 @@ Public Class NotificationXmlSerialization
     Public Function ReadAlertDefinitionPackage() As XmlAlertDefinitionCollection
 
         Dim objXmlFileStream As FileStream = Nothing
-        ' A missing file returns Nothing. So does any failure to open or deserialize, so callers
-        ' cannot tell the two apart.
+        ' A missing file returns Nothing. Any failure to open or deserialize is raised to the
+        ' caller.
         If System.IO.File.Exists(NotificationPackageFileName) = True Then
             Try
 
@@ -39,7 +39,7 @@ Public Class NotificationXmlSerialization
                 Return objXmlAlertDefinitionCollection
 
             Catch objException As Exception
-                Return Nothing
+                Throw
             Finally
                 ' Finally runs after Return too, so the stream is closed on success and on
                 ' failure.
@@ -73,7 +73,7 @@ Public Class NotificationXmlSerialization
             objXmlTextWriter.Close()
 
         Catch objException As Exception
-            ' Write errors reach the caller, unlike reading, which returns Nothing.
+            ' Write errors reach the caller, as read errors do.
             Throw objException
         Finally
             If Not objXmlFileStream Is Nothing Then
