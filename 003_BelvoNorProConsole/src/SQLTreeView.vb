@@ -179,7 +179,7 @@ Partial Public Class SQLTreeView : Inherits TreeViewAdv
         End Function
 
         Public Function IsLeaf(ByVal treePath As Aga.Controls.Tree.TreePath) As Boolean Implements Aga.Controls.Tree.ITreeModel.IsLeaf
-            Return treePath.LastNode Is GetType(SQLTreeViewNode)
+            Return treePath.LastNode IsNot Nothing AndAlso treePath.LastNode.GetType() Is GetType(SQLTreeViewNode)
         End Function
 
         Public Event NodesChanged As EventHandler(Of Aga.Controls.Tree.TreeModelEventArgs) Implements Aga.Controls.Tree.ITreeModel.NodesChanged
