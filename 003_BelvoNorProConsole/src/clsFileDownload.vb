@@ -189,9 +189,11 @@ Public Class clsFileDownload
         Try
             If Not m_RemoteUri.ToString = "" And Not m_DownloadFileName.ToString = "" Then
                 If CheckConnection() Then
-                    If ConWebClient.OpenRead(m_RemoteUri & "/" & FileName).CanRead Then
-                        Return True
-                    End If
+                    Using rs As Stream = ConWebClient.OpenRead(m_RemoteUri & "/" & FileName)
+                        If rs.CanRead Then
+                            Return True
+                        End If
+                    End Using
                 End If
             End If
             Return False
@@ -208,8 +210,8 @@ Public Class clsFileDownload
     End Sub
     Public Sub DownloadFile(ByVal FileName As String)
         If Not m_RemoteUri.ToString = "" And Not m_DownloadFileName.ToString = "" Then
-            If m_DownloadFileName = "" Then
-                m_DownloadFileName = DefualtDownlodPath
+            If String.IsNullOrEmpty(m_DownloadPath) Then
+                m_DownloadPath = DefualtDownlodPath
             End If
             Download(m_RemoteUri & "/" & FileName, m_DownloadPath)
         End If
