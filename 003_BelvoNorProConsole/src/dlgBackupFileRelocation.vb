@@ -108,7 +108,7 @@ Public Class dlgBackupFileRelocation
     Private Sub btnBrowse_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
         Try
             'open browse dialog
-            Dim objDialog As New dlgBrowse
+            Using objDialog As New dlgBrowse
 
             objDialog.SelectedServerName = Me.ServerName
 
@@ -129,6 +129,7 @@ Public Class dlgBackupFileRelocation
                 'set selected path
                 Me.txtLocation.Text = objDialog.SelectedPath
             End If
+            End Using
 
         Catch Exp As Exception
             If Not Exp.GetType Is GetType(System.Threading.ThreadAbortException) Then ActivityLogger.Exception(Exp, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, True)
