@@ -5,10 +5,10 @@ Public Class dlgMoveDatabaseFile
 #Region "Private Variables"
 
 	''' <summary>
-	''' Starts False, and only the Cancel button sets it True; Escape runs the same handler through
-	''' CancelButton, and the hidden control box leaves no other close path.
+	''' Starts True, so any close other than Move File counts as cancelled; only the Move File
+	''' button sets it False, and the Cancel button sets it True again.
 	''' </summary>
-	Private m_bolCancelled As Boolean = False
+	Private m_bolCancelled As Boolean = True
 	Private m_strServerName As String
 	Private m_strDatabaseName As String
 
@@ -106,6 +106,7 @@ Public Class dlgMoveDatabaseFile
 			If Not dlg.Cancelled Then
 				Me.txtNewLocation.Text = dlg.SelectedPath.ToString()
 			End If
+			dlg.Dispose()
 
 		Catch ex As Exception
 			' Thread aborts are not logged.
