@@ -10,7 +10,7 @@ Public Class dlgRestoreDecrypt
 #Region "Private Member Variables"
 
     ''' <summary>
-    ''' Only Abort sets this True. Closing from the title bar leaves it False.
+    ''' Abort sets this True. Closing from the title bar sets it True only when the key box is blank.
     ''' </summary>
     Private m_bolAborted As Boolean = False
 
@@ -87,6 +87,11 @@ Public Class dlgRestoreDecrypt
 
     Private Sub txt_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtEncryptionKey.TextChanged
         Me.btnOk.Enabled = Not (Trim(Me.txtEncryptionKey.Text) = "")
+    End Sub
+
+    Private Sub dlgRestoreDecrypt_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' A blank key cannot be used, so closing without one counts as an abort.
+        If Trim(Me.txtEncryptionKey.Text) = "" Then m_bolAborted = True
     End Sub
 
 #End Region
