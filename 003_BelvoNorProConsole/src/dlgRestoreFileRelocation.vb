@@ -74,6 +74,7 @@ Public Class dlgRestoreFileRelocation
             If dlgBrowse.Cancelled = False Then
                 Me.txtNewLocation.Text = dlgBrowse.SelectedPath
             End If
+            dlgBrowse.Dispose()
 
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, True)
