@@ -122,6 +122,9 @@ Public Class ezmsADConnectionSettings
         Try
             ' The directory query runs on its own thread so the constructor returns without
             ' waiting for it.
+            ' The window handle is created here, on the UI thread, so the worker can marshal
+            ' the list update back with Invoke.
+            Dim hndForm As IntPtr = Me.Handle
             Dim thr As New Threading.Thread(AddressOf PopulateUsersAsync)
             thr.Start()
 
