@@ -36,8 +36,8 @@ Public Class ezmsADadminGroup
     Protected Overrides Sub BtnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Try
-            ' The exception only skips the base OK handler; the catch below just moves focus back
-            ' to the group list.
+            ' The exception only skips the base OK handler; the catch below logs and shows the error,
+            ' then moves focus back to the group list.
             If AdministratorGroupName = "" Then
                 Throw New Exception("Please assign an Active Directory group")
             End If
@@ -45,6 +45,7 @@ Public Class ezmsADadminGroup
             MyBase.BtnOk_Click(sender, e)
 
         Catch ex As Exception
+            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
             cmbMemberOf.Focus()
         End Try
 
