@@ -55,7 +55,7 @@ Public Class ezmsAlneTroRepositoryLogin
     Public Property [Password]() As String
         Get
             If Me.SqlAuthentication = True Then
-                Return Trim(Me.txtPassword.Text)
+                Return Me.txtPassword.Text
             Else
                 Return ""
             End If
@@ -132,7 +132,7 @@ Public Class ezmsAlneTroRepositoryLogin
             dtServers = SqlDataSourceEnumerator.Instance.GetDataSources
             If dtServers.Rows.Count > 0 Then
                 'We counted the servers, clear the items collection now.
-                Me.cmbServers.Items.Clear()
+                Me.Invoke(New MethodInvoker(Sub() Me.cmbServers.Items.Clear()))
             End If
 
             For Each drServer In dtServers.Select("", "ServerName ASC")
@@ -142,7 +142,7 @@ Public Class ezmsAlneTroRepositoryLogin
                     strServerNameInstance &= "\" & Trim(IgnoreNullString(drServer("InstanceName"), "", True))
                 End If
 
-                Me.cmbServers.Items.Add(strServerNameInstance)
+                Me.Invoke(New MethodInvoker(Sub() Me.cmbServers.Items.Add(strServerNameInstance)))
             Next
         Catch ex As NotImplementedException
             ' Mono has no network browse: it finds nothing, and no message box from this thread
@@ -200,7 +200,7 @@ Public Class ezmsAlneTroRepositoryLogin
             Try
                 My.Settings.RepositoryIntegratedSecurity = Me.chkIntegratedSecurity.Checked
                 My.Settings.RepositoryUserName = Trim(Me.txtUserName.Text)
-                My.Settings.RepositoryPassword = Trim(Me.txtPassword.Text)
+                My.Settings.RepositoryPassword = Me.txtPassword.Text
                 My.Settings.RepositoryManageServer = Me.chkManageServer.Checked
                 My.Settings.Save()
             Catch ex As Exception
