@@ -25,6 +25,7 @@ Public Class ezmsAttachDatabaseDialog
                 ' file.
                 btnVerify_Click(sender, e)             'Determined logically name of database 
             End If
+            dlg.Dispose()
 
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
