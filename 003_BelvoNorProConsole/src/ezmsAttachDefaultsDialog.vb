@@ -99,8 +99,9 @@ Public Class ezmsAttachDefaultsDialog
         Try
             ' The preview gets the live check states, so it shows what OK would apply without
             ' committing anything.
-            Dim formAttachments As New ezmsAttachmentPreview(SelectedItems, AutoProperties, AutoBackup, AutoOptimization, AutoUser, IncludeSystemDatabases)
-            formAttachments.ShowDialog(Me)
+            Using formAttachments As New ezmsAttachmentPreview(SelectedItems, AutoProperties, AutoBackup, AutoOptimization, AutoUser, IncludeSystemDatabases)
+                formAttachments.ShowDialog(Me)
+            End Using
         Catch Exc As Exception
             ' Errors from building or showing the preview are logged here, and this dialog stays
             ' open.
