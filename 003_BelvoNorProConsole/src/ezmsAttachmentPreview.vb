@@ -107,7 +107,6 @@ Public Class ezmsAttachmentPreview
             ' Set before the base close runs, so that a PopulateAttachList loop still in
             ' progress sees it and stops.
             m_bolClosing = True
-            MyBase.BtnClose_Click(sender, e)
         Catch ex As Exception
             EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name)
         Finally
