@@ -16,7 +16,7 @@ Public Class ezmsCreateNewDBDialog
 #End Region
 
 #Region "   Declarations"
-    Private m_bolCancelled As Boolean
+    Private m_bolCancelled As Boolean = True
 #End Region
 
 #Region "   Read Only Properties"
@@ -195,6 +195,7 @@ Public Class ezmsCreateNewDBDialog
             If dlgTemp.Cancelled = False Then
                 txtDataLocation.Text = dlgTemp.SelectedPath
             End If
+            dlgTemp.Dispose()
 
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, True)
@@ -213,6 +214,7 @@ Public Class ezmsCreateNewDBDialog
             If dlgTemp.Cancelled = False Then
                 txtLogLocation.Text = dlgTemp.SelectedPath
             End If
+            dlgTemp.Dispose()
 
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, True)
