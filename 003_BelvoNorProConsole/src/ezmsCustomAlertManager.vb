@@ -119,6 +119,9 @@ Public Class ezmsCustomAlertManager
                 Next
             Next
             lstAlerts.Items.AddRange(lstNewAlerts.ToArray())
+            If lstAlerts.SelectedItems.Count > 0 Then
+                lstAlerts.SelectedItems(0).EnsureVisible()
+            End If
             If lstAlerts.Items.Count = 0 Then
                 lstAlerts.Columns(LIST_COLUMN_ENABLED).Width = -2
                 lstAlerts.Columns(LIST_COLUMN_DEFAULT).Width = -2
@@ -141,7 +144,7 @@ Public Class ezmsCustomAlertManager
 
     Private Sub btnCreateAlert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCreateAlert.Click
         Try
-            Dim frmCreateAlert As New ezmsCustomAlertDefinition(Nothing)
+            Using frmCreateAlert As New ezmsCustomAlertDefinition(Nothing)
             If frmCreateAlert.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 If Not Servers.SqlManageServer.SQLManage.AlertSettings.AlertCategories(frmCreateAlert.AlertAppliesTo).ContainsKey(frmCreateAlert.AlertCategory) Then
                     Servers.SqlManageServer.SQLManage.AlertSettings.AlertCategories(frmCreateAlert.AlertAppliesTo).Add(frmCreateAlert.AlertCategory)
@@ -187,6 +190,7 @@ Public Class ezmsCustomAlertManager
                 RefreshCategoriesList()
                 RefreshAlertList()
             End If
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
@@ -204,7 +208,7 @@ Public Class ezmsCustomAlertManager
                 Throw New Exception("Unable to read alert object")
             End If
             Dim objExistingAlert As CustomAlertDefinition = Servers.SqlManageServer.SQLManage.AlertSettings.AlertCategories(AlertAppliesTo)(lstAlerts.SelectedItems(0).SubItems(LIST_COLUMN_CATEGORY).Text).Alerts.Item(lstAlerts.SelectedItems(0).SubItems(LIST_COLUMN_ALERTNAME).Text)
-            Dim frmEditAlert As New ezmsCustomAlertDefinition(objExistingAlert)
+            Using frmEditAlert As New ezmsCustomAlertDefinition(objExistingAlert)
             If frmEditAlert.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 objExistingAlert.Save(frmEditAlert.AlertName, _
                                       frmEditAlert.AlertLineText, _
@@ -274,6 +278,7 @@ Public Class ezmsCustomAlertManager
                 RefreshCategoriesList()
                 RefreshAlertList(objExistingAlert.Name, objExistingAlert.Category)
             End If
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
@@ -286,6 +291,7 @@ Public Class ezmsCustomAlertManager
             End If
             Dim intResult As DialogResult = MsgBox("Are you sure you wish to DELETE all selected " & AlertAppliesTo.ToString.ToLower & " alerts?" & vbCrLf & "(These alerts will no longer be available for the notification settings screen)", MsgBoxStyle.Question Or MsgBoxStyle.YesNo)
             If intResult = Windows.Forms.DialogResult.Yes Then
+                Dim blnDeleteFailed As Boolean = False
                 For Each objSelectedAlertItem As ListViewItem In lstAlerts.SelectedItems
                     Try
                         If Not Servers.SqlManageServer.SQLManage.AlertSettings.AlertCategories(AlertAppliesTo).ContainsKey(objSelectedAlertItem.SubItems(LIST_COLUMN_CATEGORY).Text) Then
@@ -297,9 +303,15 @@ Public Class ezmsCustomAlertManager
                         Dim objExistingAlert As CustomAlertDefinition = Servers.SqlManageServer.SQLManage.AlertSettings.AlertCategories(AlertAppliesTo)(objSelectedAlertItem.SubItems(LIST_COLUMN_CATEGORY).Text).Alerts.Item(objSelectedAlertItem.SubItems(LIST_COLUMN_ALERTNAME).Text)
                         objExistingAlert.Delete()
                     Catch ex As Exception
+                        blnDeleteFailed = True
+                        MsgBox(ex.Message, MsgBoxStyle.Exclamation)
                     End Try
                 Next
-                MsgBox("All selected " & AlertAppliesTo.ToString.ToLower & " alerts were DELETED successfully", MsgBoxStyle.Information)
+                If blnDeleteFailed Then
+                    MsgBox("Some of the selected " & AlertAppliesTo.ToString.ToLower & " alerts could not be deleted", MsgBoxStyle.Exclamation)
+                Else
+                    MsgBox("All selected " & AlertAppliesTo.ToString.ToLower & " alerts were DELETED successfully", MsgBoxStyle.Information)
+                End If
                 RefreshCategoriesList()
                 RefreshAlertList()
             End If
@@ -393,6 +405,7 @@ Public Class ezmsCustomAlertManager
                                                         New XmlAlertParamDefinitionCollection(lstAlertParams.ToArray())))
                         End If
                     Catch ex As Exception
+                        Throw
                     End Try
                 Next
                 objXmlSerialization.WriteAlertDefinitionPackage(New XmlAlertDefinitionCollection(objListNotifications.ToArray()))
@@ -418,6 +431,7 @@ Public Class ezmsCustomAlertManager
                 Dim blnPackageConatinsNotifications As Boolean = False
                 Dim blnAlertsAlredyExist As Boolean = False
                 Dim blnPromptedForOverwrite As Boolean = False
+                Dim blnImportFailed As Boolean = False
                 For Each strNotificationPackageFileName As String In dlgOpenAlertsXml.FileNames()
                     Try
                         Dim objXmlSerialization As New NotificationXmlSerialization(strNotificationPackageFileName)
@@ -483,9 +497,15 @@ Public Class ezmsCustomAlertManager
                             Next
                         Next
                     Catch ex As Exception
+                        blnImportFailed = True
+                        MsgBox(strNotificationPackageFileName & ": " & ex.Message, MsgBoxStyle.Exclamation)
                     End Try
                 Next
-                MsgBox("Notification packages were imported SUCCESSFULLY", MsgBoxStyle.Information)
+                If blnImportFailed Then
+                    MsgBox("Some of the notification packages could not be imported", MsgBoxStyle.Exclamation)
+                Else
+                    MsgBox("Notification packages were imported SUCCESSFULLY", MsgBoxStyle.Information)
+                End If
                 RefreshCategoriesList()
                 RefreshAlertList()
             End If
