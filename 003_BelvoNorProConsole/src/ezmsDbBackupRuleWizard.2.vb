@@ -126,6 +126,7 @@ Partial Public Class ezmsDbBackupRuleWizard
             Return Me.m_objSchedule.Schedule
         End Get
         Set(ByVal Value As SqlJobSchedule)
+            If Me.m_objSchedule Is Nothing Then Me.m_objSchedule = New frmSchedule
             Me.m_objSchedule.Schedule = Value
             Me.txtSchedule.Text = Value.Description
         End Set
@@ -251,11 +252,12 @@ Partial Public Class ezmsDbBackupRuleWizard
 
     Private Sub btnBackupLocationBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBackupLocationBrowse.Click
         Try
-            Dim objBrowse As New dlgBrowse
-            objBrowse.ShowFiles = False
-            objBrowse.ShowDialog(Me)
-            ' On cancel the existing text is kept.
-            If objBrowse.Cancelled = False Then txtBackupLocation.Text = objBrowse.SelectedPath
+            Using objBrowse As New dlgBrowse
+                objBrowse.ShowFiles = False
+                objBrowse.ShowDialog(Me)
+                ' On cancel the existing text is kept.
+                If objBrowse.Cancelled = False Then txtBackupLocation.Text = objBrowse.SelectedPath
+            End Using
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
         End Try
@@ -411,8 +413,9 @@ Partial Public Class ezmsDbBackupRuleWizard
 
     Private Sub btnBackupLocationFtpConfigure_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBackupLocationFtpConfigure.Click
         Try
-            Dim objResult As New frmServerSettings("FTP Settings & Locations")
-            objResult.ShowDialog(Me)
+            Using objResult As New frmServerSettings("FTP Settings & Locations")
+                objResult.ShowDialog(Me)
+            End Using
             ' The list is rebuilt after the settings dialog closes so that added or renamed FTP
             ' entries appear.
             InitFtpCombo()
@@ -448,11 +451,12 @@ Partial Public Class ezmsDbBackupRuleWizard
 
     Private Sub btnBackupLocationCopyBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBackupLocationCopyBrowse.Click
         Try
-            Dim objBrowse As New dlgBrowse
-            ' The copy destination browser lists files, unlike the primary location browser.
-            objBrowse.ShowFiles = True
-            objBrowse.ShowDialog(Me)
-            If objBrowse.Cancelled = False Then txtBackupLocationCopy.Text = objBrowse.SelectedPath
+            Using objBrowse As New dlgBrowse
+                ' The copy destination browser lists files, unlike the primary location browser.
+                objBrowse.ShowFiles = True
+                objBrowse.ShowDialog(Me)
+                If objBrowse.Cancelled = False Then txtBackupLocationCopy.Text = objBrowse.SelectedPath
+            End Using
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
         End Try
