@@ -49,6 +49,7 @@ Partial Public Class ezmsDbBackupRuleWizard
             If Not objBrowse.Cancelled Then
                 txtCommandLineFailed.Text = objBrowse.SelectedPath
             End If
+            objBrowse.Dispose()
 
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
@@ -97,6 +98,7 @@ Partial Public Class ezmsDbBackupRuleWizard
             If Not objBrowse.Cancelled Then
                 txtCommandLineSuccess.Text = objBrowse.SelectedPath
             End If
+            objBrowse.Dispose()
 
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
