@@ -144,7 +144,8 @@ Partial Public Class ezmsDbBackupRuleWizard
       btnNext.Enabled = True
     End If
 
-    If chkCommandSuccess.Checked Then
+    If Not btnNext.Enabled Then
+    ElseIf chkCommandSuccess.Checked Then
       If radTsqlSuccess.Checked Then
         If Trim(txtTsqlSuccess.Text) = "" Then
           btnNext.Enabled = False
@@ -300,8 +301,9 @@ Partial Public Class ezmsDbBackupRuleWizard
     Try
       ' Opens the server settings dialog on its backup settings; errors are logged instead of
       ' closing the wizard.
-      Dim MyForm As New frmServerSettings("Backup Settings")
-      MyForm.ShowDialog(Me)
+      Using MyForm As New frmServerSettings("Backup Settings")
+        MyForm.ShowDialog(Me)
+      End Using
     Catch ex As Exception
       ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodBase.GetCurrentMethod.Name, True)
     End Try
