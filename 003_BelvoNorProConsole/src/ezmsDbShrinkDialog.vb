@@ -45,7 +45,7 @@ Public Class ezmsDbShrinkDialog
             ' handler reads its arguments.
             chkDatabase_Click(Me, Nothing)
             chkLog_Click(Me, Nothing)
-            MyBase.ButtonOkEnabled = True
+            MyBase.ButtonOkEnabled = chkDatabase.Checked Or chkLog.Checked
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
         End Try
