@@ -51,8 +51,9 @@ Public Class ezmsDrpRuleWizard
         radDrpSettings_CheckedChanged(Me, Nothing)
         radBackupSettingsPush_CheckedChanged(Me, Nothing)
         radUseSourceDatabaseName_CheckedChanged(Me, Nothing)
+        Me.CreateHandle()
         PopulateSourceServers()
-        cmbSourceServer_SelectedValueChanged(Me, Nothing)
+        If cmbSourceServer.SelectedIndex < 0 Then cmbSourceServer_SelectedValueChanged(Me, Nothing)
         InitializeSchedule()
         LoadExistingRuleValues()
         radDrpBackupType_CheckedChanged(Me, Nothing)
@@ -729,7 +730,7 @@ Public Class ezmsDrpRuleWizard
                             If Not DrpRule Is Nothing AndAlso _
                                    DrpRule.DestinationServers.ContainsKey(lviDestinationServer.SubItems(1).Text) AndAlso _
                                    DrpRule.SourceDatabases.ContainsKey(lviSourceDatabase.SubItems(1).Text) AndAlso _
-                                   DrpRule.DestinationDatabaseNameSuffix = Trim(txtDestinationNameSuffix.Text) Then
+                                   DrpRule.DestinationDatabaseNameSuffix = DrpDestinationDatabaseNameSuffix Then
                                 'Do not perform any validation as this database was already part of this drp rule
                             Else
                                 If radUseSourceDatabaseNameWithSuffix.Checked Then
@@ -851,7 +852,7 @@ Public Class ezmsDrpRuleWizard
 
     Private Function ValidateRuleSettings() As Boolean
         Try
-            If txtDrpRuleName.Text = "" Then
+            If DrpRuleName = "" Then
                 ChangeToolStripColor("tabRuleSettings")
                 Return False
             End If
@@ -1004,6 +1005,7 @@ Public Class ezmsDrpRuleWizard
             If wndForm.Cancelled = False Then
                 Me.txtForceBackupLocation.Text = wndForm.SelectedPath
             End If
+            wndForm.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
