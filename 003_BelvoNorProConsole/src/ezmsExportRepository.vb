@@ -104,6 +104,7 @@ Public Class ezmsExportRepository
             ' This is modal with this dialog as owner, so the method returns only after the
             ' progress form closes.
             Form.ShowDialog(Me)
+            Form.Dispose()
 
         Catch ex As Exception
             ' Exceptions are logged with the class and method name and are not rethrown, so the
@@ -114,13 +115,13 @@ Public Class ezmsExportRepository
     End Sub
 
     Public Sub SaveMaintenanceFile(ByVal objParam As Object)
-        ' The path is m_txtMaintenanceLocation, which is set by btnMaintenanceBrowse_Click or the
-        ' MaintenanceLocation property.
+        ' The path is m_txtMaintenanceLocation, which is set by txtMaintenanceLocation_TextChanged,
+        ' btnMaintenanceBrowse_Click or the MaintenanceLocation property.
         XmlDocMaintenance.Save(m_txtMaintenanceLocation)
     End Sub
     Public Sub SaveNoticationFile(ByVal objParam As Object)
-        ' The path is m_txtNotifactionLocation, which is set by btnNotificationBrowse_Click or the
-        ' NotifactionLocation property.
+        ' The path is m_txtNotifactionLocation, which is set by txtNotificationLocation_TextChanged,
+        ' btnNotificationBrowse_Click or the NotifactionLocation property.
         XmlDocNotification.Save(m_txtNotifactionLocation)
 
     End Sub
