@@ -134,14 +134,16 @@ Public Class ezmsJobStep
                 Me.txtCommand.Text = dbEntryStep.Command
 
                 Try
-                    ' NumericUpDown keeps its default 0 to 100 range here. A stored value outside
-                    ' it, such as 150, throws, and the box falls back to 0.
+                    ' NumericUpDown keeps its default 0 to 100 range unless a stored value is
+                    ' larger, in which case the maximum is raised to hold it.
+                    If CDec(dbEntryStep.RetryAttempts) > Me.numRetryAttempts.Maximum Then Me.numRetryAttempts.Maximum = CDec(dbEntryStep.RetryAttempts)
                     Me.numRetryAttempts.Value = CDec(dbEntryStep.RetryAttempts)
                 Catch ex As Exception
                     Me.numRetryAttempts.Value = 0
                 End Try
 
                 Try
+                    If CDec(dbEntryStep.RetryInterval) > Me.numRetryInterval.Maximum Then Me.numRetryInterval.Maximum = CDec(dbEntryStep.RetryInterval)
                     Me.numRetryInterval.Value = CDec(dbEntryStep.RetryInterval)
                 Catch ex As Exception
                     Me.numRetryInterval.Value = 0
@@ -507,13 +509,14 @@ Public Class ezmsJobStep
         End Try
     End Sub
     ''' <summary>
-    ''' Set by a KeyDown with Control held and read by the next KeyDown. Only keys other than A
-    ''' clear it. After A it stays set, so a following C copies even without Ctrl.
+    ''' Set by a KeyDown with Control held and read by the next KeyDown. Any key pressed without
+    ''' Control, and keys other than A, clear it.
     ''' </summary>
     Dim m_bolCtrlClicked As Boolean = False
     Private Sub txtCommand_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtCommand.KeyDown
         Try
 
+            m_bolCtrlClicked = m_bolCtrlClicked AndAlso e.Control
             If m_bolCtrlClicked Then
                 Select Case e.KeyCode
                     Case Keys.A
