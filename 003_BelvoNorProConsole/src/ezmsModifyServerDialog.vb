@@ -43,13 +43,13 @@ Public Class ezmsModifyServerDialog
     Public Property Password() As String
         Get
             If Me.SqlAuthentication = True Then
-                Return Trim(Me.txtPassword.Text)
+                Return Me.txtPassword.Text
             Else
                 Return ""
             End If
         End Get
         Set(ByVal value As String)
-            Me.txtPassword.Text = Trim(value)
+            Me.txtPassword.Text = value
         End Set
     End Property
     Public Property UseOleDb() As Boolean
