@@ -80,20 +80,7 @@ Public Class ezmsNewJobDialog
                 ActivityLogger.Exception(ex, Me.GetType.Name, MethodInfo.GetCurrentMethod.Name)
             End Try
 
-            Try
-                cmbCategory.Items.Clear()
-
-                Dim objJobCategory As BelvoNor.Engine.Base.SqlJobCategory
-                For Each objJobCategory In Servers.Item(cmbServer.SelectedItem.ToString()).Agent.SqlJobCategories.Values
-                    cmbCategory.Items.Add(objJobCategory.Name)
-                Next
-
-                If cmbCategory.Items.Count > 0 Then
-                    cmbCategory.SelectedIndex = 0
-                End If
-            Catch ex As Exception
-                ActivityLogger.Exception(ex, Me.GetType.Name, MethodInfo.GetCurrentMethod.Name)
-            End Try
+            PopulateCategories()
 
             ' Both values lie within the designer ranges of 1 to 3 attempts and 1 to 60 minutes.
             numRetryAttempts.Value = 1
@@ -204,9 +191,27 @@ Public Class ezmsNewJobDialog
         lblMinutes.Enabled = chkRetry.Checked
     End Sub
 
+    Private Sub PopulateCategories()
+        Try
+            cmbCategory.Items.Clear()
+
+            Dim objJobCategory As BelvoNor.Engine.Base.SqlJobCategory
+            For Each objJobCategory In Servers.Item(cmbServer.SelectedItem.ToString()).Agent.SqlJobCategories.Values
+                cmbCategory.Items.Add(objJobCategory.Name)
+            Next
+
+            If cmbCategory.Items.Count > 0 Then
+                cmbCategory.SelectedIndex = 0
+            End If
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, MethodInfo.GetCurrentMethod.Name)
+        End Try
+    End Sub
+
     Private Sub cmbServer_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbServer.SelectedIndexChanged
         Try
             PopulateDatabases()
+            PopulateCategories()
 
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, MethodInfo.GetCurrentMethod.Name, True)
