@@ -108,8 +108,9 @@ Public Class ezmsNotifactionDBDialog
 
     Private Sub lnkEditSnmpSettings_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkEditSnmpSettings.LinkClicked
         Try
-            Dim srv As New frmServerSettings("SNMP Server Settings")
-            srv.ShowDialog(Me)
+            Using srv As New frmServerSettings("SNMP Server Settings")
+                srv.ShowDialog(Me)
+            End Using
         Catch ex As Exception
             EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
         End Try
@@ -117,8 +118,9 @@ Public Class ezmsNotifactionDBDialog
 
     Private Sub lnkEditSmtpGroups_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkEditSmtpGroups.LinkClicked
         Try
-            Dim srv As New frmServerSettings("SMTP Recipients")
-            srv.ShowDialog(Me)
+            Using srv As New frmServerSettings("SMTP Recipients")
+                srv.ShowDialog(Me)
+            End Using
             ' Reloaded so edited groups appear; this resets the selection to the placeholder.
             PopulateSmtpGroupList()
         Catch ex As Exception
