@@ -117,8 +117,9 @@ Public Class ezmsNotifactionSrvDialog
 
     Private Sub lnkEditSnmpSettings_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkEditSnmpSettings.LinkClicked
         Try
-            Dim dlg As New frmServerSettings("SNMP Server Settings")
-            dlg.ShowDialog(Me)
+            Using dlg As New frmServerSettings("SNMP Server Settings")
+                dlg.ShowDialog(Me)
+            End Using
 
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
@@ -130,8 +131,9 @@ Public Class ezmsNotifactionSrvDialog
         Try
             ' The list is rebuilt after this dialog closes so new or renamed groups appear. The
             ' selection resets to the placeholder.
-            Dim dlg As New frmServerSettings("SMTP Recipients")
-            dlg.ShowDialog(Me)
+            Using dlg As New frmServerSettings("SMTP Recipients")
+                dlg.ShowDialog(Me)
+            End Using
 
             ' Populate lists.
             PopulateSmtpGroupList()
