@@ -29,7 +29,7 @@ Public Class ezmsNotificationRuleNew : Inherits ezmsInputBox
 
     Protected Overrides Sub BtnOk_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            If Me.txtNewRuleName.Text = "" Then
+            If Trim(Me.txtNewRuleName.Text) = "" Then
                 Throw New System.Exception("Please supply a valid rule name")
             End If
 
