@@ -182,6 +182,7 @@ Public Class ezmsNotificationSettingsParamDialog
                                         Else
                                             cmbInput.SelectedIndex = 0
                                         End If
+                                        ParamValues.Item(objParam.ParamId).Value = cmbInput.SelectedItem.ToString
 
                                     End If
 
@@ -308,21 +309,24 @@ Public Class ezmsNotificationSettingsParamDialog
             Dim intParamId As Integer = 0
             If sender.GetType Is GetType(ComboBox) Then
                 intParamId = CInt(CType(sender, ComboBox).Name.Replace("cmbInput", ""))
-                If ParamValues.ContainsKey(intParamId) Then
-                    ParamValues.Item(intParamId).Value = CType(sender, ComboBox).SelectedItem.ToString
+                If Not ParamValues.ContainsKey(intParamId) Then
+                    ParamValues.Add(intParamId, New ParamValue(intParamId, ""))
                 End If
+                ParamValues.Item(intParamId).Value = CType(sender, ComboBox).SelectedItem.ToString
 
             ElseIf sender.GetType Is GetType(NumericUpDown) Then
                 intParamId = CInt(CType(sender, NumericUpDown).Name.Replace("numInput", ""))
-                If ParamValues.ContainsKey(intParamId) Then
-                    ParamValues.Item(intParamId).Value = CStr(CType(sender, NumericUpDown).Value)
+                If Not ParamValues.ContainsKey(intParamId) Then
+                    ParamValues.Add(intParamId, New ParamValue(intParamId, ""))
                 End If
+                ParamValues.Item(intParamId).Value = CStr(CType(sender, NumericUpDown).Value)
 
             ElseIf sender.GetType Is GetType(TextBox) Then
                 intParamId = CInt(CType(sender, TextBox).Name.Replace("txtInput", ""))
-                If ParamValues.ContainsKey(intParamId) Then
-                    ParamValues.Item(intParamId).Value = CType(sender, TextBox).Text.ToString
+                If Not ParamValues.ContainsKey(intParamId) Then
+                    ParamValues.Add(intParamId, New ParamValue(intParamId, ""))
                 End If
+                ParamValues.Item(intParamId).Value = CType(sender, TextBox).Text.ToString
 
             Else
                 Throw New Exception("Invalid param type")
