@@ -125,6 +125,9 @@ Public Class ezmsQueryResults
             Me.SuspendLayout()
 
             ' Remove any existing param controls
+            For intIndex As Integer = pnlParameterContainer.Controls.Count - 1 To 0 Step -1
+                pnlParameterContainer.Controls(intIndex).Dispose()
+            Next
             pnlParameterContainer.Controls.Clear()
 
             ' The height is reset to the fixed part on every rebuild, so repeated calls do not add
@@ -328,9 +331,9 @@ Public Class ezmsQueryResults
             ' * INTO #t FROM x" appends "DROP TABLE #t".
             If AlertPreliminaryQuery.Contains("#") Then
                 Dim dicTempTables As New Dictionary(Of String, String)
-                ' CRLF pairs are replaced before lone CRs, so a line break between two names still
-                ' splits them.
-                For Each strTable As String In AlertPreliminaryQuery.Replace(vbCrLf, " ").Replace(vbCr, " ").Split(" "c)
+                ' CRLF pairs are replaced before lone CRs and LFs, so a line break between two names
+                ' still splits them.
+                For Each strTable As String In AlertPreliminaryQuery.Replace(vbCrLf, " ").Replace(vbCr, " ").Replace(vbLf, " ").Split(" "c)
                     ' The dictionary keeps each table name only once, so a table named twice is
                     ' dropped once.
                     If strTable.Length > 0 AndAlso strTable.Substring(0, 1) = "#" AndAlso Not dicTempTables.ContainsKey(strTable) Then
