@@ -144,7 +144,7 @@ Partial Class ezmsRegServerDialog
         '
         'txtPassword
         '
-        Me.txtPassword.DataBindings.Add(New System.Windows.Forms.Binding("Text", My.MySettings.Default, "AddServerPassword", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        My.MySettings.Default.AddServerPassword = String.Empty
         Me.txtPassword.Location = New System.Drawing.Point(122, 215)
         Me.txtPassword.Name = "txtPassword"
         Me.txtPassword.Size = New System.Drawing.Size(225, 20)
