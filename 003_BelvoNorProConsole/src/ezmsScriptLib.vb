@@ -128,7 +128,7 @@ Public Class ezmsScriptLib
                 End If
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "Error")
         End Try
     End Sub
 
@@ -255,7 +255,7 @@ Public Class ezmsScriptLib
         Try
             Dim objScript As Script
             For Each objScriptA As Script In Me.ScriptSerialization.multiScript
-                If objScriptA.Category <> strCategory Then
+                If objScriptA.Category = strCategory Then
                     objScript = objScriptA
                     Exit For
                 End If
