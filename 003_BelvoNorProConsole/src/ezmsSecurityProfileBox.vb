@@ -32,7 +32,7 @@ Public Class ezmsSecurityProfileBox
         Try
             ' An empty box is rejected. The duplicate check below uses the trimmed name as the key
             ' into the existing profiles.
-            If Me.txtSecurityProfileName.Text = "" Then
+            If Me.NewSecurityProfileName = "" Then
                 Throw New Exception("Please supply a valid rule name")
             Else
                 If Servers.SqlManageServer.SQLManage.SecurityProfiles.Profiles.ContainsKey(Me.NewSecurityProfileName) = True Then
