@@ -107,7 +107,7 @@ Public Class ezmsSecuritySettings
             ' With no Administrator group, security cannot stay on. It is switched off in the
             ' repository details and on the checkbox. The loading flag stops this change from
             ' re-entering CheckedChanged.
-            If objSecurityProfile.ADGroupName = "" Then
+            If objSecurityProfile.ADGroupName = "" OrElse objSecurityProfile.ADGroupName = "- NONE -" Then
                 If Me.chkEnableSecurity.Checked Then
                     EnterpriseModule.Servers.SqlManageServer.SQLManage.RepositoryDetails.AppSecurity = False
                     Me.chkEnableSecurity.Checked = False
@@ -406,8 +406,11 @@ Public Class ezmsSecuritySettings
         If m_bolLoading Then Exit Sub
 
         Try
-            ' Writes the selected row's value back to its profile when the tab changes.
-            EnterpriseModule.Servers.SqlManageServer.SQLManage.SecurityProfiles.Profiles(Me.prpSecurityProfiles.SelectedGridItem.Label.ToString).ADGroupName = Me.prpSecurityProfiles.SelectedGridItem.Value.ToString
+            ' Writes the selected row's value back to its profile when the tab changes. The
+            ' Administrator group is written only by the value-changed handler.
+            If Me.prpSecurityProfiles.SelectedGridItem.Label.ToString <> SecurityProfile.DefaultRoleEnum.Administrator.ToString Then
+                EnterpriseModule.Servers.SqlManageServer.SQLManage.SecurityProfiles.Profiles(Me.prpSecurityProfiles.SelectedGridItem.Label.ToString).ADGroupName = Me.prpSecurityProfiles.SelectedGridItem.Value.ToString
+            End If
         Catch ex As Exception
             EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
         End Try
