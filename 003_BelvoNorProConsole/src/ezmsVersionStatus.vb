@@ -19,6 +19,10 @@ Public Class ezmsVersionStatus
     Private m_trdFiles As Threading.Thread
 
     Private m_strServerName As String
+    Private m_strConsoleInstallationPath As String
+
+    Private Delegate Sub AddListItemDelegate(ByVal lsvList As System.Windows.Forms.ListView, ByVal lsvItem As ListViewItem)
+    Private Delegate Sub SetInstallationPathDelegate(ByVal strPath As String)
 
 #End Region
 
@@ -104,7 +108,7 @@ Public Class ezmsVersionStatus
     Private Sub btnExport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExport.Click
         Dim dlgSaveFile As SaveFileDialog
         Dim res As DialogResult
-        Dim sw As System.IO.StreamWriter
+        Dim sw As System.IO.StreamWriter = Nothing
         Dim lsvItem As ListViewItem
         Try
             dlgSaveFile = New SaveFileDialog
@@ -143,6 +147,8 @@ Public Class ezmsVersionStatus
             End If
         Catch ex As Exception
             If ex.GetType Is GetType(Threading.ThreadAbortException) = False Then EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
+        Finally
+            If sw Is Nothing = False Then sw.Close()
         End Try
     End Sub
 
@@ -172,7 +178,7 @@ Public Class ezmsVersionStatus
                 lsvItem.SubItems.Add(ex.Message)
                 lsvItem.ForeColor = Color.Red
             End Try
-            lstInformation.Items.Add(lsvItem)
+            AddListItem(lstInformation, lsvItem)
 
             lsvItem = New ListViewItem
             lsvItem.SubItems.Add("SQL Server machine name")
@@ -182,7 +188,7 @@ Public Class ezmsVersionStatus
                 lsvItem.SubItems.Add(ex.Message)
                 lsvItem.ForeColor = Color.Red
             End Try
-            lstInformation.Items.Add(lsvItem)
+            AddListItem(lstInformation, lsvItem)
 
             lsvItem = New ListViewItem
             lsvItem.SubItems.Add("SQL Server service name")
@@ -192,7 +198,7 @@ Public Class ezmsVersionStatus
                 lsvItem.SubItems.Add(ex.Message)
                 lsvItem.ForeColor = Color.Red
             End Try
-            lstInformation.Items.Add(lsvItem)
+            AddListItem(lstInformation, lsvItem)
 
             lsvItem = New ListViewItem
             lsvItem.SubItems.Add("SQL Server Agent service name")
@@ -202,7 +208,7 @@ Public Class ezmsVersionStatus
                 lsvItem.SubItems.Add(ex.Message)
                 lsvItem.ForeColor = Color.Red
             End Try
-            lstInformation.Items.Add(lsvItem)
+            AddListItem(lstInformation, lsvItem)
 
             lsvItem = New ListViewItem
             lsvItem.SubItems.Add("SQL Server Agent service status")
@@ -212,7 +218,7 @@ Public Class ezmsVersionStatus
                 lsvItem.SubItems.Add(ex.Message)
                 lsvItem.ForeColor = Color.Red
             End Try
-            lstInformation.Items.Add(lsvItem)
+            AddListItem(lstInformation, lsvItem)
 
             lsvItem = New ListViewItem
             lsvItem.SubItems.Add("BelvoNor Pro extension (xp_sqlmanage.dll) version")
@@ -222,7 +228,7 @@ Public Class ezmsVersionStatus
                 lsvItem.SubItems.Add(ex.Message)
                 lsvItem.ForeColor = Color.Red
             End Try
-            lstInformation.Items.Add(lsvItem)
+            AddListItem(lstInformation, lsvItem)
 
             lsvItem = New ListViewItem
             lsvItem.SubItems.Add("SQL Server edition")
@@ -232,7 +238,7 @@ Public Class ezmsVersionStatus
                 lsvItem.SubItems.Add(ex.Message)
                 lsvItem.ForeColor = Color.Red
             End Try
-            lstInformation.Items.Add(lsvItem)
+            AddListItem(lstInformation, lsvItem)
 
             lsvItem = New ListViewItem
             lsvItem.SubItems.Add("SQL Server product version")
@@ -242,7 +248,7 @@ Public Class ezmsVersionStatus
                 lsvItem.SubItems.Add(ex.Message)
                 lsvItem.ForeColor = Color.Red
             End Try
-            lstInformation.Items.Add(lsvItem)
+            AddListItem(lstInformation, lsvItem)
 
             lsvItem = New ListViewItem
             lsvItem.SubItems.Add("SQL Server service pack")
@@ -252,7 +258,7 @@ Public Class ezmsVersionStatus
                 lsvItem.SubItems.Add(ex.Message)
                 lsvItem.ForeColor = Color.Red
             End Try
-            lstInformation.Items.Add(lsvItem)
+            AddListItem(lstInformation, lsvItem)
 
             lsvItem = New ListViewItem
             lsvItem.SubItems.Add("SQL Server platform")
@@ -262,7 +268,7 @@ Public Class ezmsVersionStatus
                 lsvItem.SubItems.Add(ex.Message)
                 lsvItem.ForeColor = Color.Red
             End Try
-            lstInformation.Items.Add(lsvItem)
+            AddListItem(lstInformation, lsvItem)
 
             lsvItem = New ListViewItem
             lsvItem.SubItems.Add("AlneTro notification loop items")
@@ -290,7 +296,7 @@ Public Class ezmsVersionStatus
                 lsvItem.SubItems.Add(ex.Message)
                 lsvItem.ForeColor = Color.Red
             End Try
-            lstInformation.Items.Add(lsvItem)
+            AddListItem(lstInformation, lsvItem)
 
         Catch ex As Exception
             If ex.GetType Is GetType(Threading.ThreadAbortException) = False Then EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
@@ -302,27 +308,44 @@ Public Class ezmsVersionStatus
 #Region "Files Information"
 
     ''' <summary>
-    ''' Sets the install path first, because LoadFilesList reads it back from the text box.
+    ''' Sets the install path first, because LoadFilesList reads it back.
     ''' </summary>
     Private Sub LoadFilesInformation()
         Try
             Try
-                txtConsoleInstallationPath.Text = My.Application.Info.DirectoryPath
+                m_strConsoleInstallationPath = My.Application.Info.DirectoryPath
                 ' Ensures a trailing backslash, e.g. "C:\App" becomes "C:\App\". The empty check
                 ' comes first because Substring at Length - 1 would throw on an empty string.
-                If txtConsoleInstallationPath.Text <> "" AndAlso txtConsoleInstallationPath.Text.Substring(txtConsoleInstallationPath.Text.Length - 1, 1) <> "\" Then
-                    txtConsoleInstallationPath.Text &= "\"
+                If m_strConsoleInstallationPath <> "" AndAlso m_strConsoleInstallationPath.Substring(m_strConsoleInstallationPath.Length - 1, 1) <> "\" Then
+                    m_strConsoleInstallationPath &= "\"
                 End If
             Catch ex As Exception
                 ' An empty path makes LoadFilesList add no rows.
-                txtConsoleInstallationPath.Text = ""
+                m_strConsoleInstallationPath = ""
             End Try
 
+            SetInstallationPath(m_strConsoleInstallationPath)
             LoadFilesList()
         Catch ex As Exception
             If ex.GetType Is GetType(Threading.ThreadAbortException) = False Then EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
         End Try
 
+    End Sub
+
+    Private Sub SetInstallationPath(ByVal strPath As String)
+        If txtConsoleInstallationPath.InvokeRequired Then
+            txtConsoleInstallationPath.Invoke(New SetInstallationPathDelegate(AddressOf SetInstallationPath), strPath)
+        Else
+            txtConsoleInstallationPath.Text = strPath
+        End If
+    End Sub
+
+    Private Sub AddListItem(ByVal lsvList As System.Windows.Forms.ListView, ByVal lsvItem As ListViewItem)
+        If lsvList.InvokeRequired Then
+            lsvList.Invoke(New AddListItemDelegate(AddressOf AddListItem), lsvList, lsvItem)
+        Else
+            lsvList.Items.Add(lsvItem)
+        End If
     End Sub
 
     Private Sub LoadFilesList()
@@ -331,9 +354,9 @@ Public Class ezmsVersionStatus
         Try
             lsvItem = Nothing
 
-            If txtConsoleInstallationPath.Text <> "" Then
+            If m_strConsoleInstallationPath <> "" Then
                 ' Lists only files directly in the install folder. Subfolders are not searched.
-                For Each strFile In Directory.GetFiles(txtConsoleInstallationPath.Text)
+                For Each strFile In Directory.GetFiles(m_strConsoleInstallationPath)
                     lsvItem = New ListViewItem
                     lsvItem.SubItems.Add("Console")
                     lsvItem.SubItems.Add(EnterpriseModule.GetFileName(strFile))
@@ -347,7 +370,7 @@ Public Class ezmsVersionStatus
                         ' use red text.
                         lsvItem.BackColor = Color.Red
                     End Try
-                    lstFileInformation.Items.Add(lsvItem)
+                    AddListItem(lstFileInformation, lsvItem)
                 Next
             End If
 
