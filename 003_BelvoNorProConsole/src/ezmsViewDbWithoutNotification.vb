@@ -33,7 +33,7 @@ Public Class ezmsViewDbWithoutNotification
     Private Sub AddItem(ByVal strServerName As String, ByVal strDatabaseName As String)
         Try
             ' In VB an unset string equals "", so the first row seeds the last pair and keeps the
-            ' current colour. These values carry over between refreshes.
+            ' current colour. Each refresh clears these values.
             If m_strLastServer = "" Then m_strLastServer = strServerName
             If m_strLastDatabase = "" Then m_strLastDatabase = strDatabaseName
             ' The background toggles only when the server/database pair changes, e.g. A/db1,
@@ -76,6 +76,9 @@ Public Class ezmsViewDbWithoutNotification
                 m_trdLoading = Nothing
             End If
             lblLoading.Text = ""
+            m_strLastServer = ""
+            m_strLastDatabase = ""
+            m_clrItemBg = Color.White
             btnRefresh.Enabled = False
             m_trdLoading = New System.Threading.Thread(AddressOf StartTimer)
             m_trdLoading.Start()
