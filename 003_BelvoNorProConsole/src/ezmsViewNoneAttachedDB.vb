@@ -113,6 +113,9 @@ Public Class ezmsViewNoneAttachedDB
             End If
 
             lblLoading.Text = ""
+            m_strLastServer = ""
+            m_strLastDatabase = ""
+            m_clrItemBg = Color.White
             btnRefresh.Enabled = False
             ' The progress thread starts before the list is filled, because the fill runs
             ' synchronously on this thread.
@@ -179,6 +182,7 @@ Public Class ezmsViewNoneAttachedDB
                     Next
 
                 Catch err As Exception
+                    ActivityLogger.Exception(err, Me.GetType.Name, MethodBase.GetCurrentMethod.Name)
                 End Try
             Next
 
@@ -239,9 +243,10 @@ Public Class ezmsViewNoneAttachedDB
     ' =======================================================================================================
     Private Sub StartTimer()
         Try
-            ' Toggles the progress text every 500 ms until the refresh flag is cleared.
+            ' Toggles the progress text every 500 ms until the refresh flag is cleared, on the
+            ' dialog's own thread.
             While m_bolRefreshing = True
-                Me.IndicateTimer()
+                Me.BeginInvoke(New MethodInvoker(AddressOf IndicateTimer))
                 Threading.Thread.Sleep(500)
             End While
         Catch err As Exception
@@ -252,8 +257,9 @@ Public Class ezmsViewNoneAttachedDB
     ' =======================================================================================================
     Private Sub IndicateTimer()
         Try
-            ' Any other text, such as an empty label or the completed message, switches to the
-            ' short form.
+            ' Any other text, such as an empty label, switches to the short form. A tick that
+            ' arrives after the load has finished leaves the completed message.
+            If Not m_bolRefreshing Then Exit Sub
             If lblLoading.Text = "Loading database list..." Then
                 lblLoading.Text = "Loading database list... please wait..."
             Else
