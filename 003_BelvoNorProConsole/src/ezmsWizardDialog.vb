@@ -208,6 +208,11 @@ Public Class ezmsWizardDialog
                 End If
             Next
 
+            ' A hidden page cannot stay selected, so the first visible page takes its place.
+            If Me.tabControl1.SelectedTab IsNot Nothing AndAlso Me.tabControl1.SelectedTab.Tag = "hidden" AndAlso Me.ToolStrip1.Items.Count > 0 Then
+                Me.tabControl1.SelectTab(Me.ToolStrip1.Items(0).Name)
+            End If
+
             Me.PageChanged()
         Catch ex As Exception
 
@@ -229,8 +234,14 @@ Public Class ezmsWizardDialog
     Private Sub PageChanged()
         If Me.tabControl1.TabPages.Count <= 0 Then Exit Sub
 
-        btnBack.Enabled = Me.tabControl1.SelectedIndex > 0
-        btnNext.Enabled = Me.tabControl1.SelectedIndex < (Me.tabControl1.TabCount - 1)
+        btnBack.Enabled = False
+        btnNext.Enabled = False
+        For i As Integer = 0 To Me.tabControl1.TabCount - 1
+            If Me.tabControl1.TabPages(i).Tag <> "hidden" Then
+                If i < Me.tabControl1.SelectedIndex Then btnBack.Enabled = True
+                If i > Me.tabControl1.SelectedIndex Then btnNext.Enabled = True
+            End If
+        Next
 
         ' determine the visible tab count
         Dim cntVisibleTabs As Integer = 0
@@ -266,6 +277,7 @@ Public Class ezmsWizardDialog
                 Me.ToolStrip1.Items(Me.tabControl1.SelectedTab.Name).ForeColor = Color.Black
             End If
 
+            Dim intStart As Integer = Me.tabControl1.SelectedIndex
             If Me.tabControl1.SelectedIndex > 0 Then
                 Me.tabControl1.SelectedIndex -= 1
 
@@ -273,6 +285,7 @@ Public Class ezmsWizardDialog
                 While Me.tabControl1.SelectedIndex > 0 And Me.tabControl1.SelectedTab.Tag = "hidden"
                     Me.tabControl1.SelectedIndex -= 1
                 End While
+                If Me.tabControl1.SelectedTab.Tag = "hidden" Then Me.tabControl1.SelectedIndex = intStart
             End If
 
             Me.PageChanged()
@@ -292,13 +305,15 @@ Public Class ezmsWizardDialog
                 Me.ToolStrip1.Items(Me.tabControl1.SelectedTab.Name).ForeColor = Color.Black
             End If
 
-            If Me.tabControl1.SelectedIndex < Me.tabControl1.TabCount Then
+            Dim intStart As Integer = Me.tabControl1.SelectedIndex
+            If Me.tabControl1.SelectedIndex < Me.tabControl1.TabCount - 1 Then
                 Me.tabControl1.SelectedIndex += 1
 
                 ' if page is hidden
                 While Me.tabControl1.SelectedIndex < (Me.tabControl1.TabCount - 1) And Me.tabControl1.SelectedTab.Tag = "hidden"
                     Me.tabControl1.SelectedIndex += 1
                 End While
+                If Me.tabControl1.SelectedTab.Tag = "hidden" Then Me.tabControl1.SelectedIndex = intStart
             End If
 
             Me.PageChanged()
