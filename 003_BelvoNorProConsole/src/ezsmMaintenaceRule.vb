@@ -681,7 +681,8 @@ Public Class ezsmMaintenaceRule
     End Sub
     ''' <summary>
     ''' This is also bound to the custom-command radios radCommandLine and radTsql. A click there
-    ''' recomputes the failed and succeeded controls and then sets btnNext from VerifyProcceed.
+    ''' recomputes the failed and succeeded controls and then sets btnNext from VerifyProcceed, or
+    ''' from VerifyProcceedCommand when the click came from one of those two radios.
     ''' </summary>
     Private Sub Status_ClickFS(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkCommandFailed.CheckedChanged, chkCommandSuccess.CheckedChanged, radCommandLine.Click, radTsql.Click, radCommandLineFailed.Click, radCommandLineSuccess.Click, radTsqlFailed.Click, radTsqlSuccess.Click
         'Executed when radiobuttons change state
@@ -703,7 +704,11 @@ Public Class ezsmMaintenaceRule
 
             Me.btnBrowseSuccess.Enabled = Me.radCommandLineSuccess.Checked And _
               Me.chkCommandSuccess.Checked
-            VerifyProcceed()
+            If sender Is Me.radCommandLine OrElse sender Is Me.radTsql Then
+                VerifyProcceedCommand()
+            Else
+                VerifyProcceed()
+            End If
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
         End Try
@@ -804,7 +809,7 @@ Public Class ezsmMaintenaceRule
 
             strText += "Rule Name : <span style='color:blue;'>"
             If RuleName = "" Then
-                strText += "Default server location"
+                strText += "No rule name"
                 strText += "</span><br>"
             Else
                 strText += RuleName
@@ -1186,8 +1191,10 @@ Public Class ezsmMaintenaceRule
                 If item.Selected Then
                     Dim objPath As New dlgPath(item.SubItems(1).Text, item.SubItems(2).Text, item.SubItems(2).Text, item.SubItems(3).Text)
                     objPath.ShowDialog(Me)
-                    UserPaths.Update(UserPaths.Item(item.SubItems(1).Text), objPath.PathDesc, objPath.PathType, objPath.PathValue)
-                    UpdatePathList()
+                    If Not objPath.Cancelled Then
+                        UserPaths.Update(UserPaths.Item(item.SubItems(1).Text), objPath.PathDesc, objPath.PathType, objPath.PathValue)
+                        UpdatePathList()
+                    End If
                 End If
             Next
         End If
