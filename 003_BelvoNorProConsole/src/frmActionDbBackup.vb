@@ -264,8 +264,9 @@ Public Class frmActionDbBackup
 
             Dim bolErrorFound As Boolean = False
             For Each oleError As System.Data.OleDb.OleDbError In e.Errors
-                ' For OLE DB the test is on NativeError equal to 16, not on a severity class.
-                If oleError.NativeError = 16 Then bolErrorFound = True
+                ' OLE DB gives no severity class, so the SQLSTATE class is tested: "00" and "01" are
+                ' success and warning, any other class is an error.
+                If Not String.IsNullOrEmpty(oleError.SQLState) AndAlso Not oleError.SQLState.StartsWith("00") AndAlso Not oleError.SQLState.StartsWith("01") Then bolErrorFound = True
             Next
             Me.CurrentExecutionText = vbCrLf & e.Message
 
