@@ -81,7 +81,7 @@ Public Class frmActionDbReindex
                         ' Arguments are passed by position, so their order has to match the
                         ' DoReindex parameters: rebuild, fill factor, simple mode, scan density
                         ' margin, shrink.
-                        Servers(objSelection.ServerName).Databases.Item(objSelection.DatabaseName).DoReindex(Me.WithRebuild, Me.ManualFillFactor, Me.WithSimpleMode, Me.ScanDensityMargin, Me.ImmediateShrinkWhenFinished)
+                        Servers(objSelection.ServerName).Databases.Item(objSelection.DatabaseName).DoReindex(Me.WithRebuild, If(Me.OriginalFillFactor, 0, Me.ManualFillFactor), Me.WithSimpleMode, Me.ScanDensityMargin, Me.ImmediateShrinkWhenFinished)
                         Me.Finish(True)
                     Catch objException As Exception
                         Me.Finish(False, objException.Message)
