@@ -201,10 +201,11 @@ Public Class frmActionMainLogin
                             End Try
                         End If
 
-                        ' The server is added to the in-memory list before login. If login fails,
-                        ' it is removed again below so a later attempt is not rejected as already
-                        ' registered.
+                        ' The server is added to the in-memory list before login. If login fails
+                        ' or throws, or registration throws, it is removed again below so a later
+                        ' attempt is not rejected as already registered.
                         EnterpriseModule.Servers.Add(objServer)
+                        Try
                         If SQLManageServerLogin(objServer) Then
                             Start("Registering SQL Server " & objServer.Name & " to BelvoNor Pro")
                             Try
@@ -226,6 +227,12 @@ Public Class frmActionMainLogin
                                 EnterpriseModule.Servers.Servers.Remove(objServer.Name)
                             End If
                         End If
+                        Catch ex As Exception
+                            If EnterpriseModule.Servers.Servers.ContainsKey(objServer.Name) Then
+                                EnterpriseModule.Servers.Servers.Remove(objServer.Name)
+                            End If
+                            Throw ex
+                        End Try
                     Catch ex As Exception
                         Finish(False, ex.Message)
                     End Try
