@@ -310,6 +310,9 @@ Public Class frmActionMaintAndNotifAttach
                                     CheckAndApplyDatabaseNotifications(objselectedItem.ServerName, objDb.Name)
                                 Next
                             Catch ex As Exception
+                                Me.Start("Reading databases of server '" & objselectedItem.ServerName & "'")
+                                Me.Finish(False, ex.Message)
+                                EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType().Name, System.Reflection.MethodInfo.GetCurrentMethod().Name)
                             End Try
                         End If
                     Case TreeSelection.TreeSelectionTypeEnum.Group
@@ -329,9 +332,15 @@ Public Class frmActionMaintAndNotifAttach
                                         CheckAndApplyDatabaseNotifications(objTreeNode.Text, objDb.Name)
                                     Next
                                 Catch ex As Exception
+                                    Me.Start("Reading databases of server '" & objTreeNode.Text & "'")
+                                    Me.Finish(False, ex.Message)
+                                    EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType().Name, System.Reflection.MethodInfo.GetCurrentMethod().Name)
                                 End Try
                             Next
                         Catch ex As Exception
+                            Me.Start("Reading servers of group '" & objselectedItem.GroupName & "'")
+                            Me.Finish(False, ex.Message)
+                            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType().Name, System.Reflection.MethodInfo.GetCurrentMethod().Name)
                         End Try
                 End Select
             Next
@@ -646,11 +655,9 @@ Public Class frmActionMaintAndNotifAttach
                         ' reason the alerts are.
                         Dim listmRuleDelete As List(Of BelvoNor.Engine.Pro.AlertRuleAttachedDatabase) = New List(Of BelvoNor.Engine.Pro.AlertRuleAttachedDatabase)
                         For Each mRule As AlertCfgRule In EnterpriseModule.Servers.SqlManageServer.SQLManage.AlertCfgManager.AlertRules(BelvoNor.Engine.Pro.CustomAlertDefinition.AlertAppliesToEnum.Database).Values
-                            For Each mRuleServer As BelvoNor.Engine.Pro.AlertRuleAttachedServer In mRule.AttachedServers.Values
-                                If mRuleServer.AttachedDatabases.ContainsKey(strDatabaseName) Then
-                                    listmRuleDelete.Add(mRuleServer.AttachedDatabases(strDatabaseName))
-                                End If
-                            Next
+                            If mRule.AttachedServers.ContainsKey(strServerName) AndAlso mRule.AttachedServers.Item(strServerName).AttachedDatabases.ContainsKey(strDatabaseName) Then
+                                listmRuleDelete.Add(mRule.AttachedServers.Item(strServerName).AttachedDatabases(strDatabaseName))
+                            End If
                         Next
                         For Each mRule As BelvoNor.Engine.Pro.AlertRuleAttachedDatabase In listmRuleDelete
                             mRule.Detach()
