@@ -265,7 +265,9 @@ Public Class frmActionRestore
             'Do post database restore
             PostDatabaseRestore()
         Catch ex As Exception
-            ' An empty file name also ends here: it is logged, not reported as a failed step.
+            ' An empty file name also ends here: it is logged and reported as a failed step.
+            Me.Start("Restoring database " & RestoreToDatabaseName & " (" & RestoreToServerName & ")")
+            Me.Finish(False, ex.Message)
             EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name())
         End Try
     End Sub
@@ -332,6 +334,8 @@ Public Class frmActionRestore
             PostDatabaseRestore()
 
         Catch ex As Exception
+            Me.Start("Restoring database " & RestoreToDatabaseName & " (" & RestoreToServerName & ")")
+            Me.Finish(False, ex.Message)
             EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name())
         End Try
     End Sub
@@ -387,13 +391,14 @@ Public Class frmActionRestore
             If objBackupFileName.Exists = True Then
                 Try
                     If objBackupFileName.IsEncrypted = True Then
-                        Dim dlgDecrypt As New dlgRestoreDecrypt(Me.m_strTempEncryptionFile)
+                        Using dlgDecrypt As New dlgRestoreDecrypt(Me.m_strTempEncryptionFile)
                         dlgDecrypt.ShowDialog(Me)
                         If dlgDecrypt.Aborted Then Return ""
                         ' The key is kept for the next file so a chain of encrypted backups offers
                         ' the previous key as the default. An unencrypted file clears it, so
                         ' RestoreFromFile sends no key for that file.
                         Me.m_strTempEncryptionFile = dlgDecrypt.EncryptionKey
+                        End Using
                     Else
                         Me.m_strTempEncryptionFile = ""
                     End If
@@ -409,22 +414,24 @@ Public Class frmActionRestore
                 If objBackupFileName.Name.ToString.Contains("TSMA:") _
                     Or objBackupFileName.Name.ToString.Contains("TSMB:") Then
                     If objBackupFileName.IsEncrypted = True Then
-                        Dim dlgDecrypt As New dlgRestoreDecrypt(Me.m_strTempEncryptionFile)
+                        Using dlgDecrypt As New dlgRestoreDecrypt(Me.m_strTempEncryptionFile)
                         dlgDecrypt.ShowDialog(Me)
                         If dlgDecrypt.Aborted Then Return ""
                         Me.m_strTempEncryptionFile = dlgDecrypt.EncryptionKey
+                        End Using
                         Return objBackupFileName.Name
                     Else
                         Return objBackupFileName.Name
                     End If
                 End If
 
-                Dim dlgReloc As New dlgRestoreFileRelocation(strBackupFileName)
+                Using dlgReloc As New dlgRestoreFileRelocation(strBackupFileName)
                 dlgReloc.ShowDialog(Me)
                 If dlgReloc.Aborted Then Return ""
                 ' This recurses with the relocated name until a file exists or the user aborts the
                 ' relocation dialog.
                 Return VerifyFileExist(strServerName, dlgReloc.BackupFileName)
+                End Using
             End If
         Catch ex As Exception
             ' An empty result means not found, aborted, or failed. RestoreFromFile treats all
@@ -709,8 +716,9 @@ Public Class frmActionRestore
                 Dim objError As OleDbError
 
                 For Each objError In e.Errors
-                    ' An entry whose NativeError is 16 marks the step as failed.
-                    If objError.NativeError = 16 Then blnIsError = True
+                    ' OLE DB gives no severity class, so the SQLSTATE class is tested: "00" and "01"
+                    ' are success and warning, any other class marks the step as failed.
+                    If Not String.IsNullOrEmpty(objError.SQLState) AndAlso Not objError.SQLState.StartsWith("00") AndAlso Not objError.SQLState.StartsWith("01") Then blnIsError = True
                 Next
 
                 Me.CurrentExecutionText = vbCrLf & e.Message
