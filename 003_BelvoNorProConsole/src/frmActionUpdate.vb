@@ -75,8 +75,8 @@ Public Class frmActionUpdate
                 Me.Start("Deleteing old Defination file")
                 If IO.File.Exists(Me.m_DownloadPath & Me.m_DownloadFileName) Then
                     IO.File.Delete(Me.m_DownloadPath & Me.m_DownloadFileName)
-                    Me.Finish(True)
                 End If
+                Me.Finish(True)
             Catch ex As Exception
                 Me.Finish(False)
             End Try
@@ -88,7 +88,7 @@ Public Class frmActionUpdate
                 FileDownload = New clsFileDownload(Me.m_RemoteUri, Me.m_DownloadPath, Me.m_DownloadFileName)
                 Dim bCheckConnection As Boolean
                 bCheckConnection = FileDownload.CheckConnection
-                Me.Finish(True)
+                Me.Finish(bCheckConnection)
 
                 'Connected to internet
                 If bCheckConnection Then
