@@ -8,6 +8,7 @@ Public Class frmAlert
     Private m_strServerName As String
     Private m_intAlertId As Integer
     Private m_bolActive As Boolean = False
+    Private m_bolLoadFailed As Boolean = False
 
     ''' <summary>
     ''' Set only after Dismiss succeeds. Closing with OK leaves it False.
@@ -123,7 +124,7 @@ Public Class frmAlert
                     ' Severities outside these cases leave the caption empty.
                     Me.Text = " " & BelvoNor.Engine.Pro.CustomAlertDefinition.AlertAppliesToEnum.GetName(GetType(BelvoNor.Engine.Pro.CustomAlertDefinition.AlertAppliesToEnum), objAlert.AppliesTo) & " INFORMATION ALERT"
                 Case BelvoNor.Engine.Pro.Alert.AlertSeverityEnum.WARNING
-                    Me.Text = " " & BelvoNor.Engine.Pro.CustomAlertDefinition.AlertAppliesToEnum.GetName(GetType(BelvoNor.Engine.Pro.CustomAlertDefinition.AlertAppliesToEnum), objAlert.AppliesTo) & " INFORMATION ALERT"
+                    Me.Text = " " & BelvoNor.Engine.Pro.CustomAlertDefinition.AlertAppliesToEnum.GetName(GetType(BelvoNor.Engine.Pro.CustomAlertDefinition.AlertAppliesToEnum), objAlert.AppliesTo) & " WARNING ALERT"
                 Case BelvoNor.Engine.Pro.Alert.AlertSeverityEnum.ERROR
                     Me.Text = " " & BelvoNor.Engine.Pro.CustomAlertDefinition.AlertAppliesToEnum.GetName(GetType(BelvoNor.Engine.Pro.CustomAlertDefinition.AlertAppliesToEnum), objAlert.AppliesTo) & " ERROR ALERT"
             End Select
@@ -138,9 +139,15 @@ Public Class frmAlert
 
         Catch objException As Exception
             MsgBox("Error reading alert information (" & objException.Message & ")")
-            Me.Dispose()
+            m_bolLoadFailed = True
         End Try
 
+    End Sub
+
+    Private Sub frmAlert_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        If m_bolLoadFailed Then
+            Me.Close()
+        End If
     End Sub
 
     Private Sub frmAlert_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
