@@ -404,12 +404,14 @@ Public Class frmBackupRestoreCenterTasks
     Private Sub HtmlWindow1_ResourceRequested(ByVal sender As Object, ByVal args As HTMLayout.ResourceRequestedEventArgs) Handles HtmlWindow1.ResourceRequested
         Try
             Try
-                Dim bmp As Bitmap = CType(My.Resources.Resource_Reports.ResourceManager.GetObject(args.Url.Replace("res:", "")), Bitmap)
-                Dim s As New System.IO.MemoryStream
-                bmp.Save(s, bmp.RawFormat)
-                s.Position = 0
-                Me.HtmlWindow1.ProvideResource(args.Url, s)
-                args.Handled = True
+                Using bmp As Bitmap = CType(My.Resources.Resource_Reports.ResourceManager.GetObject(args.Url.Replace("res:", "")), Bitmap)
+                    Using s As New System.IO.MemoryStream
+                        bmp.Save(s, bmp.RawFormat)
+                        s.Position = 0
+                        Me.HtmlWindow1.ProvideResource(args.Url, s)
+                        args.Handled = True
+                    End Using
+                End Using
 
             Catch ex As Exception
                 args.Handled = False
