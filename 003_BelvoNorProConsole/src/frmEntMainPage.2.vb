@@ -192,7 +192,8 @@ Partial Public Class frmEntMainPage
                     Catch ex1 As Exception
                         ' If the server collection cannot be built from the first registered
                         ' repository, the user is asked for a repository again.
-                        VerifySQLManage(False)
+                        If VerifySQLManage(False) = False Then Return
+                        Continue While
                     End Try
 
                     If SQLManage.Servers.Count > 0 Then
