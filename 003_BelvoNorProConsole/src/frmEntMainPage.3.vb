@@ -12,7 +12,7 @@ Partial Public Class frmEntMainPage
     'Distribute all servers scripts / restart if required
     '''''
     Private Sub StartDistributeScriptsOnce(ByVal state As Object)
-        ' Any exception is swallowed, so a failure here shows no form and leaves no log entry.
+        ' Any exception is logged, and a failure here shows no form.
         Try
             Dim boolScriptFound As Boolean = False
             Dim objDynamicActions As New DynamicActionMethodCollection("Distribute Scripts Once", "Distributes pending scripts once and deletes the files", Nothing)
@@ -61,6 +61,7 @@ Partial Public Class frmEntMainPage
                 End If
             End If
         Catch ex As Exception
+            ActivityLogger.Exception(ex, "", System.Reflection.MethodBase.GetCurrentMethod().Name)
         End Try
     End Sub
     '''''
@@ -100,6 +101,7 @@ Partial Public Class frmEntMainPage
                 End If
             End If
         Catch ex As Exception
+            ActivityLogger.Exception(ex, "", System.Reflection.MethodBase.GetCurrentMethod().Name)
         End Try
     End Sub
     Private Delegate Sub ShowActionsFormDelegate(ByRef objActionsForm As DynamicActionForm)
@@ -182,6 +184,8 @@ Partial Public Class frmEntMainPage
         Try
             ' The color must be set before AppendText so that the new text uses it. Entries
             ' read ">timestamp | message".
+            txtActivityLog.SelectionStart = txtActivityLog.TextLength
+            txtActivityLog.SelectionLength = 0
             txtActivityLog.SelectionColor = clrColor
             txtActivityLog.AppendText(">" & Now.ToString & " | " & strMessage & vbNewLine)
         Catch ex As Exception
@@ -425,6 +429,7 @@ Partial Public Class frmEntMainPage
             mnuOptionsMultiServerScriptsReportQueryText.Checked = My.Settings.MultiServerScriptingReportQueryText
             mnuAutoCloseSuccessfullActions.Checked = My.Settings.AutoCloseSuccessfullActions
         Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod().Name)
         End Try
         ' Cleared only after the settings block, including when that block fails part way
         ' through.
