@@ -114,6 +114,7 @@ Public Class frmEntSchedule
                                         End If
                                     Catch eX As Exception
                                         'do nothing as we do not want the list to hang
+                                        ActivityLogger.Exception(eX, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
                                     End Try
                                 Next
 
