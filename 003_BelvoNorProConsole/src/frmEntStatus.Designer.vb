@@ -188,9 +188,9 @@ Partial Class frmEntStatus
         'btInformation
         '
         Me.btInformation.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.btInformation.Checked = My.MySettings.Default.StatusShowInfo
-        Me.btInformation.CheckOnClick = True
         Me.btInformation.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.btInformation.CheckOnClick = True
+        Me.btInformation.Checked = My.MySettings.Default.StatusShowInfo
         Me.btInformation.Image = CType(resources.GetObject("btInformation.Image"), System.Drawing.Image)
         Me.btInformation.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.btInformation.Name = "btInformation"
@@ -207,9 +207,9 @@ Partial Class frmEntStatus
         'btWarnings
         '
         Me.btWarnings.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.btWarnings.Checked = My.MySettings.Default.StatusShowWarnings
-        Me.btWarnings.CheckOnClick = True
         Me.btWarnings.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.btWarnings.CheckOnClick = True
+        Me.btWarnings.Checked = My.MySettings.Default.StatusShowWarnings
         Me.btWarnings.Image = CType(resources.GetObject("btWarnings.Image"), System.Drawing.Image)
         Me.btWarnings.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.btWarnings.Name = "btWarnings"
@@ -226,9 +226,9 @@ Partial Class frmEntStatus
         'btErrors
         '
         Me.btErrors.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
-        Me.btErrors.Checked = My.MySettings.Default.StatusShowErrors
-        Me.btErrors.CheckOnClick = True
         Me.btErrors.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.btErrors.CheckOnClick = True
+        Me.btErrors.Checked = My.MySettings.Default.StatusShowErrors
         Me.btErrors.Image = CType(resources.GetObject("btErrors.Image"), System.Drawing.Image)
         Me.btErrors.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.btErrors.Name = "btErrors"
