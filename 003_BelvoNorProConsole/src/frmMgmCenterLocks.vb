@@ -4,7 +4,7 @@ Imports BelvoNor.Engine.Base
 ''' <summary>
 ''' Docked panel listing the locks for the server or database picked in the tree. Loads run on a
 ''' background thread and write to the controls through Invoke. A newer load supersedes an older one
-''' through the shared token.
+''' through the load token.
 ''' </summary>
 Public Class frmMgmCenterLocks
     Inherits WeifenLuo.WinFormsUI.Docking.DockContent
@@ -32,29 +32,29 @@ Public Class frmMgmCenterLocks
         SyncLock m_objRefreshValuesLock
             Try
                 m_objSelectedItem = objSelectedItem
-                ' The new token is set before the thread starts, and the thread copies it as its
-                ' first step.
+                ' The new token is set before the thread starts, and is handed to the thread as
+                ' it starts.
                 m_uidSync = Guid.NewGuid
                 m_trdValues = New Thread(AddressOf LoadValuesAsync)
                 ' Hides the spinner now; the new thread shows it again once it passes the
                 ' selection type check.
                 StopLoadingPic(picLoading)
-                m_trdValues.Start()
+                m_trdValues.Start(m_uidSync)
             Catch ex As Exception
             End Try
         End SyncLock
     End Sub
 
     ''' <summary>
-    ''' Shared, so there is one thread reference and one token for all instances of this panel. A
-    ''' refresh in one instance also supersedes a load running in another.
+    ''' One thread reference and one token per instance of this panel, so a refresh in one
+    ''' instance does not touch a load running in another.
     ''' </summary>
-    Private Shared m_trdValues As Thread
-    Private Shared m_uidSync As Guid
+    Private m_trdValues As Thread
+    Private m_uidSync As Guid
 
     ''' <summary>
-    ''' This lock is per instance, so it serializes RefreshValues only within one panel, while the
-    ''' token and thread it guards are shared.
+    ''' This lock is per instance, like the token and thread it guards, so it serializes
+    ''' RefreshValues within one panel.
     ''' </summary>
     Private m_objRefreshValuesLock As Object = New Object
     Private ReadOnly Property SelectedItem() As TreeSelection
@@ -67,11 +67,11 @@ Public Class frmMgmCenterLocks
     ''' Worker body. Each UI write is preceded by a token check, so only the latest load changes the
     ''' list, the titles or the spinner.
     ''' </summary>
-    Private Sub LoadValuesAsync()
+    Private Sub LoadValuesAsync(ByVal objToken As Object)
 
-        ' Copied before anything else; comparing against this copy is how the thread learns it has
-        ' been superseded.
-        Dim uidSync As Guid = m_uidSync
+        ' The token this load was started with; comparing against it is how the thread learns it
+        ' has been superseded.
+        Dim uidSync As Guid = CType(objToken, Guid)
         Dim objSelectedItem As TreeSelection = SelectedItem
         ' With no selection the method leaves before the Try, so the Finally that hides the
         ' spinner is skipped.
@@ -155,9 +155,8 @@ Public Class frmMgmCenterLocks
                         End Select
                     End If
 
-                    ' Any failure here is swallowed, including the thrown connection and selection
-                    ' errors. Rows built before the failure are still shown, and a failure before
-                    ' the loop shows an empty list with zero counts.
+                    ' Any failure here, including the thrown connection and selection errors, is
+                    ' logged and reported, and the load ends with the list left cleared.
                     Try
                         If objSelectedItem.SelectionType = TreeSelection.TreeSelectionTypeEnum.Server Then
                             If CType(Servers(objSelectedItem.ServerName), SQLServerBASE).IsConnected Then
@@ -213,6 +212,9 @@ Public Class frmMgmCenterLocks
                             lstItems.Add(objItem)
                         Next
                     Catch ex As Exception
+                        ActivityLogger.Exception(ex, Me.GetType.Name, Reflection.MethodInfo.GetCurrentMethod.Name)
+                        If uidSync = m_uidSync AndAlso Not TypeOf ex Is ThreadAbortException Then MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+                        Exit Sub
                     End Try
 
                     If uidSync <> m_uidSync Then Exit Sub
