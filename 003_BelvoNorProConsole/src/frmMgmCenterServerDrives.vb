@@ -8,14 +8,14 @@ Public Class frmMgmCenterServerDrives
 #Region "Class Members"
 
     ''' <summary>
-    ''' Shared, so it holds only the most recently started load thread of any instance of this form.
+    ''' Holds only the most recently started load thread of this instance of this form.
     ''' </summary>
-    Private Shared m_trdValues As Thread
+    Private m_trdValues As Thread
     ''' <summary>
-    ''' Generation token, shared across instances. Each refresh replaces it, and any older load
+    ''' Generation token of this instance. Each refresh replaces it, and any older load
     ''' thread that sees a different value stops at its next check.
     ''' </summary>
-    Private Shared m_uidSync As Guid
+    Private m_uidSync As Guid
     Private m_objSelectedItem As TreeSelection
     Private m_objRefreshValuesLock As New Object
     Private Delegate Sub DrawDriveDelegate(ByVal strDrive As String, ByVal lngTotalSize As Long, ByVal lngDataSize As Long, ByVal lngLogSize As Long, ByVal lngFreeSize As Long)
@@ -42,12 +42,12 @@ Public Class frmMgmCenterServerDrives
             Try
                 Me.m_objSelectedItem = objSelectedItem
 
-                frmMgmCenterServerDrives.m_uidSync = Guid.NewGuid
-                frmMgmCenterServerDrives.m_trdValues = New Thread(AddressOf Me.LoadValuesAsync)
+                Me.m_uidSync = Guid.NewGuid
+                Me.m_trdValues = New Thread(AddressOf Me.LoadValuesAsync)
                 ' Hides a spinner left by an earlier load. That load's Finally will not stop it
                 ' once the token has changed.
                 EnterpriseModule.StopLoadingPic(Me.picLoading)
-                frmMgmCenterServerDrives.m_trdValues.Start()
+                Me.m_trdValues.Start()
 
             Catch ex As Exception
 
@@ -62,7 +62,7 @@ Public Class frmMgmCenterServerDrives
     Private Sub LoadValuesAsync()
         ' Captured before any work, so every later comparison tells whether a newer refresh has
         ' started since.
-        Dim uidSync As Guid = frmMgmCenterServerDrives.m_uidSync
+        Dim uidSync As Guid = Me.m_uidSync
         Dim objSelectedItem As TreeSelection = Me.SelectedItem
         ' Exiting here skips the Finally. Nothing has been shown yet, and RefreshValues already
         ' stopped the spinner.
@@ -71,13 +71,13 @@ Public Class frmMgmCenterServerDrives
         If objSelectedItem.SelectionType <> TreeSelection.TreeSelectionTypeEnum.Server Then Exit Sub
         Try
             ' Exit the thread if somewhere requested termination
-            If uidSync <> frmMgmCenterServerDrives.m_uidSync Then
+            If uidSync <> Me.m_uidSync Then
                 Exit Sub
             End If
             ' Start the loading Pic
             Me.Invoke(New EnterpriseModule.StartLoadingPicDelegate(AddressOf EnterpriseModule.StartLoadingPic), Me.pnlContent.Location, Me.picLoading, False)
             ' Exit the thread if somewhere requested termination
-            If uidSync <> frmMgmCenterServerDrives.m_uidSync Then
+            If uidSync <> Me.m_uidSync Then
                 Exit Sub
             End If
             ' Clear previous values
@@ -90,7 +90,7 @@ Public Class frmMgmCenterServerDrives
                 ' Drives are drawn in drive letter order, one chart each.
                 For Each objDrive As LogicalDrive In CType(EnterpriseModule.Servers.Item(objSelectedItem.ServerName), SQLServerBASE).Extended.LogicalDrivesSorted(LogicalDriveCollection.SortOrderEnum.ASC)
                     ' Exit the thread if somewhere requested termination
-                    If uidSync <> frmMgmCenterServerDrives.m_uidSync Then
+                    If uidSync <> Me.m_uidSync Then
                         Exit Sub
                     End If
                     ' Invoke waits for DrawDrive to finish on the UI thread before the next token
@@ -100,14 +100,18 @@ Public Class frmMgmCenterServerDrives
                 Next
 
             Catch exConnect As Exception
+                If uidSync = Me.m_uidSync AndAlso Not Me.IsDisposed AndAlso Not TypeOf exConnect Is ThreadAbortException Then MsgBox(exConnect.Message, MsgBoxStyle.Exclamation)
             End Try
 
         Catch ex As Exception
         Finally
             ' Exit the thread if somewhere requested termination
-            If uidSync = frmMgmCenterServerDrives.m_uidSync Then
+            If uidSync = Me.m_uidSync Then
                 ' Stop the loading Pic
-                Me.Invoke(New EnterpriseModule.StopLoadingPicDelegate(AddressOf EnterpriseModule.StopLoadingPic), Me.picLoading)
+                Try
+                    Me.Invoke(New EnterpriseModule.StopLoadingPicDelegate(AddressOf EnterpriseModule.StopLoadingPic), Me.picLoading)
+                Catch exStop As Exception
+                End Try
             End If
         End Try
     End Sub
@@ -173,7 +177,10 @@ Public Class frmMgmCenterServerDrives
             Me.pnlContent.SuspendLayout()
             ' If a chart for this drive already exists, the new one is dropped and never added to
             ' the panel.
-            If Me.pnlContent.Controls.Find("Drive_" & strDrive, False).Length = 0 Then Me.pnlContent.Controls.Add(objChart)
+            If Me.pnlContent.Controls.Find("Drive_" & strDrive, False).Length = 0 Then
+                Me.pnlContent.Controls.Add(objChart)
+                objChart.BringToFront()
+            End If
         Catch ex As Exception
         Finally
             ' Runs even when an exception comes before SuspendLayout.
@@ -187,7 +194,12 @@ Public Class frmMgmCenterServerDrives
     Public Sub ClearValues()
         Try
             Me.pnlContent.SuspendLayout()
+            Dim arrControls(Me.pnlContent.Controls.Count - 1) As Control
+            Me.pnlContent.Controls.CopyTo(arrControls, 0)
             Me.pnlContent.Controls.Clear()
+            For Each objControl As Control In arrControls
+                If Not objControl Is Me.picLoading Then objControl.Dispose()
+            Next
         Catch ex As Exception
         Finally
             ' Kept in its own Try so a failure here cannot escape the Finally.
@@ -222,11 +234,11 @@ Public Class frmMgmCenterServerDrives
     Private Sub frm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
             ' If happen that this instance has been closed abort the thread associated
-            If Not frmMgmCenterServerDrives.m_trdValues Is Nothing Then
-                ' Only the thread held in the shared field is aborted. Older load threads end
+            If Not Me.m_trdValues Is Nothing Then
+                ' Only the thread held in this form's field is aborted. Older load threads end
                 ' through the token check instead.
-                frmMgmCenterServerDrives.m_trdValues.Abort()
-                frmMgmCenterServerDrives.m_trdValues = Nothing
+                Me.m_trdValues.Abort()
+                Me.m_trdValues = Nothing
             End If
         Catch ex As Exception
         End Try
