@@ -9,12 +9,12 @@ Public Class frmMgmCenterServerServices
 #End Region
 
 #Region "Declarations"
-    Private Shared m_trdValues As Thread
+    Private m_trdValues As Thread
     ''' <summary>
-    ''' Shared, so one token and one worker thread serve every open instance of this form, and a
-    ''' refresh in any instance supersedes a load in progress in another.
+    ''' Per instance, so each open instance of this form has its own token and worker thread, and a
+    ''' refresh supersedes only a load in progress in the same instance.
     ''' </summary>
-    Private Shared m_uidSync As Guid
+    Private m_uidSync As Guid
     Private m_enuSortOrder As ListViewSorter.SortOrderEnum = ListViewSorter.SortOrderEnum.ASC
     Private m_objSelectedItem As TreeSelection
     ''' <summary>
