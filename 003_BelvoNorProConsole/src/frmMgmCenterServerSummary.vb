@@ -10,13 +10,13 @@ Imports WeifenLuo.WinFormsUI.Docking
 Public Class frmMgmCenterServerSummary
 #Region " Variable Declarations "
     ''' <summary>
-    ''' Shared, so all instances of this form use one thread slot. Only the most recently started
+    ''' Each instance of this form has its own thread slot. Only the most recently started
     ''' thread is held here.
     ''' </summary>
-    Private Shared m_trdValues As System.Threading.Thread
+    Private m_trdValues As System.Threading.Thread
 
     'Used to make sure no LoadValues operations are occuring after it have been cancelled
-    Private Shared m_uidSync As Guid
+    Private m_uidSync As Guid
 
     Private Delegate Sub LoadSummaryInfoDelegate(ByVal objServerSummary As BelvoNor.Engine.Pro.SQLServerSummary)
     Public Delegate Sub ClearValuesDelegate()
@@ -167,7 +167,7 @@ Public Class frmMgmCenterServerSummary
         Try
             'Stop the thread before closing
             If Not m_trdValues Is Nothing Then
-                ' Aborts only the thread held in the shared field. Earlier threads rely on the
+                ' Aborts only the thread held in this form's field. Earlier threads rely on the
                 ' token to stop.
                 m_trdValues.Abort()
                 m_trdValues = Nothing
