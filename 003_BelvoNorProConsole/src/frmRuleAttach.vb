@@ -87,6 +87,10 @@ Public Class frmRuleAttach
         Try
             pnlContent.SuspendLayout()
             pnlContent.Controls.Clear()
+            If Not m_objCategoryProperty Is Nothing Then m_objCategoryProperty.Dispose()
+            If Not m_objCategoryBackup Is Nothing Then m_objCategoryBackup.Dispose()
+            If Not m_objCategoryOptimization Is Nothing Then m_objCategoryOptimization.Dispose()
+            If Not m_objCategoryUser Is Nothing Then m_objCategoryUser.Dispose()
             LoadMaintenanceSuitesList()
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
@@ -302,7 +306,7 @@ Public Class frmRuleAttach
             RefreshAttachments()
             LoadMaintenanceSuitesList()
             ResetSuiteList()
-            If GlobalTreeServer.SelectedItems.Count > 0 Then
+            If Not GlobalTreeServer.SelectedItems Is Nothing AndAlso GlobalTreeServer.SelectedItems.Count > 0 Then
                 If GlobalTreeServer.SelectedItems(0).SelectionType = TreeSelection.TreeSelectionTypeEnum.Database Then
                     ' Multi database operations support at this level
                     Me.AllowAttachments = True
@@ -422,7 +426,7 @@ Public Class frmRuleAttach
 
 
     ''' <summary>
-    ''' Exceptions are logged here and not rethrown.
+    ''' Exceptions are logged here and rethrown to the caller.
     ''' </summary>
     Private Sub SaveSuite(ByVal strSuiteName As String)
         Try
@@ -435,7 +439,8 @@ Public Class frmRuleAttach
             m_objCategoryUser.SaveRulesToSuite(strSuiteName)
 
         Catch ex As Exception
-            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name)
+            Throw
         End Try
     End Sub
 
