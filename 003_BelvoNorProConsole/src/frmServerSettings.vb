@@ -120,6 +120,10 @@ Public Class frmServerSettings
     ''' </summary>
     Private Sub UpdateInheritedBackupSettings()
         Try
+            If treeSettings.InvokeRequired Then
+                treeSettings.Invoke(New MethodInvoker(AddressOf UpdateInheritedBackupSettings))
+                Return
+            End If
             If m_nodBackupSettings IsNot Nothing Then
                 For Each node As TreeNode In m_nodBackupSettings.Nodes
                     Try
@@ -147,6 +151,10 @@ Public Class frmServerSettings
 
     Private Sub UpdateInheritedSmtpServer()
         Try
+            If treeSettings.InvokeRequired Then
+                treeSettings.Invoke(New MethodInvoker(AddressOf UpdateInheritedSmtpServer))
+                Return
+            End If
             If m_nodSmtpServer IsNot Nothing Then
                 For Each node As TreeNode In m_nodSmtpServer.Nodes
                     Try
@@ -171,6 +179,10 @@ Public Class frmServerSettings
 
     Private Sub UpdateInheritedTsmServer()
         Try
+            If treeSettings.InvokeRequired Then
+                treeSettings.Invoke(New MethodInvoker(AddressOf UpdateInheritedTsmServer))
+                Return
+            End If
             If m_nodTsmServer IsNot Nothing Then
                 For Each node As TreeNode In m_nodTsmServer.Nodes
                     Try
@@ -195,6 +207,10 @@ Public Class frmServerSettings
 
     Private Sub UpdateInheritedSnmpServer()
         Try
+            If treeSettings.InvokeRequired Then
+                treeSettings.Invoke(New MethodInvoker(AddressOf UpdateInheritedSnmpServer))
+                Return
+            End If
             If m_nodSnmpServer IsNot Nothing Then
                 For Each node As TreeNode In m_nodSnmpServer.Nodes
                     Try
@@ -305,7 +321,12 @@ Public Class frmServerSettings
     Private Sub treeSettings_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles treeSettings.AfterSelect
         Try
             pnlContent.SuspendLayout()
+            Dim ctlOld(pnlContent.Controls.Count - 1) As Control
+            pnlContent.Controls.CopyTo(ctlOld, 0)
             pnlContent.Controls.Clear()
+            For Each ctl As Control In ctlOld
+                ctl.Dispose()
+            Next
             ' Dispatch uses the exact node texts. Renaming a category here without renaming it in
             ' InitializeSettingsTree leaves the panel empty for that node.
             Select Case e.Node.Level
