@@ -146,8 +146,12 @@ Public Class usrDbSelection
 
     Private Sub PopulateDBList()
         Try
-            ' Rows are cleared first so that repeated refreshes do not duplicate entries.
+            ' Rows and shading are reset first so that repeated refreshes do not duplicate
+            ' entries or start on the previous fill's shade.
             lstdblist.Items.Clear()
+            m_strLastServer = ""
+            m_strLastDatabase = ""
+            m_clrItemBg = Color.White
             Dim colSelectedItems As New TreeSelectionCollection
 
             ' With no selected servers the list stays empty.
@@ -165,10 +169,12 @@ Public Class usrDbSelection
                             End If
                         Next
                     Catch ex As Exception
+                        EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
                     End Try
                 Next
             End If
         Catch ex As Exception
+            EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
         End Try
     End Sub
 
