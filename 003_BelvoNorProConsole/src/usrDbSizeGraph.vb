@@ -153,7 +153,7 @@ Public Class usrDbSizeGraph
                 MyBase.OnHandleCreated(e)
             End If
         Catch ex As Exception
-
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name)
         End Try
     End Sub
 
@@ -163,7 +163,7 @@ Public Class usrDbSizeGraph
                 MyBase.OnHandleDestroyed(e)
             End If
         Catch ex As Exception
-
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name)
         End Try
     End Sub
 
