@@ -68,6 +68,7 @@ Public Class ListView
             End Get
             Set(ByVal Value As enumType)
                 m_Type = CStr(Value)
+                Me.SubItems(1).Text = m_Type
             End Set
         End Property
 
