@@ -12,12 +12,11 @@ Partial Public Class usrMcAlerts
     Private m_colSelectedItems As TreeSelectionCollection
     Private m_enuSortOrder As ListViewSorter.SortOrderEnum = ListViewSorter.SortOrderEnum.ASC
     ''' <summary>
-    ''' Both fields are Shared, so they are common to every instance of this control. A
-    ''' RefreshValues in any instance replaces the token that all running loads compare against, and
-    ''' Close aborts whichever load was started last.
+    ''' Both fields belong to this instance of the control. A RefreshValues replaces the token that
+    ''' this instance's running loads compare against, and Close aborts its load started last.
     ''' </summary>
-    Shared m_trdValues As Threading.Thread
-    Shared m_uidSync As Guid
+    Private m_trdValues As Threading.Thread
+    Private m_uidSync As Guid
     Dim m_objRefreshValuesLock As New Object
     ''' <summary>
     ''' KeyDown reports Ctrl and the letter as separate events, so the Ctrl press is remembered here
@@ -88,7 +87,7 @@ Partial Public Class usrMcAlerts
         Dim colItems As TreeSelectionCollection = SelectedItems
         ' This exit comes before the Try, so the Finally does not run. The loading picture has not
         ' been shown yet, so there is nothing to stop.
-        If colItems.Count = 0 Then Exit Sub
+        If colItems Is Nothing OrElse colItems.Count = 0 Then Exit Sub
         Try
             Select Case colItems(0).SelectionType
                 Case TreeSelection.TreeSelectionTypeEnum.Table, TreeSelection.TreeSelectionTypeEnum.SystemTable
@@ -143,6 +142,9 @@ Partial Public Class usrMcAlerts
                                 Case Else
                                     Throw New Exception("Invalid object selection")
                             End Select
+                            intErrorCount += colAlerts.CounterErrors
+                            intWarningCount += colAlerts.CounterWarnings
+                            intInfoCount += colAlerts.CounterInformation
 
                             For Each objAlert As Engine.Pro.ActiveAlert In colAlerts
                                 lviCurrent = New ListViewItem
@@ -196,7 +198,7 @@ Partial Public Class usrMcAlerts
                     Me.Invoke(New FixColumnsWidthDelegate(AddressOf FixColumnsWidth))
 
                     If Not uidSync = m_uidSync Then Exit Sub
-                    Me.Invoke(New UpdateTitleDescriptionDelegate(AddressOf UpdateTitleDescription), colAlerts.CounterErrors, colAlerts.CounterWarnings, colAlerts.CounterInformation)
+                    Me.Invoke(New UpdateTitleDescriptionDelegate(AddressOf UpdateTitleDescription), intErrorCount, intWarningCount, intInfoCount)
 
                     If Not uidSync = m_uidSync Then Exit Sub
                     Me.Invoke(New UpdateFilterDescriptionDelegate(AddressOf UpdateFilterDescription))
@@ -352,10 +354,10 @@ Partial Public Class usrMcAlerts
                 ctxDismissAlerts_Click(Me, Nothing)
             ElseIf e.KeyCode = Keys.ControlKey Then
                 m_bolControlPressed = True
-            ElseIf m_bolControlPressed And e.KeyCode = Keys.C Then
+            ElseIf e.Control And e.KeyCode = Keys.C Then
                 ctxCopyToClipboard_Click(Me, Nothing)
                 m_bolControlPressed = False
-            ElseIf m_bolControlPressed And e.KeyCode = Keys.A Then
+            ElseIf e.Control And e.KeyCode = Keys.A Then
                 Try
                     lstAlerts.SuspendLayout()
                     For Each lviCurrent As ListViewItem In lstAlerts.Items
