@@ -72,12 +72,12 @@ Public Class usrMcDbBackup
     Public Event ListSelectedIndexChange(ByVal sender As Object, ByVal e As EventArgs)
     Public Event SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
 #Region "Threading"
-    Shared m_trdValues As Threading.Thread
+    Private m_trdValues As Threading.Thread
     ''' <summary>
-    ''' Shared, so one token serves every instance of this control: a refresh in any instance makes
-    ''' a load still running in another instance exit at its next token check.
+    ''' One token per instance of this control: a refresh makes a load still running in the same
+    ''' instance exit at its next token check.
     ''' </summary>
-    Shared m_uidSync As Guid
+    Private m_uidSync As Guid
     Private m_objRefreshValuesLock As Object = New Object()
     Private m_strBackupFilterType As String = ""
     Private Property DestinationServerName() As String
@@ -94,7 +94,7 @@ Public Class usrMcDbBackup
         End Get
     End Property
     Public Sub RefreshValues(ByVal objSelectedItem As TreeSelection, ByVal strDestinationServerName As String)
-        ' The lock is per instance, while the token and thread fields it guards are Shared.
+        ' The lock is per instance, as are the token and thread fields it guards.
         SyncLock m_objRefreshValuesLock
             Try
                 m_objSelectedItem = objSelectedItem
@@ -214,6 +214,7 @@ Public Class usrMcDbBackup
                     lstItemArray.Add(lstItem)
                 Next
             Catch ex As Exception
+                ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
             End Try
             If uidMySync <> m_uidSync Then Exit Sub
             ' Cleared a second time so that rows added while this load was querying are removed
@@ -235,9 +236,11 @@ Public Class usrMcDbBackup
         Finally
             ' Only the current load hides the picture, so a stale load cannot hide the picture of
             ' a newer load still in progress.
-            If uidMySync = m_uidSync Then
-                Me.Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
-            End If
+            ' The control may have been closed while it loaded; its handle is gone then.
+            Try
+                If uidMySync = m_uidSync Then Me.Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
+            Catch ex As Exception
+            End Try
         End Try
     End Sub
     ''' <summary>
@@ -747,8 +750,8 @@ Public Class usrMcDbBackup
     Public Sub Close()
         Try
             If Not m_trdValues Is Nothing Then
-                ' The thread field is Shared, so this aborts the most recent load started by any
-                ' instance.
+                ' The thread field is per instance, so this aborts the most recent load started by
+                ' this instance.
                 m_trdValues.Abort()
                 m_trdValues = Nothing
             End If
