@@ -8,12 +8,12 @@ Public Class usrMcIndexOptim
     Private m_bolLoading As Boolean = True
     Private m_objSelectedItem As TreeSelection
     Private m_enuSortOrder As ListViewSorter.SortOrderEnum = ListViewSorter.SortOrderEnum.ASC
-    Private Shared m_trdValues As System.Threading.Thread
+    Private m_trdValues As System.Threading.Thread
     ''' <summary>
-    ''' One token for every instance of the control. Each refresh replaces it, and a worker that
+    ''' One token for this instance of the control. Each refresh replaces it, and a worker that
     ''' sees a different value stops before it touches the UI again.
     ''' </summary>
-    Private Shared m_uidSync As Guid
+    Private m_uidSync As Guid
     Private m_objRefreshValuesLock As New Object
 
     Public Delegate Sub ClearValuesDelegate()
@@ -64,7 +64,7 @@ Public Class usrMcIndexOptim
 
     Private Sub LoadValuesAsync()
 
-        ' Captured first. Every later comparison with the shared field tells whether a newer
+        ' Captured first. Every later comparison with the field tells whether a newer
         ' refresh has replaced this worker.
         Dim uidSync As Guid = m_uidSync
         Dim objSelectedItem As TreeSelection = Me.SelectedItem
@@ -228,9 +228,11 @@ Public Class usrMcIndexOptim
         Finally
             ' Only the latest worker hides the picture, so an older one cannot hide a newer one's
             ' loading indicator.
-            If uidSync = m_uidSync Then
-                Me.Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), Me.picLoading)
-            End If
+            ' The control may have been closed while it loaded; its handle is gone then.
+            Try
+                If uidSync = m_uidSync Then Me.Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), Me.picLoading)
+            Catch ex As System.Exception
+            End Try
         End Try
 
     End Sub
