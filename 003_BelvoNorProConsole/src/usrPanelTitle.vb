@@ -139,17 +139,18 @@ Public Class usrPanelTitle
 
             Try
                 'Draw vertical linear gradient
-                g = Me.CreateGraphics
+                g = e.Graphics
                 rect = New Rectangle(0, 0, Me.Width, Me.Height) 'Config linear gradient rectangle
                 ' An angle of 0 degrees runs the gradient left to right, from StartColor at the
                 ' left edge to EndColor at the right edge.
                 linGrBrush = New System.Drawing.Drawing2D.LinearGradientBrush(rect, Me.StartColor, Me.EndColor, 0.0F, False)
                 g.FillRectangle(linGrBrush, 0, 0, Me.Width, Me.Height)
+                linGrBrush.Dispose()
 
                 'Get logo image (if any) and draw it 
                 Dim intPos As Integer = 10
 
-                Dim g_1 As Graphics = Me.CreateGraphics
+                Dim g_1 As Graphics = e.Graphics
 
                 g_1.DrawImage(My.Resources.Resources.BelvoNorPro_SMALL, intPos, 4, My.Resources.Resources.BelvoNorPro_SMALL.Width, My.Resources.Resources.BelvoNorPro_SMALL.Height)
                 ' The caption starts 10 px after the logo, which is drawn at x = 10. A 32 px logo
@@ -158,14 +159,16 @@ Public Class usrPanelTitle
 
                 'Write panel title
                 If Not Me.TitleText = "" Then
-                    Dim g2 As Graphics = Me.CreateGraphics()
-                    g2.DrawString(Me.TitleText, New System.Drawing.Font("Tahoma", 14.25#, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(177, Byte)), Me.TitleTextColor, intPos, 12)
+                    Dim g2 As Graphics = e.Graphics
+                    Using fntTitle As New System.Drawing.Font("Tahoma", 14.25#, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(177, Byte))
+                        g2.DrawString(Me.TitleText, fntTitle, Me.TitleTextColor, intPos, 12)
+                    End Using
                 End If
 
 
                 'Get title image (if any) and draw it
                 If Not Me.TitleImage Is Nothing Then
-                    Dim g1 As Graphics = Me.CreateGraphics
+                    Dim g1 As Graphics = e.Graphics
                     ' The image is right-aligned with a 10 px margin. A 24 px image on a 200 px
                     ' panel lands at x = 200 - 24 - 10 = 166.
                     g1.DrawImage(Me.TitleImage, Me.Width - Me.TitleImage.Width - 10, 4, Me.TitleImage.Width, Me.TitleImage.Height)
