@@ -239,6 +239,7 @@ Public Class usrRuleLine
                     If ans2 = DialogResult.Yes Then
                         frRule = New frmActionDeleteRule(Rule.Category, Rule.Name)
                         frRule.ShowDialog(Me)
+                        frRule.Dispose()
                         ' Raised once the delete dialog closes, whatever its outcome, so the
                         ' screen can rebuild its rows.
                         RaiseEvent RefreshScreen()
@@ -246,6 +247,7 @@ Public Class usrRuleLine
                 Else
                     frRule = New frmActionDeleteRule(Rule.Category, Rule.Name)
                     frRule.ShowDialog(Me)
+                    frRule.Dispose()
                     RaiseEvent RefreshScreen()
                 End If
 
