@@ -262,7 +262,6 @@ Public Class usrSmtpRecepientSettings
 				If Servers.SqlManageServer.SmtpGroups(strGroupName) IsNot Nothing Then
 					Servers.SqlManageServer.SmtpGroups(strGroupName).Delete
 				End If
-			Next
 			
 			Try
 				thread = new Threading.Thread(AddressOf DeleteGroupThread)
@@ -270,6 +269,7 @@ Public Class usrSmtpRecepientSettings
 			Catch ex as Exception
 				ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
 			End Try
+			Next
 			
 			LoadSmtpGroups
 		Catch ex as Exception
