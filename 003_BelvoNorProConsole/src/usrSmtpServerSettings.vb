@@ -4,6 +4,7 @@ Public Class usrSmtpServerSettings
 
     Private m_objSenderForm As frmServerSettings
     Private m_strServerName As String
+    Private m_bolShowInheritOption As Boolean = True
 
     Private ReadOnly Property SenderForm As frmServerSettings
         Get
@@ -52,6 +53,7 @@ Public Class usrSmtpServerSettings
         m_strServerName = strServerName
         ' A hidden check box still drives grpSmtpServer.Enabled, so it must stay unchecked when
         ' hidden.
+        m_bolShowInheritOption = bolShowInheritOption
         chkInheritDefaultSettings.Visible = bolShowInheritOption
 
     End Sub
@@ -138,7 +140,7 @@ Public Class usrSmtpServerSettings
                 Me.txtSmtpPassword.Text = Servers.SqlManageServer.SmtpSettings.Password
                 Me.txtSmtpVerifyPassword.Text = Servers.SqlManageServer.SmtpSettings.Password
             Else
-                Me.chkInheritDefaultSettings.Checked = Servers(ServerName).SmtpSettings.InheritDefaults
+                Me.chkInheritDefaultSettings.Checked = m_bolShowInheritOption AndAlso Servers(ServerName).SmtpSettings.InheritDefaults
                 Me.txtSmtpServer.Text = Servers(ServerName).SmtpSettings.ServerName
                 Me.txtSenderAccount.Text = Servers(ServerName).SmtpSettings.FromAddress
                 Me.txtSmtpUserName.Text = Servers(ServerName).SmtpSettings.UserName
@@ -320,8 +322,9 @@ Public Class usrSmtpServerSettings
 
             ' The test uses the values now in the boxes, saved or not, so settings can be tried
             ' before saving.
-            Dim objSmtpTestForm As New frmActionEmailTest(objServers, Trim(Me.txtSmtpTestEmail.Text), Trim(Me.txtSmtpServer.Text), Trim(Me.txtSmtpUserName.Text), Trim(Me.txtSmtpPassword.Text), Trim(Me.txtSenderAccount.Text))
-            objSmtpTestForm.ShowDialog(Me)
+            Using objSmtpTestForm As New frmActionEmailTest(objServers, Trim(Me.txtSmtpTestEmail.Text), Trim(Me.txtSmtpServer.Text), Trim(Me.txtSmtpUserName.Text), Trim(Me.txtSmtpPassword.Text), Trim(Me.txtSenderAccount.Text))
+                objSmtpTestForm.ShowDialog(Me)
+            End Using
 
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodInfo.GetCurrentMethod.Name, True)
