@@ -77,6 +77,7 @@ Partial Public Class usrTreeServer
                             objAttachedServer.Detach()
                         Next
                     Catch ex As Exception
+                        Throw
                     End Try
                 ' The same reset as the server case, limited to the alerts of strDatabaseName
                 ' on this server.
@@ -118,6 +119,7 @@ Partial Public Class usrTreeServer
                             objAttachedDatabase.Detach()
                         Next
                     Catch ex As Exception
+                        Throw
                     End Try
             End Select
         ElseIf Servers.SqlManageServer.SQLManage.AlertCfgManager.AlertRules(enuAppliesTo).ContainsKey(strRuleName) = True Then
