@@ -451,23 +451,23 @@ CType(My.Resources.Resource_Reports.ResourceManager.GetObject("note_pinned"), Dr
                             arrSelectedNodes.Add(Me.usrTree.Nodes(selSelectionItem.GroupName))
                         End If
                     Case TreeSelection.TreeSelectionTypeEnum.Server
-                        If Me.usrTree.Nodes.ContainsKey(selSelectionItem.GroupName & "|" & selSelectionItem.ServerName) Then
+                        If Me.usrTree.Nodes.Find(selSelectionItem.GroupName & "|" & selSelectionItem.ServerName, True).Length > 0 Then
                             ' Parent nodes are expanded before their child is selected so the
                             ' selected node is shown.
                             If Me.usrTree.Nodes.ContainsKey(selSelectionItem.GroupName) AndAlso Not Me.usrTree.Nodes(selSelectionItem.GroupName).IsExpanded Then
                                 Me.usrTree.Nodes(selSelectionItem.GroupName).Expand()
                             End If
-                            arrSelectedNodes.Add(Me.usrTree.Nodes(selSelectionItem.GroupName & "|" & selSelectionItem.ServerName))
+                            arrSelectedNodes.Add(Me.usrTree.Nodes.Find(selSelectionItem.GroupName & "|" & selSelectionItem.ServerName, True)(0))
                         End If
                     Case TreeSelection.TreeSelectionTypeEnum.Database
-                        If Me.usrTree.Nodes.ContainsKey(selSelectionItem.GroupName & "|" & selSelectionItem.ServerName & "|" & selSelectionItem.DatabaseName) Then
+                        If Me.usrTree.Nodes.Find(selSelectionItem.GroupName & "|" & selSelectionItem.ServerName & "|" & selSelectionItem.DatabaseName, True).Length > 0 Then
                             If Me.usrTree.Nodes.ContainsKey(selSelectionItem.GroupName) AndAlso Not Me.usrTree.Nodes(selSelectionItem.GroupName).IsExpanded Then
                                 Me.usrTree.Nodes(selSelectionItem.GroupName).Expand()
                             End If
-                            If Me.usrTree.Nodes.ContainsKey(selSelectionItem.GroupName & "|" & selSelectionItem.ServerName) AndAlso Not Me.usrTree.Nodes(selSelectionItem.GroupName & "|" & selSelectionItem.ServerName).IsExpanded Then
-                                Me.usrTree.Nodes(selSelectionItem.GroupName & "|" & selSelectionItem.ServerName).Expand()
+                            If Me.usrTree.Nodes.Find(selSelectionItem.GroupName & "|" & selSelectionItem.ServerName, True).Length > 0 AndAlso Not Me.usrTree.Nodes.Find(selSelectionItem.GroupName & "|" & selSelectionItem.ServerName, True)(0).IsExpanded Then
+                                Me.usrTree.Nodes.Find(selSelectionItem.GroupName & "|" & selSelectionItem.ServerName, True)(0).Expand()
                             End If
-                            arrSelectedNodes.Add(Me.usrTree.Nodes(selSelectionItem.GroupName & "|" & selSelectionItem.ServerName & "|" & selSelectionItem.DatabaseName))
+                            arrSelectedNodes.Add(Me.usrTree.Nodes.Find(selSelectionItem.GroupName & "|" & selSelectionItem.ServerName & "|" & selSelectionItem.DatabaseName, True)(0))
                         End If
                 End Select
             Next
