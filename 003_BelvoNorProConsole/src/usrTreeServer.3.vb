@@ -121,7 +121,7 @@ Partial Public Class usrTreeServer
             End If
 
             'return tree nodes
-            If usrTree.Nodes(strGroupName).Nodes(strGroupName & "|" & strServerName).Nodes Is Nothing Then Return Nothing
+            If usrTree.Nodes(strGroupName).Nodes(strGroupName & "|" & strServerName) Is Nothing Then Return Nothing
             Return usrTree.Nodes(strGroupName).Nodes(strGroupName & "|" & strServerName).Nodes
         End Get
     End Property
@@ -388,9 +388,6 @@ Partial Public Class usrTreeServer
             For Each treGroup As TreeNode In NodesGroups
                 'if tree group node is like the one provided
                 If treGroup.Text = strGroupName Then
-                    'prevent layout resume suspend
-                    usrTree.SuspendLayout()
-
                     'remove all child nodes
                     treGroup.Nodes.Clear()
                 End If
