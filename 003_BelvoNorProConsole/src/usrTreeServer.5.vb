@@ -199,18 +199,15 @@ Partial Public Class usrTreeServer
                     'Multiple selection 
                     Dim objSelectedObject As TreeSelection
 
-                    ' Items whose server or database lookup throws are skipped silently. The
-                    ' totals then cover only the items that resolved, while "Selected databases"
-                    ' still shows the full count. For example, with 3 selected and 1 missing, the
-                    ' count shows 3 but the sizes come from 2.
+                    ' If the server or database lookup throws for any item, the error goes to
+                    ' the outer handler, so partial totals are never shown beside the full count.
                     For Each objSelectedObject In colSelectedItems
                         Try
-                            ' DataSize is added before LogSize is read. If the LogSize line
-                            ' throws, that item's data size stays in the total but its log size
-                            ' does not.
+                            ' DataSize is added before LogSize is read.
                             lngTotalDataSize += EnterpriseModule.Servers(objSelectedObject.ServerName).Databases(objSelectedObject.DatabaseName).DataSize
                             lngTotalLogSize += EnterpriseModule.Servers(objSelectedObject.ServerName).Databases(objSelectedObject.DatabaseName).LogSize
                         Catch ex As System.Exception
+                            Throw
                         End Try
                     Next
 
@@ -236,7 +233,7 @@ Partial Public Class usrTreeServer
                     txtSummary.SelectedText &= "Selected databases: "
                     txtSummary.SelectionFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                     txtSummary.SelectionColor = Drawing.Color.Green
-                    ' Counts every selected item, including those skipped in the size loop above.
+                    ' Counts every selected item, all of which were summed in the size loop above.
                     txtSummary.SelectedText &= colSelectedItems.Count.ToString
                     txtSummary.SelectedText &= vbNewLine
 
@@ -336,9 +333,9 @@ Partial Public Class usrTreeServer
                         ' sum.
                         txtSummary.SelectedText &= objTable.SpaceUsed.Size.ToString
                     Catch ex As System.Exception
-                        ' A failed read shows "0" here, not the orange "Unknown" used in the
-                        ' database summary.
-                        txtSummary.SelectedText &= "0"
+                        ' A failed read shows the orange "Unknown" used in the database summary.
+                        txtSummary.SelectionColor = Drawing.Color.Orange
+                        txtSummary.SelectedText &= "Unknown"
                     End Try
                     txtSummary.SelectedText &= vbNewLine
 
@@ -350,7 +347,8 @@ Partial Public Class usrTreeServer
                     Try
                         txtSummary.SelectedText &= objTable.SpaceUsed.RowCount.ToString
                     Catch ex As System.Exception
-                        txtSummary.SelectedText &= "0"
+                        txtSummary.SelectionColor = Drawing.Color.Orange
+                        txtSummary.SelectedText &= "Unknown"
                     End Try
                     txtSummary.SelectedText &= vbNewLine
 
@@ -374,15 +372,15 @@ Partial Public Class usrTreeServer
                     Dim lngTotalRowCount As Long = 0
                     Dim lngTotalSize As Long = 0
 
-                    ' Failed items are skipped, as in the database totals. Row count is added
-                    ' before size, so if the size conversion throws, that item's rows are counted
-                    ' but its size is not.
+                    ' A failed item passes its error to the outer handler, as in the database
+                    ' totals, so partial or mismatched totals are never shown.
                     For Each objSelectedItem In colSelectedItems
                         Try
                             objTable = EnterpriseModule.Servers(objSelectedItem.ServerName).Databases(objSelectedItem.DatabaseName).Schema(objSelectedItem.TableName)
                             lngTotalRowCount += objTable.SpaceUsed.RowCount
                             lngTotalSize += EnterpriseModule.GetBytesFromString(objTable.SpaceUsed.Size)
                         Catch ex As System.Exception
+                            Throw
                         End Try
                     Next
 
@@ -391,7 +389,7 @@ Partial Public Class usrTreeServer
                     txtSummary.SelectedText &= "Selected objects: "
                     txtSummary.SelectionFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                     txtSummary.SelectionColor = Drawing.Color.Green
-                    ' Counts every selected item, including those skipped while summing.
+                    ' Counts every selected item, all of which were included while summing.
                     txtSummary.SelectedText &= colSelectedItems.Count.ToString
                     txtSummary.SelectedText &= vbNewLine
 
