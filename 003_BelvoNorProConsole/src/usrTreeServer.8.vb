@@ -342,9 +342,9 @@ Partial Public Class usrTreeServer
             Dim frm As New DynamicActionForm(strOperation, strActionDesc, img, AddressOf Me.DetachMaintenanceSuitePrepare, objSelection)
 
             ' The form is modal over the parent form only while frmRuleAttach is the current MDI
-            ' child. Otherwise it is modeless and focused. In the modeless case the
-            ' TreeMaintenanceChanged event below fires as soon as Show returns, possibly before
-            ' any rule has been detached.
+            ' child. Otherwise it is modeless and focused. In both cases the
+            ' TreeMaintenanceChanged event fires once the form has closed.
+            AddHandler frm.FormClosed, AddressOf Me.MaintenanceActionFormClosed
             If Not (EnterpriseModule.GlobalMainPage.CurrentOpenMdi Is Nothing) Then
                 If (EnterpriseModule.GlobalMainPage.CurrentOpenMdi.GetType() Is GetType(frmRuleAttach)) Then
                     frm.ShowDialog(Me.ParentForm)
@@ -356,7 +356,13 @@ Partial Public Class usrTreeServer
                 frm.Show()
                 frm.Focus()
             End If
+        Catch ex As Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, MethodBase.GetCurrentMethod().Name, True)
+        End Try
+    End Sub
 
+    Private Sub MaintenanceActionFormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
+        Try
             ' Fire change on tree
             RaiseEvent TreeMaintenanceChanged()
         Catch ex As Exception
