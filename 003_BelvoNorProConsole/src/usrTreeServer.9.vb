@@ -65,6 +65,7 @@ Partial Public Class usrTreeServer
                 ' above is passed on, whatever its kind.
                 Dim frmNewRule As New ezsmWizard(Me.ParentForm)
                 frmNewRule.AttachDefaultRulesDialog(objSelection)
+                RaiseEvent TreeMaintenanceChanged()
 
             Else
 
@@ -98,7 +99,7 @@ Partial Public Class usrTreeServer
 
                 ' The dialog starts from the defaults above. Only the user's system database
                 ' choice is carried on below.
-                Dim dlgIncludeSystem As New ezmsNotifySystemDbChk(strUserMessage, "Apply Maintenance Suite", cmbObject.SelectedItem.ToString, bolIncludeSystem, bolIncludeUser)
+                Using dlgIncludeSystem As New ezmsNotifySystemDbChk(strUserMessage, "Apply Maintenance Suite", cmbObject.SelectedItem.ToString, bolIncludeSystem, bolIncludeUser)
                 If dlgIncludeSystem.ShowDialog = System.Windows.Forms.DialogResult.OK Then
 
                     Dim objAttachSuite As New AttachSuitePrepareStructure
@@ -114,7 +115,9 @@ Partial Public Class usrTreeServer
 
                     ' The action window is modal only when the current MDI child is the rule
                     ' attach window. In that case this call blocks until the action window closes.
-                    ' In every other case the call returns at once.
+                    ' In every other case the call returns at once. Either way the
+                    ' TreeMaintenanceChanged event fires once the action window has closed.
+                    AddHandler objAction.FormClosed, AddressOf Me.MaintenanceActionFormClosed
                     If EnterpriseModule.GlobalMainPage.CurrentOpenMdi Is Nothing Then
                         objAction.Show()
                         objAction.Focus()
@@ -128,14 +131,9 @@ Partial Public Class usrTreeServer
                         End If
                     End If
                 End If
+                End Using
 
             End If
-
-
-            ' This is raised after either path, even when the system database dialog was not
-            ' confirmed. With Show it fires as soon as the action window opens; with ShowDialog it
-            ' fires only after the window closes.
-            RaiseEvent TreeMaintenanceChanged()
 
         Catch ex As Exception
             EnterpriseModule.ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
