@@ -63,9 +63,11 @@ Public Class usrTreeView
 
             If Not m_colTreeNodes Is Nothing Then
                 If m_colTreeNodes.Count > 0 Then
-                    ' Setting SelectedNode raises BeforeSelect, which rebuilds SelectedNodes
-                    ' according to the modifier keys held at that moment.
-                    Me.SelectedNode = CType(m_colTreeNodes.Item(0), TreeNode)
+                    ' Setting SelectedNode raises BeforeSelect, which rebuilds a temporary
+                    ' list; the given list is put back afterwards.
+                    m_colTreeNodes = New ArrayList
+                    Me.SelectedNode = CType(v_colNewTreeNodes.Item(0), TreeNode)
+                    m_colTreeNodes = v_colNewTreeNodes
                 Else
                     Me.SelectedNode = Nothing
                 End If
@@ -227,6 +229,11 @@ Public Class usrTreeView
                 If Not m_bolSelectionStarted Then
                     m_bolSelectionStarted = True
                     m_bolSelectionFinished = False
+                    If m_nodCurrentSelected Is m_nodLastSelected OrElse m_nodLastSelected Is Nothing Then
+                        m_bolSelectionFinished = True
+                        Me.SelectedNodes.Add(Node)
+                        Return True
+                    End If
                 ElseIf Not m_bolSelectionFinished Then
                     m_bolSelectionFinished = True
                     Me.SelectedNodes.Add(Node)
