@@ -67,6 +67,17 @@ Public Class Engine001Tests
     End Sub
 
     <Fact>
+    Public Sub SqlLiteralOfAFractionUsesAPointAndNullStaysNull()
+        Dim objCulture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.Equal({"1.5", "NULL"}, {SQLManageModule.EmptyToNull(1.5), SQLManageModule.EmptyToNull(DBNull.Value)})
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = objCulture
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub EncryptedBackupFileIsKnownByItsExtension()
         Assert.True(New BackupFile(Nothing, "C:\Backup\Sales.bake").IsEncrypted)
         Assert.False(New BackupFile(Nothing, "C:\Backup\Sales.bakc").IsEncrypted)

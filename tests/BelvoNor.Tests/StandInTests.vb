@@ -127,6 +127,20 @@ Public Class StandInTests
     End Sub
 
     <Fact>
+    Public Sub TableInItsOwnDatabaseKeepsItsTypeWhenWidenedAndIsDropped()
+        m_objServer.Query.ExecuteNonQuery("IF DB_ID(N'si_own') IS NULL CREATE DATABASE [si_own]")
+        For Each intLength In {20, 40}
+            Dim objTable As New TableBASE(m_objServer, "si_own", "ET_SI_OWN", 1, True, False)
+            objTable.Columns.Add("code", "varchar", intLength, False)
+            objTable.Verify()
+        Next
+        Assert.Equal({40, 167, 0}, m_objServer.Query.ExecuteDataSelect("SELECT prec, xtype, isnullable FROM si_own..syscolumns WHERE name = N'code'").Rows(0).ItemArray.Select(Function(x) CInt(x)).ToArray())
+
+        Call New TableBASE(m_objServer, "si_own", "ET_SI_OWN", 1, True, False).Delete()
+        Assert.Equal(0, m_objServer.Query.ExecuteScalar("SELECT COUNT(*) FROM si_own..sysobjects WHERE name = N'ET_SI_OWN'"))
+    End Sub
+
+    <Fact>
     Public Sub DatabaseSetOfflineShowsInPropertiesAndCannotBeUsed()
         m_objServer.Query.ExecuteNonQuery("IF DB_ID(N'si_offline') IS NULL CREATE DATABASE [si_offline]")
         m_objServer.Query.ExecuteNonQuery("ALTER DATABASE [si_offline] SET OFFLINE WITH ROLLBACK IMMEDIATE")
