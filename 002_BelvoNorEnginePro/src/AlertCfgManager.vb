@@ -390,9 +390,9 @@ Public Class AlertCfgManager
                             ' The server was attached a few lines above, on this same row, so the
                             ' AttachedServers lookup here can reach it. Moving the database step
                             ' before the server step would break that.
-                            If Not objTempAlertRule.AttachedServers(IgnoreNullString(drRow.Item("server_name"))).AttachedDatabases.ContainsKey(IgnoreNullString(drRow.Item("database_name"))) Then
+                            If Not objTempAlertRule.AttachedServers(objTempAlertRule.AttachedServerKey(IgnoreNullString(drRow.Item("server_name")))).AttachedDatabases.ContainsKey(IgnoreNullString(drRow.Item("database_name"))) Then
 
-                                objTempAlertRule.AttachedServers(IgnoreNullString(drRow.Item("server_name"))).AttachedDatabases.Add(IgnoreNullString(drRow.Item("database_name")))
+                                objTempAlertRule.AttachedServers(objTempAlertRule.AttachedServerKey(IgnoreNullString(drRow.Item("server_name")))).AttachedDatabases.Add(IgnoreNullString(drRow.Item("database_name")))
 
                             End If
 
