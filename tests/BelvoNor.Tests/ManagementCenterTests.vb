@@ -190,6 +190,16 @@ Public Class ManagementCenterTests
         Assert.Empty(m_objServer.ActiveAlerts(False, "mc_alert", "", -1, -1))
     End Sub
 
+    ''' <summary>Dismissing all of a database's alerts ends the open ones and leaves those dismissed before as they were.</summary>
+    <Fact>
+    Public Sub DismissAllLeavesEarlierDismissedAlertsAsTheyWere()
+        m_objServer.Query.ExecuteNonQuery("INSERT INTO sqlmanage..ET_ALERTS (alert_name, current_status, start_date, end_date, applies_to, applies_to_name, severity) VALUES (N'McOld', 2, '20200101', '20200102', 1, N'mc_dismiss', 2)")
+        m_objServer.Query.ExecuteNonQuery("INSERT INTO sqlmanage..ET_ALERTS (alert_name, current_status, start_date, applies_to, applies_to_name, severity) VALUES (N'McOpen', 1, GETDATE(), 1, N'mc_dismiss', 2)")
+        m_objServer.ActiveAlerts(False, "mc_dismiss", "", -1, -1).DismissAll()
+        Assert.Empty(m_objServer.ActiveAlerts(False, "mc_dismiss", "", -1, -1))
+        Assert.Equal(New Date(2020, 1, 2), CDate(m_objServer.Query.ExecuteScalar("SELECT end_date FROM sqlmanage..ET_ALERTS WHERE alert_name = N'McOld'")))
+    End Sub
+
     ''' <summary>
     ''' Shows the panel with the database (or, for Nothing, the server) loaded, runs the job on the part that holds its list and handlers (the panel or
     ''' the user control named), and closes the panel once its loader has ended, on failure too.
