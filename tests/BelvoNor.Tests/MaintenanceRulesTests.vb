@@ -258,6 +258,21 @@ Public Class MaintenanceRulesTests
         m_objRepository.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined)("mr quoted").Delete()
     End Sub
 
+    ''' <summary>A user-defined rule's extra paths keep the ids they are stored under, and a path added again under its description replaces it.</summary>
+    <Fact>
+    Public Sub RulePathsKeepTheirStoredIdsAndAreReplacedByDescription()
+        Dim colRules = m_objRepository.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.UserDefined)
+        colRules.NewRule("mr paths", "MR_PATHS", New SqlJobSchedule(8, 64, 1, 0, 0, 0, 20260101, 99991231, 40000, 235959),
+                         New MaintenanceRuleActionUser(m_objRepository, Nothing, SqlJobStep.StepSubSystemEnum.TSQL, "PRINT 1"), "", "", SqlJobStep.StepSubSystemEnum.TSQL, "", "", SqlJobStep.StepSubSystemEnum.TSQL, "", False)
+        Dim colPaths = colRules("mr paths").Paths
+        colPaths.AddPath(RulePath.PathTypeEnum.MANUAL, "C:\mr\a", "first")
+        colPaths.AddPath(RulePath.PathTypeEnum.MANUAL, "C:\mr\b", "second")
+        colPaths.AddPath(RulePath.PathTypeEnum.MANUAL, "C:\mr\c", "first")
+        Assert.Equal({"C:\mr\b", "C:\mr\c"}, colPaths.Cast(Of RulePath).Select(Function(p) p.Value).OrderBy(Function(v) v))
+        Assert.Equal(CInt(m_objRepository.Query.ExecuteScalar("SELECT id FROM sqlmanage..ET_PATHS WHERE rule_id = " & colRules("mr paths").Id & " AND path_desc = N'second'")), colPaths("second").Id)
+        colRules("mr paths").Delete()
+    End Sub
+
     ''' <summary>A new optimisation rule's wizard names it after the next free MyRuleN and gives it its own job suffix.</summary>
     <Fact>
     Public Sub NewOptimisationRuleGetsAFreeNameAndItsOwnSuffix()
