@@ -29,6 +29,26 @@ Public Class StartPathTests
     End Sub
 
     <Fact>
+    Public Sub RepositoryServerRemovedAndSavedAgainIsReadBack()
+        Dim strApplication As String = "StartPathTests " & Guid.NewGuid().ToString("N")
+        Try
+            Dim colServers As SQLManageRegistryServerCollection = New SQLManageRegistry(strApplication).Servers
+            colServers.AddServer("Repository,14330", True, "sa", "standin")
+            colServers(0).Delete()
+            colServers.AddServer("Repository,14330", True, "sa", "second")
+            colServers.RemoveAllServers()
+            colServers.AddServer(" Repository,14330 ", True, "sa", "third")
+            colServers(0).Password = "fourth"
+            Dim colNext As SQLManageRegistryServerCollection = New SQLManageRegistry(strApplication).Servers
+            Assert.Equal(1, colNext.Count)
+            Assert.Equal("Repository,14330", colNext(0).Name)
+            Assert.Equal("fourth", colNext(0).Password)
+        Finally
+            Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\dalroVo\" & strApplication)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FirstStartMakesTheRepositoryAndRegistersAServerThatTheNextStartLoads()
         Using objStandIn As New StandInFixture()
             Dim objAD As New ADirectory("", "", "")
