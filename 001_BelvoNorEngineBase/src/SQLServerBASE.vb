@@ -256,8 +256,8 @@ Public Class SQLServerBASE
         If SqlAuthentication Then
             ' Name is already trimmed and upper-case at this point. The password is written
             ' into the string as plain text.
-            m_strConnectionStringSql = "Server=" & Name & "; Integrated Security=false; uid=" & m_strUserName & "; pwd=" & m_strUserPassword & "; " & m_strConnectionStringSuffix
-            m_strConnectionStringOle = "Provider=SQLOLEDB;Data Source=" & Name & ";Password=" & m_strUserPassword & ";User ID=" & m_strUserName & ";Initial Catalog=master"
+            m_strConnectionStringSql = "Server=" & Name & "; Integrated Security=false; uid=" & m_strUserName & "; pwd=""" & Replace(m_strUserPassword, """", """""") & """; " & m_strConnectionStringSuffix
+            m_strConnectionStringOle = "Provider=SQLOLEDB;Data Source=" & Name & ";Password=""" & Replace(m_strUserPassword, """", """""") & """;User ID=" & m_strUserName & ";Initial Catalog=master"
         Else
             m_strConnectionStringSql = "Server=" & Name & "; Integrated Security=true; " & m_strConnectionStringSuffix
             m_strConnectionStringOle = "Provider=SQLOLEDB;Data Source=" & Name & ";Integrated Security=SSPI;Initial Catalog=master"
