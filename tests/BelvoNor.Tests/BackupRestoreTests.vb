@@ -132,6 +132,13 @@ Public Class BackupRestoreTests
         Assert.Contains("password", Assert.ThrowsAny(Of Exception)(Sub() m_objSource.Query.ExecuteNonQuery(String.Format(strRestore, m_objSource.Extended.EncryptKey("guess")), 600, "", Nothing)).Message)
         m_objSource.Query.ExecuteNonQuery(String.Format(strRestore, m_objSource.Extended.EncryptKey("s3cret")), 600, "", Nothing)
         Assert.Equal("1=one;2=two;3=three", Rows(m_objSource, "br_secret_copy"))
+
+        ' The key prompt closed from its title bar with no key typed stops the restore.
+        Using dlg As New dlgRestoreDecrypt("")
+            dlg.Show()
+            dlg.Close()
+            Assert.True(dlg.Aborted)
+        End Using
     End Sub
 
     ''' <summary>

@@ -157,6 +157,18 @@ Public Class ScheduledOperationsTests
     End Sub
 
     <Fact>
+    Public Sub StepDialogKeepsRetriesAboveItsBoxesDefaultMaximum()
+        MakeJob("so_retries")
+        Listed("so_retries").Steps.AddStep("step 1", SqlJobStep.StepSubSystemEnum.TSQL, "SELECT 1", SqlJobStep.OnStepActionEnum.QuitJobReportingSuccess, 0,
+                                           SqlJobStep.OnStepActionEnum.QuitJobReportingFailure, 0, "so_db", "", 150, 120)
+        GetType(frmEntMainPage).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule").GetProperty("Servers", Flags).SetValue(Nothing, s_colServers)
+        ' ezmsJobStep opened on the stored step shows, and would save, what it holds.
+        Using frm As New ezmsJobStep(m_objServer.Name, "so_retries", "step 1")
+            Assert.Equal({150, 120}, {frm.StepRetryAttempts, frm.StepRetryInterval})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SavedJobRunsFromItsChosenStartStepUnderItsNewName()
         m_objServer.Query.ExecuteNonQuery("IF OBJECT_ID(N'so_db..so_start') IS NULL CREATE TABLE so_db..so_start (v int)")
         MakeJob("so_old_name", "RAISERROR(N'first step runs', 16, 1)", "INSERT so_start VALUES (2)")
