@@ -274,8 +274,9 @@ Partial Public Class ezmsFastImplementationWizard
             If cmbNotificationServerEmailGroup.SelectedItem.ToString = c_strModify Then
                 ' Opens the settings dialog on its SMTP Recipients section. The call is modal, so
                 ' the list is rebuilt only after the dialog closes.
-                Dim frmX As New frmServerSettings("SMTP Recipients")
-                frmX.ShowDialog(Me)
+                Using frmX As New frmServerSettings("SMTP Recipients")
+                    frmX.ShowDialog(Me)
+                End Using
                 ' Rebuilding the list puts the selection back on the placeholder, which raises
                 ' this handler again. The placeholder is not c_strModify, so it stops there and
                 ' the dialog opens once.
@@ -290,8 +291,9 @@ Partial Public Class ezmsFastImplementationWizard
             If m_bolLoaded = False Then Exit Sub
             btnFinish.Enabled = Not (cmbNotificationDatabaseEmailGroup.SelectedIndex Xor (chkNotificationDatabaseEmail.Checked = True))
             If cmbNotificationDatabaseEmailGroup.SelectedItem.ToString = c_strModify Then
-                Dim frmX As New frmServerSettings("SMTP Recipients")
-                frmX.ShowDialog(Me)
+                Using frmX As New frmServerSettings("SMTP Recipients")
+                    frmX.ShowDialog(Me)
+                End Using
                 PopulateSmtpList()
             End If
         Catch ex As Exception
