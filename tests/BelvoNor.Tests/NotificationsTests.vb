@@ -304,6 +304,14 @@ Public Class NotificationsTests
                 Method(dlg, "btnTryQuery_Click", Nothing, EventArgs.Empty)
                 Assert.Equal("nt_flag", CStr(DirectCast(DirectCast(Part(dlg, "dgResults"), DataGridView).DataSource, DataTable).Rows(0)(0)))
             End Using
+            ' A preliminary query whose lines end in a bare line feed: its temp table is dropped by name.
+            Using dlg As New ezmsQueryResults("SELECT id INTO #nt_t" & vbLf & "FROM nt_flag", strQuery, New SortedDictionary(Of Integer, CustomAlertParam), CustomAlertDefinition.AlertAppliesToEnum.DATABASE)
+                dlg.Show()
+                DirectCast(Part(dlg, "cmbServerContext"), ComboBox).SelectedItem = m_objServer.Name
+                DirectCast(Part(dlg, "cmbDatabaseContext"), ComboBox).SelectedItem = "nt_orders"
+                Answering({}, Sub() Method(dlg, "btnTryQuery_Click", Nothing, EventArgs.Empty))
+                Assert.Equal("nt_flag", CStr(DirectCast(DirectCast(Part(dlg, "dgResults"), DataGridView).DataSource, DataTable).Rows(0)(0)))
+            End Using
         Finally
             m_objServer.Query.ExecuteNonQuery("DROP DATABASE [nt_orders]")
         End Try
