@@ -884,9 +884,9 @@ Public Class ezsmOptimizationWizard
             End Select
             ToStringHTML += "</center></b><br><br>"
             ToStringHTML += "Rule Name : <span style='color:blue;'>"
-            ' An empty rule name is shown as "Default server location".
+            ' An empty rule name is shown as "No rule name".
             If Me.RuleName = "" Then
-                ToStringHTML += "Default server location"
+                ToStringHTML += "No rule name"
             Else
                 ToStringHTML += Me.RuleName
             End If
