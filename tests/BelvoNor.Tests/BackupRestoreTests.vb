@@ -83,6 +83,15 @@ Public Class BackupRestoreTests
         Assert.Equal(DatabasePropertiesBASE.StatusEnum.ONLINE, CType(m_objSource.Databases.Item("br_sales_copy"), Database).Properties.Status)
     End Sub
 
+    ''' <summary>A restore of a file with no name shows a failed step and ends as failed.</summary>
+    <Fact>
+    Public Sub RestoreWithoutAFileNameShowsAFailedStep()
+        Using frm As New frmActionRestore(frmActionRestore.RestoreFromTypeEnum.Data, m_objSource.Name, m_objSource.Name, "br_none", "br_none", True, "", 0, Date.MinValue, 0, "", "", False, "", 0, False, False)
+            RunAction(frm)
+            Assert.False(frm.ExecutionStatus)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The point-in-time chain as frmActionRestore runs it behind the check: the full backup and the
     ''' log restored open (NORECOVERY) under a new name, the last log up to the chosen time; the
