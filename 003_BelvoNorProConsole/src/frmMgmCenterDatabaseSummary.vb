@@ -13,11 +13,11 @@ Public Class frmMgmCenterDatabaseSummary
     End Property
 
     ''' <summary>
-    ''' Shared by every instance of this form. The token marks the latest RefreshValues call, and
+    ''' Per instance of this form. The token marks the latest RefreshValues call, and
     ''' each loader stops once its copy no longer matches.
     ''' </summary>
-    Private Shared m_trdValues As Threading.Thread
-    Private Shared m_uidSync As Guid
+    Private m_trdValues As Threading.Thread
+    Private m_uidSync As Guid
 
     'This object is used to lock the thread to avoid to call RefreshValues method
     Private m_objRefreshValuesLock As New Object
