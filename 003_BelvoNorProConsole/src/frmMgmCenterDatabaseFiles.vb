@@ -17,12 +17,12 @@ Public Class frmMgmCenterDatabaseFiles
     Private m_objSelectedItem As TreeSelection
     Private m_strOriginalFileName As String
     Private m_strFinalFileName As String
-    Private Shared m_trdValues As Threading.Thread
+    Private m_trdValues As Threading.Thread
     ''' <summary>
-    ''' Shared by every instance of this window, so a refresh in any instance makes loads running in
-    ''' the others stale, while the lock is per instance.
+    ''' Per instance of this window, as is the lock, so a refresh makes only this instance's
+    ''' running loads stale.
     ''' </summary>
-    Private Shared m_uidSync As Guid
+    Private m_uidSync As Guid
     Private m_objRefreshValuesLock As New Object
 
 #End Region
@@ -70,7 +70,7 @@ Public Class frmMgmCenterDatabaseFiles
     End Sub
 
     Private Sub LoadValuesAsync()
-        ' Take the sync token first. Each later check compares it with the shared token, so once
+        ' Take the sync token first. Each later check compares it with the form's token, so once
         ' RefreshValues starts a newer load, this one stops before it touches the list, graph or
         ' loading picture.
         Dim uidSync As Guid = m_uidSync
