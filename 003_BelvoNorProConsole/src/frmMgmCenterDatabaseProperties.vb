@@ -6,14 +6,14 @@ Public Class frmMgmCenterDatabaseProperties
 
 
     ''' <summary>
-    ''' Shared by every instance of this form. Holds the latest loader so FormClosed can abort it.
+    ''' Per instance of this form. Holds the latest loader so FormClosed can abort it.
     ''' </summary>
-    Private Shared m_trdValues As Threading.Thread
+    Private m_trdValues As Threading.Thread
     ''' <summary>
     ''' Token of the latest RefreshValues call. Each loader copies it at start and stops at its next
     ''' check once a newer call has replaced it, so only the newest selection reaches the grid.
     ''' </summary>
-    Private Shared m_uidSync As Guid
+    Private m_uidSync As Guid
 
     Public Event RefreshAllValues()
 
