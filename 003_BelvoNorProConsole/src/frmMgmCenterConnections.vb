@@ -9,11 +9,11 @@ Partial Public Class frmMgmCenterConnections
     Private m_enuSortOrder As EnterpriseModule.ListViewSorter.SortOrderEnum = ListViewSorter.SortOrderEnum.ASC
     Private m_objSelectedItem As TreeSelection
     ''' <summary>
-    ''' Shared, so every instance of this form holds the same last-started loader thread and the
-    ''' same load token.
+    ''' Per instance, so each instance of this form holds its own last-started loader thread and
+    ''' its own load token.
     ''' </summary>
-    Private Shared m_trdValues As System.Threading.Thread
-    Private Shared m_uidSync As Guid
+    Private m_trdValues As System.Threading.Thread
+    Private m_uidSync As Guid
     Private m_objRefreshValuesLock As Object = New Object()
     Public Sub New()
         Me.InitializeComponent()
