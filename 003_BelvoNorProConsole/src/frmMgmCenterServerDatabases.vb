@@ -15,12 +15,12 @@ Public Class frmMgmCenterServerDatabases
     ''' </summary>
     Private m_enuSortOrder As ListViewSorter.SortOrderEnum = ListViewSorter.SortOrderEnum.ASC
 
-    Private Shared m_trdValues As Threading.Thread
+    Private m_trdValues As Threading.Thread
     ''' <summary>
     ''' Replaced on every refresh. A loader whose captured copy no longer matches must stop touching
     ''' the UI.
     ''' </summary>
-    Private Shared m_uidSync As Guid
+    Private m_uidSync As Guid
     ''' <summary>
     ''' Serialises callers of RefreshValues only. It neither waits for nor stops a running loader.
     ''' </summary>
@@ -224,9 +224,11 @@ Public Class frmMgmCenterServerDatabases
 
             ' Only the current loader hides the indicator. A superseded one would otherwise hide
             ' the indicator a newer run is showing.
-            If uidSync = m_uidSync Then
-                Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
-            End If
+            ' The window may have been closed while it loaded; its handle is gone then.
+            Try
+                If uidSync = m_uidSync Then Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
+            Catch ex As Exception
+            End Try
 
         End Try
     End Sub
