@@ -60,7 +60,7 @@ Public Class DashboardTests
 
     Private Shared Function DatabaseNodes(ByVal objTree As usrTreeServer, ByVal objServer As SQLServer) As TreeNode()
         Try
-            Return objTree.NodesDatabases(objServer.ServerGroupName, objServer.Name).Cast(Of TreeNode).ToArray()
+            Return If(objTree.NodesDatabases(objServer.ServerGroupName, objServer.Name)?.Cast(Of TreeNode).ToArray(), New TreeNode() {})
         Catch ex As NullReferenceException
             Return {}
         End Try

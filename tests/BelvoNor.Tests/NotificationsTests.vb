@@ -150,7 +150,7 @@ Public Class NotificationsTests
                 objTree.ReloadTreeServerValues()
                 WaitFor(Function()
                             Try
-                                Return objTree.NodesDatabases(m_objServer.ServerGroupName, m_objServer.Name).Cast(Of TreeNode).Any(Function(n) n.Text = strDatabase)
+                                Return If(objTree.NodesDatabases(m_objServer.ServerGroupName, m_objServer.Name)?.Cast(Of TreeNode).Any(Function(n) n.Text = strDatabase), False)
                             Catch ex As NullReferenceException
                                 Return False
                             End Try
