@@ -177,6 +177,11 @@ Public Class DashboardTests
                           Click(frm, "mnuViewSelectedDatabases")
                           Assert.Equal(Page("SELECTED DATABASES", m_objServer1.Name & "#model", m_objServer1.Name & "#msdb"), Shown(frm))
                           Assert.Equal(2, Counted(frm))
+
+                          ' The same two given to the tree at once: both stay selected.
+                          objTree.SetSelection(New List(Of TreeNode) From {arrNodes(1), arrNodes(0)})
+                          Click(frm, "mnuViewSelectedDatabases")
+                          Assert.Equal(Page("SELECTED DATABASES", m_objServer1.Name & "#model", m_objServer1.Name & "#msdb"), Shown(frm))
                       End Sub)
     End Sub
 
