@@ -20,13 +20,13 @@ Public Class MaintenanceRuleActionReindex
         OptimizationType = "REINDEX"
     End Sub
 
-    Public Sub New(ByRef objServer As SQLServer, ByRef objRule As MaintenanceRule, ByVal bolRebuild As Boolean, ByVal bolRebuildOriginalFillFactor As Boolean, ByVal intRebuildFillFactor As Integer, ByVal bolUseSimpleRecovery As Boolean, ByVal intScanDensityMarine As Integer, ByVal bolImmediateShrinkWhenFinished As Boolean)
+    Public Sub New(ByRef objServer As SQLServer, ByRef objRule As MaintenanceRule, ByVal bolRebuild As Boolean, ByVal bolRebuildOriginalFillFactor As Boolean, ByVal intRebuildFillFactor As Integer, ByVal bolUseSimpleRecovery As Boolean, ByVal intScanDensityMargin As Integer, ByVal bolImmediateShrinkWhenFinished As Boolean)
         MyBase.New(objServer, objRule)
         Rebuild = bolRebuild
         RebuildOriginalFillFactor = bolRebuildOriginalFillFactor
         RebuildFillFactor = intRebuildFillFactor
         UseSimpleRecovery = bolUseSimpleRecovery
-        ScanDensityMargin = intScanDensityMarine
+        ScanDensityMargin = intScanDensityMargin
         ImmediateShrinkWhenFinished = bolImmediateShrinkWhenFinished
         OptimizationType = "REINDEX"
     End Sub
