@@ -341,10 +341,10 @@ Partial Public Class SQLServer
     End Sub
 
     'Method 
-    Private Shared m_bolReadResourceFileLock As New Object
+    Private Shared m_objReadResourceFileLock As New Object
     Public Shared Function ReadResourceFile(ByVal strResourceFile As String, Optional ByVal strNameSpace As String = "BelvoNor.Engine.Pro.") As String
         Dim strText As String
-        SyncLock m_bolReadResourceFileLock
+        SyncLock m_objReadResourceFileLock
             strResourceFile = strNameSpace & strResourceFile
             Dim result As System.IO.Stream = [Assembly].GetExecutingAssembly().GetManifestResourceStream(strResourceFile)
             Dim reader As StreamReader = New StreamReader(result)
