@@ -293,8 +293,8 @@ Public Class CustomAlertParameter
                                 ' The first column of the first row is the default; no rows or
                                 ' any failure gives "". This runs on this object's Server, not
                                 ' on a context server.
-                                For Each dtmRow As DataRow In Server.Query.ExecuteDataSelect(ListData, 60, "", True, Nothing).Rows
-                                    Return IgnoreNullString(dtmRow(0), "")
+                                For Each objRow As DataRow In Server.Query.ExecuteDataSelect(ListData, 60, "", True, Nothing).Rows
+                                    Return IgnoreNullString(objRow(0), "")
                                 Next
                                 Return ""
                             Catch ex As Exception
@@ -348,11 +348,11 @@ Public Class CustomAlertParameter
         Dim strResult As String = ""
 
         If Me.ListSource <> AlertParamListSourceEnum.MANUAL Then
-            For Each dtmRow As DataRow In Me.Server.Query.ExecuteDataSelect(Me.ListData, 60, "", True, Nothing).Rows
+            For Each objRow As DataRow In Me.Server.Query.ExecuteDataSelect(Me.ListData, 60, "", True, Nothing).Rows
                 If strResult <> "" Then
                     strResult &= ";"
                 End If
-                strResult &= dtmRow(0)
+                strResult &= objRow(0)
             Next
         Else
             Throw New Exception("The list source is manual")
