@@ -761,8 +761,8 @@ Public Module SQLManageModule
 #Region " IgnoreNullSingle "
 
     Public Function IgnoreNullSingle(ByVal objValue As Object, _
-                                     Optional ByVal lngReturnValue As Single = -1) As Single
-        If IsDBNull(objValue) Then Return lngReturnValue
+                                     Optional ByVal sngReturnValue As Single = -1) As Single
+        If IsDBNull(objValue) Then Return sngReturnValue
         Return objValue
     End Function
 
