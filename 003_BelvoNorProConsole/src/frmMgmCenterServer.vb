@@ -169,12 +169,12 @@ Public Class frmMgmCenterServer
                 pnlDockPanel.LoadFromXml(My.Application.Info.DirectoryPath & "\MgmCenterServerLayout.xml", New DeserializeDockContent(AddressOf DeserializeDockContent))
             Else
                 Try
-                    Dim objSteam As System.IO.Stream
+                    Dim objStream As System.IO.Stream
                     ' The name must match the embedded resource's full manifest name.
                     ' GetManifestResourceStream returns Nothing when it is not found, and any
                     ' failure here falls through to the hard-coded layout below.
-                    objSteam = [Assembly].GetExecutingAssembly.GetManifestResourceStream("BelvoNor.Pro.Console.MgmCenterServerLayoutDefault.xml")
-                    pnlDockPanel.LoadFromXml(objSteam, New DeserializeDockContent(AddressOf DeserializeDockContent))
+                    objStream = [Assembly].GetExecutingAssembly.GetManifestResourceStream("BelvoNor.Pro.Console.MgmCenterServerLayoutDefault.xml")
+                    pnlDockPanel.LoadFromXml(objStream, New DeserializeDockContent(AddressOf DeserializeDockContent))
                 Catch objException As Exception
                     ' Fixed fallback layout. The Locks panel is left out here and stays hidden
                     ' until it is turned on from the Panels menu.
@@ -406,9 +406,9 @@ Public Class frmMgmCenterServer
         Try
             Me.SuspendLayout()
             CloseAllPanels()
-            Dim objSteam As System.IO.Stream
-            objSteam = [Assembly].GetExecutingAssembly.GetManifestResourceStream("BelvoNor.Pro.Console.MgmCenterServerLayoutDefault.xml")
-            pnlDockPanel.LoadFromXml(objSteam, New DeserializeDockContent(AddressOf DeserializeDockContent))
+            Dim objStream As System.IO.Stream
+            objStream = [Assembly].GetExecutingAssembly.GetManifestResourceStream("BelvoNor.Pro.Console.MgmCenterServerLayoutDefault.xml")
+            pnlDockPanel.LoadFromXml(objStream, New DeserializeDockContent(AddressOf DeserializeDockContent))
             ' Panels created by the layout load have no data until this refresh.
             RefreshValues(SelectedItem)
         Catch ex As Exception
