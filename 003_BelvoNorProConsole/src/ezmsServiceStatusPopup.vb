@@ -141,8 +141,8 @@ Public Class ezmsServiceStatusPopup
         ' succeeds.
         m_bolServiceStatusChanged = True
         Try
-            Dim adamtServiceStart As DynamicActionMethodCollection
-            Dim adamfServiceStart As DynamicActionForm
+            Dim objActionsServiceStart As DynamicActionMethodCollection
+            Dim frmActionsServiceStart As DynamicActionForm
             Dim strDescription As String = ""
 
             Select Case Services.Count
@@ -151,14 +151,14 @@ Public Class ezmsServiceStatusPopup
                 Case Else
                     strDescription = "Start multiple services"
             End Select
-            adamtServiceStart = New DynamicActionMethodCollection("Start Service", strDescription, My.Resources.Resources.gears_run)
+            objActionsServiceStart = New DynamicActionMethodCollection("Start Service", strDescription, My.Resources.Resources.gears_run)
             ' One action is queued per service. DynamicActionForm runs them while the dialog is
             ' shown modally.
             For Each srvLoop As Service In Services
-                adamtServiceStart.AddAction("Starting service '" + srvLoop.Name + "' on server '" + srvLoop.Server.Name + "'", New DynamicActionMethod.ActionMethod(AddressOf srvLoop.Start), False, True)
+                objActionsServiceStart.AddAction("Starting service '" + srvLoop.Name + "' on server '" + srvLoop.Server.Name + "'", New DynamicActionMethod.ActionMethod(AddressOf srvLoop.Start), False, True)
             Next
-            adamfServiceStart = New DynamicActionForm(adamtServiceStart)
-            adamfServiceStart.ShowDialog(Me)
+            frmActionsServiceStart = New DynamicActionForm(objActionsServiceStart)
+            frmActionsServiceStart.ShowDialog(Me)
         Catch err As Exception
             ActivityLogger.Exception(err, Me.GetType.Name, Reflection.MethodInfo.GetCurrentMethod.Name, True)
         End Try
@@ -168,8 +168,8 @@ Public Class ezmsServiceStatusPopup
     Private Sub lnkPause_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkPause.LinkClicked
         m_bolServiceStatusChanged = True
         Try
-            Dim adamtServicePauseContinue As DynamicActionMethodCollection
-            Dim adamfServicePauseContinue As DynamicActionForm
+            Dim objActionsServicePauseContinue As DynamicActionMethodCollection
+            Dim frmActionsServicePauseContinue As DynamicActionForm
             Dim strDescription As String = ""
             Select Case Services.Count
                 Case 1
@@ -177,14 +177,14 @@ Public Class ezmsServiceStatusPopup
                 Case Else
                     strDescription = "Pause multiple services"
             End Select
-            adamtServicePauseContinue = New DynamicActionMethodCollection("Pause Service", strDescription, My.Resources.Resources.gears_pause)
+            objActionsServicePauseContinue = New DynamicActionMethodCollection("Pause Service", strDescription, My.Resources.Resources.gears_pause)
             For Each srvLoop As Service In Services
                 ' PauseContinue is queued even when the link reads "Continue Service". The label
                 ' text always says "Pausing".
-                adamtServicePauseContinue.AddAction("Pausing service '" + srvLoop.Name + "' on server '" + srvLoop.Server.Name + "'", New DynamicActionMethod.ActionMethod(AddressOf srvLoop.PauseContinue), False, True)
+                objActionsServicePauseContinue.AddAction("Pausing service '" + srvLoop.Name + "' on server '" + srvLoop.Server.Name + "'", New DynamicActionMethod.ActionMethod(AddressOf srvLoop.PauseContinue), False, True)
             Next
-            adamfServicePauseContinue = New DynamicActionForm(adamtServicePauseContinue)
-            adamfServicePauseContinue.ShowDialog(Me)
+            frmActionsServicePauseContinue = New DynamicActionForm(objActionsServicePauseContinue)
+            frmActionsServicePauseContinue.ShowDialog(Me)
         Catch err As Exception
             ActivityLogger.Exception(err, Me.GetType.Name, Reflection.MethodInfo.GetCurrentMethod.Name, True)
         End Try
@@ -285,8 +285,8 @@ Public Class ezmsServiceStatusPopup
                 End If
             Next
 
-            Dim adamtServiceStop As DynamicActionMethodCollection
-            Dim adamfServiceStop As DynamicActionForm
+            Dim objActionsServiceStop As DynamicActionMethodCollection
+            Dim frmActionsServiceStop As DynamicActionForm
             Dim strDescription As String = ""
 
             Select Case Services.Count
@@ -295,14 +295,14 @@ Public Class ezmsServiceStatusPopup
                 Case Else
                     strDescription = "Stop multiple services"
             End Select
-            adamtServiceStop = New DynamicActionMethodCollection("Stop Service", strDescription, My.Resources.Resources.gears_stop)
+            objActionsServiceStop = New DynamicActionMethodCollection("Stop Service", strDescription, My.Resources.Resources.gears_stop)
             For Each srvLoop As Service In Services
                 ' Stop is queued for every selected service, not only the ones that raised a
                 ' prompt.
-                adamtServiceStop.AddAction("Stopping service '" + srvLoop.Name + "' on server '" + srvLoop.Server.Name + "'", New DynamicActionMethod.ActionMethod(AddressOf srvLoop.Stop), False, True)
+                objActionsServiceStop.AddAction("Stopping service '" + srvLoop.Name + "' on server '" + srvLoop.Server.Name + "'", New DynamicActionMethod.ActionMethod(AddressOf srvLoop.Stop), False, True)
             Next
-            adamfServiceStop = New DynamicActionForm(adamtServiceStop)
-            adamfServiceStop.ShowDialog(Me)
+            frmActionsServiceStop = New DynamicActionForm(objActionsServiceStop)
+            frmActionsServiceStop.ShowDialog(Me)
 
         Catch err As Exception
             ActivityLogger.Exception(err, Me.GetType.Name, Reflection.MethodInfo.GetCurrentMethod.Name, True)
