@@ -49,12 +49,12 @@ Public Class frmBackupRestoreCenterTasks
 
             sbTxt.Append("<html><head><meta content=""text/html; charset=utf-8"" http-equiv=""content-type"" /><title></title></head><body>")
 
-            Dim bolDisableBackups As String
-            Dim bolDisableBackups_bw As String
+            Dim strDisableBackups As String
+            Dim strDisableBackups_bw As String
             Dim strSelectedBackups_text As String
             Dim strSelectedRestores_text As String
-            Dim bolDisableRestores As String
-            Dim bolDisableRestores_bw As String
+            Dim strDisableRestores As String
+            Dim strDisableRestores_bw As String
 
             Dim strRestorelnkName As String
             Dim strRestoreTitle1 As String
@@ -65,11 +65,11 @@ Public Class frmBackupRestoreCenterTasks
             Dim strRestoreTitle_NEW As String
 
 
-            bolDisableBackups = " style='color: Gray;' disabled"
-            bolDisableBackups_bw = "_bw"
+            strDisableBackups = " style='color: Gray;' disabled"
+            strDisableBackups_bw = "_bw"
             strSelectedBackups_text = " <font style='color: Red;'> * Immediate backup options are only available for database(s) selection</font>"
-            bolDisableRestores = " style='color: Gray;' disabled"
-            bolDisableRestores_bw = "_bw"
+            strDisableRestores = " style='color: Gray;' disabled"
+            strDisableRestores_bw = "_bw"
             strSelectedRestores_text = " <font style='color: Red;'> * Restore features are only available for single database or server selection</font>"
             strRestorelnkName = "Restore database"
             strRestoreTitle1 = "Restore database"
@@ -84,17 +84,17 @@ Public Class frmBackupRestoreCenterTasks
                 Case 1
                     Select Case Me.SelectedItems.Item(0).SelectionType
                         Case TreeSelection.TreeSelectionTypeEnum.Database
-                            bolDisableBackups = ""
-                            bolDisableBackups_bw = ""
+                            strDisableBackups = ""
+                            strDisableBackups_bw = ""
                             strSelectedBackups_text = " <font style='color: Green;'> [Current selection: Database '" & Me.SelectedItems.Item(0).DatabaseName & "' on server '" & Me.SelectedItems.Item(0).ServerName & "']"
 
-                            bolDisableRestores = ""
-                            bolDisableRestores_bw = ""
+                            strDisableRestores = ""
+                            strDisableRestores_bw = ""
                             strSelectedRestores_text = " <font style='color: Green;'> [Current selection: Database '" & Me.SelectedItems.Item(0).DatabaseName & "' on server '" & Me.SelectedItems.Item(0).ServerName & "']"
 
                         Case TreeSelection.TreeSelectionTypeEnum.Server
-                            bolDisableRestores = ""
-                            bolDisableRestores_bw = ""
+                            strDisableRestores = ""
+                            strDisableRestores_bw = ""
                             strSelectedRestores_text = " <font style='color: Green;'> [Current selection: Server '" & Me.SelectedItems.Item(0).ServerName & "']"
 
                             strRestoreTitleid1 = "lnkCreateFromRegistered"
@@ -112,8 +112,8 @@ Public Class frmBackupRestoreCenterTasks
                 Case Else
                     Select Case Me.SelectedItems.Item(0).SelectionType
                         Case TreeSelection.TreeSelectionTypeEnum.Database
-                            bolDisableBackups = ""
-                            bolDisableBackups_bw = ""
+                            strDisableBackups = ""
+                            strDisableBackups_bw = ""
                             strSelectedBackups_text = " <font style='color: Green;'> [Current selection: Multiple databases]"
                     End Select
             End Select
@@ -139,30 +139,30 @@ Public Class frmBackupRestoreCenterTasks
             sbTxt.Append("<tr valign='middle'>" & vbNewLine)
             sbTxt.Append("<td width='5'>&nbsp;</td>" & vbNewLine)
             sbTxt.Append("<td width='26' align='center'>" & vbNewLine)
-            sbTxt.Append("<img src='res:data_table_mid" & bolDisableRestores_bw & "'/>" & vbNewLine)
+            sbTxt.Append("<img src='res:data_table_mid" & strDisableRestores_bw & "'/>" & vbNewLine)
             sbTxt.Append("</td>" & vbNewLine)
             sbTxt.Append("<td>" & vbNewLine)
-            sbTxt.Append("<a id='" & strRestoreTitleid1 & "' href='#'" & bolDisableRestores & ">" & strRestorelnkName & " from a <B>REGISTERED</B> backup file</a>" & vbNewLine)
+            sbTxt.Append("<a id='" & strRestoreTitleid1 & "' href='#'" & strDisableRestores & ">" & strRestorelnkName & " from a <B>REGISTERED</B> backup file</a>" & vbNewLine)
             sbTxt.Append("</td>" & vbNewLine)
             sbTxt.Append("</tr>" & vbNewLine)
 
             sbTxt.Append("<tr valign='middle'>" & vbNewLine)
             sbTxt.Append("<td width='5'>&nbsp;</td>" & vbNewLine)
             sbTxt.Append("<td width='26' align='center'>" & vbNewLine)
-            sbTxt.Append("<img src='res:data_scroll_mid" & bolDisableRestores_bw & "'/>" & vbNewLine)
+            sbTxt.Append("<img src='res:data_scroll_mid" & strDisableRestores_bw & "'/>" & vbNewLine)
             sbTxt.Append("</td>" & vbNewLine)
             sbTxt.Append("<td>" & vbNewLine)
-            sbTxt.Append("<a id='" & strRestoreTitleid2 & "' href='#'" & bolDisableRestores & ">" & strRestoreTitle1 & " from an <B>EXTERNAL</B> backup file</a>" & vbNewLine)
+            sbTxt.Append("<a id='" & strRestoreTitleid2 & "' href='#'" & strDisableRestores & ">" & strRestoreTitle1 & " from an <B>EXTERNAL</B> backup file</a>" & vbNewLine)
             sbTxt.Append("</td>" & vbNewLine)
             sbTxt.Append("</tr>" & vbNewLine)
 
             sbTxt.Append("<tr valign='middle'>" & vbNewLine)
             sbTxt.Append("<td width='5'>&nbsp;</td>" & vbNewLine)
             sbTxt.Append("<td width='26' align='center'>" & vbNewLine)
-            sbTxt.Append("<img src='res:data_time_mid" & bolDisableRestores_bw & "'/>" & vbNewLine)
+            sbTxt.Append("<img src='res:data_time_mid" & strDisableRestores_bw & "'/>" & vbNewLine)
             sbTxt.Append("</td>" & vbNewLine)
             sbTxt.Append("<td>" & vbNewLine)
-            sbTxt.Append("<a id='" & strRestoreTitleid3 & "' href='#'" & bolDisableRestores & ">" & strRestoreTitle2 & " a <B>POINT IN TIME</B></a>" & vbNewLine)
+            sbTxt.Append("<a id='" & strRestoreTitleid3 & "' href='#'" & strDisableRestores & ">" & strRestoreTitle2 & " a <B>POINT IN TIME</B></a>" & vbNewLine)
             sbTxt.Append("</td>" & vbNewLine)
             sbTxt.Append("</tr>" & vbNewLine)
 
@@ -237,30 +237,30 @@ Public Class frmBackupRestoreCenterTasks
             sbTxt.Append("<tr valign='middle'>" & vbNewLine)
             sbTxt.Append("<td width='5'>&nbsp;</td>" & vbNewLine)
             sbTxt.Append("<td width='26' align='center'>" & vbNewLine)
-            sbTxt.Append("<img src='res:cube_blue_mid" & bolDisableBackups_bw & "'/>" & vbNewLine)
+            sbTxt.Append("<img src='res:cube_blue_mid" & strDisableBackups_bw & "'/>" & vbNewLine)
             sbTxt.Append("</td>" & vbNewLine)
             sbTxt.Append("<td>" & vbNewLine)
-            sbTxt.Append("<a id='lnkImmediateBackupFull' href='#'" & bolDisableBackups & ">Immediate backup: <B>FULL</B> database backup</a>" & vbNewLine)
+            sbTxt.Append("<a id='lnkImmediateBackupFull' href='#'" & strDisableBackups & ">Immediate backup: <B>FULL</B> database backup</a>" & vbNewLine)
             sbTxt.Append("</td>" & vbNewLine)
             sbTxt.Append("</tr>" & vbNewLine)
 
             sbTxt.Append("<tr valign='middle'>" & vbNewLine)
             sbTxt.Append("<td width='5'>&nbsp;</td>" & vbNewLine)
             sbTxt.Append("<td width='26' align='center'>" & vbNewLine)
-            sbTxt.Append("<img src='res:cube_green_mid" & bolDisableBackups_bw & "'/>" & vbNewLine)
+            sbTxt.Append("<img src='res:cube_green_mid" & strDisableBackups_bw & "'/>" & vbNewLine)
             sbTxt.Append("</td>" & vbNewLine)
             sbTxt.Append("<td>" & vbNewLine)
-            sbTxt.Append("<a id='lnkImmediateBackupLog' href='#'" & bolDisableBackups & ">Immediate backup: <B>TRANSACTION LOG</B> backup</a>" & vbNewLine)
+            sbTxt.Append("<a id='lnkImmediateBackupLog' href='#'" & strDisableBackups & ">Immediate backup: <B>TRANSACTION LOG</B> backup</a>" & vbNewLine)
             sbTxt.Append("</td>" & vbNewLine)
             sbTxt.Append("</tr>" & vbNewLine)
 
             sbTxt.Append("<tr valign='middle'>" & vbNewLine)
             sbTxt.Append("<td width='5'>&nbsp;</td>" & vbNewLine)
             sbTxt.Append("<td width='26' align='center'>" & vbNewLine)
-            sbTxt.Append("<img src='res:cube_yellow_mid" & bolDisableBackups_bw & "'/>" & vbNewLine)
+            sbTxt.Append("<img src='res:cube_yellow_mid" & strDisableBackups_bw & "'/>" & vbNewLine)
             sbTxt.Append("</td>" & vbNewLine)
             sbTxt.Append("<td>" & vbNewLine)
-            sbTxt.Append("<a id='lnkImmediateBackupDiff' href='#'" & bolDisableBackups & ">Immediate backup: <B>DIFFERENTIAL</B> data backup</a>" & vbNewLine)
+            sbTxt.Append("<a id='lnkImmediateBackupDiff' href='#'" & strDisableBackups & ">Immediate backup: <B>DIFFERENTIAL</B> data backup</a>" & vbNewLine)
             sbTxt.Append("</td>" & vbNewLine)
             sbTxt.Append("</tr>" & vbNewLine)
 
