@@ -596,20 +596,20 @@ Public Class ezmsRestoreDatabaseWizard
                         bolCompressed = True
                     End If
 
-                    Dim bolEncrypted As String = ""
+                    Dim strEncryptionKey As String = ""
                     If GetFileExtention(Trim(Me.txtExternal.Text)).ToLower.Contains("e") = True Then
                         Dim frmEncPass As New dlgRestoreDecrypt("")
                         frmEncPass.ShowDialog(Me)
                         ' Aborting the password prompt passes an empty key instead of stopping.
                         If frmEncPass.Aborted Then
-                            bolEncrypted = ""
+                            strEncryptionKey = ""
                         Else
                             ' The typed password goes through the server's EncryptKey before use.
-                            bolEncrypted = Servers.Item(SelectedItem.ServerName).Extended.EncryptKey(frmEncPass.EncryptionKey)
+                            strEncryptionKey = Servers.Item(SelectedItem.ServerName).Extended.EncryptKey(frmEncPass.EncryptionKey)
                         End If
                     End If
 
-                    Dim frmBackupVerify As New frmActionBackupVerify(SelectedItem.ServerName, Trim(Me.txtExternal.Text), bolCompressed, bolEncrypted)
+                    Dim frmBackupVerify As New frmActionBackupVerify(SelectedItem.ServerName, Trim(Me.txtExternal.Text), bolCompressed, strEncryptionKey)
                     frmBackupVerify.ShowDialog()
                     Dim objIdColl As BelvoNor.Engine.Base.BackupFileHeaderCollection = frmBackupVerify.ServerFileHeaderCollection
                     objItem = Nothing
@@ -669,14 +669,14 @@ Public Class ezmsRestoreDatabaseWizard
                         bolCompressed = True
                     End If
 
-                    Dim bolEncrypted As String = ""
+                    Dim strEncryptionKey As String = ""
                     If GetFileExtention(Trim(Me.txtExternal.Text)).ToLower.Contains("e") = True Then
                         Dim frmEncPass As New dlgRestoreDecrypt("")
                         frmEncPass.ShowDialog(Me)
                         If frmEncPass.Aborted Then
-                            bolEncrypted = ""
+                            strEncryptionKey = ""
                         Else
-                            bolEncrypted = Servers.Item(SelectedItem.ServerName).Extended.EncryptKey(frmEncPass.EncryptionKey)
+                            strEncryptionKey = Servers.Item(SelectedItem.ServerName).Extended.EncryptKey(frmEncPass.EncryptionKey)
                         End If
                     End If
 
@@ -687,7 +687,7 @@ Public Class ezmsRestoreDatabaseWizard
                         Try
                             ' VerifyBackupFile reports an invalid set by throwing, and the message
                             ' is shown to the user.
-                            Servers.Item(SelectedItem.ServerName).VerifyBackupFile(Trim(Me.txtExternal.Text), bolCompressed, bolEncrypted, 1)
+                            Servers.Item(SelectedItem.ServerName).VerifyBackupFile(Trim(Me.txtExternal.Text), bolCompressed, strEncryptionKey, 1)
                             MsgBox("The backup set is valid", MsgBoxStyle.Information)
                         Catch Ex As Exception
                             MsgBox("The backup set is invalid and cannot be used for restore!" + vbCrLf + "(" + Ex.Message + ")", MsgBoxStyle.Exclamation)
