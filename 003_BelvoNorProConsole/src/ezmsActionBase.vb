@@ -66,7 +66,7 @@ Public Class ezmsActionBase
     ''' The cancel answer is compared with Yes, so this style needs a Yes button or cancelling never
     ''' goes ahead.
     ''' </summary>
-    Protected m_strCancelMessageStyle As MsgBoxStyle = MsgBoxStyle.YesNo
+    Protected m_enuCancelMessageStyle As MsgBoxStyle = MsgBoxStyle.YesNo
 
 #End Region
 
@@ -508,7 +508,7 @@ Public Class ezmsActionBase
 
     Protected Overrides Sub BtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
-            Dim dlgResult As DialogResult = MsgBox(m_strCancelMessageText, m_strCancelMessageStyle)
+            Dim dlgResult As DialogResult = MsgBox(m_strCancelMessageText, m_enuCancelMessageStyle)
             If dlgResult = Windows.Forms.DialogResult.Yes Then
                 ' StopExecution runs first so m_bolActionExecuting is already False if the form
                 ' then closes, and FormClosing does not prompt a second time.

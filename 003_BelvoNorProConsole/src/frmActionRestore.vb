@@ -191,7 +191,7 @@ Public Class frmActionRestore
 
         'Set the message box text displayed when cancel is requested
         Me.m_strCancelMessageText = "Are you sure you wish to cancel the restore?" & vbCrLf & "NOTE: cancelling an existing database restore will result in the database being INACCESSIBLE!" & vbCrLf & vbCrLf & "(Cancelling an SQL command may cause it to rollback which can result with server ""freeze"")"
-        m_strCancelMessageStyle = MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.Critical
+        m_enuCancelMessageStyle = MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.Critical
 
         m_enuRestoreFromType = enuRestoreFromType
         m_strRestoreFromServerName = strRestoreFromServerName
