@@ -96,7 +96,7 @@ Public Class frmMgmCenterLocks
                     Dim intCount As Integer = 0
                     Dim intObjects As Integer = 0
 
-                    Dim lokLocks As LockCollection = Nothing
+                    Dim colLocks As LockCollection = Nothing
 
                     ' A value of -1 in any of these four tells Locks not to apply that filter.
                     Dim lokModeFilter As Integer = -1 '-1 is disabled     
@@ -160,7 +160,7 @@ Public Class frmMgmCenterLocks
                     Try
                         If objSelectedItem.SelectionType = TreeSelection.TreeSelectionTypeEnum.Server Then
                             If CType(Servers(objSelectedItem.ServerName), SQLServerBASE).IsConnected Then
-                                lokLocks = CType(Servers(objSelectedItem.ServerName), SQLServerBASE).Locks(lokModeFilter, lokTypeFilter, bolBlockingFilter, lokWaitFilter, intLimitFilter)
+                                colLocks = CType(Servers(objSelectedItem.ServerName), SQLServerBASE).Locks(lokModeFilter, lokTypeFilter, bolBlockingFilter, lokWaitFilter, intLimitFilter)
                             Else
                                 Throw New Exception("Unable to establish connection to the server")
                             End If
@@ -168,7 +168,7 @@ Public Class frmMgmCenterLocks
                             ' The database branch checks the server's connection, not the
                             ' database's.
                             If CType(Servers(objSelectedItem.ServerName), SQLServerBASE).IsConnected Then
-                                lokLocks = CType(Servers(objSelectedItem.ServerName).Databases(objSelectedItem.DatabaseName), DatabaseBASE).Locks(lokModeFilter, lokTypeFilter, bolBlockingFilter, lokWaitFilter, intLimitFilter)
+                                colLocks = CType(Servers(objSelectedItem.ServerName).Databases(objSelectedItem.DatabaseName), DatabaseBASE).Locks(lokModeFilter, lokTypeFilter, bolBlockingFilter, lokWaitFilter, intLimitFilter)
                             Else
                                 Throw New Exception("Unable to establish connection to the server")
                             End If
@@ -177,7 +177,7 @@ Public Class frmMgmCenterLocks
                         End If
 
                         Dim objItem As ListViewItem = Nothing
-                        For Each objLock As Lock In lokLocks
+                        For Each objLock As Lock In colLocks
                             objItem = New ListViewItem
                             ' intCount counts every row and intObjects counts rows that name a
                             ' blocking process; together they feed the group title.
