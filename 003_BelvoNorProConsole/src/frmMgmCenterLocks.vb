@@ -99,42 +99,42 @@ Public Class frmMgmCenterLocks
                     Dim colLocks As LockCollection = Nothing
 
                     ' A value of -1 in any of these four tells Locks not to apply that filter.
-                    Dim lokModeFilter As Integer = -1 '-1 is disabled     
-                    Dim lokTypeFilter As Integer = -1 '-1 is disabled     
-                    Dim lokWaitFilter As Integer = -1 '-1 is disabled
+                    Dim intModeFilter As Integer = -1 '-1 is disabled     
+                    Dim intTypeFilter As Integer = -1 '-1 is disabled     
+                    Dim intWaitFilter As Integer = -1 '-1 is disabled
                     Dim intLimitFilter As Integer = -1 '-1 is disabled     
 
                     If Me.chkFilterLimit.Checked Then intLimitFilter = Convert.ToInt32(Me.numFilterLimit.Value)
                     Dim bolBlockingFilter As Boolean = Me.chkFilterBlocking.Checked
-                    If Me.chkFilterWait.Checked Then lokWaitFilter = Convert.ToInt32(Me.numFilterWait.Value)
+                    If Me.chkFilterWait.Checked Then intWaitFilter = Convert.ToInt32(Me.numFilterWait.Value)
 
                     If Me.chkFilterMode.Checked Then
                         ' TrimEnd tolerates trailing spaces in the item text. Names not listed
                         ' here fall to -1, which drops the mode filter. An empty selection makes
                         ' ToString throw, which ends the load with the list already cleared.
                         Select Case Me.cmbFilterMode.SelectedItem.ToString.TrimEnd
-                            Case "BU" : lokModeFilter = 12
-                            Case "IS" : lokModeFilter = 6
-                            Case "IU" : lokModeFilter = 7
-                            Case "IX" : lokModeFilter = 8
-                            Case "RangeI_N" : lokModeFilter = 15
-                            Case "RangeI_S" : lokModeFilter = 16
-                            Case "RangeI_U" : lokModeFilter = 17
-                            Case "RangeI_X" : lokModeFilter = 18
-                            Case "RangeS_S" : lokModeFilter = 13
-                            Case "RangeS_U" : lokModeFilter = 14
-                            Case "RangeX_S" : lokModeFilter = 19
-                            Case "RangeX_U" : lokModeFilter = 20
-                            Case "RangeX_X" : lokModeFilter = 21
-                            Case "S" : lokModeFilter = 3
-                            Case "Sch_M" : lokModeFilter = 2
-                            Case "Sch_S" : lokModeFilter = 1
-                            Case "SIU" : lokModeFilter = 9
-                            Case "SIX" : lokModeFilter = 10
-                            Case "U" : lokModeFilter = 4
-                            Case "UIX" : lokModeFilter = 11
-                            Case "X" : lokModeFilter = 5
-                            Case Else : lokModeFilter = -1 'Disabled
+                            Case "BU" : intModeFilter = 12
+                            Case "IS" : intModeFilter = 6
+                            Case "IU" : intModeFilter = 7
+                            Case "IX" : intModeFilter = 8
+                            Case "RangeI_N" : intModeFilter = 15
+                            Case "RangeI_S" : intModeFilter = 16
+                            Case "RangeI_U" : intModeFilter = 17
+                            Case "RangeI_X" : intModeFilter = 18
+                            Case "RangeS_S" : intModeFilter = 13
+                            Case "RangeS_U" : intModeFilter = 14
+                            Case "RangeX_S" : intModeFilter = 19
+                            Case "RangeX_U" : intModeFilter = 20
+                            Case "RangeX_X" : intModeFilter = 21
+                            Case "S" : intModeFilter = 3
+                            Case "Sch_M" : intModeFilter = 2
+                            Case "Sch_S" : intModeFilter = 1
+                            Case "SIU" : intModeFilter = 9
+                            Case "SIX" : intModeFilter = 10
+                            Case "U" : intModeFilter = 4
+                            Case "UIX" : intModeFilter = 11
+                            Case "X" : intModeFilter = 5
+                            Case Else : intModeFilter = -1 'Disabled
                         End Select
                     End If
 
@@ -142,16 +142,16 @@ Public Class frmMgmCenterLocks
                         ' "NULL" and any other unlisted name fall to -1, so choosing one turns the
                         ' type filter off.
                         Select Case Me.cmbFilterType.SelectedItem.ToString.TrimEnd
-                            Case "Application" : lokTypeFilter = 10
-                            Case "Database" : lokTypeFilter = 2
-                            Case "Extent" : lokTypeFilter = 8
-                            Case "File" : lokTypeFilter = 3
-                            Case "Index" : lokTypeFilter = 4
-                            Case "Key" : lokTypeFilter = 7
-                            Case "Page" : lokTypeFilter = 6
-                            Case "RowID" : lokTypeFilter = 9
-                            Case "Table" : lokTypeFilter = 5
-                            Case Else : lokTypeFilter = -1 'Disabled
+                            Case "Application" : intTypeFilter = 10
+                            Case "Database" : intTypeFilter = 2
+                            Case "Extent" : intTypeFilter = 8
+                            Case "File" : intTypeFilter = 3
+                            Case "Index" : intTypeFilter = 4
+                            Case "Key" : intTypeFilter = 7
+                            Case "Page" : intTypeFilter = 6
+                            Case "RowID" : intTypeFilter = 9
+                            Case "Table" : intTypeFilter = 5
+                            Case Else : intTypeFilter = -1 'Disabled
                         End Select
                     End If
 
@@ -160,7 +160,7 @@ Public Class frmMgmCenterLocks
                     Try
                         If objSelectedItem.SelectionType = TreeSelection.TreeSelectionTypeEnum.Server Then
                             If CType(Servers(objSelectedItem.ServerName), SQLServerBASE).IsConnected Then
-                                colLocks = CType(Servers(objSelectedItem.ServerName), SQLServerBASE).Locks(lokModeFilter, lokTypeFilter, bolBlockingFilter, lokWaitFilter, intLimitFilter)
+                                colLocks = CType(Servers(objSelectedItem.ServerName), SQLServerBASE).Locks(intModeFilter, intTypeFilter, bolBlockingFilter, intWaitFilter, intLimitFilter)
                             Else
                                 Throw New Exception("Unable to establish connection to the server")
                             End If
@@ -168,7 +168,7 @@ Public Class frmMgmCenterLocks
                             ' The database branch checks the server's connection, not the
                             ' database's.
                             If CType(Servers(objSelectedItem.ServerName), SQLServerBASE).IsConnected Then
-                                colLocks = CType(Servers(objSelectedItem.ServerName).Databases(objSelectedItem.DatabaseName), DatabaseBASE).Locks(lokModeFilter, lokTypeFilter, bolBlockingFilter, lokWaitFilter, intLimitFilter)
+                                colLocks = CType(Servers(objSelectedItem.ServerName).Databases(objSelectedItem.DatabaseName), DatabaseBASE).Locks(intModeFilter, intTypeFilter, bolBlockingFilter, intWaitFilter, intLimitFilter)
                             Else
                                 Throw New Exception("Unable to establish connection to the server")
                             End If
