@@ -103,8 +103,8 @@ Public Class ezmsJobSchedule
         Get
             Return chkEnabled.Checked
         End Get
-        Set(ByVal strValue As Boolean)
-            chkEnabled.Checked = strValue
+        Set(ByVal bolValue As Boolean)
+            chkEnabled.Checked = bolValue
         End Set
     End Property
 
