@@ -129,7 +129,7 @@ Partial Public Class frmEntMainPage
             ActivityLogger.Exception(ex, "", System.Reflection.MethodBase.GetCurrentMethod().Name)
         End Try
     End Sub
-    Private Sub StopSiltentLoginThread()
+    Private Sub StopSilentLoginThread()
         Try
             If m_trdSilentLogin Is Nothing = False Then
                 m_trdSilentLogin.Abort()
