@@ -947,7 +947,7 @@ Public Class DatabaseBASE
         Get
             ' A new object on every call, and its constructor runs both size queries
             ' immediately.
-            Return New DatabaseSizeAllocation(Server, CType(Me, DatabaseBASE))
+            Return New DatabaseSizeAllocation(Server, Me)
         End Get
     End Property
 

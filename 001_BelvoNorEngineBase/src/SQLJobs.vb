@@ -521,8 +521,8 @@ Public Class SqlJobHistory
             ' A run logged at exactly midnight has run_time 0; no date, or a null read as -1,
             ' gives an empty string. Run time 143005 means 14:30:05.
             If RunDate > 0 And RunTime >= 0 Then
-                dtmDate = CType(TranslateIntegerDBToDate(CStr(RunDate)), DateTime)
-                strTime = CType(TranslateIntegerDBToTime(CStr(RunTime)), DateTime).ToShortTimeString
+                dtmDate = TranslateIntegerDBToDate(CStr(RunDate))
+                strTime = TranslateIntegerDBToTime(CStr(RunTime)).ToShortTimeString
                 Return dtmDate.ToShortDateString & " " & strTime
             End If
             Return ""

@@ -185,31 +185,31 @@ Public Module SQLManageModule
         ElseIf num_bytes <= 1022976 Then
             ' 1022976 = 999 * 1024
             ' Kilobytes.
-            result = ThreeNonZeroDigits(CDbl(num_bytes / 1024), AutoFormat) & " KB"
+            result = ThreeNonZeroDigits(num_bytes / 1024, AutoFormat) & " KB"
         ElseIf num_bytes <= 1047527424 Then
             ' 1047527424 = 999 * 1024 * 1024
             ' Megabytes.
-            result = ThreeNonZeroDigits(CDbl(num_bytes / 1048576), AutoFormat) & " MB"
+            result = ThreeNonZeroDigits(num_bytes / 1048576, AutoFormat) & " MB"
         ElseIf num_bytes <= 1072668082176 Then
             ' 1072668082176 = 999 * 1024 * 1024 * 1024
             ' Gigabytes.
-            result = ThreeNonZeroDigits(CDbl(num_bytes / 1073741824), AutoFormat) & " GB"
+            result = ThreeNonZeroDigits(num_bytes / 1073741824, AutoFormat) & " GB"
         ElseIf num_bytes <= 1098412116148224 Then
             ' 1098412116148224 = 999 * 1024 * 1024 * 1024 * 1024
             ' Terabytes.
-            result = ThreeNonZeroDigits(CDbl(num_bytes / 1099511627776), AutoFormat) & " TB"
+            result = ThreeNonZeroDigits(num_bytes / 1099511627776, AutoFormat) & " TB"
         ElseIf num_bytes <= 1.1247740069357814E+18 Then
             ' Same rule: the bound is 999 * 1024^5 and the divisor is 1024^5. The later branches
             ' use 1024^6, 1024^7 and 1024^8.
-            result = ThreeNonZeroDigits(CDbl(num_bytes / 1125899906842624), AutoFormat) & " PB"
+            result = ThreeNonZeroDigits(num_bytes / 1125899906842624, AutoFormat) & " PB"
         ElseIf num_bytes <= 1.1517685831022401E+21 Then
-            result = ThreeNonZeroDigits(CDbl(num_bytes / 1.152921504606847E+18), AutoFormat) & " EB"
+            result = ThreeNonZeroDigits(num_bytes / 1.152921504606847E+18, AutoFormat) & " EB"
         ElseIf num_bytes <= 1.1794110290966939E+24 Then
-            result = ThreeNonZeroDigits(CDbl(num_bytes / 1.1805916207174113E+21), AutoFormat) & " ZB"
+            result = ThreeNonZeroDigits(num_bytes / 1.1805916207174113E+21, AutoFormat) & " ZB"
         Else
             ' There is no larger unit, so values past the ZB bound can show more than 999 YB. NaN
             ' fails every comparison above and also lands here.
-            result = ThreeNonZeroDigits(CDbl(num_bytes / 1.2089258196146292E+24), AutoFormat) & " YB"
+            result = ThreeNonZeroDigits(num_bytes / 1.2089258196146292E+24, AutoFormat) & " YB"
         End If
         Return result
     End Function
@@ -255,7 +255,7 @@ Public Module SQLManageModule
     Public Function SizeMB(ByVal dblValue As Double) As Long
         ' Rounding happens only at the final SizeKB step, so fractions survive: SizeMB(0.001) =
         ' round(1048.576) = 1049. SizeMB(2) = 2097152.
-        Return SizeKB(CDbl(dblValue * 1024))
+        Return SizeKB(dblValue * 1024)
     End Function
 
 #End Region
@@ -264,7 +264,7 @@ Public Module SQLManageModule
 
     Public Function SizeGB(ByVal dblValue As Double) As Long
         ' SizeGB(1) = 1024 * 1024 * 1024 = 1073741824.
-        Return SizeMB(CDbl(dblValue * 1024))
+        Return SizeMB(dblValue * 1024)
     End Function
 
 #End Region

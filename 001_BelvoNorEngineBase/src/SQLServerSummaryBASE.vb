@@ -47,7 +47,7 @@ Public Class SQLServerSummaryBASE
         m_strDllVersion = Me.Server.Extended.Version.ToString
         ' The cast makes ToString give the enum name, so a status of 4 reads "Running" instead
         ' of "4".
-        m_strServerServiceStatus = CType(Me.Server.Service.Status, System.ServiceProcess.ServiceControllerStatus).ToString
+        m_strServerServiceStatus = Me.Server.Service.Status.ToString
         m_intProcessId = Me.Server.ProcessId
         m_strServerCollation = Me.Server.Collation.ToString
         m_strDefaultBackupLocation = Me.Server.SQLDefaultBackupLocation

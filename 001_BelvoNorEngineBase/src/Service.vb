@@ -61,7 +61,7 @@ Public Class Service
 
     Try
 
-      m_strSecurity = CStr(Server.RegistryGetValue("SYSTEM\CurrentControlSet\Services\" & Name, "ObjectName", Microsoft.Win32.RegistryHive.LocalMachine, False))
+      m_strSecurity = Server.RegistryGetValue("SYSTEM\CurrentControlSet\Services\" & Name, "ObjectName", Microsoft.Win32.RegistryHive.LocalMachine, False)
       m_enuStartup = CType(CInt(Server.RegistryGetValue("SYSTEM\CurrentControlSet\Services\" & Name, "Start", Microsoft.Win32.RegistryHive.LocalMachine, False)), ServiceProcess.ServiceStartMode)
       m_bolServiceValuesCache = True
 

@@ -123,7 +123,7 @@ Public Class ServiceCollection
     For Each oRow In Server.Query.ExecuteDataSelect(strSQL, 60, "", True, Nothing).Rows
 
       ' Rows with a null or empty service name are skipped.
-      If IgnoreNullString(oRow("ServiceName"), "") <> "" Then Add(CStr(IgnoreNullString(oRow("ServiceName"), "")))
+      If IgnoreNullString(oRow("ServiceName"), "") <> "" Then Add(IgnoreNullString(oRow("ServiceName"), ""))
 
     Next
 

@@ -501,7 +501,7 @@ Public Class SqlJob
             Me.m_strDatabaseName += strStepDatabase
         Next
 
-        Me.m_strDatabaseName = "[" + CType(Me.m_colDatabases.Count.ToString, String) + "] " + Me.m_strDatabaseName
+        Me.m_strDatabaseName = "[" + Me.m_colDatabases.Count.ToString + "] " + Me.m_strDatabaseName
     End Sub
 
 #End Region
