@@ -46,13 +46,13 @@ Public Class AlertCfg
 
     Private ReadOnly Property Server() As SQLServer
         Get
-            Server = CType(m_objServer, SQLServer)
+            Server = m_objServer
         End Get
     End Property
 
     Private ReadOnly Property AlertCfgCollectionParent() As AlertCfgCollection
         Get
-            AlertCfgCollectionParent = CType(m_colAlertCfgParent, AlertCfgCollection)
+            AlertCfgCollectionParent = m_colAlertCfgParent
         End Get
     End Property
 

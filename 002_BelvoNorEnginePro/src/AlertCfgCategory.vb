@@ -22,7 +22,7 @@ Public Class AlertCfgCategory
 
     Private ReadOnly Property Server() As SQLServer
         Get
-            Server = CType(m_objServer, SQLServer)
+            Server = m_objServer
         End Get
     End Property
 

@@ -16,7 +16,7 @@ Public Class AlertCfgCategoryCollection
 
     Private ReadOnly Property Server() As SQLServer
         Get
-            Server = CType(m_objServer, SQLServer)
+            Server = m_objServer
         End Get
     End Property
 

@@ -25,7 +25,7 @@ Public Class AlertCfgCollection
 
     Private ReadOnly Property Server() As SQLServer
         Get
-            Server = CType(m_objServer, SQLServer)
+            Server = m_objServer
         End Get
     End Property
 

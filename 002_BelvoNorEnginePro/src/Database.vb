@@ -383,9 +383,9 @@ Partial Public Class Database
             ' When both options are set, this date folder replaces the DATA/LOG/DIFF folders set
             ' above.
             If objAdvancedSettings.BackupFolderDate Then
-                m_strDataFolder = String.Concat(strDefaultBackupFolder, CStr(SQLManageModule.TranslateDateToInteger(Now)), "\")
-                m_strLogFolder = String.Concat(strDefaultBackupFolder, CStr(SQLManageModule.TranslateDateToInteger(Now)), "\")
-                m_strDiffFolder = String.Concat(strDefaultBackupFolder, CStr(SQLManageModule.TranslateDateToInteger(Now)), "\")
+                m_strDataFolder = String.Concat(strDefaultBackupFolder, SQLManageModule.TranslateDateToInteger(Now), "\")
+                m_strLogFolder = String.Concat(strDefaultBackupFolder, SQLManageModule.TranslateDateToInteger(Now), "\")
+                m_strDiffFolder = String.Concat(strDefaultBackupFolder, SQLManageModule.TranslateDateToInteger(Now), "\")
             End If
         End Sub
 

@@ -893,7 +893,7 @@ Public Class DrpRule
 		strCommand = "EXEC sqlmanage..EZMPS_DRP_SOURCE_SERVER " & _
 						"N'" & strSourceDatabase.Replace("'", "''") & "', " & _
 						"N'" & strDestinationServer.Replace("'", "''") & "', " & _
-						"N'" & CType(enuDrpBackupType, BelvoNor.Engine.Base.DatabaseBASE.BackupTypeEnum).ToString & "', " & _
+						"N'" & enuDrpBackupType.ToString & "', " & _
 						"N'" & Me.DestinationDatabaseNameSuffix.Replace("'", "''") & "', " & BooleanToBit(Me.InitiateFullBackupIfNeeded) & ", " & _
 						BooleanToBit(bolContinueOnForceBackupError) & ", " & _
 						BooleanToBit(bolWaitForCompletion) & ", " & _
