@@ -1007,7 +1007,7 @@ Module EnterpriseModule
 
             Hours = CInt(Math.Floor(IntVal / 3600))
             Minutes = CInt(Math.Floor((IntVal - (Hours * 3600)) / 60))
-            Seconds = CInt((IntVal - (CInt(Hours) * 3600)) - (CInt(Minutes) * 60))
+            Seconds = (IntVal - (Hours * 3600)) - (Minutes * 60)
 
             Return Hours.ToString.PadLeft(2, CChar("0")) + ":" + _
             Minutes.ToString.PadLeft(2, CChar("0")) + ":" + _

@@ -184,7 +184,7 @@ Public Class ezmsBackupDatabaseWizard
         Try
             Dim objBrowseFrm As New dlgBrowse
             objBrowseFrm.ShowFiles = False
-            If GlobalTreeServer.SelectedItems.Count > 0 Then objBrowseFrm.SelectedTreeItem = CType(GlobalTreeServer.SelectedItems.Item(0), TreeSelection)
+            If GlobalTreeServer.SelectedItems.Count > 0 Then objBrowseFrm.SelectedTreeItem = GlobalTreeServer.SelectedItems.Item(0)
             objBrowseFrm.ShowDialog(Me)
 
             If objBrowseFrm.Cancelled = False Then
@@ -198,7 +198,7 @@ Public Class ezmsBackupDatabaseWizard
         Try
             Dim objBrowseFrm As New dlgBrowse
             objBrowseFrm.ShowFiles = False
-            If GlobalTreeServer.SelectedItems.Count > 0 Then objBrowseFrm.SelectedTreeItem = CType(GlobalTreeServer.SelectedItems.Item(0), TreeSelection)
+            If GlobalTreeServer.SelectedItems.Count > 0 Then objBrowseFrm.SelectedTreeItem = GlobalTreeServer.SelectedItems.Item(0)
             objBrowseFrm.ShowDialog(Me)
 
             If objBrowseFrm.Cancelled = False Then

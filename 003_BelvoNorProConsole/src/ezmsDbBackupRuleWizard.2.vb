@@ -290,7 +290,7 @@ Partial Public Class ezmsDbBackupRuleWizard
             ' not applicable.
             If Me.radBackupVirtualDevice.Checked Then
                 If Me.chkUseCompression.Checked = True Then
-                    Return CInt(Me.trcCompressionLevel.Value)
+                    Return Me.trcCompressionLevel.Value
                 Else
                     Return 0
                 End If

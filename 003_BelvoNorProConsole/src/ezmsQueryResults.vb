@@ -194,7 +194,7 @@ Public Class ezmsQueryResults
                                     ' Only the first column of each row is used. Values are joined
                                     ' with ";" and split again below, so a value containing ";"
                                     ' becomes several items. On failure the list stays empty.
-                                    For Each objRow As Data.DataRow In CType(Servers(ContextServerName), Engine.Pro.SQLServer).Query.ExecuteDataSelect(objParam.ListData, 60, "", True, Nothing).Rows
+                                    For Each objRow As Data.DataRow In Servers(ContextServerName).Query.ExecuteDataSelect(objParam.ListData, 60, "", True, Nothing).Rows
                                         If strItems <> "" Then strItems &= ";"
                                         strItems &= objRow(0)
                                     Next
@@ -347,7 +347,7 @@ Public Class ezmsQueryResults
                 End If
             End If
 
-            dgResults.DataSource = CType(Servers(ContextServerName()), Engine.Pro.SQLServer).Query.ExecuteDataSelect(strFinalQuery, 180, ContextDatabaseName, True, Nothing)
+            dgResults.DataSource = Servers(ContextServerName()).Query.ExecuteDataSelect(strFinalQuery, 180, ContextDatabaseName, True, Nothing)
 
         Catch oEx As Exception
             MsgBox(oEx.Message, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)

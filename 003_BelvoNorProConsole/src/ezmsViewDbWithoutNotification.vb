@@ -91,7 +91,7 @@ Public Class ezmsViewDbWithoutNotification
                     Case TreeSelection.TreeSelectionTypeEnum.Group
                         'get each server
                         For Each s As TreeNode In GlobalTreeServer(item.GroupName)
-                            For Each datab As Database In DirectCast(Servers(s.Text), SQLServer).Databases.Values
+                            For Each datab As Database In Servers(s.Text).Databases.Values
                                 Dim bolCheck As Boolean = False
                                 ' A database counts as having notifications if any of its
                                 ' categories holds at least one alert; empty categories or no
@@ -109,7 +109,7 @@ Public Class ezmsViewDbWithoutNotification
                             Next
                         Next
                     Case TreeSelection.TreeSelectionTypeEnum.Server
-                        For Each datab As Database In DirectCast(Servers(item.ServerName), SQLServer).Databases.Values
+                        For Each datab As Database In Servers(item.ServerName).Databases.Values
                             Dim bolCheck As Boolean = False
                             For Each cat As AlertCfgCategory In datab.AlertCfg.Values
                                 If bolCheck = True Then Exit For
@@ -127,7 +127,7 @@ Public Class ezmsViewDbWithoutNotification
                     Case TreeSelection.TreeSelectionTypeEnum.Database
                         Dim bolCheck As Boolean = False
                         ' Only the one chosen database is checked for this selection.
-                        For Each cat As AlertCfgCategory In DirectCast(Servers(item.ServerName), SQLServer).Databases.Item(item.DatabaseName).AlertCfg.Values
+                        For Each cat As AlertCfgCategory In Servers(item.ServerName).Databases.Item(item.DatabaseName).AlertCfg.Values
                             If bolCheck = True Then Exit For
                             For Each alrt As AlertCfg In cat.Alerts.Values
                                 bolCheck = True

@@ -1170,7 +1170,7 @@ Public Class ezsmOptimizationWizard
             Dim p As Integer
             ' Date and time values from the current clock, joined by "_", so generated suffixes
             ' differ between runs at different times.
-            Dim strDtTimeStamp As String = CStr(TranslateDateToInteger(Now())) & "_" & CStr(TranslateTimeToInteger(Now()))
+            Dim strDtTimeStamp As String = TranslateDateToInteger(Now()) & "_" & TranslateTimeToInteger(Now())
 
             'LOCAL VARIABLES FOR ONLY SUMMARY PAGE
             m_objOtherRule = Nothing

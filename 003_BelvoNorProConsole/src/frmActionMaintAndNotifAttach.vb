@@ -362,7 +362,7 @@ Public Class frmActionMaintAndNotifAttach
             If Me.MaintenanceApply Then
                 ' If the server or database cannot be found, the outer handler closes the open
                 ' checking step as failed.
-                Dim objDatabase As Engine.Pro.Database = CType(EnterpriseModule.Servers(strServerName).Databases(strDatabaseName), Engine.Pro.Database)
+                Dim objDatabase As Engine.Pro.Database = EnterpriseModule.Servers(strServerName).Databases(strDatabaseName)
                 ' A system database is passed over before anything is looked up or detached,
                 ' unless the dialog allowed system databases. This step is always closed with
                 ' success, so a skipped system database does not count as a failure.
@@ -617,7 +617,7 @@ Public Class frmActionMaintAndNotifAttach
             If Me.NotificationApplyToDatabases Then
                 ' System-database gate for notifications, matching the one used for maintenance. A
                 ' failed lookup is caught below and reported as a failure of this step.
-                If Not Me.NotificationApplyToSystemDatabases AndAlso CType(EnterpriseModule.Servers(strServerName).Databases.Item(strDatabaseName), BelvoNor.Engine.Pro.Database).Type = BelvoNor.Engine.Base.DatabaseBASE.DatabaseTypeEnum.SystemDatabase Then
+                If Not Me.NotificationApplyToSystemDatabases AndAlso EnterpriseModule.Servers(strServerName).Databases.Item(strDatabaseName).Type = BelvoNor.Engine.Base.DatabaseBASE.DatabaseTypeEnum.SystemDatabase Then
                     Me.Finish(True, "Apply database notification is not required for system databases")
                     Exit Sub
                 Else
@@ -852,7 +852,7 @@ Public Class frmActionMaintAndNotifAttach
             ' step. Errors from the lookup are written to the activity log and are not shown in
             ' the progress list.
             If Not EnterpriseModule.Servers.SqlManageServer.MaintenanceRules(enuRuleCategory).Rule(strRuleName) Is Nothing Then
-                Me.Start("Attaching " & CType(enuRuleCategory, MaintenanceRule.RuleCategoryEnum).ToString & " rule """ & strRuleName & """ to database " & objDatabase.Name & " (" & strServerName & ")")
+                Me.Start("Attaching " & enuRuleCategory.ToString & " rule """ & strRuleName & """ to database " & objDatabase.Name & " (" & strServerName & ")")
                 Try
                     ' A failed attach is reported for this rule only; the caller goes on to the
                     ' next rule.

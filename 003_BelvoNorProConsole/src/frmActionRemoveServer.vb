@@ -153,7 +153,7 @@ Public Class frmActionRemoveServer
                     For intRuleCategory As Integer = 0 To 4
 
                         For Each objRuleAttach As BelvoNor.Engine.Pro.MaintenanceRuleAttach In objDatabase.RuleAttachment(CType(intRuleCategory, BelvoNor.Engine.Pro.MaintenanceRule.RuleCategoryEnum))
-                            Start("Removing rule """ & objRuleAttach.RuleName & """ (" & CType(objRuleAttach.RuleCategory, BelvoNor.Engine.Pro.MaintenanceRule.RuleCategoryEnum).ToString & ") from database " & objDatabase.Name & " (" & strServerName & ")")
+                            Start("Removing rule """ & objRuleAttach.RuleName & """ (" & objRuleAttach.RuleCategory.ToString & ") from database " & objDatabase.Name & " (" & strServerName & ")")
                             Try
 
                                 objRuleAttach.Detach()

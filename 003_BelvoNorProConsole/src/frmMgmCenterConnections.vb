@@ -80,12 +80,12 @@ Partial Public Class frmMgmCenterConnections
                     Try
                         Select Case objSelectedItem.SelectionType
                             Case TreeSelection.TreeSelectionTypeEnum.Server
-                                If CType(EnterpriseModule.Servers.Item(objSelectedItem.ServerName), BelvoNor.Engine.Pro.SQLServer).IsConnected = False Then Throw New Exception("Unable to establish connection to the server")
-                                userConnCollection = CType(EnterpriseModule.Servers.Item(objSelectedItem.ServerName), BelvoNor.Engine.Pro.SQLServer).Connections
+                                If EnterpriseModule.Servers.Item(objSelectedItem.ServerName).IsConnected = False Then Throw New Exception("Unable to establish connection to the server")
+                                userConnCollection = EnterpriseModule.Servers.Item(objSelectedItem.ServerName).Connections
 
                             Case TreeSelection.TreeSelectionTypeEnum.Database
-                                If CType(EnterpriseModule.Servers.Item(objSelectedItem.ServerName), BelvoNor.Engine.Pro.SQLServer).IsConnected = False Then Throw New Exception("Unable to establish connection to the server")
-                                userConnCollection = CType(EnterpriseModule.Servers.Item(objSelectedItem.ServerName), BelvoNor.Engine.Pro.SQLServer).Databases(objSelectedItem.DatabaseName).Connections
+                                If EnterpriseModule.Servers.Item(objSelectedItem.ServerName).IsConnected = False Then Throw New Exception("Unable to establish connection to the server")
+                                userConnCollection = EnterpriseModule.Servers.Item(objSelectedItem.ServerName).Databases(objSelectedItem.DatabaseName).Connections
 
                             Case Else
                                 Throw New Exception("Invalid object selection")

@@ -28,7 +28,7 @@ Partial Public Class usrTreeServer
                 Case 0
                     'Nothing selected
                     txtSummary.Clear()
-                    txtSummary.SelectionFont = New System.Drawing.Font("Tahoma", 8.25!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                    txtSummary.SelectionFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                     txtSummary.SelectionColor = Drawing.Color.Gray
                     txtSummary.SelectedText = "No items selected"
 
@@ -45,7 +45,7 @@ Partial Public Class usrTreeServer
                     txtSummary.Clear()
 
                     'Database
-                    txtSummary.SelectionFont = New System.Drawing.Font("Tahoma", 8.25!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                    txtSummary.SelectionFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                     txtSummary.SelectionColor = Drawing.Color.Black
                     ' Text is appended by assigning to SelectedText at the caret. After Clear the
                     ' selection is empty, and each assignment leaves the caret after the inserted
@@ -53,7 +53,7 @@ Partial Public Class usrTreeServer
                     ' each assignment style only that inserted run.
                     txtSummary.SelectedText = "DATABASE: "
 
-                    txtSummary.SelectionFont = New System.Drawing.Font("Tahoma", 8.25!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                    txtSummary.SelectionFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                     txtSummary.SelectionColor = Drawing.Color.DarkGreen
                     ' "&=" reads SelectedText, which is empty after the previous insert, so this
                     ' only appends. If the selection were not empty, the selected text would be
@@ -139,11 +139,11 @@ Partial Public Class usrTreeServer
                         ' Standby is checked only for read-only databases. A standby database is
                         ' labelled STANDBY rather than READ_ONLY.
                         If objDatabase.IsInStandby = True Then
-                            txtSummary.SelectionFont = New System.Drawing.Font("Tahoma", 8.25!, CType((System.Drawing.FontStyle.Bold), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                            txtSummary.SelectionFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                             txtSummary.SelectionColor = Drawing.Color.DarkRed
                             txtSummary.SelectedText &= " (STANDBY)"
                         Else
-                            txtSummary.SelectionFont = New System.Drawing.Font("Tahoma", 8.25!, CType((System.Drawing.FontStyle.Bold), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                            txtSummary.SelectionFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                             txtSummary.SelectionColor = Drawing.Color.DarkRed
                             txtSummary.SelectedText &= " (READ_ONLY)"
                         End If
@@ -216,13 +216,13 @@ Partial Public Class usrTreeServer
                     txtSummary.Clear()
 
                     'Database
-                    txtSummary.SelectionFont = New System.Drawing.Font("Tahoma", 8.25!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                    txtSummary.SelectionFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                     txtSummary.SelectionColor = Drawing.Color.Black
                     ' Plain assignment here behaves like the appends, because Clear just emptied
                     ' the box and the selection.
                     txtSummary.SelectedText = "DATABASE: "
 
-                    txtSummary.SelectionFont = New System.Drawing.Font("Tahoma", 8.25!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                    txtSummary.SelectionFont = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
                     txtSummary.SelectionColor = Drawing.Color.Gray
                     txtSummary.SelectedText &= "MULTIPLE"
                     txtSummary.SelectedText &= vbNewLine
