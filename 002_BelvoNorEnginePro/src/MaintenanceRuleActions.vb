@@ -362,7 +362,7 @@ Public Class MaintenanceRuleActionUser
     ''' stored text unchanged, even when it is empty. The database name is ignored.
     ''' </summary>
     Public Overrides Function ActionSQL(ByVal strDatabaseName As String) As String
-        If ActionType = 0 Then
+        If ActionType = SqlJobStep.StepSubSystemEnum.TSQL Then
             If ActionCommand = "" Then Return "SELECT NULL"
             Return ActionCommand
         End If
