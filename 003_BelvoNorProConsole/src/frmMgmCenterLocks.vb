@@ -113,27 +113,27 @@ Public Class frmMgmCenterLocks
                         ' here fall to -1, which drops the mode filter. An empty selection makes
                         ' ToString throw, which ends the load with the list already cleared.
                         Select Case Me.cmbFilterMode.SelectedItem.ToString.TrimEnd
-                            Case "BU" : intModeFilter = 12
-                            Case "IS" : intModeFilter = 6
-                            Case "IU" : intModeFilter = 7
-                            Case "IX" : intModeFilter = 8
-                            Case "RangeI_N" : intModeFilter = 15
-                            Case "RangeI_S" : intModeFilter = 16
-                            Case "RangeI_U" : intModeFilter = 17
-                            Case "RangeI_X" : intModeFilter = 18
-                            Case "RangeS_S" : intModeFilter = 13
-                            Case "RangeS_U" : intModeFilter = 14
-                            Case "RangeX_S" : intModeFilter = 19
-                            Case "RangeX_U" : intModeFilter = 20
-                            Case "RangeX_X" : intModeFilter = 21
-                            Case "S" : intModeFilter = 3
-                            Case "Sch_M" : intModeFilter = 2
-                            Case "Sch_S" : intModeFilter = 1
-                            Case "SIU" : intModeFilter = 9
-                            Case "SIX" : intModeFilter = 10
-                            Case "U" : intModeFilter = 4
-                            Case "UIX" : intModeFilter = 11
-                            Case "X" : intModeFilter = 5
+                            Case "BU" : intModeFilter = Lock.LockModeEnum.BU
+                            Case "IS" : intModeFilter = Lock.LockModeEnum.IS
+                            Case "IU" : intModeFilter = Lock.LockModeEnum.IU
+                            Case "IX" : intModeFilter = Lock.LockModeEnum.IX
+                            Case "RangeI_N" : intModeFilter = Lock.LockModeEnum.RangeI_N
+                            Case "RangeI_S" : intModeFilter = Lock.LockModeEnum.RangeI_S
+                            Case "RangeI_U" : intModeFilter = Lock.LockModeEnum.RangeI_U
+                            Case "RangeI_X" : intModeFilter = Lock.LockModeEnum.RangeI_X
+                            Case "RangeS_S" : intModeFilter = Lock.LockModeEnum.RangeS_S
+                            Case "RangeS_U" : intModeFilter = Lock.LockModeEnum.RangeS_U
+                            Case "RangeX_S" : intModeFilter = Lock.LockModeEnum.RangeX_S
+                            Case "RangeX_U" : intModeFilter = Lock.LockModeEnum.RangeX_U
+                            Case "RangeX_X" : intModeFilter = Lock.LockModeEnum.RangeX_X
+                            Case "S" : intModeFilter = Lock.LockModeEnum.S
+                            Case "Sch_M" : intModeFilter = Lock.LockModeEnum.Sch_M
+                            Case "Sch_S" : intModeFilter = Lock.LockModeEnum.Sch_S
+                            Case "SIU" : intModeFilter = Lock.LockModeEnum.SIU
+                            Case "SIX" : intModeFilter = Lock.LockModeEnum.SIX
+                            Case "U" : intModeFilter = Lock.LockModeEnum.U
+                            Case "UIX" : intModeFilter = Lock.LockModeEnum.UIX
+                            Case "X" : intModeFilter = Lock.LockModeEnum.X
                             Case Else : intModeFilter = -1 'Disabled
                         End Select
                     End If
@@ -142,15 +142,15 @@ Public Class frmMgmCenterLocks
                         ' "NULL" and any other unlisted name fall to -1, so choosing one turns the
                         ' type filter off.
                         Select Case Me.cmbFilterType.SelectedItem.ToString.TrimEnd
-                            Case "Application" : intTypeFilter = 10
-                            Case "Database" : intTypeFilter = 2
-                            Case "Extent" : intTypeFilter = 8
-                            Case "File" : intTypeFilter = 3
-                            Case "Index" : intTypeFilter = 4
-                            Case "Key" : intTypeFilter = 7
-                            Case "Page" : intTypeFilter = 6
-                            Case "RowID" : intTypeFilter = 9
-                            Case "Table" : intTypeFilter = 5
+                            Case "Application" : intTypeFilter = Lock.LockTypeEnum.Application
+                            Case "Database" : intTypeFilter = Lock.LockTypeEnum.Database
+                            Case "Extent" : intTypeFilter = Lock.LockTypeEnum.Extent
+                            Case "File" : intTypeFilter = Lock.LockTypeEnum.File
+                            Case "Index" : intTypeFilter = Lock.LockTypeEnum.Index
+                            Case "Key" : intTypeFilter = Lock.LockTypeEnum.Key
+                            Case "Page" : intTypeFilter = Lock.LockTypeEnum.Page
+                            Case "RowID" : intTypeFilter = Lock.LockTypeEnum.RowID
+                            Case "Table" : intTypeFilter = Lock.LockTypeEnum.Table
                             Case Else : intTypeFilter = -1 'Disabled
                         End Select
                     End If
