@@ -18,11 +18,6 @@ Partial Public Class usrMcAlerts
     Private m_trdValues As Threading.Thread
     Private m_uidSync As Guid
     Dim m_objRefreshValuesLock As New Object
-    ''' <summary>
-    ''' KeyDown reports Ctrl and the letter as separate events, so the Ctrl press is remembered here
-    ''' until some other key arrives.
-    ''' </summary>
-    Dim m_bolControlPressed As Boolean = False
 #End Region
     
 #Region "Properties"
@@ -344,19 +339,14 @@ Partial Public Class usrMcAlerts
     End Sub
 
     ''' <summary>
-    ''' Delete dismisses, Ctrl+C copies and Ctrl+A selects all. Any key other than these clears the
-    ''' remembered Ctrl press.
+    ''' Delete dismisses, Ctrl+C copies and Ctrl+A selects all.
     ''' </summary>
     Private Sub lstAlerts_DelKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles lstAlerts.KeyDown
         Try
             If e.KeyCode = Keys.Delete Then
-                m_bolControlPressed = False
                 ctxDismissAlerts_Click(Me, Nothing)
-            ElseIf e.KeyCode = Keys.ControlKey Then
-                m_bolControlPressed = True
             ElseIf e.Control And e.KeyCode = Keys.C Then
                 ctxCopyToClipboard_Click(Me, Nothing)
-                m_bolControlPressed = False
             ElseIf e.Control And e.KeyCode = Keys.A Then
                 Try
                     lstAlerts.SuspendLayout()
@@ -367,8 +357,6 @@ Partial Public Class usrMcAlerts
                 Finally
                     lstAlerts.ResumeLayout()
                 End Try
-            Else
-                m_bolControlPressed = False
             End If
         Catch objException As Exception
             If Not objException.GetType Is GetType(Threading.ThreadAbortException) Then
