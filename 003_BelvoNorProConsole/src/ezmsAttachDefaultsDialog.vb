@@ -131,8 +131,7 @@ Public Class ezmsAttachDefaultsDialog
     Private Function ValidChkOpt() As Boolean
         ' True when at least one category is checked. With none checked, OK and Preview are
         ' disabled.
-        Dim bRes As Boolean = chkRulesProperties.Checked Or chkRulesOptimization.Checked Or chkRulesBackup.Checked Or chkRulesProperties.Checked Or chkRulesUser.Checked
-        Return bRes
+        Return chkRulesProperties.Checked Or chkRulesOptimization.Checked Or chkRulesBackup.Checked Or chkRulesProperties.Checked Or chkRulesUser.Checked
     End Function
 
 
