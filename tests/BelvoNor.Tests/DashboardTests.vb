@@ -186,7 +186,7 @@ Public Class DashboardTests
     End Sub
 
     ''' <summary>
-    ''' Issue 9 and the Dashboard's links, each clicked on the page: a server's service status, its
+    ''' The Dashboard's links, each clicked on the page: a server's service status, its
     ''' activation, its disk chart popup and its databases; then a database's table information and
     ''' its active alert (raised while the server's alert manager is stopped, so it stays).
     ''' </summary>
