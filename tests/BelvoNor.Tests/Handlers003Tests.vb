@@ -36,15 +36,15 @@ Public Class Handlers003Tests
 
     <Fact>
     Public Sub DatabaseGoesOfflineAndBackOnline()
-        m_objServer.Query.ExecuteNonQuery("IF DB_ID(N'h11 status]') IS NULL CREATE DATABASE [h11 status]]]")
+        m_objServer.Query.ExecuteNonQuery("IF DB_ID(N'menu status]') IS NULL CREATE DATABASE [menu status]]]")
 
-        m_objServer.Databases("h11 status]").Properties.Status = DatabasePropertiesBASE.StatusEnum.OFFLINE
-        Assert.Equal("OFFLINE", DatabaseStatus("h11 status]"))
+        m_objServer.Databases("menu status]").Properties.Status = DatabasePropertiesBASE.StatusEnum.OFFLINE
+        Assert.Equal("OFFLINE", DatabaseStatus("menu status]"))
 
-        Dim objProperties As DatabasePropertiesBASE = m_objServer.Databases("h11 status]").Properties
+        Dim objProperties As DatabasePropertiesBASE = m_objServer.Databases("menu status]").Properties
         Assert.Equal(DatabasePropertiesBASE.StatusEnum.OFFLINE, objProperties.Status)
         objProperties.Status = DatabasePropertiesBASE.StatusEnum.ONLINE
-        Assert.Equal("ONLINE", DatabaseStatus("h11 status]"))
+        Assert.Equal("ONLINE", DatabaseStatus("menu status]"))
     End Sub
 
     <Fact>
@@ -54,11 +54,11 @@ Public Class Handlers003Tests
         ' The action form's call, as the tree's menu item queues it.
         Dim objEnable As Action(Of Object) = AddressOf m_objServer.EnableCommandShell
         objEnable.Invoke(Nothing)
-        Assert.Equal("h11", m_objServer.Query.ExecuteScalar("EXEC master..xp_cmdshell 'echo h11'"))
+        Assert.Equal("menu", m_objServer.Query.ExecuteScalar("EXEC master..xp_cmdshell 'echo menu'"))
 
         m_objServer.Query.ExecuteNonQuery(strAdvancedOff)
         m_objServer.DisableCommandShell(True)
-        Assert.Contains("xp_cmdshell", Assert.ThrowsAny(Of Exception)(Function() m_objServer.Query.ExecuteScalar("EXEC master..xp_cmdshell 'echo h11'")).Message)
+        Assert.Contains("xp_cmdshell", Assert.ThrowsAny(Of Exception)(Function() m_objServer.Query.ExecuteScalar("EXEC master..xp_cmdshell 'echo menu'")).Message)
     End Sub
 
     <Fact>
