@@ -159,15 +159,15 @@ Public Class ServersTreeTests
     <Fact>
     Public Sub EmptyDatabaseIsCreatedAndTheRemoveActionDeletesIt()
         Dim objServer = s_colServers(m_objStandIn.ServerName(2))
-        objServer.Query.ExecuteNonQuery("IF DB_ID(N'h16 new') IS NOT NULL DROP DATABASE [h16 new]")
+        objServer.Query.ExecuteNonQuery("IF DB_ID(N'tree new') IS NOT NULL DROP DATABASE [tree new]")
         ' As ezmsCreateNewDBDialog sends its default values.
-        objServer.NewEmptyDatabase("h16 new", objServer.SQLDefaultDataLocation, objServer.SQLDefaultLogLocation, "3", "2", "", "", "10%", "10%", "")
-        Assert.True(objServer.Databases.ContainsKey("h16 new"))
+        objServer.NewEmptyDatabase("tree new", objServer.SQLDefaultDataLocation, objServer.SQLDefaultLogLocation, "3", "2", "", "", "10%", "10%", "")
+        Assert.True(objServer.Databases.ContainsKey("tree new"))
 
         Dim colSelection As New TreeSelectionCollection
-        colSelection.Add(TreeSelection.TreeSelectionTypeEnum.Database, "", objServer.Name, "h16 new", "", Nothing)
+        colSelection.Add(TreeSelection.TreeSelectionTypeEnum.Database, "", objServer.Name, "tree new", "", Nothing)
         Assert.Empty(Run(New frmActionDbRemove(colSelection, frmActionDbRemove.DbRemoveTypeEnum.DELETE, False)))
-        Assert.Equal(0, objServer.Query.ExecuteScalar("SELECT COUNT(*) FROM master..sysdatabases WHERE name = N'h16 new'"))
+        Assert.Equal(0, objServer.Query.ExecuteScalar("SELECT COUNT(*) FROM master..sysdatabases WHERE name = N'tree new'"))
     End Sub
 
     <Fact>
