@@ -36,7 +36,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub ContactInformationIsSavedToTheRepositoryAndShownAgain()
         Dim strFields = {"txtCompanyName", "txtContactName", "txtCountry", "txtState", "txtPhoneNumber", "txtContactEmail"}
-        Dim strValues = {"H17 Ltd", "Ann Lee", "Norway", "Oslo", "555 1234", "ann@h17.example"}
+        Dim strValues = {"Console Ltd", "Ann Lee", "Norway", "Oslo", "555 1234", "ann@console.example"}
         Using dlg As New ezmsContactInfoDialog()
             dlg.Show()
             For i = 0 To 5
@@ -93,7 +93,7 @@ Public Class MainWindowTests
         Using frm As New frmQuery()
             frm.Show()
             ' A run on the repository, whose grids the report prints.
-            DirectCast(Part(frm, "txtQuery"), RichTextBox).Text = "SELECT N'h17 report' AS h17"
+            DirectCast(Part(frm, "txtQuery"), RichTextBox).Text = "SELECT N'console report' AS console"
             DirectCast(Part(frm, "mnuExecuteQueryRepository"), ToolStripItem).PerformClick()
             WaitFor(Function() TypeOf Part(frm, "m_trdExecuteQuery") Is Threading.Thread AndAlso Not DirectCast(Part(frm, "m_trdExecuteQuery"), Threading.Thread).IsAlive)
             For Each bolQueryText In {True, False}
@@ -101,8 +101,8 @@ Public Class MainWindowTests
                 GetType(frmQuery).GetField("m_bolReportReady", Flags).SetValue(frm, False)
                 GetType(frmQuery).GetMethod("GenerateReport", Flags).Invoke(frm, Nothing)
                 Dim strReport = CStr(Part(frm, "m_strReportHtml"))
-                Assert.Contains("<td style='padding-left: 3px; padding-right: 3px;'>h17 report</td>", strReport)
-                Assert.Equal(bolQueryText, strReport.Contains("<B>Executed query:</B> <I>SELECT N'h17 report' AS h17</I>"))
+                Assert.Contains("<td style='padding-left: 3px; padding-right: 3px;'>console report</td>", strReport)
+                Assert.Equal(bolQueryText, strReport.Contains("<B>Executed query:</B> <I>SELECT N'console report' AS console</I>"))
             Next
         End Using
     End Sub
@@ -110,7 +110,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub ActivityLogGoesToTheFileAndThePanelWhichClears()
         Dim objLogger As Object = s_typModule.GetProperty("ActivityLogger", Flags).GetValue(Nothing)
-        Dim strMessage = "H17 activity " & Guid.NewGuid().ToString("N")
+        Dim strMessage = "Console activity " & Guid.NewGuid().ToString("N")
         Using frmMain As New frmEntMainPage()
             Dim txtLog = DirectCast(Part(frmMain, "txtActivityLog"), RichTextBox)
             Assert.NotEqual(IntPtr.Zero, frmMain.Handle)
