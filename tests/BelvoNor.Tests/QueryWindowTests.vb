@@ -169,7 +169,7 @@ Public Class QueryWindowTests
 
     <Fact>
     Public Sub ScriptsUpdateFromTheConfiguredLocationLandsInScripts()
-        Dim strServed = Path.Combine(Path.GetTempPath(), "h18-scripts-" & Guid.NewGuid().ToString("N"))
+        Dim strServed = Path.Combine(Path.GetTempPath(), "query-scripts-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(strServed)
         Dim strExeDir = Path.GetDirectoryName(GetType(frmQuery).Assembly.Location)
         Dim strScripts = Path.Combine(strExeDir, "Scripts")
@@ -177,11 +177,11 @@ Public Class QueryWindowTests
         Dim strKept = If(File.Exists(Path.Combine(strScripts, "ScriptFile.xml")), File.ReadAllText(Path.Combine(strScripts, "ScriptFile.xml")), Nothing)
         Dim objHttp As Diagnostics.Process = Nothing
         Try
-            Dim objLibrary As New Script_Multiple({New Script("h18served.sql", "Served", "99", "from the update server", "Tests", "2026-12-15", "1.0", "Download")})
+            Dim objLibrary As New Script_Multiple({New Script("queryserved.sql", "Served", "99", "from the update server", "Tests", "2026-12-15", "1.0", "Download")})
             Using w As New StreamWriter(Path.Combine(strServed, "ScriptFile.xml"))
                 Call New Xml.Serialization.XmlSerializer(GetType(Script_Multiple)).Serialize(w, objLibrary)
             End Using
-            File.WriteAllText(Path.Combine(strServed, "h18served.sql"), "SELECT 18 AS served")
+            File.WriteAllText(Path.Combine(strServed, "queryserved.sql"), "SELECT 18 AS served")
             Dim intPort = StandInFixture.FreePort()
             objHttp = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("python3", "-m http.server " & intPort & " --bind 127.0.0.1 --directory """ & strServed & """") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
             WaitFor(Function()
@@ -207,12 +207,12 @@ Public Class QueryWindowTests
                 WaitFor(Function() bolDone)
                 Assert.True(frm.ExecutionStatus)
             End Using
-            Assert.Equal("SELECT 18 AS served", File.ReadAllText(Path.Combine(strScripts, "h18served.sql")))
-            Assert.Contains("h18served.sql", File.ReadAllText(Path.Combine(strScripts, "ScriptFile.xml")))
+            Assert.Equal("SELECT 18 AS served", File.ReadAllText(Path.Combine(strScripts, "queryserved.sql")))
+            Assert.Contains("queryserved.sql", File.ReadAllText(Path.Combine(strScripts, "ScriptFile.xml")))
         Finally
             If objHttp IsNot Nothing AndAlso Not objHttp.HasExited Then objHttp.Kill()
             If strKept IsNot Nothing Then File.WriteAllText(Path.Combine(strScripts, "ScriptFile.xml"), strKept)
-            File.Delete(Path.Combine(strScripts, "h18served.sql"))
+            File.Delete(Path.Combine(strScripts, "queryserved.sql"))
             File.Delete(Path.Combine(strExeDir, "ScriptConenction.xml"))
             Directory.Delete(strServed, True)
         End Try
@@ -226,10 +226,10 @@ Public Class QueryWindowTests
         Directory.CreateDirectory(strAlways)
         Try
             For Each objServer As SQLServer In s_colServers.Servers.Values
-                objServer.Query.ExecuteNonQuery("IF OBJECT_ID(N'master..h18_distributed') IS NOT NULL DROP TABLE master..h18_distributed CREATE TABLE master..h18_distributed (folder nvarchar(10))")
+                objServer.Query.ExecuteNonQuery("IF OBJECT_ID(N'master..query_distributed') IS NOT NULL DROP TABLE master..query_distributed CREATE TABLE master..query_distributed (folder nvarchar(10))")
             Next
-            File.WriteAllText(Path.Combine(strOnce, "once.sql"), "INSERT master..h18_distributed VALUES (N'once')")
-            File.WriteAllText(Path.Combine(strAlways, "always.sql"), "INSERT master..h18_distributed VALUES (N'always')")
+            File.WriteAllText(Path.Combine(strOnce, "once.sql"), "INSERT master..query_distributed VALUES (N'once')")
+            File.WriteAllText(Path.Combine(strAlways, "always.sql"), "INSERT master..query_distributed VALUES (N'always')")
 
             ' The main page's start queues both on the thread pool; here they run one after the other.
             Using frmMain As New frmEntMainPage()
@@ -254,9 +254,9 @@ Public Class QueryWindowTests
             Assert.False(File.Exists(Path.Combine(strOnce, "once.sql")))
             Assert.True(File.Exists(Path.Combine(strAlways, "always.sql")))
             For Each objServer As SQLServer In s_colServers.Servers.Values
-                Dim dtRan = objServer.Query.GetDataSet("SELECT folder FROM master..h18_distributed ORDER BY folder").Tables(0)
+                Dim dtRan = objServer.Query.GetDataSet("SELECT folder FROM master..query_distributed ORDER BY folder").Tables(0)
                 Assert.Equal({"always", "once"}, dtRan.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
-                objServer.Query.ExecuteNonQuery("DROP TABLE master..h18_distributed")
+                objServer.Query.ExecuteNonQuery("DROP TABLE master..query_distributed")
             Next
         Finally
             Directory.Delete(strOnce, True)
