@@ -138,7 +138,7 @@ Public Class SettingsSecurityTests
 
     <Fact>
     Public Sub SmtpTestMailFromAServerReachesTheSink()
-        Dim strFolder = Path.Combine(m_objStandIn.Folder, "h21_mail"), intPort As Integer
+        Dim strFolder = Path.Combine(m_objStandIn.Folder, "config_mail"), intPort As Integer
         Dim objSink = StartSmtpSink(strFolder, intPort)
         Try
             Dim colServers As New Collection
@@ -167,9 +167,9 @@ Public Class SettingsSecurityTests
     <Fact>
     Public Sub ActivationWindowRefusesUnreadableKeysAndExportsAndImportsThem()
         Dim strKept As String = m_objManaged.SQLManage.ServerDetails.ActivationKey
-        Dim strExport = Path.Combine(m_objStandIn.Folder, "h21_local_keys.xml"), strImport = Path.Combine(m_objStandIn.Folder, "h21_license_keys.xml")
+        Dim strExport = Path.Combine(m_objStandIn.Folder, "config_local_keys.xml"), strImport = Path.Combine(m_objStandIn.Folder, "config_license_keys.xml")
         ' Help > Activation asks for the contact information first when the company is not known.
-        If m_objRepository.SQLManage.RepositoryDetails.CompanyName = "" Then m_objRepository.SQLManage.RepositoryDetails.CompanyName = "H21 Ltd"
+        If m_objRepository.SQLManage.RepositoryDetails.CompanyName = "" Then m_objRepository.SQLManage.RepositoryDetails.CompanyName = "Config Ltd"
         ' Mono's file dialogs open in the Desktop folder, and say so in a message box when it is missing.
         Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
         Try
@@ -213,9 +213,9 @@ Public Class SettingsSecurityTests
         ' The repository login verified the default roles, which the security dialog requires.
         Assert.True(m_objRepository.SQLManage.SecurityProfiles.Profiles.ContainsKey(SecurityProfile.DefaultRoleEnum.Administrator.ToString))
         Dim objOperator = m_objRepository.SQLManage.SecurityProfiles.Profiles(SecurityProfile.DefaultRoleEnum.Operator.ToString)
-        objOperator.ADGroupName = "h21 operators"
+        objOperator.ADGroupName = "config operators"
         ' The group the directory reports for the current user.
-        m_objRepository.AD.CurrentUser.GroupsMembership("h21 operators") = "h21 operators"
+        m_objRepository.AD.CurrentUser.GroupsMembership("config operators") = "config operators"
         m_objRepository.SQLManage.RepositoryDetails.AppSecurity = True
         Try
             Using frmMain As New frmEntMainPage()
@@ -227,7 +227,7 @@ Public Class SettingsSecurityTests
         Finally
             m_objRepository.SQLManage.RepositoryDetails.AppSecurity = False
             objOperator.ADGroupName = ""
-            m_objRepository.AD.CurrentUser.GroupsMembership.Remove("h21 operators")
+            m_objRepository.AD.CurrentUser.GroupsMembership.Remove("config operators")
             m_objRepository.SQLManage.SecurityValidation.SecurityValidationCacheClear()
             For Each strGlobal In {"GlobalMainPage", "GlobalTreeServer"}
                 s_typModule.GetProperty(strGlobal, Flags).SetValue(Nothing, Nothing)
@@ -250,13 +250,13 @@ Public Class SettingsSecurityTests
             "attributetype ( 1.2.840.113556.1.2.102 NAME 'memberOf' EQUALITY distinguishedNameMatch SYNTAX 1.3.6.1.4.1.1466.115.121.1.12 )",
             "objectclass ( 1.2.840.113556.1.5.9 NAME 'user' SUP top AUXILIARY MAY ( sAMAccountName $ memberOf ) )"})
         File.WriteAllLines(Path.Combine(strFolder, "slapd.conf"), {"include /etc/ldap/schema/core.schema", "include /etc/ldap/schema/cosine.schema", "include /etc/ldap/schema/inetorgperson.schema",
-            "include " & Path.Combine(strFolder, "ad.schema"), "modulepath /usr/lib/ldap", "moduleload back_mdb", "database mdb", "suffix ""dc=h21,dc=test""",
-            "rootdn ""cn=admin,dc=h21,dc=test""", "rootpw secret", "directory " & Path.Combine(strFolder, "db")})
-        Dim lstLdif As New List(Of String) From {"dn: dc=h21,dc=test", "objectClass: dcObject", "objectClass: organization", "o: h21", "dc: h21", ""}
+            "include " & Path.Combine(strFolder, "ad.schema"), "modulepath /usr/lib/ldap", "moduleload back_mdb", "database mdb", "suffix ""dc=config,dc=test""",
+            "rootdn ""cn=admin,dc=config,dc=test""", "rootpw secret", "directory " & Path.Combine(strFolder, "db")})
+        Dim lstLdif As New List(Of String) From {"dn: dc=config,dc=test", "objectClass: dcObject", "objectClass: organization", "o: config", "dc: config", ""}
         For Each strUser In {"dba1|SQL Admins", "op2|SQL Operators"}
             Dim strParts = strUser.Split("|"c)
-            lstLdif.AddRange({"dn: cn=" & strParts(0) & ",dc=h21,dc=test", "objectClass: inetOrgPerson", "objectClass: user", "cn: " & strParts(0), "sn: " & strParts(0),
-                              "sAMAccountName: " & strParts(0), "memberOf: cn=" & strParts(1) & ",dc=h21,dc=test", ""})
+            lstLdif.AddRange({"dn: cn=" & strParts(0) & ",dc=config,dc=test", "objectClass: inetOrgPerson", "objectClass: user", "cn: " & strParts(0), "sn: " & strParts(0),
+                              "sAMAccountName: " & strParts(0), "memberOf: cn=" & strParts(1) & ",dc=config,dc=test", ""})
         Next
         File.WriteAllLines(Path.Combine(strFolder, "data.ldif"), lstLdif)
         Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("/usr/sbin/slapadd", "-f """ & Path.Combine(strFolder, "slapd.conf") & """ -l """ & Path.Combine(strFolder, "data.ldif") & """") With {.UseShellExecute = False}).WaitForExit()
@@ -268,12 +268,12 @@ Public Class SettingsSecurityTests
     <Fact>
     Public Sub DirectoryConnectionListsTheLdapUsersAndShowsAUsersGroups()
         Dim intPort As Integer
-        Dim objLdap = StartLdapServer(Path.Combine(m_objStandIn.Folder, "h21_ldap"), intPort)
+        Dim objLdap = StartLdapServer(Path.Combine(m_objStandIn.Folder, "config_ldap"), intPort)
         Dim objSettings = DirectCast(GetType(frmEntMainPage).Assembly.GetType("BelvoNor.Pro.Console.My.MySettings").GetProperty("Default", Flags).GetValue(Nothing), Configuration.ApplicationSettingsBase)
         Try
             ' The connection the dialog saves: an LDAP root, a user and a password.
-            objSettings("ADRootPath") = "LDAP://127.0.0.1:" & intPort & "/DC=h21,DC=test"
-            objSettings("ADUserName") = "cn=admin,dc=h21,dc=test"
+            objSettings("ADRootPath") = "LDAP://127.0.0.1:" & intPort & "/DC=config,DC=test"
+            objSettings("ADUserName") = "cn=admin,dc=config,dc=test"
             objSettings("ADPassword") = "secret"
             Using frm As New ezmsADConnectionSettings()
                 Dim cmbSelectUser = DirectCast(Part(frm, "cmbSelectUser"), ComboBox)
@@ -295,7 +295,7 @@ Public Class SettingsSecurityTests
 
     <Fact>
     Public Sub RepositoryExportImportedIntoASecondRepositoryGivesTheSameRulesAndSuites()
-        Dim strRules = Path.Combine(m_objStandIn.Folder, "h21_rules.xml"), strNotifications = Path.Combine(m_objStandIn.Folder, "h21_notifications.xml")
+        Dim strRules = Path.Combine(m_objStandIn.Folder, "config_rules.xml"), strNotifications = Path.Combine(m_objStandIn.Folder, "config_notifications.xml")
         Using frm As New ezmsExportRepository()
             ' Both parts ticked and their locations typed; OK queues these four steps.
             DirectCast(Part(frm, "chkmaintenance"), CheckBox).Checked = True
@@ -355,10 +355,10 @@ Public Class SettingsSecurityTests
             Try
                 Dim usrDefaults = Page(frm)
                 DirectCast(Part(usrDefaults, "radLocationManual"), RadioButton).Checked = True
-                DirectCast(Part(usrDefaults, "txtLocationManual"), TextBox).Text = "/backups/h21/"
+                DirectCast(Part(usrDefaults, "txtLocationManual"), TextBox).Text = "/backups/config/"
                 DirectCast(Part(usrDefaults, "chkBackupFolderDate"), CheckBox).Checked = True
                 Assert.Equal({"AlneTro SQL Advanced Settings were SUCCESSFULLY saved."}, Answered(Sub() DirectCast(Part(frm, "btnSaveSettings"), Button).PerformClick()))
-                Assert.Equal({"/backups/h21/|True|False"}, Rows(m_objRepository, "SELECT default_backup_folder, backup_folder_date, inherit_defaults FROM sqlmanage..ET_SERVER_SETTINGS_DEFAULT"))
+                Assert.Equal({"/backups/config/|True|False"}, Rows(m_objRepository, "SELECT default_backup_folder, backup_folder_date, inherit_defaults FROM sqlmanage..ET_SERVER_SETTINGS_DEFAULT"))
 
                 Dim usrServer = ServerPage(frm, "Backup Settings", m_objManaged.Name)
                 Assert.StartsWith("Activation error", Answered(Sub() Click(Part(usrServer, "chkInheritDefaultSettings"))).Single())
@@ -372,7 +372,7 @@ Public Class SettingsSecurityTests
                 treeSettings.SelectedNode = treeSettings.Nodes("Backup Settings")
                 usrServer = ServerPage(frm, "Backup Settings", m_objManaged.Name)
                 Assert.True(DirectCast(Part(usrServer, "chkInheritDefaultSettings"), CheckBox).Checked)
-                Assert.Equal("/backups/h21/", DirectCast(Part(usrServer, "txtLocationManual"), TextBox).Text)
+                Assert.Equal("/backups/config/", DirectCast(Part(usrServer, "txtLocationManual"), TextBox).Text)
                 Assert.True(DirectCast(Part(usrServer, "chkBackupFolderDate"), CheckBox).Checked)
             Finally
                 m_objRepository.AdvancedSettings.Delete()
@@ -392,10 +392,10 @@ Public Class SettingsSecurityTests
             frm.Show()
             Try
                 Dim usrDefaults = Page(frm)
-                Fill(usrDefaults, "txtSnmpHost|127.0.0.1", "txtSnmpCommunity|h21")
+                Fill(usrDefaults, "txtSnmpHost|127.0.0.1", "txtSnmpCommunity|config")
                 DirectCast(Part(usrDefaults, "numSnmpPort"), NumericUpDown).Value = 1162
                 Assert.Equal({"SNMP Server Settings were saved SUCCESSFULLY"}, Answered(Sub() DirectCast(Part(usrDefaults, "btnSaveSettings"), Button).PerformClick()))
-                Assert.Equal({"127.0.0.1|1162|h21|False"}, Rows(m_objRepository, "SELECT snmp_host_name, snmp_port, snmp_community, inherit_defaults FROM sqlmanage..ET_SNMP_SERVER_DEFAULT"))
+                Assert.Equal({"127.0.0.1|1162|config|False"}, Rows(m_objRepository, "SELECT snmp_host_name, snmp_port, snmp_community, inherit_defaults FROM sqlmanage..ET_SNMP_SERVER_DEFAULT"))
 
                 Dim usrServer = ServerPage(frm, "SNMP Server Settings", m_objManaged.Name)
                 Assert.StartsWith("Activation error", Answered(Sub() Click(Part(usrServer, "chkInheritDefaultSettings"))).Single())
@@ -418,9 +418,9 @@ Public Class SettingsSecurityTests
             Try
                 Dim usrDefaults = Page(frm)
                 DirectCast(Part(usrDefaults, "radServerNodeCustomName"), RadioButton).Checked = True
-                Fill(usrDefaults, "txtServerNodeCustomName|H21NODE", "txtServerNodePassword|secret", "txtTsmConfigurationFile|/opt/tivoli/dsm.opt")
+                Fill(usrDefaults, "txtServerNodeCustomName|CONFIGNODE", "txtServerNodePassword|secret", "txtTsmConfigurationFile|/opt/tivoli/dsm.opt")
                 Assert.Equal({"TSM Settings were saved SUCCESSFULLY"}, Answered(Sub() DirectCast(Part(usrDefaults, "btnSaveSettings"), Button).PerformClick()))
-                Assert.Equal({"H21NODE|/opt/tivoli/dsm.opt|False"}, Rows(m_objRepository, "SELECT tsm_node, tsm_file, inherit_defaults FROM sqlmanage..ET_TSM_DEFAULT"))
+                Assert.Equal({"CONFIGNODE|/opt/tivoli/dsm.opt|False"}, Rows(m_objRepository, "SELECT tsm_node, tsm_file, inherit_defaults FROM sqlmanage..ET_TSM_DEFAULT"))
                 Assert.DoesNotContain("secret", Rows(m_objRepository, "SELECT tsm_password FROM sqlmanage..ET_TSM_DEFAULT").Single())
                 Assert.Equal("secret", m_objRepository.TsmSettings.TsmPassword)
 
@@ -451,19 +451,19 @@ Public Class SettingsSecurityTests
             Try
                 Dim usrRecipients = Page(frm)
                 DirectCast(Part(usrRecipients, "btnNewSmtpGroup"), Button).PerformClick()
-                Fill(usrRecipients, "txtSmtpGroupName|h21 group", "txtRecipientName|Ann", "txtRecipientEmail|ann@example.org")
+                Fill(usrRecipients, "txtSmtpGroupName|config group", "txtRecipientName|Ann", "txtRecipientEmail|ann@example.org")
                 Assert.Empty(Answered(Sub() DirectCast(Part(usrRecipients, "btnAddRecipient"), Button).PerformClick()))
                 Dim lstSmtpGroup = DirectCast(Part(usrRecipients, "lstSmtpGroup"), ListBox)
-                Assert.Equal("h21 group", CStr(lstSmtpGroup.SelectedItem))
-                Assert.Equal({"Ann|ann@example.org"}, Rows(m_objRepository, "SELECT recipient_name, recipient_addr FROM sqlmanage..ET_SMTP_RECIPIENTS_DEFAULT WHERE recipient_group = N'h21 group'"))
-                WaitFor(Function() m_objManaged.SmtpGroups("h21 group") IsNot Nothing)
+                Assert.Equal("config group", CStr(lstSmtpGroup.SelectedItem))
+                Assert.Equal({"Ann|ann@example.org"}, Rows(m_objRepository, "SELECT recipient_name, recipient_addr FROM sqlmanage..ET_SMTP_RECIPIENTS_DEFAULT WHERE recipient_group = N'config group'"))
+                WaitFor(Function() m_objManaged.SmtpGroups("config group") IsNot Nothing)
 
                 Assert.Equal({"Are you sure you wish to delete all selected SMTP groups?"}, Answered(Sub() DirectCast(Part(usrRecipients, "btnDeleteSmtpGroup"), Button).PerformClick(), DialogResult.Yes))
-                Assert.Null(m_objRepository.SmtpGroups("h21 group"))
-                Assert.DoesNotContain("h21 group", lstSmtpGroup.Items.Cast(Of String))
-                WaitFor(Function() m_objManaged.SmtpGroups("h21 group") Is Nothing)
+                Assert.Null(m_objRepository.SmtpGroups("config group"))
+                Assert.DoesNotContain("config group", lstSmtpGroup.Items.Cast(Of String))
+                WaitFor(Function() m_objManaged.SmtpGroups("config group") Is Nothing)
             Finally
-                DeleteSmtpGroups("h21 group")
+                DeleteSmtpGroups("config group")
             End Try
             frm.Close()
         End Using
@@ -475,23 +475,23 @@ Public Class SettingsSecurityTests
     ''' </summary>
     <Fact>
     Public Sub RecipientRemovedFromOneGroupStaysInTheOther()
-        Dim fnGroups = Function(objServer As SQLServer) objServer.SmtpGroups.Cast(Of SmtpGroupSettings).Where(Function(g) g.Recipients("h27 Eve") IsNot Nothing).Select(Function(g) g.Name).ToArray()
+        Dim fnGroups = Function(objServer As SQLServer) objServer.SmtpGroups.Cast(Of SmtpGroupSettings).Where(Function(g) g.Recipients("removal Eve") IsNot Nothing).Select(Function(g) g.Name).ToArray()
         Using frm As New frmServerSettings("SMTP Recipients")
             Try
                 For Each objServer In {m_objRepository, m_objManaged}
-                    objServer.SmtpRecipients.SetRecipient("h27 Eve", "eve@example.org", "h27 a")
-                    objServer.SmtpRecipients.SetRecipient("h27 Eve", "eve@example.org", "h27 b")
+                    objServer.SmtpRecipients.SetRecipient("removal Eve", "eve@example.org", "removal a")
+                    objServer.SmtpRecipients.SetRecipient("removal Eve", "eve@example.org", "removal b")
                 Next
                 frm.Show()
                 Dim usrRecipients = Page(frm)
-                DirectCast(Part(usrRecipients, "lstSmtpGroup"), ListBox).SelectedItem = "h27 b"
-                DirectCast(Part(usrRecipients, "lstRecipients"), Windows.Forms.ListView).Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(1).Text = "h27 Eve").Selected = True
+                DirectCast(Part(usrRecipients, "lstSmtpGroup"), ListBox).SelectedItem = "removal b"
+                DirectCast(Part(usrRecipients, "lstRecipients"), Windows.Forms.ListView).Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(1).Text = "removal Eve").Selected = True
                 Assert.Empty(Answered(Sub() DirectCast(Part(usrRecipients, "btnRemoveRecipient"), Button).PerformClick()))
-                Assert.Equal({"h27 a"}, fnGroups(m_objRepository))
-                WaitFor(Function() Not fnGroups(m_objManaged).Contains("h27 b"))
-                Assert.Equal({"h27 a"}, fnGroups(m_objManaged))
+                Assert.Equal({"removal a"}, fnGroups(m_objRepository))
+                WaitFor(Function() Not fnGroups(m_objManaged).Contains("removal b"))
+                Assert.Equal({"removal a"}, fnGroups(m_objManaged))
             Finally
-                DeleteSmtpGroups("h27 a", "h27 b")
+                DeleteSmtpGroups("removal a", "removal b")
             End Try
             frm.Close()
         End Using
@@ -502,19 +502,19 @@ Public Class SettingsSecurityTests
     ''' </summary>
     <Fact>
     Public Sub RecipientAddedToASecondGroupReachesTheManagedServerInIt()
-        Dim strGroups = "SELECT recipient_group FROM sqlmanage..ET_SMTP_RECIPIENTS WHERE recipient_name = N'h31 Bob'"
+        Dim strGroups = "SELECT recipient_group FROM sqlmanage..ET_SMTP_RECIPIENTS WHERE recipient_name = N'addition Bob'"
         Using frm As New frmServerSettings("SMTP Recipients")
             Try
-                m_objRepository.SmtpRecipients.SetRecipient("h31 Bob", "bob@example.org", "h31 a")
+                m_objRepository.SmtpRecipients.SetRecipient("addition Bob", "bob@example.org", "addition a")
                 frm.Show()
                 Dim usrRecipients = Page(frm)
                 DirectCast(Part(usrRecipients, "btnNewSmtpGroup"), Button).PerformClick()
-                Fill(usrRecipients, "txtSmtpGroupName|h31 b", "txtRecipientName|h31 Bob", "txtRecipientEmail|bob@example.org")
+                Fill(usrRecipients, "txtSmtpGroupName|addition b", "txtRecipientName|addition Bob", "txtRecipientEmail|bob@example.org")
                 Assert.Empty(Answered(Sub() DirectCast(Part(usrRecipients, "btnAddRecipient"), Button).PerformClick()))
                 WaitFor(Function() Rows(m_objManaged, strGroups).Length > 0)
-                Assert.Equal({"h31 b"}, Rows(m_objManaged, strGroups))
+                Assert.Equal({"addition b"}, Rows(m_objManaged, strGroups))
             Finally
-                DeleteSmtpGroups("h31 a", "h31 b")
+                DeleteSmtpGroups("addition a", "addition b")
             End Try
             frm.Close()
         End Using
@@ -526,20 +526,20 @@ Public Class SettingsSecurityTests
     ''' </summary>
     <Fact>
     Public Sub FtpLocationIsSavedAndItsTestUploadsAFile()
-        Dim strFile = Path.Combine(m_objStandIn.Folder, "h21_" & Guid.NewGuid().ToString("N") & ".txt")
-        File.WriteAllText(strFile, "h21 FTP test")
-        Dim objFtp = DirectCast(GetType(BackupRestoreTests).GetMethod("StartFtpServer", Flags).Invoke(Nothing, {Path.Combine(m_objStandIn.Folder, "h21_ftp")}), Diagnostics.Process)
+        Dim strFile = Path.Combine(m_objStandIn.Folder, "config_" & Guid.NewGuid().ToString("N") & ".txt")
+        File.WriteAllText(strFile, "config FTP test")
+        Dim objFtp = DirectCast(GetType(BackupRestoreTests).GetMethod("StartFtpServer", Flags).Invoke(Nothing, {Path.Combine(m_objStandIn.Folder, "config_ftp")}), Diagnostics.Process)
         Try
             Using frm As New frmServerSettings("FTP Settings & Locations")
                 frm.Show()
                 Dim usrFtp = Page(frm)
                 DirectCast(Part(usrFtp, "btnNewFtp"), Button).PerformClick()
-                Fill(usrFtp, "txtFtpLocationName|h21 uploads", "txtFtpServer|127.0.0.1", "txtFtpUserName|anonymous", "txtFtpPassword|h21@example.org", "txtUploadFolder|up")
+                Fill(usrFtp, "txtFtpLocationName|config uploads", "txtFtpServer|127.0.0.1", "txtFtpUserName|anonymous", "txtFtpPassword|config@example.org", "txtUploadFolder|up")
                 Assert.Equal({"FTP Settings were SUCCESSFULLY saved."}, Answered(Sub() DirectCast(Part(usrFtp, "btnSaveFtp"), Button).PerformClick()))
-                Assert.Equal("h21 uploads", CStr(DirectCast(Part(usrFtp, "lstFtpLocations"), ListBox).SelectedItem))
+                Assert.Equal("config uploads", CStr(DirectCast(Part(usrFtp, "lstFtpLocations"), ListBox).SelectedItem))
 
                 DirectCast(Part(usrFtp, "txtTextFileUpload"), TextBox).Text = strFile
-                Assert.Equal({"The file was uploaded SUCCESSFULLY to FTP location 'h21 uploads'."}, Answered(Sub() DirectCast(Part(usrFtp, "btnTestFtp"), Button).PerformClick()))
+                Assert.Equal({"The file was uploaded SUCCESSFULLY to FTP location 'config uploads'."}, Answered(Sub() DirectCast(Part(usrFtp, "btnTestFtp"), Button).PerformClick()))
                 frm.Close()
             End Using
             Dim objRequest = CType(Net.WebRequest.Create("ftp://127.0.0.1/up/" & Path.GetFileName(strFile)), Net.FtpWebRequest)
@@ -548,7 +548,7 @@ Public Class SettingsSecurityTests
                 Assert.Equal(New FileInfo(strFile).Length, objResponse.ContentLength)
             End Using
         Finally
-            If m_objRepository.FtpSettings("h21 uploads") IsNot Nothing Then m_objRepository.FtpSettings("h21 uploads").Delete()
+            If m_objRepository.FtpSettings("config uploads") IsNot Nothing Then m_objRepository.FtpSettings("config uploads").Delete()
             If objFtp IsNot Nothing Then objFtp.Kill() : objFtp.WaitForExit()
         End Try
     End Sub
@@ -566,9 +566,9 @@ Public Class SettingsSecurityTests
             Dim treeSettings = DirectCast(Part(frm, "treeSettings"), TreeView)
             treeSettings.SelectedNode = treeSettings.Nodes("SMTP Recipients")
             Dim usrRecipients = Page(frm)
-            Fill(usrRecipients, "txtSmtpGroupName|h21 refused", "txtRecipientName|Bob", "txtRecipientEmail|bob at example.org")
+            Fill(usrRecipients, "txtSmtpGroupName|config refused", "txtRecipientName|Bob", "txtRecipientEmail|bob at example.org")
             Assert.Equal({"Invalid SMTP Recipient email address"}, Answered(Sub() DirectCast(Part(usrRecipients, "btnAddRecipient"), Button).PerformClick()))
-            Assert.Null(m_objRepository.SmtpGroups("h21 refused"))
+            Assert.Null(m_objRepository.SmtpGroups("config refused"))
 
             treeSettings.SelectedNode = treeSettings.Nodes("FTP Settings & Locations")
             Dim usrFtp = Page(frm)
