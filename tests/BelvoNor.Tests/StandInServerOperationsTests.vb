@@ -8,7 +8,7 @@ Imports BelvoNor.Engine.Base
 ''' reads, and the drives.
 ''' </summary>
 <Collection("StandIn")>
-Public Class StandInPart2Tests
+Public Class StandInServerOperationsTests
     Private ReadOnly m_objServer As SQLServerBASE
 
     Public Sub New(ByVal objStandIn As StandInFixture)
