@@ -18,14 +18,14 @@ Public Class StandInServerOperationsTests
     <Fact>
     Public Sub CommandShellRunsOnlyWhileSpConfigureAllowsIt()
         m_objServer.DisableCommandShell(True)
-        Dim colRefused = m_objServer.CommandShell("echo part2")
+        Dim colRefused = m_objServer.CommandShell("echo ops")
         Assert.Equal(1, colRefused.Count)
         Assert.Contains("xp_cmdshell", CStr(colRefused(1)))
 
         ' turned on for the one command, and off again after it
-        Dim tblOutput = CType(m_objServer.ExecuteCommandShellWithEnable("echo part2"), DataTable)
-        Assert.Equal("part2", tblOutput.Rows(0)("output"))
-        Assert.Contains("xp_cmdshell", CStr(m_objServer.CommandShell("echo part2")(1)))
+        Dim tblOutput = CType(m_objServer.ExecuteCommandShellWithEnable("echo ops"), DataTable)
+        Assert.Equal("ops", tblOutput.Rows(0)("output"))
+        Assert.Contains("xp_cmdshell", CStr(m_objServer.CommandShell("echo ops")(1)))
 
         m_objServer.EnableCommandShell(True)
         Try
@@ -38,7 +38,7 @@ Public Class StandInServerOperationsTests
 
     <Fact>
     Public Sub ExtensionCopiesCompressesAndDecompressesFilesOnTheServer()
-        Dim strFolder = Path.Combine(Path.GetTempPath(), "part2-" & Guid.NewGuid().ToString("N"))
+        Dim strFolder = Path.Combine(Path.GetTempPath(), "ops-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(strFolder)
         Try
             Dim strSource = Path.Combine(strFolder, "db.bak")
@@ -64,28 +64,28 @@ Public Class StandInServerOperationsTests
 
     <Fact>
     Public Sub DetachedDatabaseLeavesAPrimaryFileThatAttachesAgain()
-        m_objServer.Query.ExecuteNonQuery("IF DB_ID(N'p2_again') IS NOT NULL DROP DATABASE [p2_again] IF DB_ID(N'p2_detach') IS NOT NULL DROP DATABASE [p2_detach] CREATE DATABASE [p2_detach]")
-        m_objServer.Query.ExecuteNonQuery("CREATE TABLE t (id int) INSERT INTO t VALUES (7)", 60, "p2_detach")
-        Dim strFile = CStr(m_objServer.Query.ExecuteScalar("SELECT filename FROM master..sysdatabases WHERE name = N'p2_detach'"))
-        Assert.Equal("p2_detach", m_objServer.MdfFileDatabase(strFile))
+        m_objServer.Query.ExecuteNonQuery("IF DB_ID(N'ops_again') IS NOT NULL DROP DATABASE [ops_again] IF DB_ID(N'ops_detach') IS NOT NULL DROP DATABASE [ops_detach] CREATE DATABASE [ops_detach]")
+        m_objServer.Query.ExecuteNonQuery("CREATE TABLE t (id int) INSERT INTO t VALUES (7)", 60, "ops_detach")
+        Dim strFile = CStr(m_objServer.Query.ExecuteScalar("SELECT filename FROM master..sysdatabases WHERE name = N'ops_detach'"))
+        Assert.Equal("ops_detach", m_objServer.MdfFileDatabase(strFile))
 
-        Call New DatabaseBASE(m_objServer, "p2_detach").Detach()
-        Assert.Equal(0, m_objServer.Query.ExecuteScalar("SELECT COUNT(*) FROM master..sysdatabases WHERE name = N'p2_detach'"))
+        Call New DatabaseBASE(m_objServer, "ops_detach").Detach()
+        Assert.Equal(0, m_objServer.Query.ExecuteScalar("SELECT COUNT(*) FROM master..sysdatabases WHERE name = N'ops_detach'"))
         Assert.True(m_objServer.IsMdfFile(strFile))
         Assert.Equal("", m_objServer.MdfFileDatabase(strFile))
 
         ' as 002's SQLServer.AttachDatabase sends it
-        m_objServer.Query.ExecuteNonQuery("EXEC master..sp_attach_single_file_db @dbname = N'p2_again', @physname = N'" & strFile & "'")
-        Assert.Equal(7, m_objServer.Query.ExecuteScalar("SELECT id FROM p2_again..t"))
-        m_objServer.Query.ExecuteNonQuery("DROP DATABASE [p2_again]")
+        m_objServer.Query.ExecuteNonQuery("EXEC master..sp_attach_single_file_db @dbname = N'ops_again', @physname = N'" & strFile & "'")
+        Assert.Equal(7, m_objServer.Query.ExecuteScalar("SELECT id FROM ops_again..t"))
+        m_objServer.Query.ExecuteNonQuery("DROP DATABASE [ops_again]")
     End Sub
 
     <Fact>
     Public Sub IndexFragmentationIsReadAndTheIndexDefragsAndRebuilds()
-        m_objServer.Query.ExecuteNonQuery("IF DB_ID(N'p2_index') IS NOT NULL DROP DATABASE [p2_index] CREATE DATABASE [p2_index]")
+        m_objServer.Query.ExecuteNonQuery("IF DB_ID(N'ops_index') IS NOT NULL DROP DATABASE [ops_index] CREATE DATABASE [ops_index]")
         m_objServer.Query.ExecuteNonQuery("CREATE TABLE t (id int, v nvarchar(60)) CREATE INDEX ix_v ON t (v) DECLARE @i int SET @i = 0 " &
-                                          "WHILE @i < 300 BEGIN INSERT INTO t VALUES (@i, REPLICATE(N'v', 50)) SET @i = @i + 1 END", 60, "p2_index")
-        Dim colIndexes As New IndexCollection(m_objServer, "p2_index", 0)
+                                          "WHILE @i < 300 BEGIN INSERT INTO t VALUES (@i, REPLICATE(N'v', 50)) SET @i = @i + 1 END", 60, "ops_index")
+        Dim colIndexes As New IndexCollection(m_objServer, "ops_index", 0)
         Dim objIndex = colIndexes("t", "ix_v")
 
         Assert.True(objIndex.Pages > 1)
@@ -93,8 +93,8 @@ Public Class StandInServerOperationsTests
         Assert.InRange(objIndex.LogicalFragmentation, 0, 100)
         objIndex.Defrag()
         objIndex.Rebuild(0)
-        Assert.Equal(300, m_objServer.Query.ExecuteScalar("SELECT COUNT(*) FROM t WHERE v > N'u'", 60, True, "p2_index"))
-        m_objServer.Query.ExecuteNonQuery("DROP DATABASE [p2_index]")
+        Assert.Equal(300, m_objServer.Query.ExecuteScalar("SELECT COUNT(*) FROM t WHERE v > N'u'", 60, True, "ops_index"))
+        m_objServer.Query.ExecuteNonQuery("DROP DATABASE [ops_index]")
     End Sub
 
     <Fact>
