@@ -1,5 +1,5 @@
 ' Stands in for Microsoft SQL Server: its file system extended procedures (xp_fileexist, xp_subdirs,
-' xp_dirtree, xp_fixeddrives) on this machine's files, and the helpers the part-2 built-ins share.
+' xp_dirtree, xp_fixeddrives) on this machine's files, and the helpers the other built-ins share.
 ' The program sends Windows paths: C:\ is this machine's root file system and \ is read as /.
 
 Public Module XProcs
