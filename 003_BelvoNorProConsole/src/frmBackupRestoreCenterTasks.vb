@@ -422,7 +422,6 @@ Public Class frmBackupRestoreCenterTasks
     End Sub
 
     '2/18/09
-    'BUGID#424
     Private Sub frmBackupRestoreCenterTasks_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             If GlobalTreeServer.SelectedItems.Count = 0 Then
