@@ -1,4 +1,0 @@
-Partial Class ezmsBackupWizard
-    Inherits ezmsWizardDialog
-
-End Class
