@@ -238,9 +238,11 @@ Public Class frmMgmCenterLocks
         Finally
             ' Only the current load hides the spinner, so a superseded load cannot hide the
             ' spinner of the load that replaced it.
-            If uidSync = m_uidSync Then
-                Me.Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
-            End If
+            ' The form may have been closed while it loaded; its handle is gone then.
+            Try
+                If uidSync = m_uidSync Then Me.Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
+            Catch ex As Exception
+            End Try
         End Try
     End Sub
 
