@@ -618,7 +618,11 @@ Public Class ezmsDrpRuleWizard
             If Me.InvokeRequired Then
                 ' The loading picture is stopped in every case, including when listing the items
                 ' failed.
-                Me.Invoke(New EnterpriseModule.StopLoadingPicDelegate(AddressOf EnterpriseModule.StopLoadingPic), picLoadingDatabases)
+                ' The wizard may have been closed while it loaded; its handle is gone then.
+                Try
+                    Me.Invoke(New EnterpriseModule.StopLoadingPicDelegate(AddressOf EnterpriseModule.StopLoadingPic), picLoadingDatabases)
+                Catch ex As Exception
+                End Try
             Else
                 EnterpriseModule.StopLoadingPic(picLoadingDatabases)
             End If
@@ -703,7 +707,11 @@ Public Class ezmsDrpRuleWizard
         Finally
             'Stop loading...
             If Me.InvokeRequired Then
-                Me.Invoke(New EnterpriseModule.StopLoadingPicDelegate(AddressOf EnterpriseModule.StopLoadingPic), picLoadingServers)
+                ' The wizard may have been closed while it loaded; its handle is gone then.
+                Try
+                    Me.Invoke(New EnterpriseModule.StopLoadingPicDelegate(AddressOf EnterpriseModule.StopLoadingPic), picLoadingServers)
+                Catch ex As Exception
+                End Try
             Else
                 EnterpriseModule.StopLoadingPic(picLoadingServers)
             End If
