@@ -37,7 +37,7 @@ Public Class AlertCfgRule
     End Property
 
     'returns the key under which the server is stored in AttachedServers
-    Friend Function AttachedServerKey(ByVal strServerName As String) As String
+    Public Function AttachedServerKey(ByVal strServerName As String) As String
         For Each strKey As String In New String() {strServerName, LCase(strServerName), UCase(strServerName)}
             Try
                 Dim objEntry As Object = AttachedServers(strKey)
@@ -49,7 +49,7 @@ Public Class AlertCfgRule
     End Function
 
     'returns the key under which the database is stored in the server's AttachedDatabases
-    Private Function AttachedDatabaseKey(ByVal strServerKey As String, ByVal strDatabaseName As String) As String
+    Public Function AttachedDatabaseKey(ByVal strServerKey As String, ByVal strDatabaseName As String) As String
         For Each strKey As String In New String() {strDatabaseName, LCase(strDatabaseName), UCase(strDatabaseName)}
             Try
                 Dim objEntry As Object = AttachedServers(strServerKey).AttachedDatabases.Item(strKey)

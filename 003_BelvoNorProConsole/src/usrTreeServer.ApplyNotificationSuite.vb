@@ -69,7 +69,7 @@ Partial Public Class usrTreeServer
                         ' AttachedServers dictionary is changed mid-enumeration if Detach
                         ' alters it.
                         For Each objAlertCfgRule As AlertCfgRule In Servers.SqlManageServer.SQLManage.AlertCfgManager.AlertRules(AlertAppliesToEnum.Server).Values
-                            If objAlertCfgRule.AttachedServers.ContainsKey(strServerName) Then lstAttachedServers.Add(objAlertCfgRule.AttachedServers.Item(strServerName))
+                            If objAlertCfgRule.AttachedServers.ContainsKey(strServerName) Then lstAttachedServers.Add(objAlertCfgRule.AttachedServers.Item(objAlertCfgRule.AttachedServerKey(strServerName)))
                         Next
 
                         'Dettach the servers from the custom rule
@@ -111,7 +111,7 @@ Partial Public Class usrTreeServer
                         For Each objAlertCfgRule As AlertCfgRule In Servers.SqlManageServer.SQLManage.AlertCfgManager.AlertRules(AlertAppliesToEnum.Database).Values
                             ' A database counts as attached only when the rule has an entry
                             ' for its server and that entry lists the database name.
-                            If objAlertCfgRule.AttachedServers.ContainsKey(strServerName) AndAlso objAlertCfgRule.AttachedServers.Item(strServerName).AttachedDatabases.ContainsKey(strDatabaseName) Then lstAttachedDatabases.Add(objAlertCfgRule.AttachedServers.Item(strServerName).AttachedDatabases.Item(strDatabaseName))
+                            If objAlertCfgRule.AttachedServers.ContainsKey(strServerName) AndAlso objAlertCfgRule.AttachedServers.Item(objAlertCfgRule.AttachedServerKey(strServerName)).AttachedDatabases.ContainsKey(strDatabaseName) Then lstAttachedDatabases.Add(objAlertCfgRule.AttachedServers.Item(objAlertCfgRule.AttachedServerKey(strServerName)).AttachedDatabases.Item(objAlertCfgRule.AttachedDatabaseKey(objAlertCfgRule.AttachedServerKey(strServerName), strDatabaseName)))
                         Next
 
                         'Dettach the databases from the custom rule

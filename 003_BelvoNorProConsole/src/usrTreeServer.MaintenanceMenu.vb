@@ -416,8 +416,8 @@ Partial Public Class usrTreeServer
                     Next
                 Next
                 For Each objAlertCfgRule As AlertCfgRule In Servers.SqlManageServer.SQLManage.AlertCfgManager.AlertRules(CustomAlertDefinition.AlertAppliesToEnum.DATABASE).Values
-                    If objAlertCfgRule.AttachedServers.ContainsKey(objPair.Key) AndAlso objAlertCfgRule.AttachedServers.Item(objPair.Key).AttachedDatabases.ContainsKey(objPair.Value) Then
-                        Dim objAttachedDatabase As AlertRuleAttachedDatabase = objAlertCfgRule.AttachedServers.Item(objPair.Key).AttachedDatabases.Item(objPair.Value)
+                    If objAlertCfgRule.AttachedServers.ContainsKey(objPair.Key) AndAlso objAlertCfgRule.AttachedServers.Item(objAlertCfgRule.AttachedServerKey(objPair.Key)).AttachedDatabases.ContainsKey(objPair.Value) Then
+                        Dim objAttachedDatabase As AlertRuleAttachedDatabase = objAlertCfgRule.AttachedServers.Item(objAlertCfgRule.AttachedServerKey(objPair.Key)).AttachedDatabases.Item(objAlertCfgRule.AttachedDatabaseKey(objAlertCfgRule.AttachedServerKey(objPair.Key), objPair.Value))
                         objActions.AddAction("Detach database '" & objPair.Value & "' ('" & objPair.Key & "') from notification suite '" & objAlertCfgRule.Name & "'", AddressOf objAttachedDatabase.Detach, False)
                     End If
                 Next
