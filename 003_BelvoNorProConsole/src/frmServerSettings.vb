@@ -115,29 +115,17 @@ Public Class frmServerSettings
     End Sub
 
     ''' <summary>
-    ''' An inheriting server shows "server_linked", and any other shows "server". The current key is
-    ''' compared first so that an unchanged node is not reassigned.
+    ''' Each server node under the backup settings gets its icon from whether the server inherits
+    ''' its advanced settings.
     ''' </summary>
     Private Sub UpdateInheritedBackupSettings()
         Try
-            If treeSettings.InvokeRequired Then
-                treeSettings.Invoke(New MethodInvoker(AddressOf UpdateInheritedBackupSettings))
-                Return
-            End If
             If m_nodBackupSettings IsNot Nothing Then
                 For Each node As TreeNode In m_nodBackupSettings.Nodes
                     Try
                         ' Servers is keyed by the node text, which holds the server name. A lookup
                         ' failure is caught per node, so the remaining nodes are still updated.
-                        If Servers(node.Text.ToString).AdvancedSettings.InheritSettings = True Then
-                            If Not node.ImageKey = "server_linked" Then
-                                node.ImageKey = "server_linked"
-                            End If
-                            If Not node.SelectedImageKey = "server_linked" Then node.SelectedImageKey = "server_linked"
-                        Else
-                            If Not node.ImageKey = "server" Then node.ImageKey = "server"
-                            If Not node.SelectedImageKey = "server" Then node.SelectedImageKey = "server"
-                        End If
+                        SetServerNodeIcon(node, Servers(node.Text.ToString).AdvancedSettings.InheritSettings = True)
                     Catch Ex As Exception
                         ActivityLogger.Exception(Ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
                     End Try
@@ -149,24 +137,27 @@ Public Class frmServerSettings
         End Try
     End Sub
 
+    ''' <summary>
+    ''' An inheriting server shows "server_linked", and any other shows "server". The current key is
+    ''' compared first so that an unchanged node is not reassigned. The refresh threads read the
+    ''' settings and call this, so only the icon change runs on the tree's thread.
+    ''' </summary>
+    Private Sub SetServerNodeIcon(ByVal node As TreeNode, ByVal bolInherits As Boolean)
+        If treeSettings.InvokeRequired Then
+            treeSettings.Invoke(New MethodInvoker(Sub() SetServerNodeIcon(node, bolInherits)))
+            Return
+        End If
+        Dim strImageKey As String = If(bolInherits, "server_linked", "server")
+        If Not node.ImageKey = strImageKey Then node.ImageKey = strImageKey
+        If Not node.SelectedImageKey = strImageKey Then node.SelectedImageKey = strImageKey
+    End Sub
+
     Private Sub UpdateInheritedSmtpServer()
         Try
-            If treeSettings.InvokeRequired Then
-                treeSettings.Invoke(New MethodInvoker(AddressOf UpdateInheritedSmtpServer))
-                Return
-            End If
             If m_nodSmtpServer IsNot Nothing Then
                 For Each node As TreeNode In m_nodSmtpServer.Nodes
                     Try
-                        If Servers(node.Text.ToString).SmtpSettings.InheritDefaults = True Then
-                            If Not node.ImageKey = "server_linked" Then
-                                node.ImageKey = "server_linked"
-                            End If
-                            If Not node.SelectedImageKey = "server_linked" Then node.SelectedImageKey = "server_linked"
-                        Else
-                            If Not node.ImageKey = "server" Then node.ImageKey = "server"
-                            If Not node.SelectedImageKey = "server" Then node.SelectedImageKey = "server"
-                        End If
+                        SetServerNodeIcon(node, Servers(node.Text.ToString).SmtpSettings.InheritDefaults = True)
                     Catch Ex As Exception
                         ActivityLogger.Exception(Ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
                     End Try
@@ -179,22 +170,10 @@ Public Class frmServerSettings
 
     Private Sub UpdateInheritedTsmServer()
         Try
-            If treeSettings.InvokeRequired Then
-                treeSettings.Invoke(New MethodInvoker(AddressOf UpdateInheritedTsmServer))
-                Return
-            End If
             If m_nodTsmServer IsNot Nothing Then
                 For Each node As TreeNode In m_nodTsmServer.Nodes
                     Try
-                        If Servers(node.Text.ToString).TsmSettings.InheritDefaults = True Then
-                            If Not node.ImageKey = "server_linked" Then
-                                node.ImageKey = "server_linked"
-                            End If
-                            If Not node.SelectedImageKey = "server_linked" Then node.SelectedImageKey = "server_linked"
-                        Else
-                            If Not node.ImageKey = "server" Then node.ImageKey = "server"
-                            If Not node.SelectedImageKey = "server" Then node.SelectedImageKey = "server"
-                        End If
+                        SetServerNodeIcon(node, Servers(node.Text.ToString).TsmSettings.InheritDefaults = True)
                     Catch Ex As Exception
                         ActivityLogger.Exception(Ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
                     End Try
@@ -207,22 +186,10 @@ Public Class frmServerSettings
 
     Private Sub UpdateInheritedSnmpServer()
         Try
-            If treeSettings.InvokeRequired Then
-                treeSettings.Invoke(New MethodInvoker(AddressOf UpdateInheritedSnmpServer))
-                Return
-            End If
             If m_nodSnmpServer IsNot Nothing Then
                 For Each node As TreeNode In m_nodSnmpServer.Nodes
                     Try
-                        If Servers(node.Text.ToString).SnmpSettings.InheritDefaults = True Then
-                            If Not node.ImageKey = "server_linked" Then
-                                node.ImageKey = "server_linked"
-                            End If
-                            If Not node.SelectedImageKey = "server_linked" Then node.SelectedImageKey = "server_linked"
-                        Else
-                            If Not node.ImageKey = "server" Then node.ImageKey = "server"
-                            If Not node.SelectedImageKey = "server" Then node.SelectedImageKey = "server"
-                        End If
+                        SetServerNodeIcon(node, Servers(node.Text.ToString).SnmpSettings.InheritDefaults = True)
                     Catch Ex As Exception
                         ActivityLogger.Exception(Ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
                     End Try
