@@ -171,17 +171,8 @@ Public Class Service
         End Using
 
       Catch ex1 As Exception
-        ' The "not installed" error is matched by its exact message text. Any failure is rethrown
-        ' when bolThrowExceptionOnFailure is set, and otherwise returns False.
-        If ex1.GetType Is GetType(InvalidOperationException) Then
-          If ex1.GetBaseException.Message = "The specified service does not exist as an installed service" Then
-            If bolThrowExceptionOnFailure Then
-              Throw ex1
-            Else
-              Return False
-            End If
-          End If
-        End If
+        ' Any failure, "not installed" included, is rethrown when bolThrowExceptionOnFailure is
+        ' set, and otherwise returns False.
         If bolThrowExceptionOnFailure Then Throw
         Return False
       End Try
@@ -232,15 +223,6 @@ Public Class Service
         End Using
 
       Catch ex1 As Exception
-        If ex1.GetType Is GetType(InvalidOperationException) Then
-          If ex1.GetBaseException.Message = "The specified service does not exist as an installed service" Then
-            If bolThrowExceptionOnFailure Then
-              Throw ex1
-            Else
-              Return False
-            End If
-          End If
-        End If
         If bolThrowExceptionOnFailure Then Throw
         Return False
       End Try
@@ -292,15 +274,6 @@ Public Class Service
         End Using
 
       Catch ex1 As Exception
-        If ex1.GetType Is GetType(InvalidOperationException) Then
-          If ex1.GetBaseException.Message = "The specified service does not exist as an installed service" Then
-            If bolThrowExceptionOnFailure Then
-              Throw ex1
-            Else
-              Return False
-            End If
-          End If
-        End If
         If bolThrowExceptionOnFailure Then Throw
         Return False
       End Try
