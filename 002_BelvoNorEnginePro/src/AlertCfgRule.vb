@@ -1,4 +1,3 @@
-Imports System.Collections.Generic
 Imports BelvoNor.Engine.Base.PrivilegesBASE
 Imports BelvoNor.Engine.Base.Query
 
@@ -38,26 +37,20 @@ Public Class AlertCfgRule
 
     'returns the key under which the server is stored in AttachedServers
     Public Function AttachedServerKey(ByVal strServerName As String) As String
-        For Each strKey As String In New String() {strServerName, LCase(strServerName), UCase(strServerName)}
-            Try
-                Dim objEntry As Object = AttachedServers(strKey)
-                Return strKey
-            Catch ex As KeyNotFoundException
-            End Try
-        Next
-        Return strServerName
+        Return StoredKey(AttachedServers.Keys, strServerName)
     End Function
 
     'returns the key under which the database is stored in the server's AttachedDatabases
     Public Function AttachedDatabaseKey(ByVal strServerKey As String, ByVal strDatabaseName As String) As String
-        For Each strKey As String In New String() {strDatabaseName, LCase(strDatabaseName), UCase(strDatabaseName)}
-            Try
-                Dim objEntry As Object = AttachedServers(strServerKey).AttachedDatabases.Item(strKey)
-                Return strKey
-            Catch ex As KeyNotFoundException
-            End Try
+        Return StoredKey(AttachedServers(strServerKey).AttachedDatabases.Keys, strDatabaseName)
+    End Function
+
+    'the name as given, all-lower or all-upper, whichever the keys hold, as the collections' ContainsKey matches
+    Private Shared Function StoredKey(ByVal colKeys As ICollection(Of String), ByVal strName As String) As String
+        For Each strKey As String In New String() {strName, LCase(strName), UCase(strName)}
+            If colKeys.Contains(strKey) Then Return strKey
         Next
-        Return strDatabaseName
+        Return strName
     End Function
 
 #End Region
