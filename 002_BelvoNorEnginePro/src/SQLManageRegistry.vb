@@ -93,21 +93,17 @@ Public Class SQLManageRegistryServer
 	Public Property SqlAuthentication() As Boolean
 		Get
 			Try
-				Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey)
 				' A missing key or value throws inside the Try and reads as True.
-				Try
+				Using rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey)
 					Return SQLManageDecrypt(rk_key.GetValue("SECURITY"), SQLManageModulePro.ServerEncryptionKey)
-				Finally
-					If Not rk_key Is Nothing Then rk_key.Close()
-				End Try
+				End Using
 			Catch ex As Exception
 				Return True
 			End Try
 		End Get
 		Set(ByVal Value As Boolean)
 			' OpenSubKey returns Nothing when the key is missing, so SetValue then throws.
-			Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey, True)
-			Try
+			Using rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey, True)
 				rk_key.SetValue("SECURITY", SQLManageEncrypt(Value, SQLManageModulePro.ServerEncryptionKey))
 				' When Value is True, USERNAME and PASSWORD are overwritten with plain empty strings,
 				' not encrypted ones.
@@ -115,78 +111,58 @@ Public Class SQLManageRegistryServer
 					rk_key.SetValue("USERNAME", "")
 					rk_key.SetValue("PASSWORD", "")
 				End If
-			Finally
-				If Not rk_key Is Nothing Then rk_key.Close()
-			End Try
+			End Using
 		End Set
 	End Property
 
 	Public Property UseOleDb() As Boolean
 		Get
 			Try
-				Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey)
-				Try
+				Using rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey)
 					Return SQLManageDecrypt(rk_key.GetValue("USEOLEDB"), SQLManageModulePro.ServerEncryptionKey)
-				Finally
-					If Not rk_key Is Nothing Then rk_key.Close()
-				End Try
+				End Using
 			Catch ex As Exception
 				Return False
 			End Try
 		End Get
 		Set(ByVal Value As Boolean)
-			Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey, True)
-			Try
+			Using rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey, True)
 				rk_key.SetValue("USEOLEDB", SQLManageEncrypt(Value, SQLManageModulePro.ServerEncryptionKey))
-			Finally
-				If Not rk_key Is Nothing Then rk_key.Close()
-			End Try
+			End Using
 		End Set
 	End Property
 
 	Public Property UserName() As String
 		Get
 			Try
-				Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey)
-				Try
+				Using rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey)
 					Return SQLManageDecrypt(rk_key.GetValue("USERNAME"), SQLManageModulePro.ServerEncryptionKey)
-				Finally
-					If Not rk_key Is Nothing Then rk_key.Close()
-				End Try
+				End Using
 			Catch ex As Exception
 				Return ""
 			End Try
 		End Get
 		Set(ByVal Value As String)
-			Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey, True)
-			Try
+			Using rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey, True)
 				rk_key.SetValue("USERNAME", SQLManageEncrypt(Trim(Value), SQLManageModulePro.ServerEncryptionKey))
-			Finally
-				If Not rk_key Is Nothing Then rk_key.Close()
-			End Try
+			End Using
 		End Set
 	End Property
 
 	Public Property Password() As String
 		Get
 			Try
-				Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey)
-				Try
+				Using rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey)
 					Return SQLManageDecrypt(rk_key.GetValue("PASSWORD"), SQLManageModulePro.ServerEncryptionKey)
-				Finally
-					If Not rk_key Is Nothing Then rk_key.Close()
-				End Try
+				End Using
 			Catch ex As Exception
 				Return ""
 			End Try
 		End Get
 		Set(ByVal Value As String)
-			Dim rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey, True)
-			Try
+			Using rk_key As RegistryKey = Registry.LocalMachine.OpenSubKey(RegKey, True)
 				rk_key.SetValue("PASSWORD", SQLManageEncrypt(Value, SQLManageModulePro.ServerEncryptionKey))
-			Finally
-				If Not rk_key Is Nothing Then rk_key.Close()
-			End Try
+			End Using
 		End Set
 	End Property
 
@@ -255,7 +231,7 @@ Public Class SQLManageRegistryServerCollection
 		If Item(strServerName) Is Nothing Then
 			' The subkey name is the encrypted trimmed name. CreateSubKey also opens an existing
 			' key.
-			Dim rk_key As RegistryKey = Registry.LocalMachine.CreateSubKey(RegKey & "\" & KeyName(Trim(strServerName)))
+			Dim rk_key As RegistryKey = Registry.LocalMachine.CreateSubKey(RegKey & "\" & KeyName(strServerName))
 			rk_key.SetValue("SECURITY", SQLManageEncrypt(bolSqlAuthentication.ToString(), SQLManageModulePro.ServerEncryptionKey))
 			rk_key.SetValue("USERNAME", SQLManageEncrypt(Trim(strUsername), SQLManageModulePro.ServerEncryptionKey))
 			rk_key.SetValue("PASSWORD", SQLManageEncrypt(strPassword, SQLManageModulePro.ServerEncryptionKey))
