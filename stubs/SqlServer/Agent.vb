@@ -249,11 +249,13 @@ Public Module Agent
             Dim strOutcome = If(s.Cancelled(), "The job was stopped prior to completion by User " & strInvoker & ".", "The job " & If(bolSucceeded, "succeeded", "failed") & ".") &
                              "  The Job was invoked by " & strInvokedBy & ".  The last step to run was step " & intLast & " (" & strLastName & ")."
             Dim intStatus = If(s.Cancelled(), 3, If(bolSucceeded, 1, 0))
-            History(s, strJobId, 0, "(Job outcome)", strOutcome, intStatus, started)
             Dim p As New Dictionary(Of String, Object) From {{"@o", intStatus}, {"@m", strOutcome}, {"@rd", DateInt(started)}, {"@rt", TimeInt(started)}, {"@d", DurationInt(Now - started)}, {"@j", strJobId}}
             If s.Run("UPDATE msdb.sysjobservers SET last_run_outcome = @o, last_outcome_message = @m, last_run_date = @rd, last_run_time = @rt, last_run_duration = @d WHERE job_id = @j", p) = 0 Then
                 s.Run("INSERT INTO msdb.sysjobservers VALUES (@j, 0, @o, @m, @rd, @rt, @d)", p)
             End If
+            ' the job outcome row goes in last, so whoever finds it also finds the outcome recorded and the job no longer running
+            SyncLock s_running : s_running.Remove(strKey) : End SyncLock
+            History(s, strJobId, 0, "(Job outcome)", strOutcome, intStatus, started)
         Catch ex As Exception
             Program.Log(s.Instance, "job " & strJobName & ": " & ex.ToString())
         Finally
