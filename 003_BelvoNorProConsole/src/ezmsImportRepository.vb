@@ -332,7 +332,7 @@ Public Class ezmsImportRepository
             mAlert_param8 = objAlert.Item("param8").InnerText
             mAlert_param9 = objAlert.Item("param9").InnerText
             mAlert_action = objAlert.Item("alert_action").InnerText
-            mAlert_action_config = objAlert.Item("alert_action").InnerText
+            mAlert_action_config = objAlert.Item("action_type").InnerText
 
             ' A new Import is created for every alert. Each call writes one alert straight away
             ' rather than queueing it.

@@ -296,6 +296,8 @@ Public Class SettingsSecurityTests
     <Fact>
     Public Sub RepositoryExportImportedIntoASecondRepositoryGivesTheSameRulesAndSuites()
         Dim strRules = Path.Combine(m_objStandIn.Folder, "config_rules.xml"), strNotifications = Path.Combine(m_objStandIn.Folder, "config_notifications.xml")
+        ' An alert whose action has a configuration of its own.
+        m_objRepository.Query.ExecuteNonQuery("INSERT INTO sqlmanage..ET_ALERTS_RULES (alert_name, applies_to, applies_to_name, rule_name, severity, popup, email, email_group, event_log, alert_action, action_type) VALUES (N'ss_action_alert', 0, N'', N'ss_rule', 2, 0, 0, N'', 0, N'ss_action', N'ss_action_type')")
         Using frm As New ezmsExportRepository()
             ' Both parts ticked and their locations typed; OK queues these four steps.
             DirectCast(Part(frm, "chkmaintenance"), CheckBox).Checked = True
@@ -309,8 +311,9 @@ Public Class SettingsSecurityTests
         End Using
         Const c_strRules As String = "SELECT r.rule_category, r.rule_name, r.rule_desc, r.rule_suffix, a.param_int_1, a.param_nvarchar_1, p.Recovery, p.AutoShrink, s.freq_type, s.freq_interval FROM sqlmanage..ET_RULES r LEFT JOIN sqlmanage..ET_ACTION a ON a.id = r.action_id AND r.rule_category <> 0 LEFT JOIN sqlmanage..ET_ACTION_PROP p ON p.id = r.action_id AND r.rule_category = 0 LEFT JOIN sqlmanage..ET_SCHEDULE s ON s.id = r.schedule_id ORDER BY r.rule_category, r.rule_name"
         Const c_strSuites As String = "SELECT suite_name, rule_category, rule_name FROM sqlmanage..ET_RULES_SUITE ORDER BY suite_name, rule_category, rule_name"
-        Const c_strAlerts As String = "SELECT alert_name, rule_name, severity FROM sqlmanage..ET_ALERTS_RULES ORDER BY alert_name"
+        Const c_strAlerts As String = "SELECT alert_name, rule_name, severity, alert_action, action_type FROM sqlmanage..ET_ALERTS_RULES ORDER BY alert_name"
         Dim strExpected = {Rows(m_objRepository, c_strRules), Rows(m_objRepository, c_strSuites), Rows(m_objRepository, c_strAlerts)}
+        m_objRepository.Query.ExecuteNonQuery("DELETE sqlmanage..ET_ALERTS_RULES WHERE alert_name = N'ss_action_alert'")
         Assert.NotEmpty(strExpected(0))
         Assert.NotEmpty(strExpected(1))
 
