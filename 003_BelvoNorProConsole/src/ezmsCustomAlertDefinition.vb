@@ -75,7 +75,8 @@ Public Class ezmsCustomAlertDefinition
     Public ReadOnly Property AlertTimeBasedDefaultInterval() As Integer
         Get
             ' Returns 0 when the alert is not time based. Otherwise the value is in seconds,
-            ' between 10 and 99999 per the designer range, and starts at 180.
+            ' between 10 and 99999 per the designer range, and starts at 180 or at the interval of
+            ' the definition passed in.
             If Not AlertTimeBased Then Return 0
             Return CInt(numDefaultTimeInterval.Value)
         End Get
@@ -265,6 +266,7 @@ Public Class ezmsCustomAlertDefinition
                 Next
 
                 chkAlertTimeBased.Checked = AlertDefinition.MonitorTimeBased
+                If AlertDefinition.MonitorTimeBased Then numDefaultTimeInterval.Value = AlertDefinition.MonitorTimeBasedDefaultInterval
 
                 ' An empty ExecutionContext means database context, matching
                 ' AlertExecutionContext. Only database alerts can use it; every other alert is

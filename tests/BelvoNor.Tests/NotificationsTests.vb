@@ -606,6 +606,17 @@ Public Class NotificationsTests
         End Using
     End Sub
 
+    ''' <summary>The definition wizard opened on a time-based definition keeps its saved interval.</summary>
+    <Fact>
+    Public Sub TimeBasedDefinitionKeepsItsIntervalInTheWizard()
+        Dim objCategory As New CustomAlertDefinitionCategory(s_colServers.SqlManageServer, Nothing, "nt timed", CustomAlertDefinition.AlertAppliesToEnum.DATABASE)
+        Dim objDefinition As New CustomAlertDefinition(s_colServers.SqlManageServer, objCategory, -1, "nt_timed", "nt_timed", CustomAlertDefinition.AlertMonitorTypeEnum.Added, "", "", "SELECT 1", "nt_timed", "", True, 600, True, False, "", False, Alert.AlertSeverityEnum.INFORMATION, False)
+        Using dlg As New ezmsCustomAlertDefinition(objDefinition)
+            dlg.Show()
+            Assert.Equal(600, dlg.AlertTimeBasedDefaultInterval)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' An alert definition given a numeric parameter in ezmsCustomAlertParamDefinition has its
     ''' query tried from the wizard with the parameter's value (ezmsQueryResults); edited, the
