@@ -33,8 +33,9 @@ Public Class frmEntSchedule
     Public Sub New()
         InitializeComponent()
 
-        ' Turns off the cross-thread check for every control, so the background refresh threads
-        ' can read and change lstJobs and grpFilter directly without an InvalidOperationException.
+        ' Turns off the cross-thread check for every control. The background refresh threads still
+        ' read lstJobs directly; their changes to lstJobs and grpFilter are handed to the page's
+        ' thread.
         Control.CheckForIllegalCrossThreadCalls = False
         ' 16 is the collapsed filter height and 123 the expanded one. UpdateFilterText and
         ' grpFilter_Click compare against exactly 123, so both values must stay in step with the
@@ -141,21 +142,23 @@ Public Class frmEntSchedule
 
                 If Not objSqlJobCollection Is Nothing Then
                     'modify and remove items
-                    ' Over a copy: Mono's ListView enumerates the live list, and removing an item there
-                    ' skips the one after it.
-                    For Each item As ListViewItem In Me.lstJobs.Items.Cast(Of ListViewItem).ToArray()
+                    ' Over a copy, taken on the page's thread: Mono's ListView enumerates the live list,
+                    ' and removing an item there skips the one after it.
+                    For Each item As ListViewItem In CType(Me.lstJobs.Invoke(New Func(Of ListViewItem())(Function() Me.lstJobs.Items.Cast(Of ListViewItem).ToArray())), ListViewItem())
                         ' Removes rows whose server and job name pair is no longer in the fresh
                         ' collection, such as deleted jobs or jobs from deselected servers.
                         If objSqlJobCollection.Job(item.SubItems(Me.lstJobs.Columns.IndexOfKey("clmServerName")).Text, item.SubItems(Me.lstJobs.Columns.IndexOfKey("clmJobName")).Text) Is Nothing Then
                             Try
-                                Me.lstJobs.SuspendLayout()
-                                Me.Invoke(New Action(Of ListViewItem)(AddressOf Me.lstJobs.Items.Remove), item)
+                                Me.lstJobs.Invoke(New MethodInvoker(AddressOf Me.lstJobs.SuspendLayout))
+                                Me.lstJobs.Invoke(New Action(Of ListViewItem)(AddressOf Me.lstJobs.Items.Remove), item)
 
                             Catch ex As Exception
                                 ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name)
                                 'do nothing just go to next, means job no longer exist
                             Finally
-                                Me.lstJobs.ResumeLayout()
+                                ' Posted, not waited for: a page that aborts this thread waits for
+                                ' its Finally to end.
+                                Me.lstJobs.BeginInvoke(New MethodInvoker(AddressOf Me.lstJobs.ResumeLayout))
                             End Try
                         End If
                         ' Called per item so that the item count in the filter header stays
@@ -189,9 +192,11 @@ Public Class frmEntSchedule
     Private m_objVerifyJobLock As New Object
     Private Sub VerifyJob(ByVal objJob As BelvoNor.Engine.Base.SqlJob)
         ' The list belongs to the page's thread: a call from a refresh thread is handed to it
-        ' (Mono's ListView leaves rows added from another thread undrawn).
-        If Me.InvokeRequired Then
-            Me.Invoke(New Action(Of BelvoNor.Engine.Base.SqlJob)(AddressOf VerifyJob), objJob)
+        ' (Mono's ListView leaves rows added from another thread undrawn). The list itself is
+        ' asked: under Mono the page answers False until its own window is made, and the first
+        ' refresh starts while it is being made.
+        If Me.lstJobs.InvokeRequired Then
+            Me.lstJobs.Invoke(New Action(Of BelvoNor.Engine.Base.SqlJob)(AddressOf VerifyJob), objJob)
             Return
         End If
         SyncLock m_objVerifyJobLock
@@ -936,6 +941,12 @@ Public Class frmEntSchedule
     End Sub
 
     Private Sub UpdateFilterText()
+        ' The header belongs to the page's thread: a call from a refresh thread is handed to it
+        ' (asked of the header itself, as in VerifyJob).
+        If Me.grpFilter.InvokeRequired Then
+            Me.grpFilter.Invoke(New MethodInvoker(AddressOf UpdateFilterText))
+            Return
+        End If
         Dim strFilter As String = ""
 
         Try

@@ -202,4 +202,37 @@ Public Class ScheduledOperationsTests
         objSchedule.Delete()
         Assert.False(Listed("so_sched").HasSchedule)
     End Sub
+
+    <Fact>
+    Public Sub PageListsTheSelectedServersJobsAndCountsThemInItsHeader()
+        MakeJob("so_shown", "SELECT 1")
+        Dim typModule = GetType(frmEntSchedule).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule")
+        typModule.GetProperty("Servers", Flags).SetValue(Nothing, s_colServers)
+        Using frmTree As New Windows.Forms.Form(), objTree As New usrTreeServer()
+            frmTree.Controls.Add(objTree)
+            frmTree.Show()
+            typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, objTree)
+            Try
+                objTree.ReloadTreeServerValues()
+                WaitFor(Function() If(objTree.NodesDatabases(m_objServer.ServerGroupName, m_objServer.Name)?.Count, 0) > 0, "tree")
+                objTree.SetSelection(m_objServer.ServerGroupName, m_objServer.Name)
+                Using frm As New frmEntSchedule()
+                    Dim lstJobs = DirectCast(Part(frm, "lstJobs"), Windows.Forms.ListView), grpFilter = DirectCast(Part(frm, "grpFilter"), Windows.Forms.GroupBox)
+                    ' The header is the page's: its text changes on the page's thread only.
+                    Dim trdPage = Threading.Thread.CurrentThread, bolElsewhere As Boolean = False
+                    AddHandler grpFilter.TextChanged, Sub() If Threading.Thread.CurrentThread IsNot trdPage Then bolElsewhere = True
+                    Try
+                        frm.Show()
+                        WaitFor(Function() lstJobs.Items.ContainsKey(m_objServer.Name & "_so_shown") AndAlso grpFilter.Text.EndsWith("Displaying " & lstJobs.Items.Count & " items >>>"), "listed and counted")
+                    Finally
+                        frm.Close()
+                    End Try
+                    Assert.False(bolElsewhere, "header text changed off the page's thread")
+                End Using
+            Finally
+                objTree.TreeServerRefreshStop()
+                typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, Nothing)
+            End Try
+        End Using
+    End Sub
 End Class
