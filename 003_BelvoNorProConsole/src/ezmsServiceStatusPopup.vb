@@ -43,8 +43,7 @@ Public Class ezmsServiceStatusPopup
     End Sub
     Private Sub StopAutoUpdate()
         Try
-            ' Set before the abort, so the polling loop and the wait loop in RestartService also
-            ' exit on the flag alone.
+            ' Set before the abort, so the polling loop also exits on the flag alone.
             m_bolClosing = True
             If Not m_trdServiceUpdate Is Nothing Then
                 m_trdServiceUpdate.Abort()
@@ -248,8 +247,8 @@ Public Class ezmsServiceStatusPopup
                         If srvLoop.Status = ServiceProcess.ServiceControllerStatus.Stopped Then Exit Do
                         IntCount += 1
                     Loop While IntCount <= 30
-                    ' Start is called whether the service reached Stopped, the wait timed out, or
-                    ' the form began closing.
+                    ' Start is called whether the service reached Stopped or the wait timed out.
+                    ' Closing the form waits for this thread, so it is not cut short there.
                     srvLoop.Start(False)
                 Catch Err As Exception
                     ActivityLogger.Exception(Err, Me.GetType.Name, Reflection.MethodInfo.GetCurrentMethod.Name)
@@ -342,13 +341,13 @@ Public Class ezmsServiceStatusPopup
     End Sub
 
     ''' <summary>
-    ''' The restart thread is aborted first, then StopAutoUpdate ends the polling, so neither thread
-    ''' keeps working on the controls after close.
+    ''' A restart in progress is waited for first, so a stopped service is started again, then
+    ''' StopAutoUpdate ends the polling, so no thread keeps working on the controls after close.
     ''' </summary>
     Private Sub ezmsServiceStatusPopup_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         Try
             If Not m_trdRestartService Is Nothing Then
-                m_trdRestartService.Abort()
+                m_trdRestartService.Join()
                 m_trdRestartService = Nothing
             End If
         Catch err As Exception

@@ -190,4 +190,23 @@ Public Class ServersTreeTests
         End Try
     End Sub
 
+    ''' <summary>The service status dialog closed right after its Restart link still leaves the service running.</summary>
+    <Fact>
+    Public Sub AgentServiceRestartedFromTheStatusDialogRunsAfterTheDialogCloses()
+        Dim objService As Service = s_colServers(m_objStandIn.ServerName(2)).Agent.Service
+        Dim objStatus As Object = objService
+        Try
+            Using frm As New ezmsServiceStatusPopup(New ServiceCollection(objService))
+                frm.Show()
+                GetType(ezmsServiceStatusPopup).GetMethod("lnkRestart_LinkClicked", Flags).Invoke(frm, {Nothing, Nothing})
+                WaitFor(Function() objStatus.Status().ToString() = "Stopped")
+                frm.Close()
+            End Using
+            Threading.Thread.Sleep(1000)
+            Assert.Equal("Running", objStatus.Status().ToString())
+        Finally
+            If objStatus.Status().ToString() <> "Running" Then objService.Start(True)
+        End Try
+    End Sub
+
 End Class
