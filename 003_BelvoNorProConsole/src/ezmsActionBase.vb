@@ -50,7 +50,8 @@ Public Class ezmsActionBase
     Private m_bolStarted As Boolean = False
     Private m_dtmStart As DateTime
     ''' <summary>
-    ''' Cleared by any failed Finish and never set back, so it stays True if no command ran.
+    ''' Cleared by any failed Finish or by a cancel and never set back, so it stays True if no
+    ''' command ran and nothing was cancelled.
     ''' </summary>
     Protected m_bolAllSuccess As Boolean = True
     Protected m_bolAllowCancel As Boolean = True
@@ -144,7 +145,7 @@ Public Class ezmsActionBase
                 Dim dlgResult As DialogResult = MsgBox("Are you sure you wish to cancel the current execution?" + vbNewLine + "(Cancelling an SQL command may cause it to rollback which can result with server ""freeze"")", MsgBoxStyle.YesNo)
                 If dlgResult = Windows.Forms.DialogResult.Yes Then
                     ' A failed "OPERATION CANCELLED" row is recorded only if a command was in
-                    ' flight, and only then is m_bolAllSuccess cleared.
+                    ' flight; m_bolAllSuccess is cleared either way.
                     StopExecution()
                     e.Cancel = False
                 Else
@@ -494,11 +495,13 @@ Public Class ezmsActionBase
     ''' <summary>
     ''' The execution thread is aborted first so it posts no further Start or Finish.
     ''' ExecutionFinish is then raised from the calling thread, which clears m_bolActionExecuting.
+    ''' A cancelled action is never reported as successful, even with no command in flight.
     ''' </summary>
     Protected Sub StopExecution()
         m_trdExecution.Abort()
         Me.lblExecutingIndication.Text = ""
         Finish(False, "OPERATION CANCELLED")
+        m_bolAllSuccess = False
         RaiseEvent ExecutionFinish()
     End Sub
 

@@ -88,6 +88,34 @@ Public Class MainWindowTests
         s_objSettings.AutoCloseSuccessfullActions = True
     End Sub
 
+    ''' <summary>An action whose second command has not started yet when it is cancelled.</summary>
+    Private Class ActionCancelledBetweenCommands
+        Inherits ezmsActionBase
+        Protected Overrides Sub StartExecution()
+            StartAll()
+            Start("first")
+            Finish(True)
+            Threading.Thread.Sleep(Threading.Timeout.Infinite)
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub ActionWindowCancelledBetweenCommandsEndsAsFailedAndStaysOpen()
+        s_objSettings.AutoCloseSuccessfullActions = True
+        Using frm As New ActionCancelledBetweenCommands()
+            Dim bolStatus As Boolean? = Nothing
+            AddHandler frm.ActionCompleted, Sub(b) bolStatus = b
+            frm.Show()
+            WaitFor(Function() DirectCast(Part(frm, "toolActionSucceeded"), ToolStripItem).Text = "Succeeded [1]")
+            ' What the Cancel button does once its question is answered Yes.
+            GetType(ezmsActionBase).GetMethod("StopExecution", Flags).Invoke(frm, Nothing)
+            Application.DoEvents()
+            Assert.Equal(False, bolStatus)
+            Assert.False(frm.ExecutionStatus)
+            Assert.False(frm.IsDisposed)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub MultiServerReportHeadsWithTheQueryTextOnlyWhileTheOptionIsOn()
         Using frm As New frmQuery()
