@@ -304,26 +304,26 @@ Public Class frmActionRestore
                 Select Case objBackupHistory.Type
                     Case "DATA"
                         'Restore from full backup
-                        blnStatus = Me.RestoreFromFile(Me.RestoreFromServerName, Me.RestoreToServerName, RestoreFromDatabaseName, RestoreToDatabaseName, RestoreNewDatabase, strFileName, DatabaseBASE.RestoreTypeEnum.DATABASE, True, System.DateTime.MinValue, Me.RestoreFromFilePosition)
+                        blnStatus = Me.RestoreFromFile(Me.RestoreFromServerName, Me.RestoreToServerName, RestoreFromDatabaseName, RestoreToDatabaseName, RestoreNewDatabase, strFileName, DatabaseBASE.RestoreTypeEnum.DATABASE, True, System.DateTime.MinValue, objBackupHistory.Position)
                         ' Any failed step stops the chain, but PostDatabaseRestore below still
                         ' runs on whatever state the database was left in.
                         If blnStatus = False Then Exit For
                     Case "DIFFERENTIAL"
                         'Restore from diferential backup
-                        blnStatus = Me.RestoreFromFile(Me.RestoreFromServerName, Me.RestoreToServerName, RestoreFromDatabaseName, RestoreToDatabaseName, False, strFileName, DatabaseBASE.RestoreTypeEnum.DATABASE, True, System.DateTime.MinValue, Me.RestoreFromFilePosition)
+                        blnStatus = Me.RestoreFromFile(Me.RestoreFromServerName, Me.RestoreToServerName, RestoreFromDatabaseName, RestoreToDatabaseName, False, strFileName, DatabaseBASE.RestoreTypeEnum.DATABASE, True, System.DateTime.MinValue, objBackupHistory.Position)
                         If blnStatus = False Then Exit For
                     Case "LOG"
-                        ' Only the log entry whose file, as the target server reads it, is the
-                        ' chosen file gets the caller's point in time and KeepOpenWhenFinished.
-                        ' Every earlier file passes True and DateTime.MinValue so that later files
-                        ' in the chain can still be applied.
-                        If strFileName = Me.RestoreFromFileName Then
+                        ' Only the log entry whose file, as the target server reads it, and
+                        ' position are the chosen ones gets the caller's point in time and
+                        ' KeepOpenWhenFinished. Every earlier log passes True and DateTime.MinValue
+                        ' so that later logs in the chain can still be applied.
+                        If strFileName = Me.RestoreFromFileName AndAlso objBackupHistory.Position = Me.RestoreFromFilePosition Then
                             'If the last restore file then complete with recovery 
-                            blnStatus = Me.RestoreFromFile(Me.RestoreFromServerName, Me.RestoreToServerName, RestoreFromDatabaseName, RestoreToDatabaseName, False, strFileName, DatabaseBASE.RestoreTypeEnum.Log, Me.KeepOpenWhenFinished, RestoreToPointInTime, Me.RestoreFromFilePosition)
+                            blnStatus = Me.RestoreFromFile(Me.RestoreFromServerName, Me.RestoreToServerName, RestoreFromDatabaseName, RestoreToDatabaseName, False, strFileName, DatabaseBASE.RestoreTypeEnum.Log, Me.KeepOpenWhenFinished, RestoreToPointInTime, objBackupHistory.Position)
                             If blnStatus = False Then Exit For
                         Else
                             'Restore from log backup  (without recovery)
-                            blnStatus = Me.RestoreFromFile(Me.RestoreFromServerName, Me.RestoreToServerName, RestoreFromDatabaseName, RestoreToDatabaseName, False, strFileName, DatabaseBASE.RestoreTypeEnum.Log, True, System.DateTime.MinValue, Me.RestoreFromFilePosition)
+                            blnStatus = Me.RestoreFromFile(Me.RestoreFromServerName, Me.RestoreToServerName, RestoreFromDatabaseName, RestoreToDatabaseName, False, strFileName, DatabaseBASE.RestoreTypeEnum.Log, True, System.DateTime.MinValue, objBackupHistory.Position)
                             If blnStatus = False Then Exit For
                         End If
                 End Select
