@@ -78,9 +78,10 @@ Public Class QuerySqlConnection
         strError = "Connection timeout has reached, unable to open connection to the server"
         ' ConnectionTimeout is in seconds and WaitOne takes milliseconds, so 15 becomes 15000.
         m_isConnectionOpen.WaitOne(Me.Connection.ConnectionTimeout * 1000, True)
+        ' Only an open connection is ready; one still connecting keeps the timeout message.
         If (Me.Connection.State = ConnectionState.Broken Or Me.Connection.State = ConnectionState.Closed) Then
             strError = m_strException
-        Else
+        ElseIf Me.Connection.State = ConnectionState.Open Then
             strError = ""
         End If
         Return strError

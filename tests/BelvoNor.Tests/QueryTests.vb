@@ -117,4 +117,15 @@ Public Class QueryTests
         Assert.Equal(1, m_objServer.Query.ExecuteDataSelect("SELECT LEN(@name) - 6 AS n", objParameters:=objParameters).Rows(0)("n"))
     End Sub
 
+    <Fact>
+    Public Sub ServerThatNeverAnswersIsNotReadyAtTheTimeOut()
+        ' The listener takes the connection but never answers the pre-login.
+        Dim objListener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        objListener.Start()
+        Dim objSilent As New SQLServerBASE("127.0.0.1," & CType(objListener.LocalEndpoint, Net.IPEndPoint).Port, True, StandInFixture.Login, StandInFixture.Password, False, False, False, False, False, "")
+
+        Assert.NotEqual("", New QuerySqlConnection(objSilent).WaitForOpenConnection())
+        objListener.Stop()
+    End Sub
+
 End Class
