@@ -313,7 +313,7 @@ Public Class frmQuery
 
                 For Each dgColumn As DataGridViewColumn In dgResults.Columns
                     sbReportBody.Append("<td nowrap style='border-bottom: solid 2px dimgray'>")
-                    sbReportBody.Append(dgColumn.Name)
+                    sbReportBody.Append(System.Net.WebUtility.HtmlEncode(dgColumn.Name))
                     sbReportBody.Append("</td>")
                 Next
 
@@ -329,7 +329,7 @@ Public Class frmQuery
                         If dgRow.Cells(dgRowColumn.Name).FormattedValue.GetType Is GetType(System.Drawing.Bitmap) Then
                             sbReportBody.AppendLine("")
                         Else
-                            sbReportBody.Append(dgRow.Cells(dgRowColumn.Name).FormattedValue)
+                            sbReportBody.Append(System.Net.WebUtility.HtmlEncode(CStr(dgRow.Cells(dgRowColumn.Name).FormattedValue)))
                         End If
 
                         sbReportBody.Append("</td>")
@@ -346,7 +346,7 @@ Public Class frmQuery
 
             ' Only blank-line pairs (two line feeds) become <br>; single line breaks are left as
             ' they are.
-            strTextData = sbReportHeader.ToString & "<tr><td><font style='font-family: Verdana; font-size: 8pt;'><B>Executed query:</B> <I>" & strQueryText.Replace(vbLf & vbLf, "<br>") & "</I></font></td><td align=right valign=top><b>" & strCompanyName & "</b></td></tr>" & sbReportBody.ToString
+            strTextData = sbReportHeader.ToString & "<tr><td><font style='font-family: Verdana; font-size: 8pt;'><B>Executed query:</B> <I>" & System.Net.WebUtility.HtmlEncode(strQueryText).Replace(vbLf & vbLf, "<br>") & "</I></font></td><td align=right valign=top><b>" & System.Net.WebUtility.HtmlEncode(strCompanyName) & "</b></td></tr>" & sbReportBody.ToString
             strHTMLData = sbReportHeader.ToString & sbReportBody.ToString
         Catch ex As Exception
             strTextData = "Error generating report: " & ex.Message
@@ -1345,8 +1345,8 @@ Public Class frmQuery
     End Sub
 
     Private Sub m_pdReport_PrintPage(ByVal sender As Object, ByVal e As Printing.PrintPageEventArgs) Handles m_pdReport.PrintPage
-        ' Rows on lines, cells apart by tabs, the report's own tags and the line breaks after them dropped (a "<" in the query or a cell stays); each page goes on where the last ended.
-        Dim strText As String = System.Text.RegularExpressions.Regex.Replace(System.Text.RegularExpressions.Regex.Replace(m_strReportHtml, "(</?(html|body|table|tr|td)( [^>]*)?>)\r?\n", "$1").Replace("</tr>", vbLf).Replace("</td>", vbTab).Replace("<br>", vbLf), "</?(html|body|table|tr|td|br|font|B|I|b)( [^>]*)?>|\r", "")
+        ' Rows on lines, cells apart by tabs, the report's own tags and the line breaks after them dropped, the encoded text of the query and the cells read back as typed and fetched; each page goes on where the last ended.
+        Dim strText As String = System.Net.WebUtility.HtmlDecode(System.Text.RegularExpressions.Regex.Replace(System.Text.RegularExpressions.Regex.Replace(m_strReportHtml, "(</?(html|body|table|tr|td)( [^>]*)?>)\r?\n", "$1").Replace("</tr>", vbLf).Replace("</td>", vbTab).Replace("<br>", vbLf), "</?(html|body|table|tr|td|br|font|B|I|b)( [^>]*)?>|\r", ""))
         strText = strText.Substring(Math.Min(m_intReportPrinted, strText.Length))
         Dim intChars, intLines As Integer
         Using fntReport As New Font("Verdana", 8)

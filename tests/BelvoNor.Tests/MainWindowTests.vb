@@ -130,8 +130,22 @@ Public Class MainWindowTests
                 GetType(frmQuery).GetMethod("GenerateReport", Flags).Invoke(frm, Nothing)
                 Dim strReport = CStr(Part(frm, "m_strReportHtml"))
                 Assert.Contains("<td style='padding-left: 3px; padding-right: 3px;'>console report</td>", strReport)
-                Assert.Equal(bolQueryText, strReport.Contains("<B>Executed query:</B> <I>SELECT N'console report' AS console</I>"))
+                Assert.Equal(bolQueryText, strReport.Contains("<B>Executed query:</B> <I>SELECT N&#39;console report&#39; AS console</I>"))
             Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReportShowsMarkupFromTheResultsAsText()
+        Using frm As New frmQuery()
+            frm.Show()
+            DirectCast(Part(frm, "txtQuery"), RichTextBox).Text = "SELECT N'<b>bold</b>' AS [<i>name]"
+            DirectCast(Part(frm, "mnuExecuteQueryRepository"), ToolStripItem).PerformClick()
+            WaitFor(Function() TypeOf Part(frm, "m_trdExecuteQuery") Is Threading.Thread AndAlso Not DirectCast(Part(frm, "m_trdExecuteQuery"), Threading.Thread).IsAlive)
+            GetType(frmQuery).GetMethod("GenerateReport", Flags).Invoke(frm, Nothing)
+            Dim strReport = CStr(Part(frm, "m_strReportHtml"))
+            Assert.Contains(">&lt;i&gt;name</td>", strReport)
+            Assert.Contains(">&lt;b&gt;bold&lt;/b&gt;</td>", strReport)
         End Using
     End Sub
 
