@@ -664,6 +664,9 @@ Public Class frmQuery
                                 ' Each selection has its own Try, so one failing server only
                                 ' writes a message and the loop carries on with the rest.
                                 Try
+                                    ' A selection no case below runs merges nothing, not the previous selection's rows.
+                                    dsWork = Nothing
+
                                     'Validates the activation
                                     If Not Servers(objSelect.ServerName).SQLManage.Activation.Valid Then
                                         Throw New Exception("Activation error: " & Servers(objSelect.ServerName).SQLManage.Activation.Message)
