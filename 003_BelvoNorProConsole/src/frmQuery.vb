@@ -1168,7 +1168,7 @@ Public Class frmQuery
 
     ''' <summary>
     ''' The export writes m_dsQuery rather than the grids, with one header line and a blank line
-    ''' after each table.
+    ''' after each table. A quote in a name or value is doubled, as CSV reads it back.
     ''' </summary>
     Private Sub mnuQueryResultSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQueryResultSave.Click
         Try
@@ -1203,7 +1203,7 @@ Public Class frmQuery
                     strLineText = ""
 
                     For Each dcResults As DataColumn In dtResults.Columns
-                        strLineText = strLineText & """" & dcResults.Caption.ToString & ""","
+                        strLineText = strLineText & """" & dcResults.Caption.ToString.Replace("""", """""") & ""","
                     Next
 
                     ' The trailing comma is cut off. Example: "a","b", becomes "a","b". A table
@@ -1221,7 +1221,7 @@ Public Class frmQuery
 
                                 strLineText = strLineText & """" & IgnoreNullString(strValue, "", True) & ""","
                             Else
-                                strLineText = strLineText & """" & IgnoreNullString(drResults(intIndex), "", True) & ""","
+                                strLineText = strLineText & """" & IgnoreNullString(drResults(intIndex), "", True).Replace("""", """""") & ""","
                             End If
                         Next
 

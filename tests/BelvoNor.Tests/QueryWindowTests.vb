@@ -104,6 +104,28 @@ Public Class QueryWindowTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ResultsSavedAsCsvKeepAQuoteInAValue()
+        Dim strFile = Path.Combine(Path.GetTempPath(), "qw_results_" & Guid.NewGuid().ToString("N") & ".csv")
+        Using frm As New frmQuery(), tmr As New Timer With {.Interval = 300}
+            frm.Show()
+            Run(frm, "SELECT N'5"" disk' AS size", 1)
+            ' The save dialog gets the file name, the message that follows its OK.
+            AddHandler tmr.Tick, Sub()
+                                     For Each f In Application.OpenForms.Cast(Of Form).Where(Function(o) o.Modal AndAlso o.Visible).ToArray()
+                                         Dim objDialog = TryCast(f.GetType().GetField("owner", Flags)?.GetValue(f), FileDialog)
+                                         If objDialog Is Nothing Then f.DialogResult = DialogResult.OK : Continue For
+                                         DirectCast(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(objDialog), ComboBox).Text = strFile
+                                         DirectCast(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(objDialog), Button).PerformClick()
+                                     Next
+                                 End Sub
+            tmr.Start()
+            DirectCast(Part(frm, "mnuQueryResultSave"), ToolStripItem).PerformClick()
+        End Using
+        Assert.Equal({"""size""", """5"""" disk"""}, File.ReadAllLines(strFile).Take(2))
+        File.Delete(strFile)
+    End Sub
+
     ''' <summary>
     ''' A comparison query over three databases, from behind the activation check (it refuses a run
     ''' on several servers without a key): what the run fetches for each Database selection is
