@@ -46,6 +46,8 @@ Public Class dlgPath
             Else
                 radSelected.Checked = True
             End If
+            ' Setting Checked in code does not raise Click, so the enabled controls are synced here.
+            radioButtons_Click(Me, Nothing)
         End Set
     End Property
     Public Property PathManual() As String

@@ -273,6 +273,16 @@ Public Class MaintenanceRulesTests
         colRules("mr paths").Delete()
     End Sub
 
+    ''' <summary>A new rule path's dialog (dlgPath) set to the query option lets the query be typed and tested.</summary>
+    <Fact>
+    Public Sub PathDialogSetToTheQueryOptionTakesAQuery()
+        Using dlg As New dlgPath
+            dlg.PathType = RulePath.PathTypeEnum.SELECTED
+            Assert.True(DirectCast(Part(dlg, "txtSelectedQuery"), TextBox).Enabled)
+            Assert.True(DirectCast(Part(dlg, "btnTestQuery"), Button).Enabled)
+        End Using
+    End Sub
+
     ''' <summary>A new optimisation rule's wizard names it after the next free MyRuleN and gives it its own job suffix.</summary>
     <Fact>
     Public Sub NewOptimisationRuleGetsAFreeNameAndItsOwnSuffix()
