@@ -1063,8 +1063,9 @@ Public Class ezmsEditSqlJob
                 If Me.JobServerName = "" Then
                     Throw New Exception("Invalid server name")
                 End If
-                ' A single job can be saved only with at least one listed step.
-                If Me.lstJobSteps.Items.Count = 0 Then
+                ' A single job can be saved only with at least one listed step. Opened with no job
+                ' and not as a new job, no step can be added, so the job is created without steps.
+                If Me.lstJobSteps.Items.Count = 0 And Not (Me.Job Is Nothing And Not Me.IsNewJob) Then
                     Throw New Exception("Unable to save a job without steps")
                 End If
 

@@ -168,6 +168,19 @@ Public Class ScheduledOperationsTests
         End Using
     End Sub
 
+    ''' <summary>The job dialog opened with no job and not as a new job creates the job from its General tab on OK.</summary>
+    <Fact>
+    Public Sub JobDialogWithNoJobCreatesTheJobOnOk()
+        GetType(frmEntMainPage).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule").GetProperty("Servers", Flags).SetValue(Nothing, s_colServers)
+        Using frm As New ezmsEditSqlJob(m_objServer.Name, False), tmr As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler tmr.Tick, Sub() Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList().ForEach(Sub(f) f.Close())
+            tmr.Start()
+            DirectCast(Part(frm, "txtJobName"), Windows.Forms.TextBox).Text = "so_bare"
+            GetType(ezmsEditSqlJob).GetMethod("BtnOk_Click", Flags).Invoke(frm, {Nothing, EventArgs.Empty})
+        End Using
+        Assert.NotNull(Listed("so_bare"))
+    End Sub
+
     <Fact>
     Public Sub SavedJobRunsFromItsChosenStartStepUnderItsNewName()
         m_objServer.Query.ExecuteNonQuery("IF OBJECT_ID(N'so_db..so_start') IS NULL CREATE TABLE so_db..so_start (v int)")
