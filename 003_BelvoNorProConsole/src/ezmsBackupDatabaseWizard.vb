@@ -380,38 +380,42 @@ Public Class ezmsBackupDatabaseWizard
         ProgressBar_Encryption.Enabled = chkUseEncryption.Checked
     End Sub
     Private Sub tabControl1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tabControl1.SelectedIndexChanged
-        Dim intTabIndex As Integer = Me.tabControl1.SelectedIndex
+        Try
+            Dim intTabIndex As Integer = Me.tabControl1.SelectedIndex
 
-        ' Index 2 is Summary because the tabs are added in the order Location, Backup, Summary.
-        Select Case intTabIndex
-            Case 2 'Summary
+            ' Index 2 is Summary because the tabs are added in the order Location, Backup, Summary.
+            Select Case intTabIndex
+                Case 2 'Summary
 
-                'Fill up summary with information about the selected report
-                Dim objStringBuilder As New System.Text.StringBuilder
-                objStringBuilder.AppendLine("<body style='font-family:Tahoma; font-size: 8pt; cursor: default;'>")
-                objStringBuilder.AppendLine("<table border=0 width='100%' height='100%'>")
-                objStringBuilder.AppendLine("<tr>")
-                ' The HTML from Settings is inserted as is. If the getter returned Nothing, this
-                ' line throws.
-                objStringBuilder.AppendLine("<td>" + Settings.ToStringHTML + "</td>")
-                objStringBuilder.AppendLine("</tr>")
-                objStringBuilder.AppendLine("<tr><td>")
-                objStringBuilder.AppendLine("<hr />")
-                ' The href must stay equal to the Case value in HtmlWindow1_LinkClicked.
-                objStringBuilder.AppendLine("<a id='GenerateBatchFile' href='GenerateBatchFile'>Click here to generate remote backup batch file...</a>")
-                objStringBuilder.AppendLine("<br /><font color='#736F6E'>(This batch file will includes all parameters specified, and can be used for executing the backup command from a remote machine)</font>")
-                objStringBuilder.AppendLine("<hr />")
-                objStringBuilder.AppendLine("</td></tr>")
-                objStringBuilder.AppendLine("<tr>")
-                objStringBuilder.AppendLine("<td valign='bottom'><FONT COLOR='#736F6E'>Click the ""Finish"" button to perform the operation with the above settings</font></td>")
-                objStringBuilder.AppendLine("</tr>")
-                objStringBuilder.AppendLine("</table>")
-                objStringBuilder.AppendLine("</body>")
+                    'Fill up summary with information about the selected report
+                    Dim objStringBuilder As New System.Text.StringBuilder
+                    objStringBuilder.AppendLine("<body style='font-family:Tahoma; font-size: 8pt; cursor: default;'>")
+                    objStringBuilder.AppendLine("<table border=0 width='100%' height='100%'>")
+                    objStringBuilder.AppendLine("<tr>")
+                    ' The HTML from Settings is inserted as is. If the getter returned Nothing, this
+                    ' line throws and the Catch below logs and shows it.
+                    objStringBuilder.AppendLine("<td>" + Settings.ToStringHTML + "</td>")
+                    objStringBuilder.AppendLine("</tr>")
+                    objStringBuilder.AppendLine("<tr><td>")
+                    objStringBuilder.AppendLine("<hr />")
+                    ' The href must stay equal to the Case value in HtmlWindow1_LinkClicked.
+                    objStringBuilder.AppendLine("<a id='GenerateBatchFile' href='GenerateBatchFile'>Click here to generate remote backup batch file...</a>")
+                    objStringBuilder.AppendLine("<br /><font color='#736F6E'>(This batch file will includes all parameters specified, and can be used for executing the backup command from a remote machine)</font>")
+                    objStringBuilder.AppendLine("<hr />")
+                    objStringBuilder.AppendLine("</td></tr>")
+                    objStringBuilder.AppendLine("<tr>")
+                    objStringBuilder.AppendLine("<td valign='bottom'><FONT COLOR='#736F6E'>Click the ""Finish"" button to perform the operation with the above settings</font></td>")
+                    objStringBuilder.AppendLine("</tr>")
+                    objStringBuilder.AppendLine("</table>")
+                    objStringBuilder.AppendLine("</body>")
 
-                'Set the HTML string to the HTML control
-                HtmlWindow1.Text = objStringBuilder.ToString()
+                    'Set the HTML string to the HTML control
+                    HtmlWindow1.Text = objStringBuilder.ToString()
 
-        End Select
+            End Select
+        Catch ex As System.Exception
+            ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
+        End Try
     End Sub
 
 

@@ -240,6 +240,21 @@ Public Class BackupRestoreTests
         End Using
     End Sub
 
+    ''' <summary>The immediate backup wizard's Summary opened with encryption on and no key shows the failure and the wizard stays.</summary>
+    <Fact>
+    Public Sub BackupWizardSummaryWithEncryptionAndNoKeyStaysOpen()
+        GetType(frmEntMainPage).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule").GetProperty("Servers", Flags).SetValue(Nothing, s_colServers)
+        Using frmWizard As New ezmsBackupDatabaseWizard, tmr As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler tmr.Tick, Sub() Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToList().ForEach(Sub(f) f.Close())
+            tmr.Start()
+            DirectCast(Part(frmWizard, "radBackupVirtualDevice"), Windows.Forms.RadioButton).Checked = True
+            DirectCast(Part(frmWizard, "chkUseEncryption"), Windows.Forms.CheckBox).Checked = True
+            frmWizard.Show()
+            DirectCast(Part(frmWizard, "tabControl1"), Windows.Forms.TabControl).SelectedIndex = 2
+            Assert.True(frmWizard.Visible)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' Deleting a backup's history (the Management Center's backup panel) refuses without a key;
     ''' behind the check, SQLServerBASE's DeleteBackupHistory on a server that reports SQL Server
