@@ -121,6 +121,12 @@ Public Class ezmsAttachDatabaseDialog
             ' The name is whatever is in txtAttachAs, whether Verify filled it or the user typed
             ' it.
             CType(Servers.Item(Me.ServerName), BelvoNor.Engine.Base.SQLServerBASE).AttachMdfFile(Trim$(txtAttachAs.Text), Trim$(txtAttachFile.Text))
+            ' The attaching login becomes the owner, so the chosen owner is set afterwards when it
+            ' differs.
+            Dim objAttached As New BelvoNor.Engine.Base.DatabaseBASE(CType(Servers.Item(Me.ServerName), BelvoNor.Engine.Base.SQLServerBASE), Trim$(txtAttachAs.Text))
+            If Not cmbDatabaseOwner.SelectedItem Is Nothing AndAlso objAttached.Owner <> cmbDatabaseOwner.SelectedItem.ToString Then
+                objAttached.ChangeOwner(cmbDatabaseOwner.SelectedItem.ToString)
+            End If
             MsgBox("Database " & Trim$(txtAttachAs.Text) & " was SUCCESSFULLY attached to server " & Me.ServerName, MsgBoxStyle.Information)
 
             'Refresh tree
