@@ -265,12 +265,9 @@ Partial Public Class ezmsFastImplementationWizard
             ' PopulateSmtpList sets SelectedItem from the constructor, which raises this event
             ' before Load. Without this gate the handler would run during construction.
             If m_bolLoaded = False Then Exit Sub
-            ' SelectedIndex is an Integer and the Boolean is True (-1) or False (0), so this is
-            ' bitwise and any nonzero result counts as True. Index 0 with e-mail checked gives 0
-            ' Xor -1 = -1 and Not -1 = 0, so Finish is off. Index 2 with e-mail checked gives 2
-            ' Xor -1 = -3 and Not -3 = 2, so Finish is on. When unchecked, index 0 gives Not 0 =
-            ' -1, so Finish is on. This overwrites whatever ValidAction set before.
-            btnFinish.Enabled = Not (cmbNotificationServerEmailGroup.SelectedIndex Xor (chkNotificationServerEmail.Checked = True))
+            ' ValidAction checks both e-mail groups, so a group picked here cannot enable Finish
+            ' while the other checked e-mail box still has the placeholder.
+            ValidAction()
             If cmbNotificationServerEmailGroup.SelectedItem.ToString = c_strModify Then
                 ' Opens the settings dialog on its SMTP Recipients section. The call is modal, so
                 ' the list is rebuilt only after the dialog closes.
@@ -289,7 +286,7 @@ Partial Public Class ezmsFastImplementationWizard
     Private Sub cmbSMTPGroupDB_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbNotificationDatabaseEmailGroup.SelectedIndexChanged
         Try
             If m_bolLoaded = False Then Exit Sub
-            btnFinish.Enabled = Not (cmbNotificationDatabaseEmailGroup.SelectedIndex Xor (chkNotificationDatabaseEmail.Checked = True))
+            ValidAction()
             If cmbNotificationDatabaseEmailGroup.SelectedItem.ToString = c_strModify Then
                 Using frmX As New frmServerSettings("SMTP Recipients")
                     frmX.ShowDialog(Me)
@@ -304,7 +301,7 @@ Partial Public Class ezmsFastImplementationWizard
         Try
             If m_bolLoaded = False Then Exit Sub
             cmbNotificationServerEmailGroup.Enabled = chkNotificationServerEmail.Checked
-            btnFinish.Enabled = Not (cmbNotificationServerEmailGroup.SelectedIndex Xor (chkNotificationServerEmail.Checked = True))
+            ValidAction()
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
         End Try
@@ -315,7 +312,7 @@ Partial Public Class ezmsFastImplementationWizard
     ''' </summary>
     Private Sub chkNotifySmtpDB_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkNotificationDatabaseEmail.CheckedChanged
         Try
-            btnFinish.Enabled = Not (cmbNotificationDatabaseEmailGroup.SelectedIndex Xor (chkNotificationDatabaseEmail.Checked = True))
+            ValidAction()
             cmbNotificationDatabaseEmailGroup.Enabled = chkNotificationDatabaseEmail.Checked
         Catch ex As Exception
             ActivityLogger.Exception(ex, Me.GetType.Name, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
@@ -516,12 +513,15 @@ Partial Public Class ezmsFastImplementationWizard
         End Try
     End Sub
     ''' <summary>
-    ''' Finish needs at least one of the three sections applied. The e-mail handlers may overwrite
-    ''' this afterwards.
+    ''' Finish needs at least one of the three sections applied, and no e-mail box in use with the
+    ''' defaults whose group is still the placeholder (a named rule does not use the group). The
+    ''' e-mail handlers and ValidateControls use this too.
     ''' </summary>
     Private Sub ValidAction()
         Try
-            If chkMaintenanceApply.Checked = True Or chkNotificationApplyToServer.Checked = True Or cm.Checked = True Then
+            If (chkMaintenanceApply.Checked = True Or chkNotificationApplyToServer.Checked = True Or cm.Checked = True) _
+                And Not (NotificationApplyServerEmail AndAlso NotificationApplyServerRuleName = "BelvoNor Defaults..." AndAlso cmbNotificationServerEmailGroup.SelectedIndex = 0) _
+                And Not (NotificationApplyDatabaseEmail AndAlso NotificationApplyDatabaseRuleName = "BelvoNor Defaults..." AndAlso cmbNotificationDatabaseEmailGroup.SelectedIndex = 0) Then
                 btnFinish.Enabled = True
             Else
                 btnFinish.Enabled = False
@@ -559,8 +559,9 @@ Partial Public Class ezmsFastImplementationWizard
             chkNotificationDatabaseSnmp.Enabled = (cm.Checked = True And cmbNotificationDatabaseRuleName.SelectedItem = "BelvoNor Defaults...")
             chkNotificationDatabaseApplyToSystem.Enabled = cm.Checked
 
-            ' Same rule as ValidAction: at least one section must be applied.
-            btnFinish.Enabled = chkMaintenanceApply.Checked Or chkNotificationApplyToServer.Checked Or cm.Checked
+            ' The rule of ValidAction: at least one section applied and no e-mail group left on
+            ' the placeholder.
+            ValidAction()
         Catch
         End Try
     End Sub

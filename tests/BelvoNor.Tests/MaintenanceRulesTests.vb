@@ -141,6 +141,22 @@ Public Class MaintenanceRulesTests
         End Using
     End Sub
 
+    ''' <summary>Fast Implementation with both e-mail boxes checked keeps Finish off until each has its group, whichever is picked first.</summary>
+    <Fact>
+    Public Sub FastImplementationFinishesOnlyWithBothEmailGroupsPicked()
+        m_objRepository.SmtpRecipients.SetRecipient("Mr", "mr@mr.example", "mr group")
+        Using dlg As New ezmsFastImplementationWizard(New TreeSelectionCollection(New TreeSelection(TreeSelection.TreeSelectionTypeEnum.Server, "", m_objManaged.Name, "", "", m_objManaged)))
+            dlg.Show()
+            DirectCast(Part(dlg, "chkNotificationServerEmail"), CheckBox).Checked = True
+            DirectCast(Part(dlg, "chkNotificationDatabaseEmail"), CheckBox).Checked = True
+            DirectCast(Part(dlg, "cmbNotificationServerEmailGroup"), ComboBox).SelectedItem = "mr group"
+            Assert.False(dlg.btnFinish.Enabled)
+            DirectCast(Part(dlg, "cmbNotificationDatabaseEmailGroup"), ComboBox).SelectedItem = "mr group"
+            Assert.True(dlg.btnFinish.Enabled)
+        End Using
+        m_objRepository.SmtpGroups("mr group").Delete()
+    End Sub
+
     ''' <summary>
     ''' A suite saved from the checked lines of the page (SaveRulesToSuite) loads back checked, and
     ''' applied to a database as the tree does it (each suite rule attached in its category) gives
