@@ -1564,7 +1564,7 @@ Public Class frmEntStatus
                 Case SQLServerBASE.CurrentStatusEnum.Disconnected
                     strState = "Error"
                     strColor = c_strStatusColorFail
-                    If Not btInformation.Checked Then strDisplay = "none"
+                    If Not btErrors.Checked Then strDisplay = "none"
                 Case SQLServerBASE.CurrentStatusEnum.Error
                     strState = "Error"
                     strColor = c_strStatusColorError

@@ -235,7 +235,7 @@ Public Class DashboardTests
 
     ''' <summary>
     ''' A registered server that cannot be reached shows as unknown (grey, its connection
-    ''' unavailable), is counted with the errors and hidden by the Errors filter; the Information
+    ''' unavailable), is counted with the errors and hidden by the Errors filter (also when redrawn); the Information
     ''' filter hides the servers that are Ok; with the other two off, turning off the last shown
     ''' severity is refused with a message and it stays shown.
     ''' </summary>
@@ -261,6 +261,10 @@ Public Class DashboardTests
                               Assert.True(Val(fnButton("btErrors").Text) >= 1)
                               fnButton("btErrors").PerformClick()
                               Assert.Equal({"none", "block"}, {objOff.StyleAttributes("display"), objOk.StyleAttributes("display")})
+                              ' The worker's next redraw of the offline server keeps it hidden with the errors.
+                              Dim objDrawn = objOff.Children(0)
+                              WaitFor(Function() Not objDrawn.IsValid, "a redraw of the offline server")
+                              Assert.Equal("none", objOff.StyleAttributes("display"))
                               fnButton("btInformation").PerformClick()
                               Assert.Equal("none", objOk.StyleAttributes("display"))
                               Modal(Sub() fnButton("btWarnings").PerformClick(), Function(f) f.GetType().Name = "MessageBoxForm")
