@@ -129,6 +129,7 @@ Public Class ezsmOptimizationWizard
 
                 ' numScanDensity accepts 1 to 100; a stored 0 would throw here.
                 Me.numScanDensity.Value = Rule.ActionReindex.ScanDensityMargin
+                Me.chkSimpleRecovery.Checked = Rule.ActionReindex.UseSimpleRecovery
                 Me.chkImmediateShrink.Checked = Rule.ActionReindex.ImmediateShrinkWhenFinished
 
                 'FINISH PAGE

@@ -308,6 +308,21 @@ Public Class MaintenanceRulesTests
         End Using
     End Sub
 
+    ''' <summary>The optimisation wizard opened on a stored reindex rule keeps its SIMPLE recovery choice, so saving the rule again does not clear it.</summary>
+    <Fact>
+    Public Sub EditedReindexRuleKeepsItsSimpleRecovery()
+        Dim colRules As MaintenanceRuleCollection = m_objRepository.MaintenanceRules(MaintenanceRule.RuleCategoryEnum.Optimization)
+        colRules.NewRule("mr reindex", "MR_REINDEX", New SqlJobSchedule(8, 64, 1, 0, 0, 0, 20260101, 99991231, 40000, 235959),
+                         New MaintenanceRuleActionReindex(m_objRepository, Nothing, False, True, 0, True, 85, False), "", "", SqlJobStep.StepSubSystemEnum.TSQL, "", "", SqlJobStep.StepSubSystemEnum.TSQL, "", False)
+        Try
+            Using dlg As New ezsmOptimizationWizard(ezsmOptimizationWizard.CommandLineTypeEnum.Failed, colRules("mr reindex"))
+                Assert.True(dlg.UseSimpleRecovery)
+            End Using
+        Finally
+            colRules("mr reindex").Delete()
+        End Try
+    End Sub
+
     ''' <summary>A new backup rule's wizard and its schedule dialog open with their buttons whole: no content over the wizard's button row, OK inside the schedule dialog.</summary>
     <Fact>
     Public Sub RuleWizardAndItsScheduleDialogShowTheirButtonsWhole()
