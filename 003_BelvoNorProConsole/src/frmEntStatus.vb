@@ -2081,8 +2081,8 @@ Public Class frmEntStatus
     ''' <summary>
     ''' Compares the current object list with the one last displayed: first by count, then by name
     ''' and exact type of each current object. A current object counts as matched when any old
-    ''' object has the same name and type. Before any view was loaded the old list is Nothing, and
-    ''' the resulting exception makes this return False.
+    ''' object has the same name and type, and for a database the same server. Before any view was
+    ''' loaded the old list is Nothing, and the resulting exception makes this return False.
     ''' </summary>
     Private Function SelectionChanged() As Boolean
         Try
@@ -2101,10 +2101,11 @@ Public Class frmEntStatus
 
                     For Each objOldObject As Object In m_arrLastSelectedObjects
                         ' The late-bound name works for both SQLServer and Database. A server and
-                        ' a database with the same name are told apart by the type check.
+                        ' a database with the same name are told apart by the type check, databases
+                        ' of the same name on two servers by their server's name.
                         If objObject.name = objOldObject.name Then
                             bolTreenodeSelectionNameChanged = False
-                            If objObject.GetType Is objOldObject.GetType Then
+                            If objObject.GetType Is objOldObject.GetType AndAlso (TypeOf objObject IsNot Database OrElse objObject.Server.Name = objOldObject.Server.Name) Then
                                 bolTreenodeSelectionTypeChanged = False
                             End If
                         End If

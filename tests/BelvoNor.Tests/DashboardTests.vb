@@ -185,6 +185,19 @@ Public Class DashboardTests
                       End Sub)
     End Sub
 
+    ''' <summary>With the databases of a server shown, selecting the other server in the tree lists its databases, also when they have the same names.</summary>
+    <Fact>
+    Public Sub SelectingAnotherServerListsItsDatabases()
+        WithDashboard(Sub(frm, objTree)
+                          frm.ForceRefresh()
+                          objTree.SetSelection(m_objServer1.ServerGroupName, m_objServer1.Name)
+                          Click(frm, "mnuViewDatabasesOnServer")
+                          Assert.Equal(Page("DATABASES on server '" & m_objServer1.Name & "'", DatabaseIds(m_objServer1)), Shown(frm))
+                          objTree.SetSelection(m_objServer2.ServerGroupName, m_objServer2.Name)
+                          Assert.Equal(Page("DATABASES on server '" & m_objServer2.Name & "'", DatabaseIds(m_objServer2)), Shown(frm))
+                      End Sub)
+    End Sub
+
     ''' <summary>
     ''' The Dashboard's links, each clicked on the page: a server's service status, its
     ''' activation, its disk chart popup and its databases; then a database's table information and
