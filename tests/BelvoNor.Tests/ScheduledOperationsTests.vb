@@ -71,6 +71,8 @@ Public Class ScheduledOperationsTests
             Threading.Thread.Sleep(300)
             objJob = Listed("so_made")
         Loop Until objJob.History.Cast(Of SqlJobHistory).Any(Function(h) h.StepId = 0) OrElse (Now - started).TotalSeconds > 20
+        ' Read again: the history above was read after the job's row, which may predate the outcome.
+        objJob = Listed("so_made")
 
         Assert.Equal(7, m_objServer.Query.ExecuteScalar("SELECT SUM(v) FROM so_db..so_ran"))
         Assert.Equal(SqlJob.SqlJobLastRunOutcomeEnum.Succeeded, objJob.LastRunOutcome)
