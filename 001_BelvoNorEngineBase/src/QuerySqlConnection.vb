@@ -78,8 +78,9 @@ Public Class QuerySqlConnection
         strError = "Connection timeout has reached, unable to open connection to the server"
         ' ConnectionTimeout is in seconds and WaitOne takes milliseconds, so 15 becomes 15000.
         m_isConnectionOpen.WaitOne(Me.Connection.ConnectionTimeout * 1000, True)
-        ' Only an open connection is ready; one still connecting keeps the timeout message.
-        If (Me.Connection.State = ConnectionState.Broken Or Me.Connection.State = ConnectionState.Closed) Then
+        ' Only an open connection is ready; one still connecting, or whose open has not begun, keeps
+        ' the timeout message.
+        If (Me.Connection.State = ConnectionState.Broken Or Me.Connection.State = ConnectionState.Closed) AndAlso m_strException IsNot Nothing Then
             strError = m_strException
         ElseIf Me.Connection.State = ConnectionState.Open Then
             strError = ""
