@@ -83,8 +83,9 @@ Public Class QuerySql
             If objTransaction IsNot Nothing Then objTransaction.Commit()
         Catch objException As Exception
             If TypeOf objException Is SqlException Then MendMessage(objException)
-            ' A statement stopped by aborting its thread is still running: the connection is closed, not handed on.
-            If TypeOf objException Is Threading.ThreadAbortException Then objCommand.Cancel() : objConnection.Connection.Close()
+            ' A statement stopped by aborting its thread is still running: the connection is closed, not handed on,
+            ' and its pool cleared, as SqlClient's own pool would hand it on with the statement's rest unread.
+            If TypeOf objException Is Threading.ThreadAbortException Then objCommand.Cancel() : SqlConnection.ClearPool(objConnection.Connection) : objConnection.Connection.Close()
             If objTransaction IsNot Nothing Then
                 Try
                     objTransaction.Rollback()
