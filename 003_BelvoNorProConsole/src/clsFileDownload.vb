@@ -236,7 +236,7 @@ Public Class clsFileDownload
                 Next
             End If
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
