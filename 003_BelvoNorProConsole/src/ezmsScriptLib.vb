@@ -204,12 +204,12 @@ Public Class ezmsScriptLib
 
                 End Try
 
-                ' A failed download leaves the Catch below, so later files in the list are not
-                ' fetched.
+                ' A failed download reaches the caller through the Catch below, so later files in
+                ' the list are not fetched.
                 webClient.DownloadFile((strWebRootPath & docsToGet(i)), My.Application.Info.DirectoryPath & "\Scripts\" & docsToGet(i))
             Next
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
     ''' <summary>
