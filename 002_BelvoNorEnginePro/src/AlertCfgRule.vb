@@ -250,7 +250,8 @@ Public Class AlertCfgRule
 
     ''' <summary>
     ''' When the last database of a server is detached, the server entry is removed from memory
-    ''' only. No server-level DELETE is issued.
+    ''' only, unless the server is also attached on its own (its row with an empty database name
+    ''' stays). No server-level DELETE is issued.
     ''' </summary>
     Public Sub DetachDatabase(ByVal strServerName As String, ByVal strDatabaseName As String)
     
@@ -258,7 +259,9 @@ Public Class AlertCfgRule
             strServerName = AttachedServerKey(strServerName)
             If AttachedServers(strServerName).AttachedDatabases.ContainsKey(strDatabaseName) Then
                 AttachedServers(strServerName).AttachedDatabases.Item(AttachedDatabaseKey(strServerName, strDatabaseName)).Detach()
-                If AttachedServers(strServerName).AttachedDatabases.Count = 0 Then
+                If AttachedServers(strServerName).AttachedDatabases.Count = 0 AndAlso _
+                    CInt(Server.Query.ExecuteScalar("SELECT COUNT(*) FROM sqlmanage..ET_ALERTS_RULES_ATTACH WHERE server_name = @server_name AND database_name = N'' AND applies_to = @applies_to AND rule_name = @rule_name", 60, True, "", True, Nothing, _
+                    New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@server_name", Trim(strServerName)), New SqlClient.SqlParameter("@applies_to", CInt(AppliesTo)), New SqlClient.SqlParameter("@rule_name", Trim(Name))})) = 0 Then
                     AttachedServers.Remove(strServerName)
                 End If
             End If

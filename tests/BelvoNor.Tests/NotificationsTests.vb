@@ -588,6 +588,23 @@ Public Class NotificationsTests
     End Sub
 
     ''' <summary>
+    ''' A server attached whole to a server suite stays attached when one of its databases, attached
+    ''' to the suite too, is detached again, so detaching the server still removes its row.
+    ''' </summary>
+    <Fact>
+    Public Sub ServerAttachedWholeStaysInItsSuiteWhenItsDatabaseIsDetached()
+        WithServerSelected(Sub(objTree)
+                               Dim objSuite = SaveDriveAlert("", "nt whole server", "7")
+                               objSuite.AttachServer(m_objServer.Name)
+                               objSuite.AttachDatabase(m_objServer.Name, "master")
+                               objSuite.DetachDatabase(m_objServer.Name, "master")
+                               Assert.True(objSuite.IsAttachedServer(m_objServer.Name))
+                               objSuite.DetachServer(m_objServer.Name)
+                               Assert.Equal(0, CInt(s_colServers.SqlManageServer.Query.ExecuteScalar("SELECT COUNT(*) FROM sqlmanage..ET_ALERTS_RULES_ATTACH WHERE rule_name = N'nt whole server'")))
+                           End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Alert Parameters of the definition wizard: after a parameter that is not the last is
     ''' removed, Add Parameter takes the key one past the largest.
     ''' </summary>
