@@ -256,6 +256,48 @@ Public Class BackupRestoreTests
     End Sub
 
     ''' <summary>
+    ''' The restore-as-new-database wizard opened on the destination server (the tree's server menu), with
+    ''' the source server and database chosen in its boxes: the backup row picked from the history it
+    ''' lists is that database's on that server.
+    ''' </summary>
+    <Fact>
+    Public Sub NewDatabaseWizardTakesThePickedBackupFromTheChosenSource()
+        Dim objDatabase As Database = SourceDatabase("br_origin")
+        m_objSource.Query.ExecuteNonQuery(objDatabase.BackupCommand(DatabaseBASE.BackupTypeEnum.D, Path.Combine(m_objStandIn.Folder, "br_origin_backups"), 0, "", "", "", False, 0, 0, 0, 0, "", 1, DatabaseBASE.BackupToEnum.VirtualDeviceDisk, "", False), 600, "", Nothing)
+        Dim typModule = GetType(frmEntMainPage).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule")
+        typModule.GetProperty("Servers", Flags).SetValue(Nothing, s_colServers)
+        Using frmTree As New Windows.Forms.Form(), objTree As New usrTreeServer()
+            frmTree.Controls.Add(objTree)
+            frmTree.Show()
+            typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, objTree)
+            Try
+                objTree.ReloadTreeServerValues()
+                WaitFor(Function()
+                            objTree.SetSelection(m_objDestination.ServerGroupName, m_objDestination.Name)
+                            Return objTree.SelectedItems.Count = 1
+                        End Function, "tree")
+                Using frmWizard As New ezmsRestoreDatabaseWizard(objTree.SelectedItems(0), DatabaseBASE.RestoreWizardTypeEnum.NewRegister)
+                    frmWizard.InitPages()
+                    frmWizard.Show()
+                    DirectCast(Part(frmWizard, "cmbRestoreFromServerName"), Windows.Forms.ComboBox).SelectedItem = m_objSource.Name
+                    DirectCast(Part(frmWizard, "cmbRestoreFromDatabaseName"), Windows.Forms.ComboBox).SelectedItem = "br_origin"
+                    Dim lstHistory = DirectCast(Part(frmWizard, "UsrMcDbBackup1"), usrMcDbBackup).lstSelectedItem()
+                    WaitFor(Function() lstHistory.Items.Count = 1, "history")
+                    DirectCast(Part(frmWizard, "tabControl1"), Windows.Forms.TabControl).SelectedTab = DirectCast(Part(frmWizard, "tabBackUpSelection"), Windows.Forms.TabPage)
+                    lstHistory.Items(0).Selected = True
+
+                    Dim objHistory As BackupHistory = frmWizard.Settings.SelectedBackupHistory
+                    Assert.Equal("br_origin", objHistory.DatabaseName)
+                    Assert.Same(m_objSource, GetType(BackupHistory).GetField("m_objServer", Flags).GetValue(objHistory))
+                End Using
+            Finally
+                objTree.TreeServerRefreshStop()
+                typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, Nothing)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Deleting a backup's history (the Management Center's backup panel) refuses without a key;
     ''' behind the check, SQLServerBASE's DeleteBackupHistory on a server that reports SQL Server
     ''' 2008 takes the set's file group rows (written from 2005 on) with the rest of its history.
