@@ -123,8 +123,9 @@ Partial Public Class frmMgmCenterConnections
             ' Only the current load hides the picture. A superseded load leaves it to the newer
             ' one.
             ' The window may have been closed while it loaded; its handle is gone then.
+            ' BeginInvoke: the Abort in FormClosed can hold the UI thread until this Finally ends.
             Try
-                If uidSync = m_uidSync Then Me.Invoke(New EnterpriseModule.StopLoadingPicDelegate(AddressOf EnterpriseModule.StopLoadingPic), Me.picLoading)
+                If uidSync = m_uidSync Then Me.BeginInvoke(New EnterpriseModule.StopLoadingPicDelegate(AddressOf EnterpriseModule.StopLoadingPic), Me.picLoading)
             Catch objException As Exception
             End Try
         End Try

@@ -139,8 +139,9 @@ Public Class frmMgmCenterDatabaseFiles
             ' Only the load that is still current hides the loading picture, so a stale load
             ' cannot hide the indicator of the newer load that replaced it.
             ' The window may have been closed while it loaded; its handle is gone then.
+            ' BeginInvoke: the Abort in FormClosed can hold the UI thread until this Finally ends.
             Try
-                If uidSync = m_uidSync Then Me.Invoke(New EnterpriseModule.StopLoadingPicDelegate(AddressOf EnterpriseModule.StopLoadingPic), New Object() {picLoading})
+                If uidSync = m_uidSync Then Me.BeginInvoke(New EnterpriseModule.StopLoadingPicDelegate(AddressOf EnterpriseModule.StopLoadingPic), New Object() {picLoading})
             Catch objException As Exception
             End Try
         End Try

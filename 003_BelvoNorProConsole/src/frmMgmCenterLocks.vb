@@ -239,8 +239,9 @@ Public Class frmMgmCenterLocks
             ' Only the current load hides the spinner, so a superseded load cannot hide the
             ' spinner of the load that replaced it.
             ' The form may have been closed while it loaded; its handle is gone then.
+            ' BeginInvoke: the Abort in FormClosed can hold the UI thread until this Finally ends.
             Try
-                If uidSync = m_uidSync Then Me.Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
+                If uidSync = m_uidSync Then Me.BeginInvoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
             Catch ex As Exception
             End Try
         End Try

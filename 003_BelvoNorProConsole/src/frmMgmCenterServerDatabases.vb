@@ -225,8 +225,9 @@ Public Class frmMgmCenterServerDatabases
             ' Only the current loader hides the indicator. A superseded one would otherwise hide
             ' the indicator a newer run is showing.
             ' The window may have been closed while it loaded; its handle is gone then.
+            ' BeginInvoke: the Abort in FormClosed can hold the UI thread until this Finally ends.
             Try
-                If uidSync = m_uidSync Then Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
+                If uidSync = m_uidSync Then BeginInvoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
             Catch ex As Exception
             End Try
 

@@ -108,8 +108,9 @@ Public Class frmMgmCenterServerDrives
             ' Exit the thread if somewhere requested termination
             If uidSync = Me.m_uidSync Then
                 ' Stop the loading Pic
+                ' BeginInvoke: the Abort in FormClosed can hold the UI thread until this Finally ends.
                 Try
-                    Me.Invoke(New EnterpriseModule.StopLoadingPicDelegate(AddressOf EnterpriseModule.StopLoadingPic), Me.picLoading)
+                    Me.BeginInvoke(New EnterpriseModule.StopLoadingPicDelegate(AddressOf EnterpriseModule.StopLoadingPic), Me.picLoading)
                 Catch exStop As Exception
                 End Try
             End If

@@ -156,8 +156,9 @@ Public Class frmMgmCenterServerServices
             ' Only the current load hides the indicator. A superseded load leaves it to the newer
             ' one.
             ' The window may have been closed while it loaded; its handle is gone then.
+            ' BeginInvoke: the Abort in FormClosed can hold the UI thread until this Finally ends.
             Try
-                If uidSync = m_uidSync Then Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
+                If uidSync = m_uidSync Then BeginInvoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
             Catch objException As Exception
             End Try
         End Try

@@ -207,8 +207,9 @@ Partial Public Class usrMcAlerts
             ' load hides the picture, so a stale load cannot hide the picture that a newer load is
             ' showing.
             ' The window may have been closed while it loaded; its handle is gone then.
+            ' BeginInvoke: the Abort in Close can hold the UI thread until this Finally ends.
             Try
-                If uidSync = m_uidSync Then Me.Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
+                If uidSync = m_uidSync Then Me.BeginInvoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
             Catch objException As Exception
             End Try
         End Try

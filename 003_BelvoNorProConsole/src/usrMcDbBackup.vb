@@ -237,8 +237,9 @@ Public Class usrMcDbBackup
             ' Only the current load hides the picture, so a stale load cannot hide the picture of
             ' a newer load still in progress.
             ' The control may have been closed while it loaded; its handle is gone then.
+            ' BeginInvoke: the Abort in Close can hold the UI thread until this Finally ends.
             Try
-                If uidMySync = m_uidSync Then Me.Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
+                If uidMySync = m_uidSync Then Me.BeginInvoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), picLoading)
             Catch ex As Exception
             End Try
         End Try

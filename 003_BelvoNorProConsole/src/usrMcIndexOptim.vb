@@ -229,8 +229,9 @@ Public Class usrMcIndexOptim
             ' Only the latest worker hides the picture, so an older one cannot hide a newer one's
             ' loading indicator.
             ' The control may have been closed while it loaded; its handle is gone then.
+            ' BeginInvoke: the Abort in Close can hold the UI thread until this Finally ends.
             Try
-                If uidSync = m_uidSync Then Me.Invoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), Me.picLoading)
+                If uidSync = m_uidSync Then Me.BeginInvoke(New StopLoadingPicDelegate(AddressOf StopLoadingPic), Me.picLoading)
             Catch ex As System.Exception
             End Try
         End Try
