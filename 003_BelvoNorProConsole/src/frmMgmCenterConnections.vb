@@ -90,7 +90,7 @@ Partial Public Class frmMgmCenterConnections
                             Case Else
                                 Throw New Exception("Invalid object selection")
                         End Select
-                        Me.lblConnections.Text = userConnCollection.Count
+                        Me.Invoke(New MethodInvoker(Sub() Me.lblConnections.Text = userConnCollection.Count))
                         Dim userConn As BelvoNor.Engine.Base.Connection
                         Dim lsItem As ListViewItem = Nothing
                         For Each userConn In userConnCollection

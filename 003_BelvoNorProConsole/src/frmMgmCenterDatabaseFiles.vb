@@ -91,14 +91,14 @@ Public Class frmMgmCenterDatabaseFiles
             End If
             'Load database size property
             objDatabase = ((EnterpriseModule.Servers(objSelectedItem.ServerName).Databases)(objSelectedItem.DatabaseName))
-            lblTotalSize.Text = objDatabase.Size(True)
+            Me.Invoke(New Action(Of String)(Sub(strSize) lblTotalSize.Text = strSize), objDatabase.Size(True))
             lstItems = New List(Of ListViewItem)
             Select Case SelectedItem.DatabaseName
                 ' Shrinking is not offered for master and msdb.
                 Case "master", "msdb"
-                    lnkShrink.Enabled = False
+                    Me.Invoke(New MethodInvoker(Sub() lnkShrink.Enabled = False))
                 Case Else
-                    lnkShrink.Enabled = True
+                    Me.Invoke(New MethodInvoker(Sub() lnkShrink.Enabled = True))
             End Select
             lstItem = Nothing
             ' Column 0 of each item is its own empty Text, so the added subitems land at 1 type, 2
