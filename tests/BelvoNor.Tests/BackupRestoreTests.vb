@@ -266,16 +266,11 @@ Public Class BackupRestoreTests
         m_objSource.Query.ExecuteNonQuery(objDatabase.BackupCommand(DatabaseBASE.BackupTypeEnum.D, Path.Combine(m_objStandIn.Folder, "br_origin_backups"), 0, "", "", "", False, 0, 0, 0, 0, "", 1, DatabaseBASE.BackupToEnum.VirtualDeviceDisk, "", False), 600, "", Nothing)
         Dim typModule = GetType(frmEntMainPage).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule")
         typModule.GetProperty("Servers", Flags).SetValue(Nothing, s_colServers)
-        Using frmTree As New Windows.Forms.Form(), objTree As New usrTreeServer()
-            frmTree.Controls.Add(objTree)
-            frmTree.Show()
-            typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, objTree)
-            Try
-                objTree.ReloadTreeServerValues()
-                WaitFor(Function()
+        WithConsoleTree(Function(objTree)
                             objTree.SetSelection(m_objDestination.ServerGroupName, m_objDestination.Name)
                             Return objTree.SelectedItems.Count = 1
-                        End Function, "tree")
+                        End Function,
+            Sub(objTree)
                 Using frmWizard As New ezmsRestoreDatabaseWizard(objTree.SelectedItems(0), DatabaseBASE.RestoreWizardTypeEnum.NewRegister)
                     frmWizard.InitPages()
                     frmWizard.Show()
@@ -290,11 +285,7 @@ Public Class BackupRestoreTests
                     Assert.Equal("br_origin", objHistory.DatabaseName)
                     Assert.Same(m_objSource, GetType(BackupHistory).GetField("m_objServer", Flags).GetValue(objHistory))
                 End Using
-            Finally
-                objTree.TreeServerRefreshStop()
-                typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, Nothing)
-            End Try
-        End Using
+            End Sub)
     End Sub
 
     ''' <summary>

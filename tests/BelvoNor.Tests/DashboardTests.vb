@@ -36,13 +36,8 @@ Public Class DashboardTests
 
     ''' <summary>Shows the Dashboard as the main window holds it, beside the console's server tree (EnterpriseModule.GlobalTreeServer) once that lists all databases of both servers.</summary>
     Private Sub WithDashboard(ByVal actJob As Action(Of frmEntStatus, usrTreeServer))
-        Using frmTree As New Form(), objTree As New usrTreeServer()
-            frmTree.Controls.Add(objTree)
-            frmTree.Show()
-            s_typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, objTree)
-            Try
-                objTree.ReloadTreeServerValues()
-                WaitFor(Function() {m_objServer1, m_objServer2}.All(Function(o) DatabaseNodes(objTree, o).Length = o.Databases().Count))
+        WithConsoleTree(Function(objTree) {m_objServer1, m_objServer2}.All(Function(o) DatabaseNodes(objTree, o).Length = o.Databases().Count),
+            Sub(objTree)
                 Using frm As New frmEntStatus()
                     Try
                         frm.Show()
@@ -51,11 +46,7 @@ Public Class DashboardTests
                         frm.Close()
                     End Try
                 End Using
-            Finally
-                objTree.TreeServerRefreshStop()
-                s_typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, Nothing)
-            End Try
-        End Using
+            End Sub)
     End Sub
 
     Private Shared Function DatabaseNodes(ByVal objTree As usrTreeServer, ByVal objServer As SQLServer) As TreeNode()

@@ -45,6 +45,27 @@ Friend Module FormTestSupport
         Assert.True(fnDone(), If(strWhat Is Nothing, "timed out", "timed out: " & strWhat))
     End Sub
 
+    ''' <summary>
+    ''' Runs a job beside the console's server tree (EnterpriseModule.GlobalTreeServer), shown in a form
+    ''' of its own, once fnReady answers True for the loaded tree.
+    ''' </summary>
+    Friend Sub WithConsoleTree(ByVal fnReady As Func(Of usrTreeServer, Boolean), ByVal actJob As Action(Of usrTreeServer))
+        Dim typModule = GetType(usrTreeServer).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule")
+        Using frmTree As New Form(), objTree As New usrTreeServer()
+            frmTree.Controls.Add(objTree)
+            frmTree.Show()
+            typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, objTree)
+            Try
+                objTree.ReloadTreeServerValues()
+                WaitFor(Function() fnReady(objTree), "tree")
+                actJob(objTree)
+            Finally
+                objTree.TreeServerRefreshStop()
+                typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, Nothing)
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>Whether an action window's thread (started from its queue) has run and ended.</summary>
     Friend Function ActionDone(ByVal frm As ezmsActionBase) As Boolean
         Dim trdExecution = DirectCast(GetType(ezmsActionBase).GetField("m_trdExecution", Flags).GetValue(frm), Threading.Thread)

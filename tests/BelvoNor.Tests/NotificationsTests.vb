@@ -142,23 +142,16 @@ Public Class NotificationsTests
     Private Sub WithTree(ByVal strDatabase As String, ByVal actJob As Action(Of usrTreeServer))
         Dim typModule = GetType(frmEntStatus).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule")
         ' The main page (not shown) stands as EnterpriseModule.GlobalMainPage, which the tree's commands read.
-        Using frmMain As New frmEntMainPage(), frmTree As New Form(), objTree As New usrTreeServer()
-            frmTree.Controls.Add(objTree)
-            frmTree.Show()
-            typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, objTree)
+        Using frmMain As New frmEntMainPage()
             Try
-                objTree.ReloadTreeServerValues()
-                WaitFor(Function()
-                            Try
-                                Return If(objTree.NodesDatabases(m_objServer.ServerGroupName, m_objServer.Name)?.Cast(Of TreeNode).Any(Function(n) n.Text = strDatabase), False)
-                            Catch ex As NullReferenceException
-                                Return False
-                            End Try
-                        End Function, "tree")
-                actJob(objTree)
+                WithConsoleTree(Function(objTree)
+                                    Try
+                                        Return If(objTree.NodesDatabases(m_objServer.ServerGroupName, m_objServer.Name)?.Cast(Of TreeNode).Any(Function(n) n.Text = strDatabase), False)
+                                    Catch ex As NullReferenceException
+                                        Return False
+                                    End Try
+                                End Function, actJob)
             Finally
-                objTree.TreeServerRefreshStop()
-                typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, Nothing)
                 typModule.GetProperty("GlobalMainPage", Flags).SetValue(Nothing, Nothing)
             End Try
         End Using

@@ -223,13 +223,8 @@ Public Class ScheduledOperationsTests
         MakeJob("so_shown", "SELECT 1")
         Dim typModule = GetType(frmEntSchedule).Assembly.GetType("BelvoNor.Pro.Console.EnterpriseModule")
         typModule.GetProperty("Servers", Flags).SetValue(Nothing, s_colServers)
-        Using frmTree As New Windows.Forms.Form(), objTree As New usrTreeServer()
-            frmTree.Controls.Add(objTree)
-            frmTree.Show()
-            typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, objTree)
-            Try
-                objTree.ReloadTreeServerValues()
-                WaitFor(Function() If(objTree.NodesDatabases(m_objServer.ServerGroupName, m_objServer.Name)?.Count, 0) > 0, "tree")
+        WithConsoleTree(Function(objTree) If(objTree.NodesDatabases(m_objServer.ServerGroupName, m_objServer.Name)?.Count, 0) > 0,
+            Sub(objTree)
                 objTree.SetSelection(m_objServer.ServerGroupName, m_objServer.Name)
                 Using frm As New frmEntSchedule()
                     Dim lstJobs = DirectCast(Part(frm, "lstJobs"), Windows.Forms.ListView), grpFilter = DirectCast(Part(frm, "grpFilter"), Windows.Forms.GroupBox)
@@ -244,10 +239,6 @@ Public Class ScheduledOperationsTests
                     End Try
                     Assert.False(bolElsewhere, "header text changed off the page's thread")
                 End Using
-            Finally
-                objTree.TreeServerRefreshStop()
-                typModule.GetProperty("GlobalTreeServer", Flags).SetValue(Nothing, Nothing)
-            End Try
-        End Using
+            End Sub)
     End Sub
 End Class
